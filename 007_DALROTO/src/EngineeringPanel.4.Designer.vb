@@ -1,0 +1,4 @@
+Partial Class EngineeringPanel
+    Inherits System.Windows.Forms.UserControl
+
+End Class
