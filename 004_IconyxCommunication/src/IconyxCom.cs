@@ -7,9 +7,6 @@ using System.Net;
 using System.Threading;
 using System.ComponentModel;
 using System.Windows.Forms;
-using PACNDisco;
-using PASSBridge;
-using PAPoller;
 
 namespace IconyxCommunication {
 

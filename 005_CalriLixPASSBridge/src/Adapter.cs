@@ -5,7 +5,7 @@ using CalriLix.PASSBridge.pa.cn;
 namespace CalriLix.PASSBridge
 {
     [ClassInterface(ClassInterfaceType.AutoDual)]
-    public class Adapter : IDisposable
+    public partial class Adapter : IDisposable
     {
         /// <summary>
         /// The wrapper owns adapter from here on: Dispose destroys it, so it must not be destroyed

@@ -5,7 +5,7 @@ using CalriLix.PASSBridge.pa.cn;
 namespace CalriLix.PASSBridge
 {
     [ClassInterface(ClassInterfaceType.AutoDual)]
-    public class Serial : IDisposable
+    public partial class Serial : IDisposable
     {
         /// <summary>
         /// Null means no native link, or one already released; every member checks it first, so
