@@ -132,9 +132,10 @@ namespace ExternalComms
         {
             try
             {
-                // Polls Pending on every listener with no pause between passes.
+                // Polls Pending on every listener, pausing 10 ms between passes.
                 while (true)
                 {
+                    Thread.Sleep(10);
                     foreach (TcpListener listener in _tcpListeners)
                     {
                         if (listener.Pending())
@@ -160,9 +161,8 @@ namespace ExternalComms
             byte[] buffer = new byte[1024];
             try
             {
-                // Reads only what has arrived at this moment. If nothing has arrived, the request
-                // is empty, and more than 1024 bytes available throws.
-                int receivedBytes = thisSocket.Receive(buffer, 0, thisSocket.Available, SocketFlags.None);
+                // Waits for the request and reads what has arrived, up to 1024 bytes.
+                int receivedBytes = thisSocket.Receive(buffer, 0, buffer.Length, SocketFlags.None);
                 // ASCII decoding turns any byte above 127 into '?'.
                 string requestString = System.Text.Encoding.ASCII.GetString(buffer, 0, receivedBytes);
 

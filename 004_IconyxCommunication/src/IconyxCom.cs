@@ -30,7 +30,6 @@ namespace IconyxCommunication {
         private StreamWriter fd;
         private System.IO.Ports.SerialPort comPort;
 
-        private int m_iBytesToRead;
         private int m_iBytesToWrite;
         private int m_iHardwareId;
         private bool m_bIsOpen;
@@ -96,10 +95,12 @@ namespace IconyxCommunication {
             }
         }
 
+        /// <summary>
+        /// The bytes waiting from the column selected by SetHardwareID, on the current transport.
+        /// </summary>
         public int BytesToRead
         {
-            get { return m_iBytesToRead; }
-            set { m_iBytesToRead = value; }
+            get { return cobraBus ? pass.BytesToRead(GetMacAddress(HardwareID)) : (comPort.IsOpen ? comPort.BytesToRead : 0); }
         }
 
         public int BytesToWrite
@@ -176,8 +177,9 @@ namespace IconyxCommunication {
 
         /// <summary>
         /// Up to three tries. A valid reply is 6 bytes that echo the column, followed by 2E 00,
-        /// with the unit type in byte 4. Any other reply, or silence on all three tries, counts as
-        /// offline.
+        /// with the unit type in byte 4; on the serial link the column byte is three device-id
+        /// bytes, so the reply is 8 bytes and the rest moves up by 2. Any other reply, or silence
+        /// on all three tries, counts as offline.
         /// </summary>
         public icType CheckMicroControllerOnline(string macAddress, byte column) {
 
@@ -187,11 +189,12 @@ namespace IconyxCommunication {
 
                 WaitForData(macAddress, 500);
 
-                byte[] p = ReadPacket(macAddress, 6, false);
+                int shift = cobraBus || macAddress == "00000000" ? 0 : 2;
+                byte[] p = ReadPacket(macAddress, 6 + shift, false);
 
-                if( p.Length == 6 && p[1] == column && p[2] == 0x2E && p[3] == 0x00 )
+                if( p.Length == 6 + shift && (shift != 0 || p[1] == column) && p[2 + shift] == 0x2E && p[3 + shift] == 0x00 )
                 {
-                    switch( p[4] )
+                    switch( p[4 + shift] )
                     {
                         case 1:
                             return icType.icNormal;
@@ -205,11 +208,16 @@ namespace IconyxCommunication {
 
         public void Close()
         {
+            if (comPort.IsOpen)
+                comPort.Close();
             IsOpen = false;
         }
 
+        /// <summary>
+        /// True when the hardware ID selected by SetHardwareID belongs to a found column.
+        /// </summary>
         public bool ColumnExists() {
-            return true;
+            return !String.IsNullOrEmpty(GetMacAddress(HardwareID));
         }
 
         public void DisableSevenSegmentDisplay(string macAddress, byte column)
@@ -370,12 +378,31 @@ namespace IconyxCommunication {
             return Send(macAddress, column, Command.LockButtons);
         }
 
+        /// <summary>
+        /// On the serial link the COM port is opened; the bridge links exist from discovery on.
+        /// </summary>
         public void Open() {
+            if (!cobraBus && !comPort.IsOpen)
+                comPort.Open();
             IsOpen = true;
         }
 
+        /// <summary>
+        /// The next byte from the selected column, waiting up to ReadTimeout ms; -1 if none came.
+        /// </summary>
         public int ReadByte() {
-            return 0;
+            string macAddress = GetMacAddress(HardwareID);
+            WaitForData(macAddress, ReadTimeout);
+            if (cobraBus) {
+                byte b;
+                return pass.ReceiveByte(macAddress, out b) ? b : -1;
+            }
+            try {
+                return comPort.BytesToRead > 0 ? comPort.ReadByte() : -1;
+            }
+            catch {
+                return -1;
+            }
         }
 
         public int RemotePowerOff(string macAddress, byte column) { 
@@ -667,9 +694,22 @@ namespace IconyxCommunication {
             return Send(macAddress, column, Command.SetWinkLedOn);
         }
 
-        public void Write(string s) { }
+        /// <summary>
+        /// Sends the text, in the COM port's encoding, to the selected column as raw bytes.
+        /// </summary>
+        public void Write(string s) {
+            byte[] bytes = comPort.Encoding.GetBytes(s);
+            Write(bytes, 0, bytes.Length);
+        }
 
-        public void Write(byte[] buffer, int start, int length) { }
+        /// <summary>
+        /// Sends the bytes as they are (see SendCommand) to the column selected by SetHardwareID.
+        /// </summary>
+        public void Write(byte[] buffer, int start, int length) {
+            byte[] frame = new byte[length];
+            Array.Copy(buffer, start, frame, 0, length);
+            SendCommand(GetMacAddress(HardwareID), frame, true);
+        }
 
         /// <summary>
         /// Accepted descriptions have exactly nine space-separated fields, "DALROTO" as the second
@@ -1079,13 +1119,17 @@ namespace IconyxCommunication {
         }
 
         /// <summary>
-        /// The packet is 133 bytes, or 261 when useBW3 is set. The payload is the packet minus 5
-        /// framing bytes, copied from offset 4, so 128 or 256 bytes. A 133-byte answer is accepted
-        /// even when 261 was asked for. The ADC is stopped around the read and started again before
-        /// the result is checked.
+        /// The packet is 133 bytes, or 261 when useBW3 is set (2 more on the serial link). The
+        /// payload is the packet minus 5 framing bytes (7 on serial), copied from offset 4 (6), so
+        /// 128 or 256 bytes. A 128-byte answer is accepted even when 256 were asked for. The ADC
+        /// is stopped around the read and started again before the result is checked.
         /// </summary>
         public bool ReadHardwareData(string macAddress, byte column, bool useBW3, out byte[] hardwareData) {
-            int hardwarePacketSize = useBW3 ? 261 : 133;
+            // On the serial link the reply carries three device-id bytes for the column byte, so
+            // it is 2 bytes longer and the payload starts at 6, as in the preset overloads.
+            bool cobraType = cobraBus || macAddress == "00000000";
+            int type1Size = cobraType ? 133 : 135; // calrilix : ethernet
+            int hardwarePacketSize = useBW3 ? type1Size + 128 : type1Size;
             DisableADC(macAddress, column);
             Wait(100);
             Send(macAddress, column, Command.ReadHardwareData);
@@ -1093,13 +1137,13 @@ namespace IconyxCommunication {
             WaitForData(macAddress, 150);
             byte[] rawData = ReadPacket(macAddress, hardwarePacketSize, true);
             EnableADC(macAddress, column);
-            hardwarePacketSize = rawData.Length == 133 ? 133 : hardwarePacketSize;
-            hardwareData = new byte[hardwarePacketSize - 5];
+            hardwarePacketSize = rawData.Length == type1Size ? type1Size : hardwarePacketSize;
+            hardwareData = new byte[hardwarePacketSize - (cobraType ? 5 : 7)];
 
             if (rawData.Length != hardwarePacketSize) return false;
 
             for (int i = 0; i < hardwareData.Length; i++) {
-                hardwareData[i] = rawData[4 + i];
+                hardwareData[i] = rawData[(cobraType ? 4 : 6) + i];
             }
 
             return true;
@@ -1107,7 +1151,11 @@ namespace IconyxCommunication {
         
         
         public bool ReadHardwareExtraData(string macAddress, byte column, bool useBW3, out byte[] hardwareData) {
-            int hardwarePacketSize = useBW3 ? 261 : 133;
+            // On the serial link the reply carries three device-id bytes for the column byte, so
+            // it is 2 bytes longer and the payload starts at 6, as in the preset overloads.
+            bool cobraType = cobraBus || macAddress == "00000000";
+            int type1Size = cobraType ? 133 : 135; // calrilix : ethernet
+            int hardwarePacketSize = useBW3 ? type1Size + 128 : type1Size;
             DisableADC(macAddress, column);
             Wait(100);
             Send(macAddress, column, Command.ReadHardwareExtraData);
@@ -1116,12 +1164,12 @@ namespace IconyxCommunication {
 
             byte[] rawData = ReadPacket(macAddress, hardwarePacketSize, true);
             EnableADC(macAddress, column);
-            hardwarePacketSize = rawData.Length == 133 ? 133 : hardwarePacketSize;
-            hardwareData = new byte[hardwarePacketSize - 5];
+            hardwarePacketSize = rawData.Length == type1Size ? type1Size : hardwarePacketSize;
+            hardwareData = new byte[hardwarePacketSize - (cobraType ? 5 : 7)];
             if (rawData.Length != hardwarePacketSize) return false;
 
             for (int i = 0; i < hardwareData.Length; i++) {
-                hardwareData[i] = rawData[4 + i];
+                hardwareData[i] = rawData[(cobraType ? 4 : 6) + i];
             }
 
             return true;
@@ -1846,10 +1894,9 @@ namespace IconyxCommunication {
             Send(macAddress, column, ArrayMerge(command, data));
             Wait(250);
 
-            // Presets above 9 are also written to preset+10. That copy uses the raw number,
-            // without the shift for 32 and above.
+            // Presets above 9 are also written to preset+10, with the same shift for 32 and above.
             if (preset > 9) {
-                command[1] = (byte)(preset + 10);
+                command[1] = preset + 10 >= 32 ? (byte)(preset + 11) : (byte)(preset + 10);
                 Send(macAddress, column, ArrayMerge(command, data));
                 Wait(250);
             }
@@ -1866,7 +1913,7 @@ namespace IconyxCommunication {
             Wait(250);
 
             if (preset > 9) {
-                command[1] = (byte)(preset + 10);
+                command[1] = preset + 10 >= 32 ? (byte)(preset + 11) : (byte)(preset + 10);
                 Send(macAddress, column, ArrayMerge(command, data));
                 Wait(250);
             }
@@ -1882,7 +1929,7 @@ namespace IconyxCommunication {
 
             Wait(250);
             if (preset > 9) {
-                command[1] = (byte)(preset + 10);
+                command[1] = preset + 10 >= 32 ? (byte)(preset + 11) : (byte)(preset + 10);
                 Send(macAddress, column, ArrayMerge(command, data));
                 Wait(250);
             }
@@ -1890,8 +1937,7 @@ namespace IconyxCommunication {
         }
 
         /// <summary>
-        /// The preset number is sent unshifted here, unlike the read path, which shifts 32 and
-        /// above.
+        /// Preset numbers 32 and above go out as number+1, as in ReadDSPPresetData.
         /// </summary>
         public bool WriteDSPDataBlock(string macAddress, byte column, byte preset, byte address, byte[] data) {
             if (column != 0)
@@ -1899,7 +1945,7 @@ namespace IconyxCommunication {
             DisableADC(macAddress, column);
             List<byte> command = new List<byte>();
             command.AddRange(Command.WriteDspPresetData);
-            command.Add(preset);
+            command.Add(preset >= 32 ? (byte)(preset + 1) : preset);
             command.Add(address);
             command.Add(0x00);
             command.AddRange(data);
