@@ -1,0 +1,157 @@
+using System;
+using System.Diagnostics;
+using System.IO;
+using System.IO.Ports;
+using System.Net;
+using System.Net.Sockets;
+using System.Text;
+using System.Threading;
+using System.Xml;
+using ExternalComms;
+using Xunit;
+
+/// <summary>
+/// The remote-control server as the program wires it: a handler on ExternalCommController, a
+/// server initialised and switched on, StartComm; a client sends one XML request.
+/// </summary>
+public class RemoteControlServerTests
+{
+    /// <summary>Answers &lt;R&gt;name of the request's root&lt;/R&gt;, or nothing for &lt;Silent/&gt;.</summary>
+    private static XmlDocument Handler(XmlDocument request)
+    {
+        if (request.DocumentElement.Name == "Silent")
+            return null;
+        XmlDocument response = new XmlDocument();
+        response.LoadXml("<R>" + request.DocumentElement.Name + "</R>");
+        return response;
+    }
+
+    private static int FreePort()
+    {
+        TcpListener l = new TcpListener(IPAddress.Loopback, 0);
+        l.Start();
+        int port = ((IPEndPoint)l.LocalEndpoint).Port;
+        l.Stop();
+        return port;
+    }
+
+    private static ExternalCommController StartTcp(int port)
+    {
+        ExternalCommController controller = new ExternalCommController();
+        controller.processXMLRequest = Handler;
+        controller.InitSocketServer((uint)port);
+        controller.SocketServerOn = true;
+        controller.StartComm();
+        return controller;
+    }
+
+    /// <summary>Sends one request on a new connection and returns all the server sent before closing.</summary>
+    private static string Ask(int port, string request, int delayBeforeSendMs = 0)
+    {
+        using (TcpClient client = new TcpClient())
+        {
+            client.Connect(IPAddress.Loopback, port);
+            client.ReceiveTimeout = 5000;
+            NetworkStream stream = client.GetStream();
+            Thread.Sleep(delayBeforeSendMs);
+            byte[] bytes = Encoding.ASCII.GetBytes(request);
+            stream.Write(bytes, 0, bytes.Length);
+            MemoryStream reply = new MemoryStream();
+            stream.CopyTo(reply);
+            return Encoding.ASCII.GetString(reply.ToArray());
+        }
+    }
+
+    [Fact]
+    public void TcpRequestIsAnsweredWithTheHandlersReply()
+    {
+        int port = FreePort();
+        ExternalCommController controller = StartTcp(port);
+        try
+        {
+            Assert.Equal("<R>DALROTORemoteRequest</R>", Ask(port, "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ampName=\"A\"/></DALROTORemoteRequest>", 200));
+        }
+        finally
+        {
+            controller.StopComm();
+        }
+    }
+
+    [Fact]
+    public void TcpGetsNoReplyWhenTheHandlerReturnsNothingOrTheRequestIsNotXml()
+    {
+        int port = FreePort();
+        ExternalCommController controller = StartTcp(port);
+        try
+        {
+            Assert.Equal("", Ask(port, "<Silent/>"));
+            Assert.Equal("", Ask(port, "<Broken>"));
+            // the server still serves the next connection
+            Assert.Equal("<R>Next</R>", Ask(port, "<Next/>"));
+        }
+        finally
+        {
+            controller.StopComm();
+        }
+    }
+
+    /// <summary>
+    /// Over a pty pair made by socat. Mono opens a pty as a serial port only with the pty shim
+    /// (stubs/) preloaded (LD_PRELOAD); without socat or the shim the machine gives no serial port
+    /// and the test has nothing to run on.
+    /// </summary>
+    [Fact]
+    public void SerialRequestIsAnsweredWithTheHandlersReply()
+    {
+        string preload = Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "";
+        if (!File.Exists("/usr/bin/socat") || !preload.Contains("pty"))
+        {
+            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): serial test not run");
+            return;
+        }
+        string dir = Path.Combine(Path.GetTempPath(), "extcomm-" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(dir);
+        string serverEnd = Path.Combine(dir, "server"), clientEnd = Path.Combine(dir, "client");
+        Process socat = Process.Start(new ProcessStartInfo("socat",
+            "pty,raw,echo=0,link=" + serverEnd + " pty,raw,echo=0,link=" + clientEnd) { UseShellExecute = false });
+        ExternalCommController controller = new ExternalCommController();
+        try
+        {
+            for (int i = 0; i < 50 && !(File.Exists(serverEnd) && File.Exists(clientEnd)); i++)
+                Thread.Sleep(100);
+            controller.processXMLRequest = Handler;
+            controller.InitSerialPortServer(serverEnd, 115200, Parity.None, 8, StopBits.One);
+            controller.SerialPortServerOn = true;
+            controller.StartComm();
+
+            using (FileStream client = new FileStream(clientEnd, FileMode.Open, FileAccess.ReadWrite))
+            {
+                byte[] request = Encoding.ASCII.GetBytes("<DALROTORemoteRequest/>");
+                client.Write(request, 0, request.Length);
+                client.Flush();
+                string expected = "<R>DALROTORemoteRequest</R>";
+                byte[] buffer = new byte[expected.Length];
+                int got = 0;
+                Thread reader = new Thread(() =>
+                {
+                    while (got < buffer.Length)
+                    {
+                        int n = client.Read(buffer, got, buffer.Length - got);
+                        if (n <= 0) break;
+                        got += n;
+                    }
+                });
+                reader.IsBackground = true;
+                reader.Start();
+                reader.Join(5000);
+                Assert.Equal(expected, Encoding.ASCII.GetString(buffer, 0, got));
+            }
+        }
+        finally
+        {
+            controller.StopComm();
+            socat.Kill();
+            Directory.Delete(dir, true);
+        }
+    }
+}
