@@ -153,12 +153,10 @@ namespace CalriLix.PASSBridge
 {
     using CalriLix.PASSBridge.pa.cn;
 
-    public class StringVector
+    /// <summary>The bridge's list of names, the same as the discovery library's.</summary>
+    public class StringVector : CalriLix.PACNDisco.StringVector
     {
-        private readonly string[] items;
-        internal StringVector(string[] items) { this.items = items; }
-        public int length { get { return items.Length; } }
-        public string at(int i) { return items[i]; }
+        internal StringVector(string[] items) : base(items) { }
     }
 
     public class Manager
