@@ -2,7 +2,7 @@
 // One adapter, "lo" with ip 127.0.0.1, listed in the same order as the PASSBridge stand-in's. The
 // devices are those the device simulator reports: a background poll sends "LIST" to its discovery
 // endpoint on UDP 127.0.0.1:30303 every second and reads one "MAC IP" line per device; a device's
-// age is the time in seconds since a reply last listed it.
+// age is the time in seconds since a reply last listed it. device_set_ip sends "SETIP <MAC> <IP>" there.
 using System;
 using System.Collections.Generic;
 using System.Net;
@@ -56,6 +56,15 @@ namespace CalriLix.PACNDisco
         {
             Device found = DiscoveryTable.Snapshot().Find(x => string.Equals(x.mac, mac, StringComparison.OrdinalIgnoreCase));
             return found ?? new Device();
+        }
+
+        /// <summary>Moves the device with this MAC to a new address; true when the simulator confirms.</summary>
+        public bool device_set_ip(string mac, string newIP)
+        {
+            if (DiscoveryTable.Ask("SETIP " + mac.ToUpperInvariant() + " " + newIP) != "OK")
+                return false;
+            DiscoveryTable.Poll();
+            return true;
         }
     }
 
@@ -118,36 +127,44 @@ namespace CalriLix.PACNDisco
             }
         }
 
-        private static void Poll()
+        /// <summary>Sends one command to the simulator's control endpoint; its reply, or null without one.</summary>
+        internal static string Ask(string command)
         {
             try
             {
                 using (UdpClient udp = new UdpClient(new IPEndPoint(IPAddress.Loopback, 0)))
                 {
-                    byte[] list = Encoding.ASCII.GetBytes("LIST");
-                    udp.Send(list, list.Length, endpoint);
+                    byte[] bytes = Encoding.ASCII.GetBytes(command);
+                    udp.Send(bytes, bytes.Length, endpoint);
                     if (!udp.Client.Poll(300000, SelectMode.SelectRead))
-                        return;
+                        return null;
                     IPEndPoint from = null;
-                    string reply = Encoding.ASCII.GetString(udp.Receive(ref from));
-                    lock (seen)
-                    {
-                        foreach (string line in reply.Split('\n'))
-                        {
-                            string[] words = line.Trim().Split((char[])null, StringSplitOptions.RemoveEmptyEntries);
-                            if (words.Length < 2)
-                                continue;
-                            string mac = words[0].ToUpperInvariant();
-                            if (!seen.ContainsKey(mac))
-                                order.Add(mac);
-                            seen[mac] = new KeyValuePair<string, DateTime>(words[1], DateTime.UtcNow);
-                        }
-                    }
+                    return Encoding.ASCII.GetString(udp.Receive(ref from)).Trim();
                 }
             }
             catch (SocketException)
             {
-                // no simulator running: the devices keep ageing
+                return null; // no simulator running
+            }
+        }
+
+        internal static void Poll()
+        {
+            string reply = Ask("LIST");
+            if (reply == null)
+                return; // the devices keep ageing
+            lock (seen)
+            {
+                foreach (string line in reply.Split('\n'))
+                {
+                    string[] words = line.Trim().Split((char[])null, StringSplitOptions.RemoveEmptyEntries);
+                    if (words.Length < 2)
+                        continue;
+                    string mac = words[0].ToUpperInvariant();
+                    if (!seen.ContainsKey(mac))
+                        order.Add(mac);
+                    seen[mac] = new KeyValuePair<string, DateTime>(words[1], DateTime.UtcNow);
+                }
             }
         }
     }
