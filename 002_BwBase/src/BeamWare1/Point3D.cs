@@ -6,8 +6,6 @@ using System.Drawing;
 using System.Drawing.Drawing2D;
 using System.Runtime.CompilerServices;
 using System.Xml.Schema;
-using BwBase.BeamWare1.Xml;
-using BwBase.S3.Utils;
 using System.Windows.Forms;
 
 public class Point3D : ISideView

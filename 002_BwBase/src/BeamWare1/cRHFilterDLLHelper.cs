@@ -21,15 +21,22 @@ namespace BwBase.BeamWare1
 
     public class RHFilterDLLHelper
     {
-        [DllImport("RHFilter.dll")]
-        public static extern Int32 GetFRSamplesNumber(Int32 nSamples);
+        // RHFilter.dll is the managed stand-in under stubs/RHFilter, called with the native signatures.
+        public static Int32 GetFRSamplesNumber(Int32 nSamples)
+        {
+            return global::RHFilter.RHFilterFunctions.GetFRSamplesNumber(nSamples);
+        }
 
-        [DllImport("RHFilter.dll")]
-        public static unsafe extern Int32 GetFRValues(Int32 nValues, float fDelay, float* fFr, float* fMag,
-                                                      float* fFreqValues, float* fMagValues, float* fPhase);
+        public static unsafe Int32 GetFRValues(Int32 nValues, float fDelay, float* fFr, float* fMag,
+                                               float* fFreqValues, float* fMagValues, float* fPhase)
+        {
+            return global::RHFilter.RHFilterFunctions.GetFRValues(nValues, fDelay, fFr, fMag, fFreqValues, fMagValues, fPhase);
+        }
 
-        [DllImport("RHFilter.dll")]
-        public static unsafe extern Int32 FR2IR(Int32 nSamples, float* fMag, float* fPhas, float* fIR);
+        public static unsafe Int32 FR2IR(Int32 nSamples, float* fMag, float* fPhas, float* fIR)
+        {
+            return global::RHFilter.RHFilterFunctions.FR2IR(nSamples, fMag, fPhas, fIR);
+        }
 
         /// <summary>
         /// Returns one 501-sample impulse response per center, summed over all lobes.
