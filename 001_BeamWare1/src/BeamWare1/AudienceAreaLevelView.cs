@@ -196,7 +196,7 @@ namespace BeamWare1
 				graphics.SetClip( boundsGridClip );
 
 				// plot SPL curve:-
-				float widthToLength = (float)boundsGridClip.Width/myAudienceArea.Length;
+				float widthToLength = (float)(boundsGridClip.Width/myAudienceArea.Length);
 				float heightTolevel = (float)boundsGridClip.Height/(yrange-ymin);
 				for( int i=1; i<levels.Length; i++ )
 				{

@@ -5,7 +5,6 @@ namespace BeamWare1
 	using System.Drawing;
 	using BwBase;
 	using BwBase.BeamWare1;
-	using MagicLibrary;
 
 	/// <summary>
 	/// Katalog läd die Boxen und Frames

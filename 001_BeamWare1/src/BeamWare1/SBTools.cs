@@ -284,6 +284,11 @@ namespace BeamWare1
                 return m2ft * length;
         }
 
+        public static float ConvertLength(double length)
+        {
+            return ConvertLength((float)length);
+        }
+
         public static float ConvertToMeter(float length)
         {
             if (!metricUnits)

@@ -883,7 +883,7 @@ namespace BeamWare1
 					// Stores the offset between the grab point and the focal point so the point
 					// does not jump to the cursor when the drag begins. Focal X is relative to the
 					// array, so Array.Position.Y is added to reach world X.
-					movePointDelta = new PointF(myProject.Array.LobeParameter.Lobes[p].FocalPoint.X + myProject.Array.Position.Y - mapped.X, myProject.Array.LobeParameter.Lobes[p].FocalPoint.Y - mapped.Y);
+					movePointDelta = new PointF((float)(myProject.Array.LobeParameter.Lobes[p].FocalPoint.X + myProject.Array.Position.Y - mapped.X), myProject.Array.LobeParameter.Lobes[p].FocalPoint.Y - mapped.Y);
 
 					return;
 				}
@@ -912,7 +912,7 @@ namespace BeamWare1
 
 				for (int i = 0; i < myProject.Array.LobeParameter.Lobes.Length; i++)
 				{
-					PointF[] pts = new PointF[] { new PointF(myProject.Array.LobeParameter.Lobes[i].FocalPoint.X + myProject.Array.Position.Y, myProject.Array.LobeParameter.Lobes[i].FocalPoint.Y) };
+					PointF[] pts = new PointF[] { new PointF((float)(myProject.Array.LobeParameter.Lobes[i].FocalPoint.X + myProject.Array.Position.Y), myProject.Array.LobeParameter.Lobes[i].FocalPoint.Y) };
 					m.TransformPoints(pts);
 					
 					if (
@@ -1020,7 +1020,7 @@ namespace BeamWare1
 			pts[0].Y += this.movePointDelta.Y;
 			// Converts back from world X to X relative to the array, the inverse of the offset
 			// used when hit testing.
-			pts[0].X -= myProject.Array.Position.Y;
+			pts[0].X -= (float)myProject.Array.Position.Y;
 
 			myProject.Array.LobeParameter.Lobes[lobeIndex].FocalPoint = pts[0];
 			DoRefresh();
@@ -1067,7 +1067,7 @@ namespace BeamWare1
 
 					// Cursor may not pass left of one world unit in front of the array, keeping
 					// the focal point ahead of it.
-					PointF pY0 = SBTools.transform(m, myProject.Array.Position.Y+1, 0);
+					PointF pY0 = SBTools.transform(m, (float)myProject.Array.Position.Y+1, 0);
 
 					Point minScreen = this.PointToScreen(new Point((int)pY0.X, this.drawAreaAll.Height - this.DrawAreaReal.Bottom));
 					Point maxScreen = this.PointToScreen(new Point(this.DrawAreaReal.Right, this.drawAreaAll.Height - this.DrawAreaReal.Y));

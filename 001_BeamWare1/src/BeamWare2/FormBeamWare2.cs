@@ -18,18 +18,10 @@ using BeamWare2.NetworkControl;
 
 namespace BeamWare2
 {
-	public class FormBeamWare2 : Form
+	public partial class FormBeamWare2 : Form
 	{
 		#region Version, Anwendungsname
 
-		/// <summary>
-		/// PROGRAMMNAMEVERSION is built once from VERSION and PROGRAMMNAME when the type
-		/// initializes. Those two fields must stay declared above it, and later assignments to them
-		/// do not change it.
-		/// </summary>
-		public static string VERSION = "Version 2.6";
-		public static string PROGRAMMNAME = "ObveVan BeamWare II";
-		public static string PROGRAMMNAMEVERSION = PROGRAMMNAME + " (" + VERSION + ")";
 		private static bool resetLayoutFlag = false;
 
 		#endregion

@@ -1,5 +1,4 @@
 using System;
-using MagicLibrary;
 
 namespace BeamWare2.Communication {
     /// <summary>

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Text;
 using System.Drawing;
-using BeamWare2.Properties;
 using BeamWare2.Communication;
 using BwBase;
 using CALDATO;
