@@ -243,6 +243,7 @@ namespace BeamWare2.Communication
             ret.FocalPointX = this.FocalPointX;
             ret.FocalPointY = this.FocalPointY;
             ret.HighPassFrequencyIndex = this.HighPassFrequencyIndex;
+            ret.FocalPointColor = this.FocalPointColor;
             return ret;
         }
         #endregion

@@ -324,16 +324,17 @@ namespace BeamWare2.Communication
         public virtual void WritePreset(object sender, DoWorkEventArgs e)
         {
             // Argument layout is [0] preset (converted to byte), [1] column list, [2] optional
-            // ignoreName, and [3] optional overrideFilterGain.
+            // forAllLobes (write the focal points too) and [3] optional useBW3 (256-byte records),
+            // the slots WriteColumnPreset reads.
             object[] args = (object[])e.Argument;
             Byte preset = Convert.ToByte(args[0]);
             List<RHColumn> columns = (List<RHColumn>)args[1];
-            bool ignoreName = false;
+            bool forAllLobes = false;
             if (args.Length > 2)
-                ignoreName = (Boolean)args[2];
-            bool overrideFilterGain = false;
+                forAllLobes = (Boolean)args[2];
+            bool useBW3 = false;
             if (args.Length > 3)
-                overrideFilterGain = (Boolean)args[3];
+                useBW3 = (Boolean)args[3];
 
             BackgroundWorker workerLocal = (BackgroundWorker)sender;
             string sReply = "";
@@ -360,7 +361,7 @@ namespace BeamWare2.Communication
                     workerLocal.ReportProgress(-1, "  Writing Preset " + presetNumber +" to \"" + columns[i].Array.Description + "\", Column " + columns[i].HardwareID.ToString());
                 }
 
-                DoWorkEventArgs e2 = new DoWorkEventArgs(new object[] { preset, columns[i], ignoreName, overrideFilterGain });
+                DoWorkEventArgs e2 = new DoWorkEventArgs(new object[] { preset, columns[i], forAllLobes, useBW3 });
                 WriteColumnPreset(sender, e2);
                 if ((Boolean)e2.Result)
                     sReply += "Column " + columns[i].HardwareID.ToString() + " successfully written" + Environment.NewLine;

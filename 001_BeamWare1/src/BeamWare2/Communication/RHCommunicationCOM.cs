@@ -26,11 +26,17 @@ namespace BeamWare2.Communication
         }
 
         /// <summary>
-        /// This constructor sets values on the shared static port, so it needs an IconyxCom to have
-        /// been assigned already through the other constructor or icCom.
+        /// This constructor sets values on the shared static port. When no IconyxCom has been
+        /// assigned yet (through the other constructor or icCom), it opens one on the RS-485 port.
         /// </summary>
         public RHCommunicationCOM(string port, int readTimeout, int writeTimeout)
         {
+            if (com == null)
+            {
+                com = new IconyxCom(new CalriLix.PASSBridge.Manager(), new CalriLix.PACNDisco.Manager(), new CalriLix.PAPoller2.Manager(), 0, false);
+                com.CobraBus = false;
+                com.ComPort = port;
+            }
             com.PortName = port;
             com.ReadTimeout = readTimeout;
             com.WriteTimeout = writeTimeout;
@@ -124,9 +130,7 @@ namespace BeamWare2.Communication
             if (bw != null) bw.ReportProgress(-1, "Storing to EEPROM" + Environment.NewLine + "[" + selectedMAC + "]");
             object[] data = (object[])e.Argument;
             BeamWare2.Objects.RHColumn col = (BeamWare2.Objects.RHColumn)data[0];
-            // PosInArray counts from 1, so position 1 becomes column byte 0. Position 0 or less
-            // makes Convert.ToByte throw.
-            byte colByte = Convert.ToByte(col.PosInArray - 1);
+            byte colByte = Convert.ToByte(col.HardwareID);
             com.StoreToEEPROM(selectedMAC, colByte);
             // Progress goes 0, 20, 40, 60, 80 at half-second steps and then 100, so this takes
             // about 2.75 s in all. The unit gets that time to finish storing.
@@ -213,11 +217,13 @@ namespace BeamWare2.Communication
             SelectedIC = hardwareID;
             string freqString = GetCodedFrequency(frequency).ToString();
             string loudnessString = GetCodedLoudness(loudness).ToString();
+            com.StartTestTone(selectedMAC, Convert.ToByte(hardwareID), (int)Math.Round(frequency), loudness);
         }
         private void StopTestToneForIC(int hardwareID)
         {
 
             SelectedIC = hardwareID;
+            com.StopTestTone(selectedMAC, Convert.ToByte(hardwareID));
         }
         private static bool writeToModule(byte a1, byte a2, byte a3, byte a4,
             byte v1, byte v2, byte v3)
@@ -553,8 +559,7 @@ namespace BeamWare2.Communication
             // bytes are sent in lobe order.
             for (int lobe = 0; lobe < 8; lobe++)
             {
-                // lobe / 8 uses integer division, so this always reports 0 progress.
-                if (bw != null) { bw.ReportProgress(lobe / 8 * 100, "Writing FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]"); }
+                if (bw != null) { bw.ReportProgress(lobe * 100 / 8, "Writing FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]"); }
                 string address = (lobe < 4) ? "B2" : "B4";
                 // Lobes 0–3 and 4–7 use the same four 501-tap blocks starting at 0x40400. Only the
                 // "B2" or "B4" prefix tells the two halves apart.
@@ -755,7 +760,7 @@ namespace BeamWare2.Communication
             Queue<byte[]> presetData = new Queue<byte[]>();
             for (int lobe = 0; lobe < 8; lobe++)
             {
-                if (bw != null) bw.ReportProgress(lobe / 8 * 100, "Preparing Preset FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
+                if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                 string address = (lobe < 4) ? "B2" : "B4";
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
                 for (int byteno = 0; byteno < 501; byteno++)
@@ -796,12 +801,10 @@ namespace BeamWare2.Communication
             }
             Queue<byte[]> firstHalf = new Queue<byte[]>();
             Queue<byte[]> secondHalf = new Queue<byte[]>();
-            // The column byte here comes from PosInArray - 1, not from HardwareID as in
-            // WritePresetData.
-            byte colByte = Convert.ToByte(col.PosInArray - 1);
+            byte colByte = Convert.ToByte(col.HardwareID);
             for (int lobe = 0; lobe < 8; lobe++)
             {
-                if (bw != null) bw.ReportProgress(lobe / 8 * 100, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
+                if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                 string address = (lobe < 4) ? "B2" : "B4";
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
                 for (int byteno = 0; byteno < 501; byteno++)
@@ -820,7 +823,7 @@ namespace BeamWare2.Communication
             }
             for (int lobe = 0; lobe < 8; lobe++)
             {
-                if (bw != null) bw.ReportProgress(lobe / 8 * 100, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
+                if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                 string address = (lobe < 4) ? "B2" : "B4";
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
                 for (int byteno = 0; byteno < 501; byteno++)

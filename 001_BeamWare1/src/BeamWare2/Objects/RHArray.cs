@@ -827,8 +827,7 @@ namespace BeamWare2.Objects
 
         /// <summary>
         /// Index into the DCCReader tables for this type. The numbers are not contiguous: 10..13
-        /// have no case here. -1 for Undefined or unknown types would make callers index out of
-        /// range.
+        /// have no case here. Undefined gives 0, the IC8 entry.
         /// </summary>
         public int ArrayTypeBeamWare1Index
         {
@@ -885,8 +884,9 @@ namespace BeamWare2.Objects
                     case RHArrayType.IC64:
                         return 26;
 
+                    // Undefined is treated as IC8, as getIndexFromBW1FixingObject does.
                     default:
-                        return -1;
+                        return 0;
                 }
             }
         }
@@ -1228,6 +1228,9 @@ namespace BeamWare2.Objects
                         case RHArrayType.IC32:
                             layoutIcon = new Bitmap(13, 31);
                             break;
+                        default:
+                            layoutIcon = new Bitmap(13, 3 + 7 * getColumnCount(arrayType));
+                            break;
                     }
                     Graphics g = Graphics.FromImage(layoutIcon);
                     g.FillRectangle(Brushes.LightGray, 0, 0, layoutIcon.Width, layoutIcon.Height);
@@ -1488,6 +1491,10 @@ namespace BeamWare2.Objects
                 case RHArrayType.ICLive8:
                     return 1;
                 case RHArrayType.ICLive16:
+                    return 2;
+                case RHArrayType.ICLLM8:
+                    return 1;
+                case RHArrayType.ICLiveHybrid16:
                     return 2;
 
                 case RHArrayType.ICLive24:
