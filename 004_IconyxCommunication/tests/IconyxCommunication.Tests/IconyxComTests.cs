@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Threading;
@@ -8,18 +9,35 @@ using Xunit;
 
 /// <summary>
 /// The device simulator with one Iconyx column, and an IconyxCom opened on the stand-in adapter as
-/// the comms controller builds it: the three CalriLix managers and adapter 0.
+/// the comms controller builds it: the three CalriLix managers and adapter 0. Where the machine
+/// gives a serial port (socat, and the pty shim of stubs/ preloaded so Mono opens a pty), the
+/// column also sits on an RS-485 line: a pty pair whose other end is RS485Port.
 /// </summary>
 public sealed class ColumnFixture : IDisposable
 {
     public const string Mac = "001BDE00A041";
     public const string IP = "127.0.0.41";
     private readonly DeviceSimulator.Simulator simulator;
+    private readonly Process socat;
+    private readonly string ptyDir;
     public readonly IconyxCom Com;
+    public readonly string RS485Port;
 
     public ColumnFixture()
     {
         simulator = new DeviceSimulator.Simulator(new[] { Mac + " " + IP + " RH DALROTO 48kHz Iconyx IC16-R v4.10 1 2 3" });
+        if (File.Exists("/usr/bin/socat") && (Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "").Contains("pty"))
+        {
+            ptyDir = Path.Combine(Path.GetTempPath(), "rs485-" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(ptyDir);
+            string busEnd = Path.Combine(ptyDir, "bus"), hostEnd = Path.Combine(ptyDir, "host");
+            socat = Process.Start(new ProcessStartInfo("socat",
+                "pty,raw,echo=0,link=" + busEnd + " pty,raw,echo=0,link=" + hostEnd) { UseShellExecute = false });
+            for (int i = 0; i < 50 && !(File.Exists(busEnd) && File.Exists(hostEnd)); i++)
+                Thread.Sleep(100);
+            simulator.SerialPath = busEnd;
+            RS485Port = hostEnd;
+        }
         simulator.Start();
         Com = new IconyxCom(new CalriLix.PASSBridge.Manager(), new CalriLix.PACNDisco.Manager(), new CalriLix.PAPoller2.Manager(), 0, false);
     }
@@ -27,6 +45,11 @@ public sealed class ColumnFixture : IDisposable
     public void Dispose()
     {
         simulator.Stop();
+        if (socat != null)
+        {
+            socat.Kill();
+            Directory.Delete(ptyDir, true);
+        }
     }
 }
 
@@ -34,10 +57,12 @@ public class IconyxComTests : IClassFixture<ColumnFixture>
 {
     private const string Mac = ColumnFixture.Mac;
     private readonly IconyxCom com;
+    private readonly string rs485Port;
 
     public IconyxComTests(ColumnFixture fixture)
     {
         com = fixture.Com;
+        rs485Port = fixture.RS485Port;
     }
 
     private static byte[] Pattern(int length, int seed)
@@ -150,5 +175,35 @@ public class IconyxComTests : IClassFixture<ColumnFixture>
 
         com.Close();
         Assert.False(com.IsOpen);
+    }
+
+    /// <summary>
+    /// On RS-485 the column byte is three device-id bytes, so replies are 2 bytes longer: the online
+    /// check and the hardware read without a preset must still find the column.
+    /// </summary>
+    [Fact]
+    public void OverRS485TheColumnIsOnlineAndItsHardwareDataIsRead()
+    {
+        if (rs485Port == null)
+        {
+            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): RS-485 test not run");
+            return;
+        }
+        byte[] data = Pattern(128, 9);
+        com.ComPort = rs485Port;
+        com.CobraBus = false;
+        try
+        {
+            Assert.Equal(IconyxCom.icType.icNormal, com.CheckMicroControllerOnline(Mac, 0));
+            com.WriteHardwareData(Mac, 0, data);
+            byte[] read;
+            Assert.True(com.ReadHardwareData(Mac, 0, false, out read));
+            Assert.Equal(data, read);
+        }
+        finally
+        {
+            com.CobraBus = true;
+            com.Close();
+        }
     }
 }
