@@ -6,6 +6,7 @@ using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
+using System.Threading.Tasks;
 
 namespace DeviceSimulator
 {
@@ -82,7 +83,7 @@ namespace DeviceSimulator
         private void OnSnmpWritten(string[] oids)
         {
             if (oids.Contains(SnmpAgent.FlashWrite) && Snmp[SnmpAgent.FlashWrite].ToString() != "0")
-                new Timer(_ => Snmp[SnmpAgent.FlashWrite] = SnmpValue.Int(0), null, 400, Timeout.Infinite);
+                Task.Delay(400).ContinueWith(_ => Snmp[SnmpAgent.FlashWrite] = SnmpValue.Int(0));
             if (oids.Contains(SnmpAgent.LatencyWrite))
                 Snmp[SnmpAgent.LatencyRead] = Snmp[SnmpAgent.LatencyWrite];
         }
