@@ -191,7 +191,7 @@ public class IconyxComTests : IClassFixture<ColumnFixture>
         }
         byte[] data = Pattern(128, 9);
         com.ComPort = rs485Port;
-        com.CobraBus = false;
+        com.SwitchEthernetToRS485NoSave(Mac, 0);
         try
         {
             Assert.Equal(IconyxCom.icType.icNormal, com.CheckMicroControllerOnline(Mac, 0));
@@ -202,7 +202,7 @@ public class IconyxComTests : IClassFixture<ColumnFixture>
         }
         finally
         {
-            com.CobraBus = true;
+            com.SwitchRS485ToEthernetNoSave(Mac, 0);
             com.Close();
         }
     }
