@@ -38,7 +38,12 @@ public sealed class ColumnFixture : IDisposable
             simulator.SerialPath = busEnd;
             RS485Port = hostEnd;
         }
-        simulator.Start();
+        // Another test run on this machine may hold the simulator's ports for a while: wait for them.
+        for (DateTime giveUp = DateTime.Now.AddMinutes(3); ; Thread.Sleep(500))
+        {
+            try { simulator.Start(); break; }
+            catch (System.Net.Sockets.SocketException) { if (DateTime.Now > giveUp) throw; }
+        }
         Com = new IconyxCom(new CalriLix.PASSBridge.Manager(), new CalriLix.PACNDisco.Manager(), new CalriLix.PAPoller2.Manager(), 0, false);
     }
 

@@ -1,4 +1,5 @@
 using System;
+using System.Threading;
 using SnmpLibrary;
 using Xunit;
 
@@ -11,7 +12,12 @@ public sealed class AgentFixture : IDisposable
     public AgentFixture()
     {
         simulator = new DeviceSimulator.Simulator(new[] { "0060F3000031 " + Agent + " RH DALROTO 48kHz PF1-200R v1.40" });
-        simulator.Start();
+        // Another test run on this machine may hold the simulator's ports for a while: wait for them.
+        for (DateTime giveUp = DateTime.Now.AddMinutes(3); ; Thread.Sleep(500))
+        {
+            try { simulator.Start(); break; }
+            catch (System.Net.Sockets.SocketException) { if (DateTime.Now > giveUp) throw; }
+        }
     }
 
     public void Dispose()
