@@ -1,0 +1,176 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Threading;
+using System.Windows.Forms;
+using BeamWare1;
+using BwBase;
+using Xunit;
+
+namespace BeamWare1.Tests
+{
+    /// <summary>The beam steering designer as DALROTO's Beam Steering window holds it.</summary>
+    public class DesignerTests
+    {
+        static DesignerTests() { HostFolder.Prepare(); }
+
+        private static LineArrayApplication Designer(SBProperties scene)
+        {
+            LineArrayApplication app = new LineArrayApplication();
+            app.Size = new Size(996, 699);
+            app.setProjectProperties(scene);
+            app.Project.changeMade = false;
+            return app;
+        }
+
+        private static Bitmap SideView(LineArrayApplication app)
+        {
+            Bitmap b = new Bitmap(400, 300);
+            using (Graphics g = Graphics.FromImage(b))
+                app.panelMainView.SideView.drawSideviewOnGraphics(g, b.Width, b.Height, true);
+            return b;
+        }
+
+        private static int Differences(Bitmap a, Bitmap b)
+        {
+            int n = 0;
+            for (int x = 0; x < a.Width; x++)
+                for (int y = 0; y < a.Height; y++)
+                    if (a.GetPixel(x, y) != b.GetPixel(x, y)) n++;
+            return n;
+        }
+
+        /// <summary>Waits, pumping messages, until the calculator reports a result.</summary>
+        private static void WaitFor(Func<bool> done)
+        {
+            DateTime end = DateTime.Now.AddSeconds(60);
+            while (!done() && DateTime.Now < end)
+            {
+                Application.DoEvents();
+                Thread.Sleep(20);
+            }
+            Assert.True(done());
+        }
+
+        [Fact]
+        public void EditingBeamsMovesThemInTheSideViewAndTheScene()
+        {
+            LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
+            Assert.Equal("2", app.panelICConfiguration.comboBoxLobeCount.Items[1]);
+            int sideViewChanges = 0;
+            app.Project.SideViewChangedEvent += delegate { sideViewChanges++; };
+            Bitmap before = SideView(app);
+
+            LobeParameter lp = app.Project.Array.LobeParameter;
+            lp.LobeCount = 2;
+            lp.Lobes[1].BeamCenter = 3;
+            lp.Lobes[1].LobeSize = 30;
+            lp.Lobes[1].RelativeLevel = -6;
+            lp.Lobes[1].HighPassFrequencyIndex = 4;
+            lp.Lobes[0].BeamAngle = 25;
+
+            Assert.True(sideViewChanges >= 6);
+            Assert.True(app.Project.changeMade);
+            Assert.True(Differences(before, SideView(app)) > 50);
+            Assert.Equal(1, app.panelICConfiguration.comboBoxLobeCount.SelectedIndex);
+            // A beam steered down by 25 degrees aims below its centre.
+            Assert.True(lp.Lobes[0].FocalPoint.Y < lp.Lobes[0].CenterPosition.Y);
+
+            lp.Lobes[1].IsAngleControlled = false;
+            lp.Lobes[1].FocalPoint = new PointF(10, lp.Lobes[1].CenterPosition.Y - 10);
+            Assert.Equal(45f, lp.Lobes[1].BeamAngle, 2);
+
+            SBProperties scene = app.getProjectProperties();
+            Assert.Equal(2, scene.getValue("Szene.LineArrays[0].LobeParameter.LobeCount", 0));
+            Assert.Equal(25f, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", 0f));
+            Assert.Equal(3, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].SelectedCenter", 0));
+            Assert.Equal(30, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].LobeSize", 0));
+            Assert.Equal(0, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].IsDegrees", 1));
+            Assert.Equal(45f, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].Degrees", 0f), 2);
+            Assert.Equal(4, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].HighPassFrequencyIndex", 0));
+            Assert.Equal("frameDCC-16", scene.getValue("Szene.LineArrays[0].FixingObject.Identifier", ""));
+        }
+
+        [Fact]
+        public void LevelsAlongTheAudienceAreaFollowTheBeamAndThePreEqEvensThem()
+        {
+            LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
+            PressureCalculator calc = app.Project.AreaPressureCalculator;
+            int results = 0;
+            calc.PressureCalculatorEvent += delegate { results++; };
+            WaitFor(() => results == 1);
+            LobeParameter lp = app.Project.Array.LobeParameter;
+
+            lp.Lobes[0].BeamAngle = -40;
+            WaitFor(() => results == 2);
+            float[] up = calc.getAudienceAreaPegel(0, false, 10, 1, false);
+
+            lp.Lobes[0].IsAngleControlled = false;
+            lp.Lobes[0].FocalPoint = new PointF(12, 1.7f);
+            WaitFor(() => results == 3);
+            float[] aimed = calc.getAudienceAreaPegel(0, false, 10, 1, false);
+            Assert.True(aimed.Length > 100);
+            Assert.True(Mean(aimed) > Mean(up) + 3);
+
+            app.panelICConfiguration.checkBoxPreEQ1.Checked = true;
+            Assert.Equal(new List<int> { 0 }, app.Project.Array.PreEQAreas);
+            WaitFor(() => results == 4);
+            float[] preeq = app.Project.Array.PreEQ;
+            Assert.Equal(31, preeq.Length);
+            Assert.All(preeq, v => Assert.True(v <= 0));
+            Assert.True(Array.Exists(preeq, v => v < -1));
+            SBProperties scene = app.getProjectProperties();
+            Assert.Equal(31, scene.getValue("Szene.LineArrays[0].PreEQ.Count", 0));
+        }
+
+        private static float Mean(float[] v)
+        {
+            float s = 0;
+            foreach (float x in v) s += x;
+            return s / v.Length;
+        }
+
+        [Fact]
+        public void MappingBitmapColoursTheSideView()
+        {
+            LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
+            PressureCalculator calc = app.Project.BitmapPressureCalculator;
+            bool done = false;
+            calc.PressureCalculatorEvent += delegate { done = true; };
+            calc.BitmapResolutionLevel = 0;
+            calc.IsActivated = true;
+            calc.StartMappingBitmapCalculation(120, 60, new RectangleF(0, 0, 24, 12));
+            WaitFor(() => done);
+            Bitmap map = calc.getPressureBitmap(10, 1);
+            Assert.Equal(120, map.Width);
+            HashSet<Color> colours = new HashSet<Color>();
+            for (int x = 0; x < map.Width; x += 4)
+                for (int y = 0; y < map.Height; y += 4)
+                    colours.Add(map.GetPixel(x, y));
+            Assert.True(colours.Count > 5);
+        }
+
+        [Fact]
+        public void AutoFocusSpreadsTheBeamsOverTheAudienceArea()
+        {
+            LineArrayApplication app = Designer(ColumnRecordTests.Scene(2));
+            app.autoFocus(false, true, 0);
+            LobeParameter lp = app.Project.Array.LobeParameter;
+            Assert.Equal(4, lp.Lobes[0].BeamCenter);
+            Assert.Equal(12, lp.Lobes[1].BeamCenter);
+            AudienceArea area = app.Project.GetAudienceArea(0);
+            foreach (SingleLobeParameter lobe in lp.Lobes)
+            {
+                Assert.False(lobe.IsAngleControlled);
+                float x = lobe.FocalPoint.X + (float)app.Project.Array.Position.Y;
+                Assert.InRange(x, area.P1.X - 0.01f, area.P2.X + 0.01f);
+                Assert.Equal(area.EarHeight, lobe.FocalPoint.Y, 2);
+            }
+            Assert.NotEqual(lp.Lobes[0].FocalPoint, lp.Lobes[1].FocalPoint);
+
+            app.autoFocus(true, false, 7);
+            Assert.Equal(7, lp.Lobes[0].BeamCenter);
+            Assert.Equal(7, lp.Lobes[1].BeamCenter);
+        }
+    }
+}
