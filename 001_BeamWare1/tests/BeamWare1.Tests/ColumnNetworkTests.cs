@@ -66,20 +66,12 @@ namespace BeamWare1.Tests
             return new BackgroundWorker { WorkerReportsProgress = true, WorkerSupportsCancellation = true };
         }
 
-        /// <summary>An IC8 column as DALROTO builds it for a write: HardwareID 0, slot 1.</summary>
+        /// <summary>An IC8 column, HardwareID 0, slot 1, with one beam steered by degrees.</summary>
         private static RHColumn Column(float degrees)
         {
-            RHArray array = new RHArray(new RHProject(), RHArrayType.IC8);
-            SBProperties scene = array.BeamWare1Properties;
+            SBProperties scene = new RHArray(new RHProject(), RHArrayType.IC8).BeamWare1Properties;
             scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", degrees);
-            scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[0].LobeSize", 20);
-            array.BeamWare1Properties = new SBProperties();
-            array.BeamWare1Properties = scene;
-            RHColumn column = new RHColumn(new RHProject());
-            column.Array = array;
-            column.HardwareID = 0;
-            column.PosInArray = 1;
-            return column;
+            return ColumnRecordTests.Column(scene, RHArrayType.IC8, 0, 1);
         }
 
         [Fact]

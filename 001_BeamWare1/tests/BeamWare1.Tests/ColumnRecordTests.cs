@@ -32,14 +32,15 @@ namespace BeamWare1.Tests
             return scene;
         }
 
-        private static RHColumn Column(SBProperties scene)
+        /// <summary>A column of an array showing the scene, built as DALROTO builds it for a write.</summary>
+        internal static RHColumn Column(SBProperties scene, RHArrayType type = RHArrayType.IC16, int hardwareID = 0, int position = 2)
         {
-            RHArray array = new RHArray(new RHProject(), RHArrayType.IC16);
+            RHArray array = new RHArray(new RHProject(), type);
             array.BeamWare1Properties = scene;
             RHColumn column = new RHColumn(new RHProject());
             column.Array = array;
-            column.HardwareID = 0;
-            column.PosInArray = 2;
+            column.HardwareID = hardwareID;
+            column.PosInArray = position;
             return column;
         }
 
