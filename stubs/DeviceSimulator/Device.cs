@@ -151,12 +151,20 @@ namespace DeviceSimulator
 
         private void Listen(IPAddress address, int port, Action<byte[], EndPoint, Socket> handler)
         {
-            Socket s = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            Socket s = Exclusive();
             s.Bind(new IPEndPoint(address, port));
             lock (sockets)
                 sockets.Add(s);
             Thread t = new Thread(() => Receive(s, handler)) { IsBackground = true, Name = IP + ":" + port };
             t.Start();
+        }
+
+        /// <summary>A UDP socket whose bind fails while another socket holds the address (Mono sets SO_REUSEADDR by default).</summary>
+        internal static Socket Exclusive()
+        {
+            Socket s = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            s.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, false);
+            return s;
         }
 
         internal static void Receive(Socket s, Action<byte[], EndPoint, Socket> handler)

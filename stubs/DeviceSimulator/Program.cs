@@ -19,7 +19,7 @@ namespace DeviceSimulator
                     config = args[i];
             }
 
-            using (Simulator simulator = new Simulator(config) { SerialPath = serialPath })
+            using (Simulator simulator = new Simulator(config) { SerialPath = serialPath, BindWait = TimeSpan.Zero })
             {
                 simulator.Start();
                 foreach (SimDevice d in simulator.Devices)

@@ -55,23 +55,36 @@ namespace DeviceSimulator
             return devices.FirstOrDefault(d => d.Mac.Equals(mac.Replace(":", ""), StringComparison.OrdinalIgnoreCase));
         }
 
+        /// <summary>
+        /// How long Start waits for addresses that another process still holds (such as a
+        /// simulator in a test run that is ending) before it gives up.
+        /// </summary>
+        public TimeSpan BindWait { get; set; } = TimeSpan.FromSeconds(30);
+
         public void Start()
         {
-            try
+            DateTime until = DateTime.Now + BindWait;
+            while (true)
             {
-                foreach (SimDevice d in devices)
-                    d.Bind(d.IP);
-                discovery = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
-                discovery.Bind(new IPEndPoint(IPAddress.Loopback, DiscoveryPort));
-                new Thread(() => SimDevice.Receive(discovery, Discovery)) { IsBackground = true, Name = "discovery" }.Start();
-                if (!string.IsNullOrEmpty(SerialPath))
-                    serial = new SerialBus(SerialPath, devices.SelectMany(d => d.Columns));
+                try
+                {
+                    foreach (SimDevice d in devices)
+                        d.Bind(d.IP);
+                    discovery = SimDevice.Exclusive();
+                    discovery.Bind(new IPEndPoint(IPAddress.Loopback, DiscoveryPort));
+                    break;
+                }
+                catch (SocketException ex)
+                {
+                    Stop();
+                    if (ex.SocketErrorCode != SocketError.AddressAlreadyInUse || DateTime.Now > until)
+                        throw;
+                    Thread.Sleep(200);
+                }
             }
-            catch
-            {
-                Stop();
-                throw;
-            }
+            new Thread(() => SimDevice.Receive(discovery, Discovery)) { IsBackground = true, Name = "discovery" }.Start();
+            if (!string.IsNullOrEmpty(SerialPath))
+                serial = new SerialBus(SerialPath, devices.SelectMany(d => d.Columns));
         }
 
         public void Stop()
