@@ -25,7 +25,9 @@ namespace DeviceSimulator
         public ushort DelayRight, DelayLeft, SavedDelayRight, SavedDelayLeft;
         public bool Mute, Pad, Power = true, FaultRelay, Led, AlarmHigh, AlarmNotConnected = true, ButtonLock;
         public bool Inverted, Aes, DefaultFault, SevenSegDefaultOn = true, DisplayOn = true, DotsOn, SavedDots;
-        public bool Adc = true, MainLoop = true, Listening = true, TestHigh, TestLow, OpenCoilScan, RS485, BootLoader;
+        public bool Adc = true, MainLoop = true, Listening = true, TestHigh, TestLow, OpenCoilScan, BootLoader;
+        /// <summary>Control switched to RS-485: the column then ignores the bridge (it always answers on the RS-485 line).</summary>
+        public bool RS485;
         public bool Erased, Written, NewBoard = true;
         public byte Digit, LastPreset, ResetCause;
         public int SampleRate = 48000, Resets;

@@ -103,13 +103,13 @@ namespace DeviceSimulator
         {
             if (frame.Length < 4 || (frame[0] != 0xAA && frame[0] != 0x55))
                 return;
-            IconyxColumn column = columns.FirstOrDefault(c => c.RS485 && frame.Length > 5 && c.Id.SequenceEqual(frame.Skip(1).Take(3)));
+            IconyxColumn column = columns.FirstOrDefault(c => frame.Length > 5 && c.Id.SequenceEqual(frame.Skip(1).Take(3)));
             if (column != null)
                 column.Handle(frame, 3, Write);
             else
             {
                 // Frames for the address "00000000" keep their one column byte.
-                column = columns.FirstOrDefault(c => c.RS485 && c.Column == frame[1]);
+                column = columns.FirstOrDefault(c => c.Column == frame[1]);
                 if (column != null)
                     column.Handle(frame, 1, Write);
             }
