@@ -4,13 +4,15 @@
 # (ftp_server.py, python3-pyftpdlib) and an SMTP sink (python3-aiosmtpd, mail kept as a maildir).
 #   stubs/servers/servers.sh start [devices.cfg]   |   stubs/servers/servers.sh stop
 # State, logs, FTP root and mail live in $DALROTO_STUBS (default /tmp/dalroto-stubs). The program's
-# end of the RS-485 line is $DALROTO_STUBS/com (a pty: run the program with
-# LD_PRELOAD=stubs/ptyshim/bin/libptyshim.so so that Mono's SerialPort can open it).
+# end of the RS-485 line is $DALROTO_COM (default /dev/ttyUSB485, a pty, named so that Mono's
+# SerialPort.GetPortNames lists it; run the program with LD_PRELOAD=stubs/ptyshim/bin/libptyshim.so
+# so that Mono's SerialPort can open it).
 set -euo pipefail
 cd "$(dirname "$0")/../.."
 run="${DALROTO_STUBS:-/tmp/dalroto-stubs}"
 ftp_port="${DALROTO_FTP_PORT:-21}"
 smtp_port="${DALROTO_SMTP_PORT:-25}"
+com="${DALROTO_COM:-/dev/ttyUSB485}"
 
 stop() {
   for name in simulator ftp smtp socat; do
@@ -27,7 +29,7 @@ start() {
   fi
   dotnet build stubs/DeviceSimulator >/dev/null
   mkdir -p "$run"
-  socat pty,raw,echo=0,link="$run/com" pty,raw,echo=0,link="$run/rs485" >"$run/socat.log" 2>&1 &
+  socat pty,raw,echo=0,link="$com" pty,raw,echo=0,link="$run/rs485" >"$run/socat.log" 2>&1 &
   echo $! >"$run/socat.pid"
   for _ in $(seq 50); do [ -e "$run/rs485" ] && break; sleep 0.1; done
   mono stubs/DeviceSimulator/bin/Debug/net48/DeviceSimulator.exe "${1:-stubs/DeviceSimulator/devices.cfg}" \
@@ -39,7 +41,7 @@ start() {
   echo $! >"$run/smtp.pid"
   sleep 2
   cat "$run/simulator.log"
-  echo "FTP ftp://127.0.0.1:$ftp_port/Software/DALROTO/, SMTP 127.0.0.1:$smtp_port (mail in $run/mail/new), RS-485 line $run/com"
+  echo "FTP ftp://127.0.0.1:$ftp_port/Software/DALROTO/, SMTP 127.0.0.1:$smtp_port (mail in $run/mail/new), RS-485 line $com"
 }
 
 case "${1:-}" in
