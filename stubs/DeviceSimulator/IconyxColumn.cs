@@ -144,8 +144,10 @@ namespace DeviceSimulator
                 case 0x0B:
                     Listening = b == 0x02;
                     break;
-                case 0x04: send(false, new[] { a, b }.Concat(Read(HardwareData, b, 256)).ToArray()); break;
-                case 0x09: send(false, new[] { a, b }.Concat(Read(ExtraData, b, 256)).ToArray()); break;
+                // Hardware and extra data come back as written; a slot never written reads as 128
+                // FF bytes, the short form that every reader accepts.
+                case 0x04: send(false, new[] { a, b }.Concat(Read(HardwareData, b, 128)).ToArray()); break;
+                case 0x09: send(false, new[] { a, b }.Concat(Read(ExtraData, b, 128)).ToArray()); break;
                 case 0x0E: send(false, new[] { a, b }.Concat(Read(FPData, b, 256)).ToArray()); break;
                 case 0x03: HardwareData[b] = c.Skip(2).ToArray(); break;
                 case 0x0A: ExtraData[b] = c.Skip(2).ToArray(); break;
