@@ -59,7 +59,7 @@ namespace DeviceSimulator
         /// How long Start waits for addresses that another process still holds (such as a
         /// simulator in a test run that is ending) before it gives up.
         /// </summary>
-        public TimeSpan BindWait { get; set; } = TimeSpan.FromSeconds(30);
+        public TimeSpan BindWait { get; set; } = TimeSpan.FromMinutes(3);
 
         public void Start()
         {
