@@ -78,6 +78,7 @@ namespace BeamWare2
 		private Dictionary<RHCommunicationBase, ToolStripStatusLabel> statusLabels;
 		private RHProject project = null;
 		private bool isDesigningArray = false;
+		private List<ToolStrip> mergedMenuStrips = new List<ToolStrip>();
 
 		#endregion
 
@@ -939,7 +940,13 @@ namespace BeamWare2
 		/// </summary>
 		private void updateViewMenuMerging()
 		{
-			ToolStripManager.RevertMerge(this.menuStripMain);
+			// Mono's RevertMerge(target) takes back only the last merge and throws when there is none,
+			// so each merged strip is taken back by name, the last one first.
+			for (int i = mergedMenuStrips.Count - 1; i >= 0; i--)
+			{
+				ToolStripManager.RevertMerge(this.menuStripMain, mergedMenuStrips[i]);
+			}
+			mergedMenuStrips.Clear();
             if (lineArrayApplication1 != null && lineArrayApplication1.hiddenShowPreEQlevelToolStripMenuItem != null)
             {
                 // This hidden item is disabled on every tab and enabled again only for the
@@ -959,13 +966,18 @@ namespace BeamWare2
 			{
                 ms = lineArrayApplication1.menuStripView;
 				ToolStripManager.Merge(this.lineArrayApplication1.menuStripArray, this.menuStripMain);
+				mergedMenuStrips.Add(this.lineArrayApplication1.menuStripArray);
                 if (lineArrayApplication1 != null && lineArrayApplication1.hiddenShowPreEQlevelToolStripMenuItem != null)
                 {
                     lineArrayApplication1.hiddenShowPreEQlevelToolStripMenuItem.Enabled = true;
                 }
 			}
 
-            if (ms != null) ToolStripManager.Merge(ms, menuStripMain);
+            if (ms != null)
+            {
+                ToolStripManager.Merge(ms, menuStripMain);
+                mergedMenuStrips.Add(ms);
+            }
 		}
 
 		#region File Menu Methods

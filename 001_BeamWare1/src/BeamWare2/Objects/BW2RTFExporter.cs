@@ -30,18 +30,15 @@ namespace BeamWare2.Objects
 		static private int RCG_NUMPAGES =	2;
 		static private int RCG_BOLD		=	2;
 		public const int CM_TWIPS = 567;
-		#region DLL Imports
+		#region DLL Imports (RCG32.dll is the managed stand-in under stubs/RCG32)
 		//Create new document. Return -1 if error
-		[DllImport("RCG32.dll")]
-		public static extern int RcgNewDoc();	
+		public static int RcgNewDoc() { return RCG32.Rcg.RcgNewDoc(); }	
 
 		//End document
-		[DllImport("RCG32.dll")]
-		public static extern int RcgEndDoc(int docid);		
+		public static int RcgEndDoc(int docid) { return RCG32.Rcg.RcgEndDoc(docid); }		
 
 		//Initialize section
-		[DllImport("RCG32.dll")]
-		public static extern int RcgInitSect(int docid);		
+		public static int RcgInitSect(int docid) { return RCG32.Rcg.RcgInitSect(docid); }		
 
 		//Section information
 		[DllImport("RCG32.dll")]
@@ -52,77 +49,59 @@ namespace BeamWare2.Objects
 		public static extern int RcgParaStyleId(int docid,int id);		
 
 		//Set paragraph flags
-		[DllImport("RCG32.dll")]
-		public static extern int RcgParaFlags(int docid,int flags);
+		public static int RcgParaFlags(int docid,int flags) { return RCG32.Rcg.RcgParaFlags(docid, flags); }
 
 		//Reset paragraph properties to defaults
-		[DllImport("RCG32.dll")]
-		public static extern int RcgResetParaProp(int docid);		
+		public static int RcgResetParaProp(int docid) { return RCG32.Rcg.RcgResetParaProp(docid); }		
 
 		//Reset text properties to defaults
-		[DllImport("RCG32.dll")]
-		public static extern int RcgResetTextProp(int docid);		
+		public static int RcgResetTextProp(int docid) { return RCG32.Rcg.RcgResetTextProp(docid); }		
 
 		//End all the header and footer information and begin main section text
-		[DllImport("RCG32.dll")]
-		public static extern int RcgBeginSectText(int docid);		
+		public static int RcgBeginSectText(int docid) { return RCG32.Rcg.RcgBeginSectText(docid); }		
 
 		//Insert text font
-		[DllImport("RCG32.dll")]
-		public static extern int RcgTextFont(int docid,string typeface,int pointSize,int style,int setReset);		
+		public static int RcgTextFont(int docid,string typeface,int pointSize,int style,int setReset) { return RCG32.Rcg.RcgTextFont(docid, typeface, pointSize, style, setReset); }		
 
 		//Insert text color
-		[DllImport("RCG32.dll")]
-		public static extern int RcgTextColor(int docid,int curColor,int foreground);		
+		public static int RcgTextColor(int docid,int curColor,int foreground) { return RCG32.Rcg.RcgTextColor(docid, curColor, foreground); }		
 
 		//Insert main text
-		[DllImport("RCG32.dll")]
-		public static extern int RcgInsertText(int docid,string text);		
+		public static int RcgInsertText(int docid,string text) { return RCG32.Rcg.RcgInsertText(docid, text); }		
 
 		//Save as RTF file
-		[DllImport("RCG32.dll")]
-		public static extern int RcgSaveFile(int docid,string outFile);		
+		public static int RcgSaveFile(int docid,string outFile) { return RCG32.Rcg.RcgSaveFile(docid, outFile); }		
 
 		//Insert picture from file
-		[DllImport("RCG32.dll")]
-		public static extern int RcgInsertPictFile(int docid,string file,int width,int height,int linked);		
+		public static int RcgInsertPictFile(int docid,string file,int width,int height,int linked) { return RCG32.Rcg.RcgInsertPictFile(docid, file, width, height, linked); }		
 
 		//Insert a page field at the specified page
-		[DllImport("RCG32.dll")]
-		public static extern int RcgInsertPageField(int docid,int InsertPageNo);		
+		public static int RcgInsertPageField(int docid,int InsertPageNo) { return RCG32.Rcg.RcgInsertPageField(docid, InsertPageNo); }		
 
 		//Start header or footer
-		[DllImport("RCG32.dll")]
-		public static extern int RcgBeginHdrFtr(int docid,int HdrFtrType);		
+		public static int RcgBeginHdrFtr(int docid,int HdrFtrType) { return RCG32.Rcg.RcgBeginHdrFtr(docid, HdrFtrType); }		
 
 		//Terminate header or footer
-		[DllImport("RCG32.dll")]
-		public static extern int RcgEndHdrFtr(int docid);		
+		public static int RcgEndHdrFtr(int docid) { return RCG32.Rcg.RcgEndHdrFtr(docid); }		
 
 		//Insert table row information
-		[DllImport("RCG32.dll")]
-		public static extern int RcgBeginTableRow(int docid,int indent,int heigth,int just,int IsHdr,int CellMargin);		
+		public static int RcgBeginTableRow(int docid,int indent,int heigth,int just,int IsHdr,int CellMargin) { return RCG32.Rcg.RcgBeginTableRow(docid, indent, heigth, just, IsHdr, CellMargin); }		
 
 		//Begin a cell text
-		[DllImport("RCG32.dll")]
-		public static extern int RcgBeginCellText(int docid);		
+		public static int RcgBeginCellText(int docid) { return RCG32.Rcg.RcgBeginCellText(docid); }		
 
 		//Insert cell information
-		[DllImport("RCG32.dll")]
-		public static extern int RcgNextCellInfo(int docid,int width,int valign,int shading,
-				int BackColor,int LeftWidth,int RightWidth,int TopWidth,int BotWidth,int MergeFlags);		
+		public static int RcgNextCellInfo(int docid,int width,int valign,int shading,
+				int BackColor,int LeftWidth,int RightWidth,int TopWidth,int BotWidth,int MergeFlags) { return RCG32.Rcg.RcgNextCellInfo(docid, width, valign, shading, BackColor, LeftWidth, RightWidth, TopWidth, BotWidth, MergeFlags); }		
 
 		//Terminate a cell text
-		[DllImport("RCG32.dll")]
-		public static extern int RcgEndCellText(int docid);		
+		public static int RcgEndCellText(int docid) { return RCG32.Rcg.RcgEndCellText(docid); }		
 
 		//Terminate a table row
-		[DllImport("RCG32.dll")]
-		public static extern int RcgEndTableRow(int docid);		
+		public static int RcgEndTableRow(int docid) { return RCG32.Rcg.RcgEndTableRow(docid); }		
 
 		//Insert a break (page, or section ect)
-		[DllImport("RCG32.dll")]
-		public static extern int RcgInsertBreak(int docid,int BreakType);		
+		public static int RcgInsertBreak(int docid,int BreakType) { return RCG32.Rcg.RcgInsertBreak(docid, BreakType); }		
 
 		#endregion
 
