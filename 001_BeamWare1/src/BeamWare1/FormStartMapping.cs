@@ -158,11 +158,30 @@ namespace BeamWare1
 
 
         /// <summary>
-        /// Closes the dialog with OK once the mapping has finished.
+        /// Closes the dialog with OK once the mapping has finished. The calculation thread raises
+        /// it, so the dialog is closed on its own thread.
         /// </summary>
         private void OnPressureCalculatorEvent()
         {
+            if (this.InvokeRequired)
+            {
+                this.BeginInvoke(new PressureCalculatorDelegate(OnPressureCalculatorEvent));
+                return;
+            }
             DialogResult = DialogResult.OK;
+        }
+
+        /// <summary>
+        /// The calculator outlives the dialog, so its handlers are taken off when the dialog closes.
+        /// </summary>
+        protected override void OnFormClosed(FormClosedEventArgs e)
+        {
+            if (myExtendedSideview != null)
+            {
+                myExtendedSideview.myPressureCalculator.PressureCalculatorProgressEvent -= new PressureCalculatorProgressDelegate(OnPressureCalculatorProgressEvent);
+                myExtendedSideview.myPressureCalculator.PressureCalculatorEvent -= new PressureCalculatorDelegate(OnPressureCalculatorEvent);
+            }
+            base.OnFormClosed(e);
         }
 
         /// <summary>

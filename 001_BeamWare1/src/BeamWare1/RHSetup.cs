@@ -198,7 +198,7 @@ namespace BeamWare1
         {
             try
             {
-                BinaryWriter bw = new BinaryWriter(File.OpenWrite(filename));
+                BinaryWriter bw = new BinaryWriter(File.Create(filename));
 
                 if(lobes<=2)
                 {

@@ -29,8 +29,7 @@ namespace BeamWare2
 		#region static
 
 		/// <summary>
-		/// This reference stays null inside this file. Other code that reads it gets nothing unless
-		/// it is set elsewhere.
+		/// The main window, set when it is created; the layout view opens arrays through it.
 		/// </summary>
 		public static FormBeamWare2 MAIN = null;
 		public static Bitmap DefaultBitmap = null;
@@ -214,6 +213,7 @@ namespace BeamWare2
 			//
 			// Erforderlich für die Unterstützung des Windows Form-Designers
 			//
+            MAIN = this;
             FormState formState = new FormState(this, "Software\\ObveVan\\RH BeamWare II");
 
 			splash = new FormSplash();
@@ -586,7 +586,7 @@ namespace BeamWare2
 		/// </summary>
 		private void OnSBPropertyChanged(string property, Object sender)
 		{
-			if (sender.Equals(project))
+			if (project.Equals(sender))
 			{
 				if (property == "Filename")
 				{

@@ -99,7 +99,8 @@ namespace BeamWare2
                         rowData.Add(writeData[k]);
                 }
 
-                workers[i].RunWorkerAsync(rowData);
+                // WriteData reads { columns, writeDSP }.
+                workers[i].RunWorkerAsync(new object[] { rowData, true });
             }
         }
 

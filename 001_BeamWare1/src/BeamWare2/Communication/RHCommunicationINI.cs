@@ -390,7 +390,8 @@ namespace BeamWare2.Communication
 
             if (Connect())
             {
-                RHColumn col = (RHColumn)e.Argument;
+                // WriteData passes { column, writeDSP, preEq }.
+                RHColumn col = (RHColumn)((object[])e.Argument)[0];
                 if (myWorker != null) myWorker.ReportProgress(5, "Writing to Column ICID " + col.IdentifierStr);
                 SelectedIC = col.HardwareID;
                 if (columnExists())
