@@ -43,7 +43,7 @@ namespace BeamWare2.Tests
                 f.DialogResult = DialogResult.OK;
             });
             ui.Expect<FormProgressDetectColumns>(f => { });
-            Window.Menu(window, "Network", "Scan Network").PerformClick();
+            Window.Click(window, "Network", "Scan Network");
         }
 
         [Fact]
@@ -88,7 +88,7 @@ namespace BeamWare2.Tests
                     ui.Expect<FormProgressDetectColumns>(f => { });
                     ui.ExpectMessage(DialogResult.OK, summary);
                     DateTime t0 = DateTime.Now;
-                    Window.Menu(window, "Network", "Write To Network").PerformClick();
+                    Window.Click(window, "Network", "Write To Network");
                     Console.WriteLine("write " + (DateTime.Now - t0) + " " + summary.Count + " " + string.Join("/", summary));
                     Assert.Contains("Column 1 successfully written", summary[0]);
                     AMS.Profile.Ini ini = new AMS.Profile.Ini(Ini);

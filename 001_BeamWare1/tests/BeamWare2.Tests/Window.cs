@@ -21,6 +21,7 @@ namespace BeamWare2.Tests
         private readonly Thread thread;
         private Form host;
         private readonly List<KeyValuePair<Func<Form, bool>, Action<Form>>> expected = new List<KeyValuePair<Func<Form, bool>, Action<Form>>>();
+        private readonly HashSet<Action<Form>> optional = new HashSet<Action<Form>>();
         private readonly List<string> unexpected = new List<string>();
         private readonly Dictionary<Form, DateTime> seen = new Dictionary<Form, DateTime>();
         private readonly HashSet<Form> handled = new HashSet<Form>();
@@ -63,21 +64,24 @@ namespace BeamWare2.Tests
                 {
                     error = e;
                 }
+                Window.CloseAll();
             });
             Assert.True(done.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(5)), "The UI thread did not finish the test.");
-            string[] missed = expected.Select(x => x.Value.Method.Name).ToArray();
+            string[] missed = expected.Where(x => !optional.Contains(x.Value)).Select(x => x.Value.Method.Name).ToArray();
             string[] wrong = unexpected.ToArray();
             expected.Clear();
+            optional.Clear();
             unexpected.Clear();
             if (error != null) throw new Exception("On the UI thread: " + error.Message, error);
             Assert.Empty(wrong);
             Assert.Empty(missed);
         }
 
-        /// <summary>The next modal dialog that matches is given to the handler (once).</summary>
-        public void Expect(Func<Form, bool> match, Action<Form> handler)
+        /// <summary>The next modal dialog that matches is given to the handler (once); an optional one may stay away.</summary>
+        public void Expect(Func<Form, bool> match, Action<Form> handler, bool isOptional = false)
         {
             expected.Add(new KeyValuePair<Func<Form, bool>, Action<Form>>(match, handler));
+            if (isOptional) optional.Add(handler);
         }
 
         public void Expect<T>(Action<T> handler) where T : Form
@@ -86,13 +90,13 @@ namespace BeamWare2.Tests
         }
 
         /// <summary>A message box, answered with the result; its text goes to the list when one is given.</summary>
-        public void ExpectMessage(DialogResult answer, List<string> texts = null)
+        public void ExpectMessage(DialogResult answer, List<string> texts = null, bool isOptional = false)
         {
             Expect(f => f.GetType().Name == "MessageBoxForm", f =>
             {
-                if (texts != null) texts.Add(string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)) + " " + MessageText(f));
+                if (texts != null) texts.Add(MessageText(f));
                 f.DialogResult = answer;
-            });
+            }, isOptional);
         }
 
         /// <summary>The program's open or save file dialog, answered with the file.</summary>
@@ -105,7 +109,7 @@ namespace BeamWare2.Tests
             });
         }
 
-        private static string MessageText(Form box)
+        public static string MessageText(Form box)
         {
             // Mono's message box paints its text; it keeps it in a field.
             var field = box.GetType().GetField("msgbox_text", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
@@ -124,7 +128,19 @@ namespace BeamWare2.Tests
                     handled.Add(form);
                     Action<Form> handler = expected[i].Value;
                     expected.RemoveAt(i);
-                    handler(form);
+                    // Answered after this tick, so dialogs the answer opens are answered too.
+                    host.BeginInvoke((MethodInvoker)delegate
+                    {
+                        try
+                        {
+                            handler(form);
+                        }
+                        catch (Exception e)
+                        {
+                            unexpected.Add("Answering " + form.GetType().Name + ": " + e);
+                            form.DialogResult = DialogResult.Cancel;
+                        }
+                    });
                     return;
                 }
                 // A dialog nothing waits for is closed after a while, so the test fails instead of hanging.

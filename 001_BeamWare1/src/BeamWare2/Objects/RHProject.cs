@@ -54,7 +54,7 @@ namespace BeamWare2.Objects
         public int ArrayCount { get { return arrays.Count; } }
         public int ColumnCount { get { return columns.Count; } }
 
-        public RHArray getArray(int index) { return arrays[index]; }
+        public RHArray getArray(int index) { return index >= 0 && index < arrays.Count ? arrays[index] : null; }
 
         public RHArray getArray(uint id)
         {
