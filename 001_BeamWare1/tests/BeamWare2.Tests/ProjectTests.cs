@@ -148,6 +148,7 @@ namespace BeamWare2.Tests
             RHPorts.InitializePortsFromSettings(Program.Settings);
             bool metric = SBTools.MetricUnits;
             float earHeight = LineArrayApplication.GlobalEarHeight;
+            float mapping = LineArrayApplication.Settings.MappingLowerLimit;
             try
             {
                 ui.Run(() =>
@@ -174,6 +175,10 @@ namespace BeamWare2.Tests
                     Assert.False(Window.Find<LineArrayApplication>(window).panelMainView.SideView.DrawGrid);
                     Assert.Equal(new[] { "COM1", "COM2" }, RHPorts.GetComPorts().Select(p => p.Portname));
                     Assert.Contains(status.Items.Cast<ToolStripItem>(), i => i.Text == "COM2");
+                    // The units and scales are the user's own: they are put back before the window keeps them.
+                    SBTools.MetricUnits = metric;
+                    LineArrayApplication.GlobalEarHeight = earHeight;
+                    LineArrayApplication.Settings.setScalingMapping(mapping, LineArrayApplication.Settings.MappingUpperLimit);
                     window.Close();
                 });
                 using (RegistryKey key = Registry.CurrentUser.OpenSubKey(Program.SettingsKey))
@@ -186,8 +191,6 @@ namespace BeamWare2.Tests
             finally
             {
                 File.Delete(second);
-                SBTools.MetricUnits = metric;
-                LineArrayApplication.GlobalEarHeight = earHeight;
                 Program.Settings.setValue("ShowHorizontalOpeningAngle", 1);
             }
         }

@@ -1,0 +1,142 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using BeamWare1;
+using BeamWare2.Objects;
+using BwBase;
+using Xunit;
+
+namespace BeamWare2.Tests
+{
+    /// <summary>Adding, editing, designing and removing arrays.</summary>
+    [Collection("BeamWare II window")]
+    public class ArrayTests
+    {
+        private readonly Ui ui;
+
+        public ArrayTests(Ui ui)
+        {
+            this.ui = ui;
+        }
+
+        private static readonly string[] Types = { "IC8", "IC16", "IC24", "IC32", "IC16/8", "IC32/16", "ICLive", "ICLive Dual" };
+        private static readonly RHArrayType[] Added = { RHArrayType.IC8, RHArrayType.IC16, RHArrayType.IC24, RHArrayType.IC32, RHArrayType.IC168, RHArrayType.IC3216, RHArrayType.ICLive8, RHArrayType.ICLive16 };
+
+        private static TabControl Tabs(FormBeamWare2 window)
+        {
+            return Window.Find<TabControl>(window);
+        }
+
+        [Fact]
+        public void EveryArrayTypeIsAddedFromTheMenuTheToolbarAndTheLayoutMenu()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                ToolStrip toolbar = Window.All<ToolStrip>(window).First(t => t.Name == "toolBarToolStrip");
+                PictureBox layout = Window.LayoutView(window);
+                ContextMenuStrip layoutMenu = Window.Find<BeamWare2.LayoutControl.LayoutControl>(window).ContextMenuStripArrays;
+                foreach (string type in Types)
+                {
+                    Window.Click(window, "Project", "Add Array", type);
+                    Window.Click(toolbar, "New Array", type);
+                    Window.Mouse(layout, "MouseDown", MouseButtons.Right, layout.Width / 2, layout.Height / 2);
+                    layoutMenu.Show(layout, layout.Width / 2, layout.Height / 2);
+                    Window.Click(layoutMenu, "Add Array", type);
+                }
+                Assert.Equal(Added.SelectMany(t => new[] { t, t, t }), Enumerable.Range(0, project.ArrayCount).Select(i => project.getArray(i).ArrayType));
+                // Arrays from the layout menu stand where the menu was opened: the middle of the layout.
+                RHArray placed = project.getArray(2);
+                Assert.InRange(placed.PosInBitmap.X, project.LayoutBitmapBounds.Width / 2 - 3, project.LayoutBitmapBounds.Width / 2 + 3);
+                Assert.InRange(placed.PosInBitmap.Y, project.LayoutBitmapBounds.Height / 2 - 3, project.LayoutBitmapBounds.Height / 2 + 3);
+                Assert.Equal(RHArray.UndefinedPosInBitmap, project.getArray(0).PosInBitmap);
+            });
+        }
+
+        [Fact]
+        public void AnArrayIsEditedOnItsPropertiesTabAndRemoved()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC32");
+                Window.Click(window, "Project", "Add Array", "IC8");
+                RHArray second = project.getArray(1);
+                Window.Click(window, "Project", "Edit Array", second.Description + " (IC8)");
+                LineArrayApplication properties = Window.Find<LineArrayApplication>(window);
+                Assert.Equal("Array Properties", Tabs(window).SelectedTab.Text);
+                Assert.Equal(second.ID, properties.BeamWare2ArrayID);
+
+                // Edits on the tab go into the array when the tab is left.
+                SBProperties scene = properties.getProjectProperties();
+                scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", -8f);
+                properties.setProjectProperties(scene);
+                Tabs(window).SelectedIndex = 0;
+                Assert.Equal(-8f, second.Lobes[0].Degrees, 1);
+
+                Window.Click(window, "Project", "Remove Array", second.Description + " (IC8)");
+                Assert.Equal(1, project.ArrayCount);
+                Assert.Equal(RHArrayType.IC32, project.getArray(0).ArrayType);
+            });
+        }
+
+        [Fact]
+        public void DesignByArrayPropertiesTakesTheTypeChosenOnTheTab()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "Design by Array Properties");
+                Assert.Equal("Array Properties", Tabs(window).SelectedTab.Text);
+                LineArrayApplication properties = Window.Find<LineArrayApplication>(window);
+                Assert.False(properties.IsFixedArrayType);
+
+                SBProperties scene = properties.getProjectProperties();
+                scene.setValue("Szene.LineArrays[0].FixingObject.Identifier", "frame" + DCCReader.DCCLabels[3]);
+                properties.setProjectProperties(scene);
+                Tabs(window).SelectedIndex = 0;
+                Assert.Equal(RHArrayType.IC32, project.getArray(0).ArrayType);
+            });
+        }
+
+        [Fact]
+        public void BeamSetupIsCopiedFromAnotherArrayOfTheSameType()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC16");
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Window.Click(window, "Project", "Add Array", "IC16");
+                RHArray source = project.getArray(0);
+                SBProperties scene = new SBProperties();
+                scene.loadFromString(source.BeamWare1Properties.saveToString());
+                scene.setValue("Szene.LineArrays[0].LobeParameter.LobeCount", 2);
+                scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[1].Degrees", 20f);
+                source.BeamWare1Properties = scene;
+
+                RHArray target = project.getArray(2);
+                window.editArray(target);
+                List<string> offered = null;
+                ui.Expect<FormSelectArray>(f =>
+                {
+                    ListBox arrays = Window.Find<ListBox>(f);
+                    offered = arrays.Items.Cast<object>().Select(a => a.ToString()).ToList();
+                    arrays.SelectedIndex = 0;
+                    f.DialogResult = DialogResult.OK;
+                });
+                Window.Click(window, "Array", "Copy Beam Setup from other Array...");
+                Assert.Equal(new[] { source.DescriptionWithType }, offered);
+                Tabs(window).SelectedIndex = 0;
+                Assert.Equal(2, target.Lobes.Count);
+                Assert.Equal(20f, target.Lobes[1].Degrees, 1);
+            });
+        }
+    }
+}
