@@ -88,7 +88,7 @@ namespace Crownwood.Magic.Docking
             set { _fullTitle = value; if (page != null) page.ToolTipText = value; }
         }
 
-        public bool Visible { get { return page != null && page.Parent != null && _parentWindowContent.Visible; } }
+        public bool Visible { get { return page != null && page.Parent != null; } }
 
         /// <summary>True while the content sits in a docked window (it is never floating here).</summary>
         public bool Docked { get { return _parentWindowContent != null; } }

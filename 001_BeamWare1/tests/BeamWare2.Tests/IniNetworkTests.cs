@@ -1,7 +1,10 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using BeamWare2.Communication;
+using BeamWare2.NetworkControl;
 using BeamWare2.Objects;
 using Xunit;
 
@@ -53,10 +56,8 @@ namespace BeamWare2.Tests
             {
                 using (FormBeamWare2 window = OpenOnIni())
                 {
-                    DateTime t0 = DateTime.Now;
                     Scan(window, "radioButtonNewProject");
                     RHProject project = Window.Project(window);
-                    Console.WriteLine("scan " + (DateTime.Now - t0));
                     Assert.Equal(1, project.ArrayCount);
                     Assert.Equal("Main Array", project.getArray(0).Description);
                     Assert.Equal(RHArrayType.IC8, project.getArray(0).ArrayType);
@@ -87,9 +88,7 @@ namespace BeamWare2.Tests
                     ui.Expect<FormSelectArrays>(f => f.DialogResult = DialogResult.OK);
                     ui.Expect<FormProgressDetectColumns>(f => { });
                     ui.ExpectMessage(DialogResult.OK, summary);
-                    DateTime t0 = DateTime.Now;
                     Window.Click(window, "Network", "Write To Network");
-                    Console.WriteLine("write " + (DateTime.Now - t0) + " " + summary.Count + " " + string.Join("/", summary));
                     Assert.Contains("Column 1 successfully written", summary[0]);
                     AMS.Profile.Ini ini = new AMS.Profile.Ini(Ini);
                     Assert.Equal("12.5", ini.GetValue("HWID_1", "Beam[0].Degrees", ""));
@@ -98,6 +97,189 @@ namespace BeamWare2.Tests
                     Assert.True(array.IsSynchronized);
                 }
             });
+        }
+    
+        [Fact]
+        public void ScanArraysAddsTheArraysFoundAndScanColumnsOnlyTheColumns()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                Scan(window, "radioButtonScanColumns");
+                Assert.Equal(0, project.ArrayCount);
+                Assert.Equal(3, project.ColumnCount);
+                Assert.All(Enumerable.Range(0, 3), i => Assert.Equal("COM1", project.getColumn(i).COMPort));
+
+                Scan(window, "radioButtonScanArrays");
+                Assert.Equal(1, project.ArrayCount);
+                Assert.Equal(3, project.ColumnCount);
+                Assert.Equal(project.getArray(0), project.getColumn((uint)100001).Array);
+            });
+        }
+
+        [Fact]
+        public void PrepareForCanvasNumbersTheArraysColumnsOnTheNetwork()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                Scan(window, "radioButtonNewProject");
+                List<string> result = new List<string>();
+                ui.Expect<FormPrepareForCanvas>(f => f.DialogResult = DialogResult.OK);
+                ui.Expect<FormProgressDetectColumns>(f => { });
+                ui.ExpectMessage(DialogResult.OK, result);
+                Window.Click(window, "Network", "Prepare For Canvas");
+                Assert.Contains("\"array 1\": Main Array (IC8)", result[0]);
+                AMS.Profile.Ini ini = new AMS.Profile.Ini(Ini);
+                Assert.Equal("0", ini.GetValue("HWID_1", "Canvas-Array-ID", ""));
+                Assert.Equal("0", ini.GetValue("HWID_1", "Canvas-Column-ID", ""));
+                Assert.Equal("9", ini.GetValue("HWID_2", "Canvas-Array-ID", ""));
+                Assert.Equal(0, Window.Project(window).getArray(0).CanvasID);
+            });
+        }
+
+        private static ColumnListView Columns(FormBeamWare2 window)
+        {
+            return Window.Find<ColumnListView>(window);
+        }
+
+        /// <summary>The context menu of a column in the Network tab's list.</summary>
+        private static ContextMenuStrip ColumnMenu(FormBeamWare2 window, RHColumn column)
+        {
+            ColumnListView list = Columns(window);
+            list.SelectedItems.Clear();
+            column.ListOfColumnsItem.Selected = true;
+            list.ContextMenuStrip.Show(list, 10, 10);
+            return list.ContextMenuStrip;
+        }
+
+        [Fact]
+        public void ColumnsAreAssignedToAnArrayAndUnassigned()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                Scan(window, "radioButtonScanColumns");
+                Window.Click(window, "Project", "Add Array", "IC16");
+                RHArray array = project.getArray(0);
+                Window.Find<TabControl>(window).SelectedIndex = 2;
+                RHColumn column = project.getColumn((uint)100002);
+
+                Window.Click(ColumnMenu(window, column), "Assign to Array", array.DescriptionWithType, "Position 2");
+                Assert.Same(array, column.Array);
+                Assert.Equal(2, column.PosInArray);
+                Assert.Same(column, array.getColumns()[1]);
+
+                Window.Click(ColumnMenu(window, column), "Assign to Array", "Unassign");
+                Assert.Null(column.Array);
+            });
+        }
+
+        [Fact]
+        public void TestToneOnAColumnAndOnAnArray()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                Scan(window, "radioButtonNewProject");
+                Action<FormTestTone> startAndStop = f =>
+                {
+                    Window.All<Button>(f).First(b => b.Text == "&Start").PerformClick();
+                    Window.All<Button>(f).First(b => b.Text == "S&top").PerformClick();
+                    f.Close();
+                };
+                Window.Find<TabControl>(window).SelectedIndex = 2;
+                ui.Expect(startAndStop);
+                Window.Click(ColumnMenu(window, project.getColumn((uint)100002)), "Test Tone");
+                AMS.Profile.Ini ini = new AMS.Profile.Ini(Ini);
+                Assert.NotEqual("", ini.GetValue("HWID_2", "LastTestToneStart", ""));
+                Assert.NotEqual("", ini.GetValue("HWID_2", "LastTestToneStop", ""));
+                Assert.Equal("", ini.GetValue("HWID_1", "LastTestToneStart", ""));
+
+                // The layout's menu plays it on the selected array's columns.
+                Window.Find<TabControl>(window).SelectedIndex = 0;
+                project.getArray(0).ListOfArrayItem.Selected = true;
+                ContextMenuStrip layoutMenu = Window.Find<BeamWare2.LayoutControl.LayoutControl>(window).ContextMenuStripArrays;
+                layoutMenu.Show(Window.LayoutView(window), 10, 10);
+                ui.Expect(startAndStop);
+                Window.Click(layoutMenu, "Test Tone");
+                Assert.NotEqual("", ini.GetValue("HWID_1", "LastTestToneStop", ""));
+            });
+        }
+
+        [Fact]
+        public void AColumnIsInitializedWithANewIdAndItsType()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                Scan(window, "radioButtonScanColumns");
+                Window.Find<TabControl>(window).SelectedIndex = 2;
+                RHColumn column = project.getColumn((uint)0);
+                ui.Expect<FormInitializer>(f =>
+                {
+                    Window.All<RadioButton>(f).First(r => r.Text.Contains("IC16/8")).Checked = true;
+                    Window.All<Button>(f).First(b => b.Text == "&Initialize").PerformClick();
+                });
+                Window.Click(ColumnMenu(window, column), "Re-Initialize Column");
+                Assert.NotEqual(0u, column.Identifier);
+                Assert.Equal(RHColumnType.IC168, column.ColumnType);
+                AMS.Profile.Ini ini = new AMS.Profile.Ini(Ini);
+                Assert.Equal(column.Identifier.ToString(), ini.GetValue("HWID_3", "Identifier", ""));
+                Assert.Equal("2", ini.GetValue("HWID_3", "ColumnType", ""));
+            });
+        }
+
+        [Fact]
+        public void AnOfflineColumnIsRemovedFromTheProject()
+        {
+            string file = Path.Combine(Path.GetTempPath(), "columns" + Guid.NewGuid().ToString("N") + ".bw2");
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                Scan(window, "radioButtonScanColumns");
+                window.saveProject(file);
+                // Loaded from the file, the columns are offline until the network is scanned.
+                window.loadProject(file);
+                Window.Find<TabControl>(window).SelectedIndex = 2;
+                RHColumn column = project.getColumn((uint)100002);
+                Assert.False(column.IsOnline);
+                ui.ExpectMessage(DialogResult.Yes);
+                Window.Click(ColumnMenu(window, column), "Remove ...");
+                Assert.Equal(2, project.ColumnCount);
+                Assert.Null(project.getColumn((uint)100002));
+            });
+        }
+
+        [Fact]
+        public void ResetLayoutForgetsTheStoredLayoutWhenTheWindowCloses()
+        {
+            try
+            {
+                ui.Run(() =>
+                {
+                    FormBeamWare2 window = Window.Open();
+                    Window.Find<TabControl>(window).SelectedIndex = 2;
+                    ui.ExpectMessage(DialogResult.OK);
+                    Window.Click(window, "View", "Reset Layout");
+                    Assert.True(FormBeamWare2.ResetLayoutFlag);
+                    window.Close();
+                });
+                using (Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\\ObveVan\\RH BeamWare II"))
+                {
+                    Assert.Null(key.GetValue("NetworkDocking"));
+                    Assert.Null(key.GetValue("Window.Width"));
+                }
+            }
+            finally
+            {
+                FormBeamWare2.ResetLayoutFlag = false;
+            }
         }
     }
 }
