@@ -25,13 +25,7 @@ namespace BeamWare2
 		public FormInitializer(RHColumn column)
 		{
 			this.column = column;
-			Text = "Initialize Column";
-			FormBorderStyle = FormBorderStyle.FixedDialog;
-			MaximizeBox = false;
-			MinimizeBox = false;
-			ShowInTaskbar = false;
-			StartPosition = FormStartPosition.CenterParent;
-			ClientSize = new Size(320, 160);
+			DialogLayout.Frame(this, "Initialize Column", 320, 160);
 			Label labelColumn = new Label();
 			labelColumn.SetBounds(12, 9, 296, 20);
 			labelColumn.Text = "Column HW-ID " + column.HardwareID + " on " + column.COMPort + ", ICID " + column.IdentifierStr;
@@ -45,12 +39,8 @@ namespace BeamWare2
 			buttonInitialize.Text = "&Initialize";
 			buttonInitialize.SetBounds(152, 125, 75, 23);
 			buttonInitialize.Click += new EventHandler(buttonInitialize_Click);
-			Button buttonCancel = new Button();
-			buttonCancel.Text = "Cancel";
-			buttonCancel.DialogResult = DialogResult.Cancel;
-			buttonCancel.SetBounds(233, 125, 75, 23);
-			Controls.AddRange(new Control[] { labelColumn, radioButtonIC8, radioButtonIC168, labelState, buttonInitialize, buttonCancel });
-			CancelButton = buttonCancel;
+			Controls.AddRange(new Control[] { labelColumn, radioButtonIC8, radioButtonIC168, labelState, buttonInitialize });
+			DialogLayout.Closer(this, "Cancel", DialogResult.Cancel, 233, 125);
 		}
 
 		private void buttonInitialize_Click(object sender, EventArgs e)

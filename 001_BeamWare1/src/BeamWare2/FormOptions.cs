@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Linq;
 using System.Windows.Forms;
 using BeamWare2.Communication;
 
@@ -19,18 +20,12 @@ namespace BeamWare2
 		private CheckBox checkBoxLevelLines, checkBoxAxis, checkBoxGrid, checkBoxFocalPoint, checkBoxOpeningAngle, checkBoxSteeringAngle, checkBoxHorizontalOpeningAngle;
 		private CheckBox checkBoxScaleAutomatically, checkBoxFixedRange, checkBoxShowThirds;
 		private NumericUpDown numericUpDownFixedRange, numericUpDownRoundUp, numericUpDownLevelLower, numericUpDownLevelUpper, numericUpDownMappingLower, numericUpDownMappingUpper;
-		private FlowLayoutPanel panelPorts = new FlowLayoutPanel();
+		private FlowLayoutPanel panelPorts;
 		private List<RHPorts> initialPorts = new List<RHPorts>();
 
 		public FormOptions(int selectedTab)
 		{
-			Text = "Options";
-			FormBorderStyle = FormBorderStyle.FixedDialog;
-			MaximizeBox = false;
-			MinimizeBox = false;
-			ShowInTaskbar = false;
-			StartPosition = FormStartPosition.CenterParent;
-			ClientSize = new Size(400, 340);
+			DialogLayout.Frame(this, "Options", 400, 340);
 			tabControl.SetBounds(8, 8, 384, 290);
 
 			TabPage general = addPage("General");
@@ -59,29 +54,15 @@ namespace BeamWare2
 			checkBoxShowThirds = addCheck(scales, "Show third octave bands");
 
 			TabPage ports = addPage("COM Ports");
-			panelPorts.Dock = DockStyle.Fill;
-			panelPorts.FlowDirection = FlowDirection.TopDown;
-			panelPorts.WrapContents = false;
-			panelPorts.AutoScroll = true;
-			ports.Controls.Add(panelPorts);
-			Button buttonAddPort = new Button();
-			buttonAddPort.Text = "Add Port";
-			buttonAddPort.Dock = DockStyle.Bottom;
+			panelPorts = (FlowLayoutPanel)ports.Controls[0];
+			Button buttonAddPort = (Button)add(ports, new Button(), "Add Port");
+			buttonAddPort.Width = 100;
 			buttonAddPort.Click += delegate { addPortRow(null); };
-			ports.Controls.Add(buttonAddPort);
 
 			tabControl.SelectedIndex = Math.Max(0, Math.Min(selectedTab, tabControl.TabCount - 1));
-			Button buttonOK = new Button();
-			buttonOK.Text = "OK";
-			buttonOK.DialogResult = DialogResult.OK;
-			buttonOK.SetBounds(236, 307, 75, 23);
-			Button buttonCancel = new Button();
-			buttonCancel.Text = "Cancel";
-			buttonCancel.DialogResult = DialogResult.Cancel;
-			buttonCancel.SetBounds(317, 307, 75, 23);
-			Controls.AddRange(new Control[] { tabControl, buttonOK, buttonCancel });
-			AcceptButton = buttonOK;
-			CancelButton = buttonCancel;
+			Controls.Add(tabControl);
+			DialogLayout.Closer(this, "OK", DialogResult.OK, 236, 307);
+			DialogLayout.Closer(this, "Cancel", DialogResult.Cancel, 317, 307);
 		}
 
 		#region building the pages
@@ -165,12 +146,7 @@ namespace BeamWare2
 			}
 		}
 
-		public float AudienceAreaEarHeight
-		{
-			get { return (float)numericUpDownEarHeight.Value; }
-			set { numericUpDownEarHeight.Value = clamp(numericUpDownEarHeight, value); }
-		}
-
+		public float AudienceAreaEarHeight { get { return (float)numericUpDownEarHeight.Value; } set { numericUpDownEarHeight.Value = clamp(numericUpDownEarHeight, value); } }
 		public bool DrawLevelLines { get { return checkBoxLevelLines.Checked; } set { checkBoxLevelLines.Checked = value; } }
 		public bool DrawAxis { get { return checkBoxAxis.Checked; } set { checkBoxAxis.Checked = value; } }
 		public bool DrawGrid { get { return checkBoxGrid.Checked; } set { checkBoxGrid.Checked = value; } }
@@ -182,41 +158,12 @@ namespace BeamWare2
 		public bool LevelViewScaleAutomatically { get { return checkBoxScaleAutomatically.Checked; } set { checkBoxScaleAutomatically.Checked = value; } }
 		public bool LevelViewScaleFixedRange { get { return checkBoxFixedRange.Checked; } set { checkBoxFixedRange.Checked = value; } }
 
-		public float LevelViewFixedRangeRange
-		{
-			get { return (float)numericUpDownFixedRange.Value; }
-			set { numericUpDownFixedRange.Value = clamp(numericUpDownFixedRange, value); }
-		}
-
-		public float LevelViewFixedRangeRoundUp
-		{
-			get { return (float)numericUpDownRoundUp.Value; }
-			set { numericUpDownRoundUp.Value = clamp(numericUpDownRoundUp, value); }
-		}
-
-		public float LevelViewLowerLimit
-		{
-			get { return (float)numericUpDownLevelLower.Value; }
-			set { numericUpDownLevelLower.Value = clamp(numericUpDownLevelLower, value); }
-		}
-
-		public float LevelViewUpperLimit
-		{
-			get { return (float)numericUpDownLevelUpper.Value; }
-			set { numericUpDownLevelUpper.Value = clamp(numericUpDownLevelUpper, value); }
-		}
-
-		public float MappingLowerLimit
-		{
-			get { return (float)numericUpDownMappingLower.Value; }
-			set { numericUpDownMappingLower.Value = clamp(numericUpDownMappingLower, value); }
-		}
-
-		public float MappingUpperLimit
-		{
-			get { return (float)numericUpDownMappingUpper.Value; }
-			set { numericUpDownMappingUpper.Value = clamp(numericUpDownMappingUpper, value); }
-		}
+		public float LevelViewFixedRangeRange { get { return (float)numericUpDownFixedRange.Value; } set { numericUpDownFixedRange.Value = clamp(numericUpDownFixedRange, value); } }
+		public float LevelViewFixedRangeRoundUp { get { return (float)numericUpDownRoundUp.Value; } set { numericUpDownRoundUp.Value = clamp(numericUpDownRoundUp, value); } }
+		public float LevelViewLowerLimit { get { return (float)numericUpDownLevelLower.Value; } set { numericUpDownLevelLower.Value = clamp(numericUpDownLevelLower, value); } }
+		public float LevelViewUpperLimit { get { return (float)numericUpDownLevelUpper.Value; } set { numericUpDownLevelUpper.Value = clamp(numericUpDownLevelUpper, value); } }
+		public float MappingLowerLimit { get { return (float)numericUpDownMappingLower.Value; } set { numericUpDownMappingLower.Value = clamp(numericUpDownMappingLower, value); } }
+		public float MappingUpperLimit { get { return (float)numericUpDownMappingUpper.Value; } set { numericUpDownMappingUpper.Value = clamp(numericUpDownMappingUpper, value); } }
 
 		/// <summary>
 		/// One row per port; rows without a port to choose are left out.
@@ -226,7 +173,7 @@ namespace BeamWare2
 			get
 			{
 				List<RHPorts> ports = new List<RHPorts>();
-				foreach (RHPortUserControl row in panelPorts.Controls)
+				foreach (RHPortUserControl row in panelPorts.Controls.OfType<RHPortUserControl>())
 				{
 					RHPorts port = row.RHPort;
 					if (port != null)
@@ -238,7 +185,10 @@ namespace BeamWare2
 			}
 			set
 			{
-				panelPorts.Controls.Clear();
+				foreach (RHPortUserControl row in panelPorts.Controls.OfType<RHPortUserControl>().ToList())
+				{
+					panelPorts.Controls.Remove(row);
+				}
 				initialPorts = new List<RHPorts>();
 				foreach (RHPorts port in value)
 				{

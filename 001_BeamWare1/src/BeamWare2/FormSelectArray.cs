@@ -13,33 +13,20 @@ namespace BeamWare2
 	{
 		private Label labelText = new Label();
 		private ListBox listBoxArrays = new ListBox();
-		private Button buttonOK = new Button();
+		private Button buttonOK;
 
 		public FormSelectArray()
 		{
-			Text = FormBeamWare2.PROGRAMMNAMEVERSION;
-			FormBorderStyle = FormBorderStyle.FixedDialog;
-			MaximizeBox = false;
-			MinimizeBox = false;
-			ShowInTaskbar = false;
-			StartPosition = FormStartPosition.CenterParent;
-			ClientSize = new Size(320, 250);
+			DialogLayout.Frame(this, FormBeamWare2.PROGRAMMNAMEVERSION, 320, 250);
 			labelText.SetBounds(12, 9, 296, 30);
 			labelText.Text = "Please select an Array:";
 			listBoxArrays.SetBounds(12, 42, 296, 160);
 			listBoxArrays.SelectedIndexChanged += delegate { buttonOK.Enabled = listBoxArrays.SelectedItem != null; };
 			listBoxArrays.DoubleClick += delegate { if (buttonOK.Enabled) DialogResult = DialogResult.OK; };
-			buttonOK.Text = "OK";
-			buttonOK.DialogResult = DialogResult.OK;
+			Controls.AddRange(new Control[] { labelText, listBoxArrays });
+			buttonOK = DialogLayout.Closer(this, "OK", DialogResult.OK, 152, 215);
 			buttonOK.Enabled = false;
-			buttonOK.SetBounds(152, 215, 75, 23);
-			Button buttonCancel = new Button();
-			buttonCancel.Text = "Cancel";
-			buttonCancel.DialogResult = DialogResult.Cancel;
-			buttonCancel.SetBounds(233, 215, 75, 23);
-			Controls.AddRange(new Control[] { labelText, listBoxArrays, buttonOK, buttonCancel });
-			AcceptButton = buttonOK;
-			CancelButton = buttonCancel;
+			DialogLayout.Closer(this, "Cancel", DialogResult.Cancel, 233, 215);
 		}
 
 		public List<RHArray> Arrays

@@ -18,30 +18,16 @@ namespace BeamWare2
 
 		public FormSelectArrays()
 		{
-			Text = FormBeamWare2.PROGRAMMNAMEVERSION;
-			FormBorderStyle = FormBorderStyle.FixedDialog;
-			MaximizeBox = false;
-			MinimizeBox = false;
-			ShowInTaskbar = false;
-			StartPosition = FormStartPosition.CenterParent;
-			ClientSize = new Size(360, 290);
+			DialogLayout.Frame(this, FormBeamWare2.PROGRAMMNAMEVERSION, 360, 290);
 			labelText.SetBounds(12, 9, 336, 30);
 			labelText.Text = "Which Arrays do you want to write to the network?";
 			checkedListBoxArrays.SetBounds(12, 42, 336, 170);
 			checkedListBoxArrays.CheckOnClick = true;
 			checkBoxPrepareForCanvas.SetBounds(12, 222, 336, 20);
 			checkBoxPrepareForCanvas.Text = "Prepare for Canvas afterwards";
-			Button buttonOK = new Button();
-			buttonOK.Text = "OK";
-			buttonOK.DialogResult = DialogResult.OK;
-			buttonOK.SetBounds(192, 255, 75, 23);
-			Button buttonCancel = new Button();
-			buttonCancel.Text = "Cancel";
-			buttonCancel.DialogResult = DialogResult.Cancel;
-			buttonCancel.SetBounds(273, 255, 75, 23);
-			Controls.AddRange(new Control[] { labelText, checkedListBoxArrays, checkBoxPrepareForCanvas, buttonOK, buttonCancel });
-			AcceptButton = buttonOK;
-			CancelButton = buttonCancel;
+			Controls.AddRange(new Control[] { labelText, checkedListBoxArrays, checkBoxPrepareForCanvas });
+			DialogLayout.Closer(this, "OK", DialogResult.OK, 192, 255);
+			DialogLayout.Closer(this, "Cancel", DialogResult.Cancel, 273, 255);
 		}
 
 		public RHArray[] TargetArrays

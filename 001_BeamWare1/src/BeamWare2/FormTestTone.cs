@@ -22,13 +22,7 @@ namespace BeamWare2
 
 		public FormTestTone()
 		{
-			Text = "Test Tone";
-			FormBorderStyle = FormBorderStyle.FixedDialog;
-			MaximizeBox = false;
-			MinimizeBox = false;
-			ShowInTaskbar = false;
-			StartPosition = FormStartPosition.CenterParent;
-			ClientSize = new Size(300, 170);
+			DialogLayout.Frame(this, "Test Tone", 300, 170);
 			labelTarget.SetBounds(12, 9, 276, 20);
 			Label labelFrequency = new Label();
 			labelFrequency.Text = "Frequency [Hz]:";
@@ -53,12 +47,8 @@ namespace BeamWare2
 			buttonStop.Text = "S&top";
 			buttonStop.SetBounds(133, 135, 75, 23);
 			buttonStop.Click += new EventHandler(buttonStop_Click);
-			Button buttonClose = new Button();
-			buttonClose.Text = "Close";
-			buttonClose.DialogResult = DialogResult.Cancel;
-			buttonClose.SetBounds(214, 135, 75, 23);
-			Controls.AddRange(new Control[] { labelTarget, labelFrequency, numericUpDownFrequency, labelLevel, numericUpDownLevel, labelState, buttonStart, buttonStop, buttonClose });
-			CancelButton = buttonClose;
+			Controls.AddRange(new Control[] { labelTarget, labelFrequency, numericUpDownFrequency, labelLevel, numericUpDownLevel, labelState, buttonStart, buttonStop });
+			DialogLayout.Closer(this, "Close", DialogResult.Cancel, 214, 135);
 			FormClosing += new FormClosingEventHandler(FormTestTone_FormClosing);
 		}
 

@@ -38,17 +38,6 @@ namespace BeamWare2.Tests
             return Window.Open();
         }
 
-        private void Scan(FormBeamWare2 window, string mode)
-        {
-            ui.Expect<FormSelectReadNetworkMode>(f =>
-            {
-                ((RadioButton)f.Controls.Find(mode, true)[0]).Checked = true;
-                f.DialogResult = DialogResult.OK;
-            });
-            ui.Expect<FormProgressDetectColumns>(f => { });
-            Window.Click(window, "Network", "Scan Network");
-        }
-
         [Fact]
         public void NewProjectFromNetworkTakesTheArraysAndColumns()
         {
@@ -56,7 +45,7 @@ namespace BeamWare2.Tests
             {
                 using (FormBeamWare2 window = OpenOnIni())
                 {
-                    Scan(window, "radioButtonNewProject");
+                    ui.Scan(window, "radioButtonNewProject");
                     RHProject project = Window.Project(window);
                     Assert.Equal(1, project.ArrayCount);
                     Assert.Equal("Main Array", project.getArray(0).Description);
@@ -74,7 +63,7 @@ namespace BeamWare2.Tests
             {
                 using (FormBeamWare2 window = OpenOnIni())
                 {
-                    Scan(window, "radioButtonNewProject");
+                    ui.Scan(window, "radioButtonNewProject");
                     RHProject project = Window.Project(window);
                     RHArray array = project.getArray(0);
                     // The steering is changed on the Array Properties tab.
@@ -93,7 +82,7 @@ namespace BeamWare2.Tests
                     AMS.Profile.Ini ini = new AMS.Profile.Ini(Ini);
                     Assert.Equal("12.5", ini.GetValue("HWID_1", "Beam[0].Degrees", ""));
 
-                    Scan(window, "radioButtonScanColumns");
+                    ui.Scan(window, "radioButtonScanColumns");
                     Assert.True(array.IsSynchronized);
                 }
             });
@@ -106,12 +95,12 @@ namespace BeamWare2.Tests
             {
                 FormBeamWare2 window = OpenOnIni();
                 RHProject project = Window.Project(window);
-                Scan(window, "radioButtonScanColumns");
+                ui.Scan(window, "radioButtonScanColumns");
                 Assert.Equal(0, project.ArrayCount);
                 Assert.Equal(3, project.ColumnCount);
                 Assert.All(Enumerable.Range(0, 3), i => Assert.Equal("COM1", project.getColumn(i).COMPort));
 
-                Scan(window, "radioButtonScanArrays");
+                ui.Scan(window, "radioButtonScanArrays");
                 Assert.Equal(1, project.ArrayCount);
                 Assert.Equal(3, project.ColumnCount);
                 Assert.Equal(project.getArray(0), project.getColumn((uint)100001).Array);
@@ -124,7 +113,7 @@ namespace BeamWare2.Tests
             ui.Run(() =>
             {
                 FormBeamWare2 window = OpenOnIni();
-                Scan(window, "radioButtonNewProject");
+                ui.Scan(window, "radioButtonNewProject");
                 List<string> result = new List<string>();
                 ui.Expect<FormPrepareForCanvas>(f => f.DialogResult = DialogResult.OK);
                 ui.Expect<FormProgressDetectColumns>(f => { });
@@ -161,7 +150,7 @@ namespace BeamWare2.Tests
             {
                 FormBeamWare2 window = OpenOnIni();
                 RHProject project = Window.Project(window);
-                Scan(window, "radioButtonScanColumns");
+                ui.Scan(window, "radioButtonScanColumns");
                 Window.Click(window, "Project", "Add Array", "IC16");
                 RHArray array = project.getArray(0);
                 Window.Find<TabControl>(window).SelectedIndex = 2;
@@ -184,7 +173,7 @@ namespace BeamWare2.Tests
             {
                 FormBeamWare2 window = OpenOnIni();
                 RHProject project = Window.Project(window);
-                Scan(window, "radioButtonNewProject");
+                ui.Scan(window, "radioButtonNewProject");
                 Action<FormTestTone> startAndStop = f =>
                 {
                     Window.All<Button>(f).First(b => b.Text == "&Start").PerformClick();
@@ -217,7 +206,7 @@ namespace BeamWare2.Tests
             {
                 FormBeamWare2 window = OpenOnIni();
                 RHProject project = Window.Project(window);
-                Scan(window, "radioButtonScanColumns");
+                ui.Scan(window, "radioButtonScanColumns");
                 Window.Find<TabControl>(window).SelectedIndex = 2;
                 RHColumn column = project.getColumn((uint)0);
                 ui.Expect<FormInitializer>(f =>
@@ -242,7 +231,7 @@ namespace BeamWare2.Tests
             {
                 FormBeamWare2 window = OpenOnIni();
                 RHProject project = Window.Project(window);
-                Scan(window, "radioButtonScanColumns");
+                ui.Scan(window, "radioButtonScanColumns");
                 window.saveProject(file);
                 // Loaded from the file, the columns are offline until the network is scanned.
                 window.loadProject(file);

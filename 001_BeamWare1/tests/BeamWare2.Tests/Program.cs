@@ -7,13 +7,13 @@ namespace BeamWare2.Tests
     /// <summary>The program's main window as Program.Main starts it, and ways to reach its menus and views.</summary>
     internal static class Window
     {
-        private static readonly System.Collections.Generic.List<FormBeamWare2> opened = new System.Collections.Generic.List<FormBeamWare2>();
+        private static readonly System.Collections.Generic.Dictionary<FormBeamWare2, RHProject> opened = new System.Collections.Generic.Dictionary<FormBeamWare2, RHProject>();
 
         public static FormBeamWare2 Open()
         {
             FormBeamWare2 window = new FormBeamWare2();
             window.Show();
-            opened.Add(window);
+            opened.Add(window, Project(window));
             return window;
         }
 
@@ -23,10 +23,10 @@ namespace BeamWare2.Tests
         /// </summary>
         public static void CloseAll()
         {
-            foreach (FormBeamWare2 window in opened)
+            foreach (var window in opened)
             {
-                BeamWare1.SBTools.UnitChangedEvent -= Project(window).OnNetworkChange;
-                window.Dispose();
+                BeamWare1.SBTools.UnitChangedEvent -= window.Value.OnNetworkChange;
+                window.Key.Dispose();
             }
             opened.Clear();
         }

@@ -109,6 +109,18 @@ namespace BeamWare2.Tests
             });
         }
 
+        /// <summary>Network - Scan Network in the given mode (the name of its radio button).</summary>
+        public void Scan(FormBeamWare2 window, string mode)
+        {
+            Expect<FormSelectReadNetworkMode>(f =>
+            {
+                ((RadioButton)f.Controls.Find(mode, true)[0]).Checked = true;
+                f.DialogResult = DialogResult.OK;
+            });
+            Expect<FormProgressDetectColumns>(f => { });
+            Window.Click(window, "Network", "Scan Network");
+        }
+
         public static string MessageText(Form box)
         {
             // Mono's message box paints its text; it keeps it in a field.

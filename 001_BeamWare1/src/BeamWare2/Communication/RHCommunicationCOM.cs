@@ -322,6 +322,7 @@ namespace BeamWare2.Communication
                             RHColumnData columnData = new RHColumnData();
                             columnData.IsCompatible = true;
                             columnData.HardwareID = columnID;
+                            columnData.COMPort = Port;
                             // A column whose data cannot be parsed is still listed as compatible,
                             // but its Identifier is set to 0.
                             if (!columnData.LoadFromHardwareData(result))
@@ -338,6 +339,7 @@ namespace BeamWare2.Communication
                             columnData.Identifier = 0;
                             columnData.IsCompatible = false;
                             columnData.HardwareID = columnID;
+                            columnData.COMPort = Port;
                             ((List<RHColumnData>)e.Result).Add(columnData);
                         }
                     }

@@ -74,6 +74,9 @@ namespace BeamWare2.NetworkControl {
 			bitmapIC16Off = Properties.Resources.Column16_off2;
 
 			InitializeComponent();
+			// The designer's sample rows and groups give way to the project's columns.
+			ListViewColumns.Items.Clear();
+			ListViewColumns.Groups.Clear();
 
 			_networkDockingManager = new FixedDockingManager(panelDockingBasePanel, VisualStyle.IDE);
 			_networkDockingManager.InnerControl = panelNetworkContainer;
