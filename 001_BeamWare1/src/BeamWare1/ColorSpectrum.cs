@@ -66,7 +66,7 @@ namespace BeamWare1
         public bool DrawLegend
         {
             get { return drawLegend; }
-            set { drawLegend = value; Visible = value; Invalidate(); }
+            set { drawLegend = value; Invalidate(); }
         }
 
         protected override void OnPaint(PaintEventArgs e)

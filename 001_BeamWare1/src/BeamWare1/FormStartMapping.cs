@@ -158,11 +158,30 @@ namespace BeamWare1
 
 
         /// <summary>
-        /// Closes the dialog with OK once the mapping has finished.
+        /// Closes the dialog with OK once the mapping has finished. The event comes from the
+        /// calculation thread, so the close is marshalled to the UI thread.
         /// </summary>
         private void OnPressureCalculatorEvent()
         {
+            if (this.InvokeRequired)
+            {
+                this.BeginInvoke(new PressureCalculatorDelegate(OnPressureCalculatorEvent));
+                return;
+            }
             DialogResult = DialogResult.OK;
+        }
+
+        /// <summary>
+        /// The calculator outlives the dialog, so its handlers are detached when the dialog closes.
+        /// </summary>
+        protected override void OnFormClosed(FormClosedEventArgs e)
+        {
+            if (myExtendedSideview != null)
+            {
+                myExtendedSideview.myPressureCalculator.PressureCalculatorProgressEvent -= OnPressureCalculatorProgressEvent;
+                myExtendedSideview.myPressureCalculator.PressureCalculatorEvent -= OnPressureCalculatorEvent;
+            }
+            base.OnFormClosed(e);
         }
 
         /// <summary>
