@@ -134,15 +134,13 @@ namespace BeamWare1.Tests
         public void MappingBitmapColoursTheSideView()
         {
             LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
-            PressureCalculator calc = app.Project.BitmapPressureCalculator;
-            bool done = false;
-            calc.PressureCalculatorEvent += delegate { done = true; };
-            calc.BitmapResolutionLevel = 0;
-            calc.IsActivated = true;
-            calc.StartMappingBitmapCalculation(120, 60, new RectangleF(0, 0, 24, 12));
-            WaitFor(() => done);
-            Bitmap map = calc.getPressureBitmap(10, 1);
-            Assert.Equal(120, map.Width);
+            ExtendedSideView view = app.panelMainView;
+            view.myPressureCalculator.BitmapResolutionLevel = 0;
+            view.ShowMapping = true;
+            WaitFor(() => view.aktBitmap != null);
+            Assert.True(view.ShowMapping);
+            Bitmap map = view.aktBitmap;
+            Assert.Equal(view.SideView.DrawAreaReal.Width, map.Width);
             HashSet<Color> colours = new HashSet<Color>();
             for (int x = 0; x < map.Width; x += 4)
                 for (int y = 0; y < map.Height; y += 4)
