@@ -38,7 +38,12 @@ public sealed class ColumnFixture : IDisposable
             simulator.SerialPath = busEnd;
             RS485Port = hostEnd;
         }
-        simulator.Start();
+        // Another test run on this machine may hold the simulator's ports for a while: wait for them.
+        for (DateTime giveUp = DateTime.Now.AddMinutes(3); ; Thread.Sleep(500))
+        {
+            try { simulator.Start(); break; }
+            catch (System.Net.Sockets.SocketException) { if (DateTime.Now > giveUp) throw; }
+        }
         Com = new IconyxCom(new CalriLix.PASSBridge.Manager(), new CalriLix.PACNDisco.Manager(), new CalriLix.PAPoller2.Manager(), 0, false);
     }
 
@@ -191,7 +196,7 @@ public class IconyxComTests : IClassFixture<ColumnFixture>
         }
         byte[] data = Pattern(128, 9);
         com.ComPort = rs485Port;
-        com.CobraBus = false;
+        com.SwitchEthernetToRS485NoSave(Mac, 0);
         try
         {
             Assert.Equal(IconyxCom.icType.icNormal, com.CheckMicroControllerOnline(Mac, 0));
@@ -202,7 +207,7 @@ public class IconyxComTests : IClassFixture<ColumnFixture>
         }
         finally
         {
-            com.CobraBus = true;
+            com.SwitchRS485ToEthernetNoSave(Mac, 0);
             com.Close();
         }
     }
