@@ -445,7 +445,7 @@ Partial Public MustInherit Class CAmp
     End Function
 #End Region
 #Region "Import/Export"
-    Public Sub ExportToGFB(ByVal filename As String)
+    Public Sub ExportToGFB(ByVal filename As String) Implements IAmp.ExportToGFB
         Dim GFBL As New GFBLib.GFBLib
         ' The file always holds 12 filters in this fixed order: high pass, low shelf, eight
         ' equalizers, high shelf, low pass.
@@ -471,7 +471,7 @@ Partial Public MustInherit Class CAmp
         If success <> 0 Then MsgBox("Failure / Error occurred during save. Please try again.", MsgBoxStyle.MsgBoxSetForeground)
     End Sub
 
-    Public Sub ImportFromGFB(ByVal filename As String)
+    Public Sub ImportFromGFB(ByVal filename As String) Implements IAmp.ImportFromGFB
         Dim GFBL As New GFBLib.GFBLib
         Dim GFBbank As GFBLib.FilterBankStruct
         GFBbank = New GFBLib.FilterBankStruct
@@ -564,7 +564,7 @@ Partial Public MustInherit Class CAmp
     End Sub
 #End Region
 #Region "attributes"
-    Public Function EnableAttribute(ByVal AttributeToEnable As String) As Boolean
+    Public Function EnableAttribute(ByVal AttributeToEnable As String) As Boolean Implements IAmp.EnableAttribute
         ' Unknown attributes are never added. The False return tells the caller the key was
         ' absent.
         If _EnabledTable.ContainsKey(AttributeToEnable) Then
@@ -574,7 +574,7 @@ Partial Public MustInherit Class CAmp
         Return False
     End Function
 
-    Public Function EnableAllAttributes() As Boolean
+    Public Function EnableAllAttributes() As Boolean Implements IAmp.EnableAllAttributes
         ' The keys are copied first because assigning into the table while enumerating its
         ' Keys would throw.
         For Each attributeKey As Object In New ArrayList(_EnabledTable.Keys)
@@ -583,14 +583,14 @@ Partial Public MustInherit Class CAmp
         Return True
     End Function
 
-    Public Function DisableAllAttributes() As Boolean
+    Public Function DisableAllAttributes() As Boolean Implements IAmp.DisableAllAttributes
         For Each attributeKey As Object In New ArrayList(_EnabledTable.Keys)
             _EnabledTable(attributeKey) = False
         Next
         Return True
     End Function
 
-    Public Function DisableAttribute(ByVal AttributeToDisable As String) As Boolean
+    Public Function DisableAttribute(ByVal AttributeToDisable As String) As Boolean Implements IAmp.DisableAttribute
         If _EnabledTable.ContainsKey(AttributeToDisable) Then
             _EnabledTable(AttributeToDisable) = False
             Return True
@@ -598,7 +598,7 @@ Partial Public MustInherit Class CAmp
         Return False
     End Function
 
-    Public Function isAttributeEnabled(ByVal AttributeToFind As String) As Boolean
+    Public Function isAttributeEnabled(ByVal AttributeToFind As String) As Boolean Implements IAmp.isAttributeEnabled
         ' An unknown attribute reads as disabled.
         Return _EnabledTable.ContainsKey(AttributeToFind) AndAlso CBool(_EnabledTable(AttributeToFind))
     End Function

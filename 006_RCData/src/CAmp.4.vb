@@ -655,26 +655,26 @@ Partial Public MustInherit Class CAmp
 #End Region
 
 #Region "Send Commands"
-    Public Function SendStateReq() As Int32        'Send to get the boards status
+    Public Function SendStateReq() As Int32 Implements IAmp.SendStateReq        'Send to get the boards status
         Dim ToSend() As Byte = {Header, SendAddressFetchStatus, SendDataFetchStatus, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function 'fetches amp state -- 16byte status report
 
-    Public Function SendModelNumReq() As Integer
+    Public Function SendModelNumReq() As Integer Implements IAmp.SendModelNumReq
         Dim ToSend() As Byte = {Header, SendAddressModelNum, SendDataModelNum, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Function SendGroupsReq() As Integer
+    Public Function SendGroupsReq() As Integer Implements IAmp.SendGroupsReq
         Dim ToSend() As Byte = {Header, SendAddressFetchGroups, SendDataFetchGroups, Footer}
         Dim ToSend2() As Byte = {Header, SendAddressFetchGroups2, SendDataFetchGroups2, Footer}
         ' The return value is the sum of both send results.
         Return SendSerialCommand(ToSend) + SendSerialCommand(ToSend2)
     End Function
 
-    Public Function SendGroups() As Integer
+    Public Function SendGroups() As Integer Implements IAmp.SendGroups
         Dim ToSend(130) As Byte
         For Ictr As Integer = 0 To 130
             ToSend(Ictr) = &HFF
@@ -702,7 +702,7 @@ Partial Public MustInherit Class CAmp
 
     End Function
 
-    Public Function SendDACvol() As Int32
+    Public Function SendDACvol() As Int32 Implements IAmp.SendDACvol
         ' The board takes the reduction as a positive byte, so _DACvol must lie between -255
         ' and 0. Outside that range Convert.ToByte throws an OverflowException.
         Dim ToSend() As Byte = {Header, SendAddressDACvol, Convert.ToByte(-1 * _DACvol), Footer}
@@ -710,43 +710,43 @@ Partial Public MustInherit Class CAmp
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Function SendDACvolReq() As Int32
+    Public Function SendDACvolReq() As Int32 Implements IAmp.SendDACvolReq
         Dim ToSend() As Byte = {Header, SendAddressFetchDACvol, SendDataFetchDACvol, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Overridable Function SendDACvolSave() As Int32
+    Public Overridable Function SendDACvolSave() As Int32 Implements IAmp.SendDACvolSave
         ' The save goes to the fetch address with the save data code.
         Dim ToSend() As Byte = {Header, SendAddressFetchDACvol, SendDataSaveDACvol, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Overridable Function SendTogglePad() As Int32
+    Public Overridable Function SendTogglePad() As Int32 Implements IAmp.SendTogglePad
         Dim ToSend() As Byte = {Header, SendAddressPad, SendDataTogglePad, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Function SendFetchAlarmStatus() As Int32     ' Fetch alarm status byte on board.
+    Public Function SendFetchAlarmStatus() As Int32 Implements IAmp.SendFetchAlarmStatus     ' Fetch alarm status byte on board.
         Dim ToSend() As Byte = {Header, SendAddressFetchAlarm, SendDataFetchAlarm, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
-    Public Function SendFetchRelay() As Int32
+    Public Function SendFetchRelay() As Int32 Implements IAmp.SendFetchRelay
         Dim ToSend() As Byte = {Header, SendAddressRelay, SendDataFetchRelay, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Overridable Function SendToggleRelay() As Int32
+    Public Overridable Function SendToggleRelay() As Int32 Implements IAmp.SendToggleRelay
         Dim ToSend() As Byte = {Header, SendAddressRelay, SendDataToggleRelay, Footer}
 
         Return SendSerialCommand(ToSend)
     End Function
 
-    Public Function SendForceBootLoader() As Int32
+    Public Function SendForceBootLoader() As Int32 Implements IAmp.SendForceBootLoader
         Dim ToSend() As Byte = {Header, SendAddressStartBL, SendDataBLStart, Footer}
 
         Return SendSerialCommand(ToSend)

@@ -126,7 +126,7 @@ Partial Public MustInherit Class CAmp
     ''' <summary>
     ''' Must stay in step with ByteToPassType. Unknown names map to 0.
     ''' </summary>
-    Private Function PassTypeToByte(ByVal type As String) As Byte
+    Friend Function PassTypeToByte(ByVal type As String) As Byte
         Select Case type
             Case "Bessel"
                 Return 1
@@ -138,7 +138,7 @@ Partial Public MustInherit Class CAmp
                 Return 0
         End Select
     End Function
-    Private Function ByteToPassType(ByVal typeByte As Byte) As String
+    Friend Function ByteToPassType(ByVal typeByte As Byte) As String
         Select Case typeByte
             Case 1
                 Return "Bessel"
@@ -632,8 +632,8 @@ TheEnd:
     End Sub
 
     ''' <summary>
-    ''' A blank line directly after BL_EOF is cut off, and the EOF line is checked again. Blank
-    ''' lines anywhere else fail validation. An empty file returns True.
+    ''' A blank line directly after BL_EOF cuts the file there, and the EOF line is checked
+    ''' again. Blank lines anywhere else fail validation. An empty file returns True.
     ''' </summary>
     Protected Function isHexFileValid(ByVal filename As String) As Boolean
         Dim lines() As String = IO.File.ReadAllLines(filename)
@@ -643,7 +643,7 @@ TheEnd:
             If (lines(index) = "" And index > 0) AndAlso lines(index - 1) = BL_EOF Then
                 Array.Resize(lines, index)
                 index -= 1
-                lineCount -= 1
+                lineCount = lines.Length
             End If
 
             If Not isHexFileLineValid(lines(index)) Then
@@ -799,7 +799,7 @@ TheEnd:
         Me.UserGain.WriteGain()
 
         Me.UserCompressor.AttackTime = srcAmp.UserCompressor.AttackTime
-        Me.UserCompressor.AttackTime = srcAmp.UserCompressor.Bypass
+        Me.UserCompressor.Bypass = srcAmp.UserCompressor.Bypass
         Me.UserCompressor.Ratio = srcAmp.UserCompressor.Ratio
         Me.UserCompressor.ReleaseTime = srcAmp.UserCompressor.ReleaseTime
         Me.UserCompressor.SoftKnee = srcAmp.UserCompressor.SoftKnee
@@ -850,7 +850,7 @@ TheEnd:
         Try
             If srcGroup.isAttributeEnabled("Compressor") Then
                 Me.UserCompressor.AttackTime = srcGroup.Compressor.AttackTime
-                Me.UserCompressor.AttackTime = srcGroup.Compressor.Bypass
+                Me.UserCompressor.Bypass = srcGroup.Compressor.Bypass
                 Me.UserCompressor.Ratio = srcGroup.Compressor.Ratio
                 Me.UserCompressor.ReleaseTime = srcGroup.Compressor.ReleaseTime
                 Me.UserCompressor.SoftKnee = srcGroup.Compressor.SoftKnee

@@ -1,19 +1,15 @@
-Imports PACNDisco
 Imports System.Threading
 Imports System.Net
-Imports PACNFirm
 
 Partial Public MustInherit Class CAmp
     Implements IAmp
     Implements IAdjustable
-    Implements IBatteryPack
-    Implements IMatrix
 
 #Region "Class Members"
     'Stable/File Variables
-    Protected WithEvents _CommController As CPull
+    Protected WithEvents _CommController As CommController
     Protected _Latency As IAmp.LatencyType
-    Protected _AudioTestSelect As Router
+    Protected _AudioTestSelect As CRouter
     Protected _Offset As Double
     Protected _SerialNumber As String
     Protected _MACAddress As List(Of String)
@@ -53,7 +49,7 @@ Partial Public MustInherit Class CAmp
     ''' On failure, when offline, or on any exception, this returns False and leaves value
     ''' untouched. ReadName and ReadLocation then keep their previous values.
     ''' </summary>
-    Public Function getVarReg(ByRef value As String, ByVal SNMPadd As String) As Boolean
+    Public Function getVarReg(ByRef value As String, ByVal SNMPadd As String) As Boolean Implements IAmp.getVarReg
         If amIAlive And Not wasIKilled Then
             Dim setREG As Boolean
             Dim tempstr As String = ""
@@ -70,7 +66,7 @@ Partial Public MustInherit Class CAmp
         Return False
     End Function
 
-    Public Function setVar(ByVal offset As String, ByVal value As String) As Boolean
+    Public Function setVar(ByVal offset As String, ByVal value As String) As Boolean Implements IAmp.setVar
         If amIAlive And Not wasIKilled Then
             Dim bSet As Boolean = True
             Dim timer As New Stopwatch
@@ -92,7 +88,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Function
 
-    Public Function setVarBulk(ByVal values As Object()()) As Boolean
+    Public Function setVarBulk(ByVal values As Object()()) As Boolean Implements IAmp.setVarBulk
         Dim bulkList As New List(Of Object())
         For i As Integer = 0 To values.Length - 1
             ' Each entry is {offset, value}, with the same one-based shift as setVar.
@@ -102,7 +98,7 @@ Partial Public MustInherit Class CAmp
         Return setVarBulkReg(bulkList.ToArray)
     End Function
 
-    Public Function setVarBulkReg(ByVal values As Object()()) As Boolean
+    Public Function setVarBulkReg(ByVal values As Object()()) As Boolean Implements IAmp.setVarBulkReg
         If amIAlive And Not wasIKilled Then
             Dim timer As New Stopwatch
             Dim success As Boolean = True
@@ -115,7 +111,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Function
 
-    Public Overridable Sub Offline() Implements IAmp.Offline, IMatrix.Offline
+    Public Overridable Sub Offline() Implements IAmp.Offline
         ' Clearing amIAlive first makes later reads and writes refuse before the device watch
         ' ends.
         amIAlive = False
@@ -125,7 +121,7 @@ Partial Public MustInherit Class CAmp
     End Sub
 
     Public Overridable Sub Online() _
-        Implements IAmp.Online, IMatrix.Online
+        Implements IAmp.Online
         amIAlive = True
         wasIKilled = False
         ' While an IP conflict exists, variables are not registered and no serial object is
@@ -210,7 +206,7 @@ Partial Public MustInherit Class CAmp
         Return prog
     End Function
 
-    Public Function ForceCNFlashWrite() As Boolean
+    Public Function ForceCNFlashWrite() As Boolean Implements IAmp.ForceCNFlashWrite
         EnforcePersistenceOn()
 
         Dim value As String = ""
@@ -241,15 +237,15 @@ Partial Public MustInherit Class CAmp
         ForceCNFlashWrite()
 
         Dim CNResetCommand As Byte() = _
-            {PACNFirm.SerialProtocol.Header, _
-             PACNFirm.SerialProtocol.SendAddressResetDSP, _
-             PACNFirm.SerialProtocol.SendDataResetDSP, _
-             PACNFirm.SerialProtocol.Footer}
+            {SerialProtocol.Header, _
+             SerialProtocol.SendAddressResetDSP, _
+             SerialProtocol.SendDataResetDSP, _
+             SerialProtocol.Footer}
 
         Return SendSerialCommand(CNResetCommand)
     End Function
 
-    Public Sub ReadLatencySRate()
+    Public Sub ReadLatencySRate() Implements IAmp.ReadLatencySRate
         Dim temp As Integer
 
         Try
@@ -419,7 +415,7 @@ Partial Public MustInherit Class CAmp
 
     End Sub
 
-    Public Function SetModeRate(ByVal TurnOffDSP As Boolean) As Boolean Implements IAdjustable.SetModeRate
+    Public Function SetModeRate(ByVal TurnOffDSP As Boolean) As Boolean Implements IAdjustable.SetModeRate, IAmp.SetModeRate
         ' With no MAC address, nothing is written and success is reported.
         If MACAddress(0).Equals("") Then Return True
         Try
@@ -466,21 +462,21 @@ Partial Public MustInherit Class CAmp
         End Try
     End Function
 
-    Public Sub ReadLocation()
+    Public Sub ReadLocation() Implements IAmp.ReadLocation
         ' This is the standard SNMP sysLocation object.
         getVarReg(_Location, "1.3.6.1.2.1.1.6.0")
     End Sub
 
-    Public Sub ReadName()
+    Public Sub ReadName() Implements IAmp.ReadName
         ' This is the standard SNMP sysName object.
         getVarReg(_Name, "1.3.6.1.2.1.1.5.0")
     End Sub
 
-    Public Sub WriteLocation()
+    Public Sub WriteLocation() Implements IAmp.WriteLocation
         Me.CommController.SetSNMPString(Me.IPAddress, "1.3.6.1.2.1.1.6.0", _Location)
     End Sub
 
-    Public Sub WriteName()
+    Public Sub WriteName() Implements IAmp.WriteName
         Me.CommController.SetSNMPString(Me.IPAddress, "1.3.6.1.2.1.1.5.0", _Name)
     End Sub
 
@@ -490,7 +486,7 @@ Partial Public MustInherit Class CAmp
     ''' Only input and output channels 1 and 2 and EQ bands 0 to 7 are compared. The first
     ''' difference returns False.
     ''' </summary>
-    Public Function DSPEquals(ByRef testAmp As IAmp) As Boolean
+    Public Function DSPEquals(ByRef testAmp As IAmp) As Boolean Implements IAmp.DSPEquals
         If MainInputSelect(1) <> testAmp.MainInputSelect(1) Then Return False
         If MainInputSelect(2) <> testAmp.MainInputSelect(2) Then Return False
         If CNOutputSelect(1) <> testAmp.CNOutputSelect(1) Then Return False
@@ -531,12 +527,12 @@ Partial Public MustInherit Class CAmp
         Return True
     End Function
 
-    Public Sub SetDirty()
+    Public Sub SetDirty() Implements IAmp.SetDirty
         _Dirty = True
         _DirtyTime = Date.Now
     End Sub
 
-    Public Sub CheckDirty(ByVal MaxTime As Integer)
+    Public Sub CheckDirty(ByVal MaxTime As Integer) Implements IAmp.CheckDirty
         ' Autosave requires all of these: the amp is dirty past MaxTime seconds, the router entry
         ' is 1, and no save or mode change is running.
         If _Dirty And _
@@ -618,7 +614,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Function
 
-    Public Sub ToggleDucker(ByVal DuckerOn As Boolean)
+    Public Sub ToggleDucker(ByVal DuckerOn As Boolean) Implements IAmp.ToggleDucker
         If (DuckerOn) Then
             Ducker.Bypass = False
             Ducker.WriteBypass()
@@ -637,7 +633,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Sub
 
-    Public Sub EnforcePersistenceOn()
+    Public Sub EnforcePersistenceOn() Implements IAmp.EnforcePersistenceOn
         Dim persistence As Integer
         ' If the read fails nothing is written. The write happens only when the device value
         ' differs.
@@ -646,14 +642,14 @@ Partial Public MustInherit Class CAmp
         End If
     End Sub
 
-    Public Sub EnforceSerialFormat()
+    Public Sub EnforceSerialFormat() Implements IAmp.EnforceSerialFormat
         Dim SNMPSerialSetting As Integer
         If Me.CommController.GetSNMPInt(Me.IPAddress, "1.3.6.1.4.1.2680.1.1.10.1.1.0", SNMPSerialSetting) Then
             If SNMPSerialSetting <> 1 Then Me.CommController.SetSNMPInt(Me.IPAddress, "1.3.6.1.4.1.2680.1.1.10.1.1.0", 1)
         End If
     End Sub
 
-    Public Sub EnforceSerialBaudRate(ByVal baudRate As Integer)
+    Public Sub EnforceSerialBaudRate(ByVal baudRate As Integer) Implements IAmp.EnforceSerialBaudRate
         Dim SNMPBaudSetting As Integer
         If Me.CommController.GetSNMPInt(Me.IPAddress, "1.3.6.1.4.1.2680.1.1.10.1.2.0", SNMPBaudSetting) Then
             If SNMPBaudSetting <> baudRate Then Me.CommController.SetSNMPInt(Me.IPAddress, "1.3.6.1.4.1.2680.1.1.10.1.2.0", baudRate)
@@ -691,120 +687,6 @@ Partial Public MustInherit Class CAmp
 
         End Try
     End Sub
-
-    Public Function PullBinFile(ByVal NewBinFileName As String) As Boolean
-        Dim tftpClient As New TFTP.TFTPClient(Me.IPAddress)
-
-        Dim tempFolderAddress As String = Application.StartupPath & "\temp\"
-        System.IO.Directory.CreateDirectory(tempFolderAddress)
-
-        For i As Integer = 0 To partNums.Length - 1
-            Dim tempFile As String = tempFolderAddress & partNums(i) & ".bin"
-            tftpClient.Get(partNums(i), tempFile)
-            ' A part that TFTP did not produce aborts the whole image and clears the temp folder.
-            If Not System.IO.File.Exists(tempFile) Then
-                CleanTempArea()
-                Return False
-            End If
-            System.IO.File.SetAttributes(tempFolderAddress & partNums(i) & ".bin", IO.FileAttributes.Normal)
-        Next
-
-        ' The image is 1 MiB, filled with 255 first, so any range no part covers reads as 0xFF.
-        Dim newBin As Byte() = New Byte(1048576 - 1) {}
-
-        For i As Integer = 0 To newBin.Length - 1
-            newBin(i) = 255
-        Next
-
-        ' These fixed names must match what partNums fetched above.
-        Dim s01Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s01.bin")
-        Dim s02Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s02.bin")
-        Dim s03Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s03.bin")
-
-        Dim s12Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s12.bin")
-        Dim s13Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s13.bin")
-        Dim s14Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s14.bin")
-        Dim s15Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s15.bin")
-
-        Dim s16Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s16.bin")
-        Dim s17Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s17.bin")
-
-        Dim s18Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s18.bin")
-        Dim s19Data As Byte() = System.IO.File.ReadAllBytes(tempFolderAddress & "s19.bin")
-
-        Array.Copy(s01Data, 0, newBin, 0, s01Data.Length)
-        ' s02 is copied to 0x4000 (16384) and s03 to 0x6000 (24576).
-        Array.Copy(s02Data, 0, newBin, Convert.ToInt32("4000", 16), s02Data.Length)
-        Array.Copy(s03Data, 0, newBin, Convert.ToInt32("6000", 16), s03Data.Length)
-
-
-        Dim s12Occ As Object = False
-        Dim s14Occ As Object = False
-
-        ' A part counts as occupied if any of its first 32 bytes is not 0xFF. Each part must
-        ' therefore hold at least 32 bytes.
-        For i As Integer = 0 To 31
-            If Not s12Data(i) = 255 Then
-                s12Occ = True
-                Exit For
-            End If
-        Next
-
-        For i As Integer = 0 To 31
-            If Not s14Data(i) = 255 Then
-                s14Occ = True
-                Exit For
-            End If
-        Next
-
-        ' Exactly one of s12 and s14 must be occupied. Its pair goes to 0x80000 (524288) and
-        ' 0xA0000 (655360). If both or neither is occupied, the image is rejected.
-        If s12Occ And Not s14Occ Then
-            Array.Copy(s12Data, 0, newBin, Convert.ToInt32("80000", 16), s12Data.Length)
-            Array.Copy(s13Data, 0, newBin, Convert.ToInt32("a0000", 16), s13Data.Length)
-        ElseIf Not s12Occ And s14Occ Then
-            Array.Copy(s14Data, 0, newBin, Convert.ToInt32("80000", 16), s14Data.Length)
-            Array.Copy(s15Data, 0, newBin, Convert.ToInt32("a0000", 16), s15Data.Length)
-        Else
-            CleanTempArea()
-            Return False
-        End If
-
-        ' The same flags are reused for the s16/s18 choice, which fills 0xC0000 (786432) and
-        ' 0xE0000 (917504).
-        s12Occ = False
-        s14Occ = False
-        For i As Integer = 0 To 31
-            If Not s16Data(i) = 255 Then
-                s12Occ = True
-                Exit For
-            End If
-        Next
-
-        For i As Integer = 0 To 31
-            If Not s18Data(i) = 255 Then
-                s14Occ = True
-                Exit For
-            End If
-        Next
-
-        If s12Occ And Not s14Occ Then
-            Array.Copy(s16Data, 0, newBin, Convert.ToInt32("c0000", 16), s16Data.Length)
-            Array.Copy(s17Data, 0, newBin, Convert.ToInt32("e0000", 16), s17Data.Length)
-        ElseIf Not s12Occ And s14Occ Then
-            Array.Copy(s18Data, 0, newBin, Convert.ToInt32("c0000", 16), s16Data.Length)
-            Array.Copy(s19Data, 0, newBin, Convert.ToInt32("e0000", 16), s17Data.Length)
-
-        Else
-            CleanTempArea()
-            Return False
-        End If
-
-        System.IO.File.WriteAllBytes(NewBinFileName, newBin)
-
-        CleanTempArea()
-        Return True
-    End Function
 
 #End Region
 End Class

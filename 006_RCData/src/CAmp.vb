@@ -1,7 +1,7 @@
 Imports TFTP
 Partial Public MustInherit Class CAmp
 #Region "BinaryPull"
-    Public Function PullBinFile(ByVal NewBinFileName As String) As Boolean
+    Public Function PullBinFile(ByVal NewBinFileName As String) As Boolean Implements IAmp.PullBinFile
         'use tftp
         Dim t As New TFTPClient(IPAddress)
         'now get all the files
@@ -228,7 +228,7 @@ Partial Public MustInherit Class CAmp
 #End Region
     '=========================================================================================================
 #Region "AmpID"
-    Public Overridable Sub ReadModel()
+    Public Overridable Sub ReadModel() Implements IAmp.ReadModel
         Dim sysDescr() As String = FetchSysDescr()
         ' The instance FetchSysDescr returns {"", ""} instead of Nothing on failure, so the "RH"
         ' check below is what rejects an unreadable description.
@@ -269,7 +269,7 @@ Partial Public MustInherit Class CAmp
         Return Nothing
     End Function
 
-    Public Function FetchSysDescr() As String()
+    Public Function FetchSysDescr() As String() Implements IAmp.FetchSysDescr
         Dim sysDescr As String = ""
         If getVarReg(sysDescr, "1.3.6.1.2.1.1.1.0") Then
             Return sysDescr.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
@@ -277,7 +277,7 @@ Partial Public MustInherit Class CAmp
         Return New String() {"", ""}
     End Function
 
-    Public Sub ParseUnitModel()
+    Public Sub ParseUnitModel() Implements IAmp.ParseUnitModel
         Dim IA As InventoryAmp
         ' When the reported model is not in the inventory, a fallback model is picked from the
         ' class name or the model suffix. Select Case True takes the first matching case in the
@@ -355,7 +355,7 @@ Partial Public MustInherit Class CAmp
     End Function
 #End Region
 #Region "Testing"
-    Public Sub StartTestTone(ByVal TestTone As IAmp.TestToneType)
+    Public Sub StartTestTone(ByVal TestTone As IAmp.TestToneType) Implements IAmp.StartTestTone
         ' Selector values used here: 3 pink, 2 sine, 1 normal (see StopTestTone).
         Select Case TestTone
             Case IAmp.TestToneType.Pink
@@ -368,7 +368,7 @@ Partial Public MustInherit Class CAmp
         AudioTestSelect.WriteRouter()
     End Sub
 
-    Public Sub StopTestTone()
+    Public Sub StopTestTone() Implements IAmp.StopTestTone
         AudioTestSelect(1) = 1
         AudioTestSelect.WriteRouter()
     End Sub
@@ -434,7 +434,7 @@ Partial Public MustInherit Class CAmp
     ''' tone with the ducker bypassed and its input 2 muted. It then reads the current meter and
     ''' restores the saved state. Returns False when the driver reads as blown.
     ''' </summary>
-    Public Function TestLF() As Boolean
+    Public Function TestLF() As Boolean Implements IAmp.TestLF
         'load up the values
         Dim temp As Double = LFFeedbackGainI.Value
         Dim tempsinefreq As Integer = SineTone.Frequency
@@ -498,7 +498,7 @@ Partial Public MustInherit Class CAmp
     End Function
 
 
-    Public Function TestMF() As Boolean
+    Public Function TestMF() As Boolean Implements IAmp.TestMF
         'load up the values
         Dim temp As Double = MFFeedbackGainI.Value
         Dim tempsinefreq As Integer = SineTone.Frequency
@@ -581,7 +581,7 @@ Partial Public MustInherit Class CAmp
     End Function
 
 
-    Public Function TestHF() As Boolean
+    Public Function TestHF() As Boolean Implements IAmp.TestHF
         'load up the values
         Dim temp As Double = HFFeedbackGainI.Value
         Dim tempsinefreq As Integer = SineTone.Frequency
@@ -643,7 +643,7 @@ Partial Public MustInherit Class CAmp
     ''' Does nothing without a known MAC address and a comm controller. The first read runs at once
     ''' on the caller's thread.
     ''' </summary>
-    Public Sub StartMeters()
+    Public Sub StartMeters() Implements IAmp.StartMeters
         If Not Object.Equals(MACAddress(0), "") And Not Object.Equals(_CommController, Nothing) Then
             If Object.Equals(_meterTimer, Nothing) Then
                 _meterTimer = New Timers.Timer(50)
@@ -656,7 +656,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Sub
 
-    Public Sub StopMeters()
+    Public Sub StopMeters() Implements IAmp.StopMeters
         _metersEnabled = False
         If Not Object.Equals(_meterTimer, Nothing) Then
             _meterTimer.Stop()
@@ -664,7 +664,7 @@ Partial Public MustInherit Class CAmp
         wasIKilled = False
     End Sub
 
-    Public Sub StartLEDs()
+    Public Sub StartLEDs() Implements IAmp.StartLEDs
         If Object.Equals(_LEDTimer, Nothing) Then
             _LEDTimer = New Timers.Timer(1000)
             _LEDTimer.AutoReset = False
@@ -679,14 +679,14 @@ Partial Public MustInherit Class CAmp
         GetLEDData(Nothing, Nothing)
     End Sub
 
-    Public Sub StopLEDs()
+    Public Sub StopLEDs() Implements IAmp.StopLEDs
         _LEDEnabled = False
         If Not Object.Equals(_LEDTimer, Nothing) Then
             _LEDTimer.Stop()
         End If
     End Sub
 
-    Public Sub StartCompressor()
+    Public Sub StartCompressor() Implements IAmp.StartCompressor
         If Not Object.Equals(MACAddress(0), "") And Not Object.Equals(_CommController, Nothing) Then
             If Object.Equals(_compressorTimer, Nothing) Then
                 _compressorTimer = New Timers.Timer(150)
@@ -698,14 +698,14 @@ Partial Public MustInherit Class CAmp
         End If
     End Sub
 
-    Public Sub StopCompressor()
+    Public Sub StopCompressor() Implements IAmp.StopCompressor
         _compressorEnabled = False
         If Not Object.Equals(_compressorTimer, Nothing) Then
             _compressorTimer.Stop()
         End If
     End Sub
 
-    Public Sub StartLimiters()
+    Public Sub StartLimiters() Implements IAmp.StartLimiters
         If Not Object.Equals(MACAddress(0), "") And Not Object.Equals(_CommController, Nothing) Then
             If Object.Equals(_limiterTimer, Nothing) Then
                 _limiterTimer = New Timers.Timer(250)
@@ -717,7 +717,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Sub
 
-    Public Sub StopLimiters()
+    Public Sub StopLimiters() Implements IAmp.StopLimiters
         _limitersEnabled = False
         If Not Object.Equals(_limiterTimer, Nothing) Then
             _limiterTimer.Stop()

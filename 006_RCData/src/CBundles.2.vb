@@ -3,7 +3,11 @@
 ''' resolutions. Arrays are indexed from 1 with index 0 unused. Nothing here sets the prefixes,
 ''' _Transceivers or the two-dimensional arrays, so a derived class must.
 ''' </summary>
-Public MustInherit Class CBundles : Implements IBundles
+Partial Public MustInherit Class CBundles : Implements IBundles
+
+    Protected Sub New()
+    End Sub
+
 #Region "Variables"
     Private _Parent As IAmp
     Protected _BundlePrefix As String, _ChannelPrefix As String, _SubFormatPrefix As String, _OutputOffset As Integer
@@ -32,7 +36,7 @@ Public MustInherit Class CBundles : Implements IBundles
             Return _Transceivers
         End Get
     End Property
-    Public ReadOnly Property Status(ByVal TxRxNum, ByVal ChannelNum) As IBundles.ChannelStatus Implements IBundles.Status
+    Public ReadOnly Property Status(ByVal TxRxNum As Integer, ByVal ChannelNum As Integer) As IBundles.ChannelStatus Implements IBundles.Status
         Get
             Return _Status(TxRxNum, ChannelNum)
         End Get
@@ -84,10 +88,10 @@ Public MustInherit Class CBundles : Implements IBundles
     End Function
 
     Public Function SetBundle(ByVal TransceiverNum As Integer, ByVal NewBundle As Integer) As Boolean Implements IBundles.SetBundle
-        ' Or evaluates both sides, so the SNMP write is always attempted; an empty _Parent(0)
+        ' Or evaluates both sides, so the SNMP write is always attempted; an empty parent MAC
         ' counts as success, as in SetResolution.
         If _Parent.CommController.SetSNMPInt(_Parent.IPAddress, _BundlePrefix & CStr(TransceiverNum), NewBundle) _
-        Or _Parent(0).Equals("") Then
+        Or _Parent.MACAddress(0).Equals("") Then
             _BundleNum(TransceiverNum) = NewBundle
             Return True
         End If
@@ -231,9 +235,9 @@ Public MustInherit Class CBundles : Implements IBundles
         tmpInt(4) = "0"
         tmpInt(5) = "0"
 
-        ' Or runs the SNMP write even when _Parent(0) is empty; either a successful write or an
+        ' Or runs the SNMP write even when the parent MAC is empty; either a successful write or an
         ' empty value updates the cache.
-        If _Parent.CommController.SetSNMPInt(_Parent.IPAddress, _SubFormatPrefix & CStr(TransceiverNum) & "." & CStr(ChannelNum), Convert.ToInt32((String.Join("", tmpInt)), 16)) Or _Parent(0).Equals("") Then
+        If _Parent.CommController.SetSNMPInt(_Parent.IPAddress, _SubFormatPrefix & CStr(TransceiverNum) & "." & CStr(ChannelNum), Convert.ToInt32((String.Join("", tmpInt)), 16)) Or _Parent.MACAddress(0).Equals("") Then
             'SNMP Communication was successful OR an empty SNMP value indicates that the Bridge lacks SNMP (non-fatal error)
             _Resolutions(TransceiverNum, ChannelNum) = CInt(Resolution)
             Return True
@@ -258,7 +262,7 @@ Public MustInherit Class CBundles : Implements IBundles
     ''' Nine lists, 0 to 8; ReadAllValues fills 1 to 8. ClearIOAssignment skips lists that are
     ''' Nothing.
     ''' </summary>
-    Private _IOAssignments(8) As List(Of IBundles.Assignment)
+    Protected _IOAssignments(8) As List(Of IBundles.Assignment)
 
     Public ReadOnly Property IOAssignments() As System.Collections.Generic.List(Of IBundles.Assignment)() Implements IBundles.IOAssignments
         Get
@@ -321,17 +325,51 @@ Public MustInherit Class CBundles : Implements IBundles
         Return flgSuccess
     End Function
 
+    ''' <summary>
+    ''' The sub-format code of a channel ("m r llll" in hex: rate 0/1 for 48/96 kHz, resolution digit
+    ''' 4/5/6 for 16/20/24 bit, latency) as text and colour; 0 means the channel carries nothing.
+    ''' </summary>
     Public Overridable Function GetChannelStatus(ByVal statVal As Integer) As IBundles.ChannelStatus Implements IBundles.GetChannelStatus
-        Return Nothing
+        Dim status As New IBundles.ChannelStatus
+        If statVal <= 0 Then
+            status.SubFormatString = ""
+            status.StatusColor = Color.Black
+            Return status
+        End If
+        Dim rate As String = If((statVal >> 20) = 1, "96k", "48k")
+        Select Case (statVal >> 16) And 15
+            Case 4 : status.SubFormatString = rate & "/16"
+            Case 5 : status.SubFormatString = rate & "/20"
+            Case 6 : status.SubFormatString = rate & "/24"
+            Case Else : status.SubFormatString = "?"
+        End Select
+        status.StatusColor = If(status.SubFormatString = "?", Color.Red, Color.Lime)
+        Return status
     End Function
 
     Public Overridable Sub UpdateAllStatus() Implements IBundles.UpdateAllStatus
-
+        For tx As Integer = 1 To _Transceivers
+            UpdateStatus(tx)
+        Next
     End Sub
 
+    ''' <summary>
+    ''' Reads the sub-formats of the transceiver's eight channels.
+    ''' </summary>
     Public Overridable Sub UpdateStatus(ByVal TransceiverNum As Integer) Implements IBundles.UpdateStatus
-
+        If Parent Is Nothing Then Exit Sub
+        Dim oids As New List(Of String)
+        For ch As Integer = 1 To 8
+            oids.Add(_SubFormatPrefix & TransceiverNum.ToString & "." & ch.ToString)
+        Next
+        Dim vals()() As Object = Nothing
+        If Parent.getVarBulkReg(vals, oids.ToArray) Then
+            For ch As Integer = 1 To 8
+                _Status(TransceiverNum, ch) = GetChannelStatus(CInt(vals(ch - 1)(1)))
+            Next
+        End If
     End Sub
+
 
 #End Region
 #Region "Saving/Loading"

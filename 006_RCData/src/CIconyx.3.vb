@@ -551,14 +551,14 @@ EndOfFetchHardwareStatus:
         Return result
     End Function
 
-    Public Overloads Function SendLEDOn(ByVal column As Byte) As Integer
+    Public Overloads Function SendLEDOn(ByVal column As Byte) As Integer Implements IIconyx.SendLEDOn
         ' The cached LED state changes even when there is no controller.
         _LEDs(column) = True
         If _CommController Is Nothing Then Return 0
         Return _CommController.IconyxComm.WinkLedOn(MacAddress, column)
     End Function
 
-    Public Overloads Function SendLEDOff(ByVal column As Byte) As Integer
+    Public Overloads Function SendLEDOff(ByVal column As Byte) As Integer Implements IIconyx.SendLEDOff
         _LEDs(column) = False
         If _CommController Is Nothing Then Return 0
         Return _CommController.IconyxComm.WinkLedOff(MacAddress, column)
@@ -659,7 +659,7 @@ EndOfFetchHardwareStatus:
         UserDelay.ReadAllValues()
     End Sub
 
-    Public ReadOnly Property RHArray() As RHArray
+    Public ReadOnly Property RHArray() As RHArray Implements IIconyx.RHArray
         Get
             Return _Array
         End Get

@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class CIconyx
     Inherits CAmp
 
-    Public Function HardwareData(ByVal columnNum As Byte) As Byte()
+    Public Function HardwareData(ByVal columnNum As Byte) As Byte() Implements IIconyx.HardwareData
         Dim hw() As Byte
         Dim version As Boolean = False
 
@@ -66,7 +66,7 @@ Partial Public Class CIconyx
         Return hw
     End Function
 
-    Public Function HardwareExtraData(ByVal columnNum As Byte) As Byte()
+    Public Function HardwareExtraData(ByVal columnNum As Byte) As Byte() Implements IIconyx.HardwareExtraData
         Dim hw() As Byte
         Dim version As Boolean = False
 
@@ -119,7 +119,7 @@ Partial Public Class CIconyx
         Return hw
     End Function
 
-    Public Function HardwareFPData(ByVal columnNum As Byte) As Byte()
+    Public Function HardwareFPData(ByVal columnNum As Byte) As Byte() Implements IIconyx.HardwareFPData
         Dim hw() As Byte = Nothing
         Dim version As Double = 0.0
 
@@ -188,7 +188,7 @@ Partial Public Class CIconyx
         Return hw
     End Function
 
-    Public Function HardwareData(ByVal columnNum As Byte, ByVal presetNum As Byte) As Byte()
+    Public Function HardwareData(ByVal columnNum As Byte, ByVal presetNum As Byte) As Byte() Implements IIconyx.HardwareData
         Dim hw() As Byte
         Dim version As Boolean = False
 
@@ -249,7 +249,7 @@ Partial Public Class CIconyx
         Return hw
     End Function
 
-    Public Function HardwareExtraData(ByVal columnNum As Byte, ByVal presetNum As Byte) As Byte()
+    Public Function HardwareExtraData(ByVal columnNum As Byte, ByVal presetNum As Byte) As Byte() Implements IIconyx.HardwareExtraData
         Dim hw() As Byte
         Dim version As Boolean = False
 

@@ -10,7 +10,7 @@ Partial Public Class CIconyx
 
     ''HardwareFPData
     ''Fetch hardware FIR coefficients for use with the amplifier's Save to DSP command
-    Public Function HardwareFPData(ByVal columnNum As Byte, ByVal presetNum As Byte) As Byte()
+    Public Function HardwareFPData(ByVal columnNum As Byte, ByVal presetNum As Byte) As Byte() Implements IIconyx.HardwareFPData
 
         Dim tempHardwareData() As Byte = Nothing
 
@@ -69,7 +69,7 @@ Partial Public Class CIconyx
     ''WriteData
     ''Write data to the amplifier
     ''object sender - The calling object, passed from the event handler
-    Public Function WriteData(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String
+    Public Function WriteData(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String Implements IIconyx.WriteData
 
         Dim arguments() = DirectCast(e.Argument, Object())
         Dim notifySuccess As Boolean = True
@@ -94,7 +94,7 @@ Partial Public Class CIconyx
     ''LoadPreset
     ''Set the selected DSP memory preset as active
     ''preset - The preset number to be activated
-    Public Sub LoadPreset(ByVal preset As Byte)
+    Public Sub LoadPreset(ByVal preset As Byte) Implements IIconyx.LoadPreset
 
         If _CommController IsNot Nothing Then
             ' Steering stays set while the preset is selected and saved. The value refresh is
@@ -114,7 +114,7 @@ Partial Public Class CIconyx
     ''ExportPresets
     ''Write a series of preset(s) to file for archival purposes
     ''ByRef outfile As System.Xml.XmlWriter
-    Public Sub ExportPresets(ByRef outfile As System.Xml.XmlWriter, ByVal presets() As IIconyx.PresetData)
+    Public Sub ExportPresets(ByRef outfile As System.Xml.XmlWriter, ByVal presets() As IIconyx.PresetData) Implements IIconyx.ExportPresets
 
         ' Nothing is written when there is no communication controller.
         If _CommController IsNot Nothing Then
@@ -220,7 +220,7 @@ Partial Public Class CIconyx
     ''Write the target column's DSP preset to the specified preset memory location
     ''object sender - The calling object, passed from the event handler
     ''DoWorkEventArgs e - The arguments, with e.Argument (passed from the event handler) supplying the Memory number
-    Public Function WriteDSPPreset(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String
+    Public Function WriteDSPPreset(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String Implements IIconyx.WriteDSPPreset
         If _CommController IsNot Nothing Then
             Steering = True
             'For simulation, we will turn on Audio Test here
@@ -327,7 +327,7 @@ Partial Public Class CIconyx
         Return e.Result
     End Function
 
-    Public Sub CopyPreset(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+    Public Sub CopyPreset(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Implements IIconyx.CopyPreset
         If Not _CommController Is Nothing Then
             Steering = True
             Dim myMemData() As Byte
@@ -472,7 +472,7 @@ Partial Public Class CIconyx
         End If
     End Sub
 
-    Public Function TotalColumns() As Integer
+    Public Function TotalColumns() As Integer Implements IIconyx.TotalColumns
         ' Controllers 1-3 are probed in order and the first offline one stops the count. Column 0
         ' is always counted, so if 1 and 2 answer but 3 does not, the result is 3.
         WaitOne()

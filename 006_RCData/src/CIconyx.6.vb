@@ -9,7 +9,7 @@ Partial Public Class CIconyx
     ''' Reads the version reply of each column (eight drivers per column). A null reply from any
     ''' column ends the whole scan without raising the GotMicroC event.
     ''' </summary>
-    Public Sub FetchMicroVersionAssemblyRev()
+    Public Sub FetchMicroVersionAssemblyRev() Implements IIconyx.FetchMicroVersionAssemblyRev
 
         If (_CommController IsNot Nothing) Then
 
@@ -175,7 +175,7 @@ Partial Public Class CIconyx
 
 
     End Sub
-    Public Function FetchPowerSupplyVals(ByVal column As Byte) As Byte()
+    Public Function FetchPowerSupplyVals(ByVal column As Byte) As Byte() Implements IIconyx.FetchPowerSupplyVals
 
         WaitOne()
         Dim bytes As Byte() = _CommController.IconyxComm.FetchPowerSupplyVals(MACAddress, column)
@@ -184,7 +184,7 @@ Partial Public Class CIconyx
         Return bytes
 
     End Function
-    Public Sub StartICTestTone(ByVal column As Byte, ByVal frequency As Integer, ByVal level As Double)
+    Public Sub StartICTestTone(ByVal column As Byte, ByVal frequency As Integer, ByVal level As Double) Implements IIconyx.StartICTestTone
 
         Steering = True
 
@@ -206,7 +206,7 @@ Partial Public Class CIconyx
         Steering = False
 
     End Sub
-    Public Sub StopICTestTone(ByVal column As Byte)
+    Public Sub StopICTestTone(ByVal column As Byte) Implements IIconyx.StopICTestTone
 
         Steering = True
 
@@ -233,7 +233,7 @@ Partial Public Class CIconyx
         _careOpenCoilLow = True
 
     End Sub
-    Public Sub EnableTestHighChannels(ByVal column As Byte)
+    Public Sub EnableTestHighChannels(ByVal column As Byte) Implements IIconyx.EnableTestHighChannels
 
         CommController.IconyxComm.EnableTestHighChannels(MACAddress, column)
 
@@ -245,7 +245,7 @@ Partial Public Class CIconyx
         End If
 
     End Sub
-    Public Sub EnableTestLowChannels(ByVal column As Byte)
+    Public Sub EnableTestLowChannels(ByVal column As Byte) Implements IIconyx.EnableTestLowChannels
         CommController.IconyxComm.EnableTestLowChannels(MACAddress, column)
 
         ' If modifying comment below, make similar change to ICL3CommInterface.vb
@@ -254,7 +254,7 @@ Partial Public Class CIconyx
         End If
 
     End Sub
-    Public Function EncodeBW1ExtraData() As Byte()
+    Public Function EncodeBW1ExtraData() As Byte() Implements IIconyx.EncodeBW1ExtraData
 
         ' Builds one 128-byte block. Byte 0 is the area count, followed by 16 bytes per area from
         ' byte 1. Line-array Y, Z and cradle angle sit at 49, 53 and 57, and the comment starts at
@@ -318,12 +318,12 @@ Partial Public Class CIconyx
         Return bytes.ToArray()
 
     End Function
-    Public Sub EraseSavedData(ByVal column As Byte)
+    Public Sub EraseSavedData(ByVal column As Byte) Implements IIconyx.EraseSavedData
 
         _CommController.IconyxComm.EraseSavedData(MACAddress, column)
 
     End Sub
-    Public Sub ApplyBW1ExtraData(ByVal data As Byte())
+    Public Sub ApplyBW1ExtraData(ByVal data As Byte()) Implements IIconyx.ApplyBW1ExtraData
 
         ' Accepts only a non-empty multiple of 128 bytes. The first block holds the scene and a
         ' second block holds the pre-EQ.
@@ -497,7 +497,7 @@ Partial Public Class CIconyx
         End If
 
     End Sub
-    Public Sub EnableSevenSegmentDisplay()
+    Public Sub EnableSevenSegmentDisplay() Implements IIconyx.EnableSevenSegmentDisplay
 
         WaitOne()
 
@@ -512,7 +512,7 @@ Partial Public Class CIconyx
         Release()
 
     End Sub
-    Public Sub DisableSevenSegmentDisplay()
+    Public Sub DisableSevenSegmentDisplay() Implements IIconyx.DisableSevenSegmentDisplay
 
         WaitOne()
 
@@ -525,7 +525,7 @@ Partial Public Class CIconyx
         Release()
 
     End Sub
-    Public Sub SaveSevenSegDefault()
+    Public Sub SaveSevenSegDefault() Implements IIconyx.SaveSevenSegDefault
 
         WaitOne()
 
@@ -538,7 +538,7 @@ Partial Public Class CIconyx
         Release()
 
     End Sub
-    Public Sub ChangeSevenSegmentDigit(ByVal digit As Byte)
+    Public Sub ChangeSevenSegmentDigit(ByVal digit As Byte) Implements IIconyx.ChangeSevenSegmentDigit
 
         ' Only one digit is shown, so 12 becomes 2. Only column 0 is addressed.
         digit = digit Mod 10
@@ -548,7 +548,7 @@ Partial Public Class CIconyx
         Release()
 
     End Sub
-    Public Sub DisableSevenSegmentDots()
+    Public Sub DisableSevenSegmentDots() Implements IIconyx.DisableSevenSegmentDots
 
         WaitOne()
 
@@ -565,7 +565,7 @@ Partial Public Class CIconyx
         Release()
 
     End Sub
-    Public Sub EnableSevenSegmentDots()
+    Public Sub EnableSevenSegmentDots() Implements IIconyx.EnableSevenSegmentDots
 
         WaitOne()
 
@@ -592,7 +592,7 @@ Partial Public Class CIconyx
             _com = value
         End Set
     End Property
-    Public Overloads Sub DownloadHexFile(ByVal filename As String, ByVal EraseData As Boolean, ByVal column As Byte)
+    Public Overloads Sub DownloadHexFile(ByVal filename As String, ByVal EraseData As Boolean, ByVal column As Byte) Implements IIconyx.DownloadHexFile
 
         If (isHexFileValid(filename)) Then
 

@@ -10,7 +10,7 @@ Imports System.Threading
 Imports BeamWare2.Communication
 Imports BeamWare2.Objects
 
-Public Class CIconyx
+Partial Public Class CIconyx
     Inherits CAmp
     Implements IIconyx
 
@@ -18,7 +18,7 @@ Public Class CIconyx
     Public Event ICOpenDriverDataReady(col As Integer) Implements IIconyx.ICOpenDriverDataReady
     Public Event PresetsMetaDataReady() Implements IIconyx.PresetsMetaDataReady
 
-    Public Event ResetOccurred(ByVal m_AmpName As String, ByVal AMPIP As String, ByVal MAC As String, ByVal AmpNumber As Integer) Implements IIconyx.ResetOccurred
+    Public Event ResetOccurred(ByVal Cause As IIconyx.ResetCause) Implements IIconyx.ResetOccurred
     Public Event SevenSegNumChanged(ByVal sevenSegmentNum As Integer) Implements IIconyx.SevenSegNumChanged
     Public Event ColumnCommOK(ByVal column As Integer) Implements IIconyx.ColumnCommOK
     Public Event ColumnCommProblem(ByVal column As Integer) Implements IIconyx.ColumnCommProblem

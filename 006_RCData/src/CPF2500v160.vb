@@ -325,12 +325,12 @@ Public Class CPF2500v160
     End Sub
 
     '**************    Properties    **************
-    Public ReadOnly Property LFLimitLowPass() As rcdata.IPass
+    Public ReadOnly Property LFLimitLowPass() As CPass
         Get
             Return _LFLimitLowPass
         End Get
     End Property
-    Public ReadOnly Property MFLimitHighPass() As rcdata.IPass
+    Public ReadOnly Property MFLimitHighPass() As CPass
         Get
             Return _MFLimitHighPass
         End Get

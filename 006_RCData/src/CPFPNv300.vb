@@ -387,13 +387,13 @@ Public Class CPFPNv300
 #End Region
 
 #Region "Custom Property Declarations"
-    Public ReadOnly Property LFLimitLowPass() As IPass
+    Public ReadOnly Property LFLimitLowPass() As CPass
         Get
             Return _LFLimitLowPass
         End Get
     End Property
 
-    Public ReadOnly Property MFLimitHighPass() As IPass
+    Public ReadOnly Property MFLimitHighPass() As CPass
         Get
             Return _MFLimitHighPass
         End Get

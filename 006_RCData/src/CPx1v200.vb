@@ -11,66 +11,6 @@ Public Class CPx1v200
 
     '/ Up: Increment Count
     '\ Down: Decrement Count
-#Region "Objects for CN and Analog"
-    Protected _PresenceCN1 As IPresence
-    Protected _PresenceCN2 As IPresence
-    Protected _PresenceA1 As IPresence
-    Protected _PresenceA2 As IPresence
-    Protected _MainInputSelect As IRouter
-    Protected _CNOutputSelect As IRouter
-    Protected _AudioTestSelect As IRouter
-    Protected _InputMeters As IMeters
-    Protected _OutputMeters As IMeters
-    Protected _SineTone As ISineTone
-    Protected _PinkTone As IPinkTone
-    Protected _Ducker As IDucker
-    Protected _NoiseGate As IGate
-    Protected _UserHighPass As IPass
-    Protected _UserLowPass As IPass
-    Protected _UserCompressor As ICompressor
-    Protected _UserGain As IGain
-    Protected _UserDelay As IDelay
-    Protected _UserHighShelf As IShelf
-    Protected _UserLowShelf As IShelf
-    ''' <summary>
-    ''' VB array bounds are upper indices, so (7) holds 8 bands (0 to 7). Likewise,
-    ''' _AllPassFilters(4) holds 5 filters and _LFEqualizer(3) holds 4 bands.
-    ''' </summary>
-    Protected _UserEqualizer(7) As IEqualizer
-#End Region '-----Done
-
-#Region "Channel DSP Objects"
-    '* Objects Done
-    Protected _BypassFilterSelect As IRouter
-    Protected _PostBypassGain As IGain
-    Protected _DelayLoopSelect As IRouter
-    Protected _AllPassFilters(4) As IAllPass
-    Protected _AllPassSelect As IRouter
-    Protected _LFHighPass As IPass
-    Protected _LFLowPass As IPass
-    Protected _LFEqualizer(3) As IEqualizer
-    Protected _LFGain As IGain
-    Protected _LFDelay As IDelay
-    Protected _AnalogOverrideMixer As IMixer
-    Protected _DuckerMixer As IMixer
-#End Region
-
-#Region "Objects for Danger Zone"
-    '# Objects Done (Channel DSP)
-    Protected _VoltMeters As IMeters
-    Protected _CurrentMeters As IMeters
-    Protected _LFPeak As ICompressor
-    Protected _LFThermal As ICompressor
-    Protected _LFExcursion As IEqualizer
-    Protected _LFFeedbackGainV As IGain
-    Protected _LFFeedbackGainI As IGain
-    Protected _MFPeak As ICompressor
-    Protected _MFThermal As ICompressor
-    Protected _MFFeedbackGainV As IGain
-    Protected _MFFeedbackGainI As IGain
-    Protected _LFLimitLowPass As IPass
-    Protected _MFLimitHighPass As IPass
-#End Region
 
     Public Sub New()
         MyBase.New()
@@ -443,12 +383,12 @@ Public Class CPx1v200
     End Function
 #End Region
 #Region "Property Getters"
-    Public ReadOnly Property LFLimitLowPass() As IPass
+    Public ReadOnly Property LFLimitLowPass() As CPass
         Get
             Return Me._LFLimitLowPass
         End Get
     End Property
-    Public ReadOnly Property MFLimitHighPass() As IPass
+    Public ReadOnly Property MFLimitHighPass() As CPass
         Get
             Return Me._MFLimitHighPass
         End Get
