@@ -692,7 +692,7 @@ Public Class CAllv104
 
             outfile.WriteElementString("monitor", CStr(_isMonitor))
 
-            If Form1.DevMode Then
+            If Inventory.Engineering Then
 
                 For i = 0 To 4
                     _AllPassFilters(i).WriteAllValues()

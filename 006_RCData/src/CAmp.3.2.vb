@@ -16,7 +16,7 @@ Partial Public MustInherit Class CAmp
         UserCompressor.ReadReduction()
         RaiseEvent CompressorDataReady()
     End Sub
-    Private Sub GetMeterData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub GetMeterData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles _meterTimer.Elapsed
         If wasIKilled Then
             wasIKilled = False
         End If
@@ -39,7 +39,7 @@ Partial Public MustInherit Class CAmp
         End If
         _meterTimer.Enabled = _metersEnabled
     End Sub
-    Private Sub GetCompressorData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub GetCompressorData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles _compressorTimer.Elapsed
         ' The timer is held off during the read so that ticks do not overlap. It is re-armed
         ' from the flag, so a stop requested mid-read sticks.
         _compressorTimer.Enabled = False
@@ -404,13 +404,14 @@ Partial Public MustInherit Class CAmp
     Protected Sub CheckBlownNone()
         ' DO NOTHING
     End Sub
-    Protected Overridable Sub GetLEDData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Protected Overridable Sub GetLEDData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles _LEDTimer.Elapsed
         ' LEDDataReady is raised even when the reads were skipped during a DSP save, so
         ' listeners may see unchanged status.
         If Not _SavingToDSP Then
             ReadAllPresence()
             RxBundles.UpdateAllStatus()
             TxBundles.UpdateAllStatus()
+            If Not _Ducker Is Nothing Then RaiseEvent DuckerStatusChanged(_Ducker.Active)
         End If
         _LEDTimer.Enabled = _LEDEnabled
         RaiseEvent LEDDataReady()
@@ -431,6 +432,11 @@ Partial Public MustInherit Class CAmp
             _PresenceA2.Presence = objData(1)(1).Equals(1)
             _PresenceCN1.Presence = objData(2)(1).Equals(1)
             _PresenceCN2.Presence = objData(3)(1).Equals(1)
+            Dim anyPresence As Boolean = _PresenceA1.Presence Or _PresenceA2.Presence Or _PresenceCN1.Presence Or _PresenceCN2.Presence
+            If anyPresence <> _Presence Then
+                _Presence = anyPresence
+                RaiseEvent PresenceChanged(_Presence)
+            End If
         End If
     End Sub
 #End Region

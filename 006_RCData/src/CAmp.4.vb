@@ -700,6 +700,7 @@ Partial Public MustInherit Class CAmp
         Next
         ToSend(130) = Footer
 
+        Return SendSerialCommand(ToSend)
     End Function
 
     Public Function SendDACvol() As Int32 Implements IAmp.SendDACvol

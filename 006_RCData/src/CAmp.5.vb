@@ -158,9 +158,9 @@ Partial Public MustInherit Class CAmp
     Private Function CleanTempArea() As Boolean
 
         Dim apppath As String = Application.StartupPath
-        Dim FolderToClean As String = apppath & "\temp\"
+        Dim FolderToClean As String = IO.Path.Combine(apppath, "temp")
         For i As Integer = 0 To partNums.Length - 1
-            IO.File.Delete(FolderToClean & partNums(i) & ".bin")
+            IO.File.Delete(IO.Path.Combine(FolderToClean, partNums(i) & ".bin"))
         Next
 
         IO.Directory.Delete(FolderToClean)
@@ -591,13 +591,14 @@ TheEnd:
 
     End Sub
     Protected Sub BootLoaderProgress(ByVal sender As Object, _
-                                   ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+                                   ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles _HexFileDownloader.ProgressChanged
         RaiseEvent ReportMicroProgress(e.ProgressPercentage, e.UserState)
     End Sub
     ''' <summary>
-    ''' Cancelled or faulted runs raise no finished event.
+    ''' Cancelled or faulted runs raise no finished event. Either way the bootloader is idle again.
     ''' </summary>
-    Protected Sub BootLoaderFinished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Protected Sub BootLoaderFinished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _HexFileDownloader.RunWorkerCompleted
+        BootLoaderMode = IAmp.BootLoaderMode.Idle
 
         If e.Cancelled Then
         Else
@@ -724,7 +725,7 @@ TheEnd:
         Dim MemoryStartAddresses As UInt16 = &HFF00
         Dim TotalBytesWritten As Integer = 0
         ' Reading stops at BL_EOF, and the EOF record itself is not turned into a command.
-        Do Until ((lines(i).Equals(BL_EOF) Or (i >= lines.Length)))
+        Do Until i >= lines.Length OrElse lines(i).Equals(BL_EOF)
             line = lines(i)
             ByteCount = Convert.ToByte(line.Substring(1, 2), 16)
             TotalBytesWritten += ByteCount
@@ -920,6 +921,7 @@ TheEnd:
         StartTestTone(IAmp.TestToneType.Pink)
         Wait(MeterSlowTime)
         StopTestTone()
+        RaiseEvent TestToneFinished()
     End Sub
 
     ''' <summary>

@@ -112,11 +112,11 @@ Partial Public MustInherit Class CAmp
     Protected goodbad As String = ""
 
     ' polling
-    Protected _meterTimer As Timers.Timer
-    Protected _LEDTimer As Timers.Timer
-    Protected _compressorTimer As Timers.Timer
-    Protected _limiterTimer As Timers.Timer
-    Protected _serialTimer As Timers.Timer
+    Protected WithEvents _meterTimer As Timers.Timer
+    Protected WithEvents _LEDTimer As Timers.Timer
+    Protected WithEvents _compressorTimer As Timers.Timer
+    Protected WithEvents _limiterTimer As Timers.Timer
+    Protected WithEvents _serialTimer As Timers.Timer
     Protected _metersEnabled As Boolean
     Protected _LEDEnabled As Boolean
     Protected _compressorEnabled As Boolean
@@ -124,7 +124,7 @@ Partial Public MustInherit Class CAmp
     Protected _serialEnabled As Boolean
 
     ' micro firmware download
-    Protected WithEvents _HexFileDownloader As ComponentModel.BackgroundWorker
+    Protected WithEvents _HexFileDownloader As System.ComponentModel.BackgroundWorker
     Protected HexFileWriteCmds()() As Byte
     Protected BootLoaderMode As IAmp.BootLoaderMode = IAmp.BootLoaderMode.Idle
     Protected BootLoaderStatus As Integer
@@ -202,6 +202,14 @@ Partial Public MustInherit Class CAmp
     Protected _HFExcursion As CEqualizer
     Protected _HFFeedbackGainV As CGain
     Protected _HFFeedbackGainI As CGain
+    ' second limiter filters and the fallback ducker of the later Iconyx firmware
+    Protected _LFLimitLowPass2 As CPass
+    Protected _MFLimitHighPass2 As CPass
+    Protected _DuckerFallback As CDucker
+    ''' <summary>
+    ''' Held while the comm controller reads the preset DSP data over SNMP.
+    ''' </summary>
+    Protected _GetSNMPSema As New Semaphore(1, 1)
 #End Region
 
     Protected Sub New()
@@ -1275,7 +1283,7 @@ Partial Public MustInherit Class CAmp
         SendStateReq()
     End Sub
 
-    Private Sub serialTimer_Elapsed(ByVal sender As Object, ByVal e As Timers.ElapsedEventArgs)
+    Private Sub serialTimer_Elapsed(ByVal sender As Object, ByVal e As Timers.ElapsedEventArgs) Handles _serialTimer.Elapsed
         If Not _serialTimer Is Nothing Then _serialTimer.Enabled = False
         If amIAlive And Not _SavingToDSP Then
             Try
@@ -1286,7 +1294,7 @@ Partial Public MustInherit Class CAmp
         If Not _serialTimer Is Nothing Then _serialTimer.Enabled = _serialEnabled
     End Sub
 
-    Private Sub LimiterTimer_Elapsed(ByVal sender As Object, ByVal e As Timers.ElapsedEventArgs)
+    Private Sub LimiterTimer_Elapsed(ByVal sender As Object, ByVal e As Timers.ElapsedEventArgs) Handles _limiterTimer.Elapsed
         GetLimiterData(sender, e)
         RaiseEvent LimiterDataReady()
     End Sub

@@ -5,7 +5,7 @@ Partial Public MustInherit Class CAmp
         'use tftp
         Dim t As New TFTPClient(IPAddress)
         'now get all the files
-        Dim dir As String = Application.StartupPath & "\temp\"
+        Dim dir As String = IO.Path.Combine(Application.StartupPath, "temp") & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
         Dim index As Integer
         Dim fn As String
@@ -118,7 +118,7 @@ Partial Public MustInherit Class CAmp
         'use tftp
         Dim t As New TFTPClient(IPAddress)
         'now get all the files
-        Dim dir As String = Application.StartupPath & "\temp\"
+        Dim dir As String = IO.Path.Combine(Application.StartupPath, "temp") & IO.Path.DirectorySeparatorChar
         IO.Directory.CreateDirectory(dir)
         Dim index As Integer
         Dim fn As String
@@ -427,6 +427,7 @@ Partial Public MustInherit Class CAmp
         ' Puts back the frequency saved on entry, so a later sine test uses the previous setting.
         SineTone.Frequency = origFreq
         SineTone.WriteFrequency()
+        RaiseEvent TestToneFinished()
     End Sub
 
     ''' <summary>

@@ -70,9 +70,9 @@ Public Class CGainIC
         ' Levels at or below -100 are sent as -99. Above that, CInt rounds to the nearest whole
         ' number with halves going to even, so -3.5 is sent as -4.
         If _Value > -100 Then
-            _Parent.CommController.IconyxComm.SendVolume(_Parent(0), 0, CInt(_Value), _PolarityInverted)
+            _Parent.CommController.IconyxComm.SendVolume(_Parent.MACAddress(0), 0, CInt(_Value), _PolarityInverted)
         Else
-            _Parent.CommController.IconyxComm.SendVolume(_Parent(0), 0, -99, _PolarityInverted)
+            _Parent.CommController.IconyxComm.SendVolume(_Parent.MACAddress(0), 0, -99, _PolarityInverted)
         End If
     End Sub
 

@@ -9,9 +9,9 @@ Public Class CICArray
 	Public Sub New()
 		MyBase.New()
 
-		For x As Integer = 0 To _InUseTable.Keys.Count
-			_EnabledTable(x) = True
-			_InUseTable(x) = True
+		For Each key As Object In New ArrayList(_InUseTable.Keys)
+			_EnabledTable(key) = True
+			_InUseTable(key) = True
 		Next
 	End Sub
 
@@ -323,7 +323,7 @@ Public Class CICArray
 		If Me._Objects.Count = 0 Then
 			' Emptying the array resets the model, so a device of another model can be added next.
 			Me.ICType = "Unknown"
-			Me._Array.ArrayType = RHArrayType.Unknown
+			Me._Array.ArrayType = RHArrayType.Undefined
 		Else
 			Me.CheckType()
 		End If
@@ -343,76 +343,76 @@ Public Class CICArray
 				Select Case Me._Objects.Count
 					Case 1
 						'-- -8 Aux/RHA Speaker Stack
-						Me._Array.ArrayType = RHArrayType.Aux
+						Me._Array.ArrayType = RHArrayType.ICLive8
 					Case 2
 						'-- -32 Aux/RHA Speaker Stack
-						Me._Array.ArrayType = RHArrayType.Live2Low
+						Me._Array.ArrayType = RHArrayType.ICLive16
 					Case 3
 						'-- -32 Aux/RHA Speaker Stack + -24
-						Me._Array.ArrayType = RHArrayType.Live2LowWithExt
+						Me._Array.ArrayType = RHArrayType.ICLive24
 				End Select
 			Case "IC16/8R"
 				'--Check the amount of modules present.
 				Select Case Me._Objects.Count
 					Case 1
 						'-- -16
-						Me._Array.ArrayType = RHArrayType.OneXVIII
+						Me._Array.ArrayType = RHArrayType.IC168
 					Case 2
 						'-- -32/-8s
-						Me._Array.ArrayType = RHArrayType.TwoXVIII
+						Me._Array.ArrayType = RHArrayType.IC3216
 				End Select
 			Case "ICR"
 				'--Check the amount of modules present.
 				Select Case Me._Objects.Count
 					Case 1
 						'-- -9
-						Me._Array.ArrayType = RHArrayType.SpeakerStack
+						Me._Array.ArrayType = RHArrayType.IC8
 					Case 2
 						'-- -18
-						Me._Array.ArrayType = RHArrayType.CommonBus
+						Me._Array.ArrayType = RHArrayType.IC16
 					Case 3
 						'-- -18/-9
-						Me._Array.ArrayType = RHArrayType.ExtenderSetup
+						Me._Array.ArrayType = RHArrayType.IC24
 					Case 4
 						'-- -18/-18
-						Me._Array.ArrayType = RHArrayType.FullExtender
+						Me._Array.ArrayType = RHArrayType.IC32
 					Case 6
 						'-- -18/-18/-18
-						Me._Array.ArrayType = RHArrayType.ThreeWaySetup
+						Me._Array.ArrayType = RHArrayType.IC48
 					Case 8
 						'-- -18/-18/-18/-18
-						Me._Array.ArrayType = RHArrayType.FourWaySetup
+						Me._Array.ArrayType = RHArrayType.IC64
 				End Select
 			Case "ICSquare", "ICSquaredR"
 				'--Check the amount of modules present.
 				Select Case Me._Objects.Count
 					Case 1
 						'-- -9
-						Me._Array.ArrayType = RHArrayType.Echo2SpeakerStack
+						Me._Array.ArrayType = RHArrayType.ICSquared8
 					Case 2
 						'-- -18
-						Me._Array.ArrayType = RHArrayType.Echo2CommonBus
+						Me._Array.ArrayType = RHArrayType.ICSquared16
 					Case 3
 						'-- -18/-9
-						Me._Array.ArrayType = RHArrayType.Echo2ExtenderSetup
+						Me._Array.ArrayType = RHArrayType.ICSquared24
 					Case 4
 						'-- -18/-18
-						Me._Array.ArrayType = RHArrayType.Echo2Extender
+						Me._Array.ArrayType = RHArrayType.ICSquared32
 					Case 5
 						'-- -18/-18/-9
-						Me._Array.ArrayType = RHArrayType.Echo2XHF
+						Me._Array.ArrayType = RHArrayType.ICSquared40
 					Case 6
 						'-- -18/-18/-18
-						Me._Array.ArrayType = RHArrayType.Echo2ThreeWaySetup
+						Me._Array.ArrayType = RHArrayType.ICSquared48
 					Case 8
 						'-- -18/-18/-18/-18
-						Me._Array.ArrayType = RHArrayType.Echo2FourWaySetup
+						Me._Array.ArrayType = RHArrayType.ICSquared64
 					Case 10
 						'-- -18/-18/-18/-18/-18
-						Me._Array.ArrayType = RHArrayType.Echo2FiveWaySetup
+						Me._Array.ArrayType = RHArrayType.ICSquared80
 					Case 12
 						'-- -18/-18/-18/-18/-18/-18
-						Me._Array.ArrayType = RHArrayType.Echo2SixWaySetup2x6x6
+						Me._Array.ArrayType = RHArrayType.ICSquared96
 				End Select
 		End Select
 
@@ -646,7 +646,7 @@ Public Class CICArray
 			' Every device is shown as waiting first, so the progress display lists them all
 			' before any write begins.
 			For curIndex As Integer = Me._Objects.Count - 1 To 0 Step -1
-				bwWorker.ReportProgress(0, "Waiting..." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(0, "Waiting..." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			Next
 		End If
 
@@ -674,11 +674,11 @@ Public Class CICArray
 
 			' The device's result text decides the outcome. "success" in any case counts as done,
 			' and anything else as an error.
-			summary.Add("[" & CType(curAmp, IAmp)(0) & "]:" & vbCrLf & curAmp.WriteData(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {chosenColumn, delimitedArgs(1), False, enableAppCompat})))
+			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WriteData(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {chosenColumn, delimitedArgs(1), False, enableAppCompat})))
 			If CType(summary(summary.Count - 1), String).ToLower.Contains("success") Then
-				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			Else
-				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			End If
 		Next
 
@@ -708,7 +708,7 @@ Public Class CICArray
 		Dim bwWorker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 		If Not System.Object.Equals(bwWorker, Nothing) Then '--Sanity check.
 			For curIndex As Integer = Me._Objects.Count - 1 To 0 Step -1
-				bwWorker.ReportProgress(0, "Waiting..." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(0, "Waiting..." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			Next
 		End If
 
@@ -717,12 +717,12 @@ Public Class CICArray
 			chosenColumn = New List(Of RHColumn)
 			chosenColumn.Add(heightMap.Item(Me._Objects.Count - 1 - curIndex))
 			Dim curAmp As IIconyx = CType(Me._Objects.Item(curIndex), IIconyx)
-			summary.Add("[" & CType(curAmp, IAmp)(0) & "]:" & vbCrLf & curAmp.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {delimitedArgs(0), chosenColumn, delimitedArgs(2), delimitedArgs(3)})))
+			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {delimitedArgs(0), chosenColumn, delimitedArgs(2), delimitedArgs(3)})))
 			If CType(summary(summary.Count - 1), String).ToLower.Contains("success") Then
-				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 
 			Else
-				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			End If
 		Next
 
@@ -747,19 +747,19 @@ Public Class CICArray
 		Dim bwWorker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 		If Not System.Object.Equals(bwWorker, Nothing) Then '--Sanity check.
 			For curIndex As Integer = Me._Objects.Count - 1 To 0 Step -1
-				bwWorker.ReportProgress(0, "Waiting..." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(0, "Waiting..." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			Next
 		End If
 
 		For curIndex As Integer = Me._Objects.Count - 1 To 0 Step -1
 			Dim curAmp As IIconyx = CType(Me._Objects.Item(curIndex), IIconyx)
 			' Every device receives the same event arguments object that this method was given.
-			summary.Add("[" & CType(curAmp, IAmp)(0) & "]:" & vbCrLf & curAmp.WriteDSPPreset(sender, e))
+			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WriteDSPPreset(sender, e))
 			If summary.Item(summary.Count - 1).ToLower.Contains("success") Then
-				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 
 			Else
-				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp)(0) & "]")
+				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			End If
 		Next
 
@@ -777,7 +777,7 @@ Public Class CICArray
 	Private Function MACList() As List(Of String)
 		Dim output As New List(Of String)
 		For Each curAmp As IAmp In Me._Objects
-			output.Add(curAmp(0))
+			output.Add(curAmp.MACAddress(0))
 		Next
 		MACList = output
 	End Function
@@ -1163,15 +1163,23 @@ Public Class CICArray
 	''' </summary>
 	Public Sub RefreshPresetsMetadata()
 		Me._presetsMetadata.Clear()
+		Me._presetsMetadata.AddRange(PresetRows(Me._presetsRawMetadata, Me.ICType, Me.Drivers, Me.RHArray.ArrayTypeStr))
+	End Sub
+
+	''' <summary>
+	''' The rows of PresetsMetadata for a set of raw presets, shared with the single units.
+	''' </summary>
+	Friend Shared Function PresetRows(ByVal rawMetadata As List(Of IIconyx.PresetData), ByVal icType As String, ByVal drivers As Integer, ByVal arrayTypeStr As String) As List(Of String())
+		Dim rows As New List(Of String())
 
 		' ICL arrays over 8 drivers start at 40 for hybrids, 10 for 16 drivers and 30 for 24.
 		' Everything else starts at 0. Ten slots are read from the start.
 		Dim lastPreset As Byte = 0
-		If Me.ICType.Contains("ICL") And Me.Drivers > 8 Then
-			If Me.RHArray.ArrayTypeStr.Contains("Hybrid") Then
+		If icType.Contains("ICL") And drivers > 8 Then
+			If arrayTypeStr.Contains("Hybrid") Then
 				lastPreset = 40
 			Else
-				Select Case Me.Drivers
+				Select Case drivers
 					Case 16
 						lastPreset = 10
 					Case 24
@@ -1187,7 +1195,7 @@ Public Class CICArray
 
 			'--Find the preset information.
 			hwData = Nothing : fpData = Nothing : DSPData = Nothing
-			For Each storedData In Me._presetsRawMetadata
+			For Each storedData In rawMetadata
 				If curIndex = storedData.MemoryLocation Then
 					' Each record gives hardware data from FIR entry 0, front-panel data from FIR
 					' entry 1 and DSP data from DSP entry 1. A slot with no hardware data adds no
@@ -1204,9 +1212,9 @@ Public Class CICArray
 				' Displayed numbers for ICL arrays: slots below 30 show ten higher (10 shows as
 				' 20), and slots 40 and up show their last digit (43 shows as 3). Slots 30 to 39
 				' show as stored.
-				If Me.ICType.Contains("ICL") And curIndex < 30 Then
+				If icType.Contains("ICL") And curIndex < 30 Then
 					dataItem.Add((curIndex + 10).ToString)
-				ElseIf Me.ICType.Contains("ICL") And curIndex >= 40 Then
+				ElseIf icType.Contains("ICL") And curIndex >= 40 Then
 					dataItem.Add((curIndex Mod 10).ToString)
 				Else
 					dataItem.Add(curIndex.ToString)
@@ -1239,7 +1247,7 @@ Public Class CICArray
 									' centre uses (centre+2)/2, which gives a half value such as
 									' HF2.5 for centre 3.
 									Dim tempLobeStr As String = (curLobe.BeamCenter + 1).ToString
-									If Me.RHArray.ArrayTypeStr.Contains("Square") Then
+									If arrayTypeStr.Contains("Square") Then
 										If (curLobe.BeamCenter + 1) Mod 2 = 0 And Not Inventory.Engineering Then
 											tempLobeStr = "HF" & ((curLobe.BeamCenter + 1) / 2).ToString
 										Else
@@ -1278,10 +1286,11 @@ Public Class CICArray
 					dataItem.Add("N")
 				End If
 				' Row layout is [preset number, comment, lobe text, "Y" or "N" for DSP data].
-				Me._presetsMetadata.Add(dataItem.ToArray)
+				rows.Add(dataItem.ToArray)
 			End If
 		Next
-	End Sub
+		Return rows
+	End Function
 
 	''' <summary>
 	''' Tells each device in the array to load its corresponding user preset passed as an 
@@ -1327,7 +1336,7 @@ Public Class CICArray
 			' Each device gets one command per group of eight drivers, indexes 0 to Drivers/8 - 1.
 			' A device with 16 drivers gets 0 and 1.
 			For x As Byte = 0 To CType(CType(myAmp, IIconyx).Drivers / 8 - 1, Byte)
-				myAmp.CommController.IconyxComm.EnableADC(myAmp(0), x)
+				myAmp.CommController.IconyxComm.EnableADC(myAmp.MACAddress(0), x)
 			Next
 		Next
 	End Sub
@@ -1339,7 +1348,7 @@ Public Class CICArray
 		For Each curObject In Me._Objects
 			Dim myAmp As IAmp = CType(curObject, IAmp)
 			For x As Byte = 0 To CType(CType(myAmp, IIconyx).Drivers / 8 - 1, Byte)
-				myAmp.CommController.IconyxComm.DisableADC(myAmp(0), x)
+				myAmp.CommController.IconyxComm.DisableADC(myAmp.MACAddress(0), x)
 			Next
 		Next
 	End Sub
@@ -1351,7 +1360,7 @@ Public Class CICArray
 		For Each curObject In Me._Objects
 			Dim myAmp As IAmp = CType(curObject, IAmp)
 			For x As Byte = 0 To CType(CType(myAmp, IIconyx).Drivers / 8 - 1, Byte)
-				myAmp.CommController.IconyxComm.EraseDSPSector(myAmp(0), x, preset)
+				myAmp.CommController.IconyxComm.EraseDSPSector(myAmp.MACAddress(0), x, preset)
 			Next
 		Next
 	End Sub
@@ -1363,7 +1372,7 @@ Public Class CICArray
 		For Each curObject In Me._Objects
 			Dim myAmp As IAmp = CType(curObject, IAmp)
 			For x As Byte = 0 To CType(CType(myAmp, IIconyx).Drivers / 8 - 1, Byte)
-				myAmp.CommController.IconyxComm.EraseFIRSector(myAmp(0), x, preset, adcToggle)
+				myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(0), x, preset, adcToggle)
 			Next
 		Next
 	End Sub
@@ -1447,9 +1456,9 @@ Public Class CICArray
 			' read as 0.
 			If rxNum > 0 And rxNum < 3 AndAlso _
 					Me._Objects.Count > 0 Then
-				Dim commBundle As Integer = CType(Me._Objects(0), IAmp).RxBundles(rxNum)
+				Dim commBundle As Integer = CType(Me._Objects(0), IAmp).RxBundles.BundleNum(rxNum)
 				For curObject As Integer = 1 To Me._Objects.Count - 1
-					If commBundle <> CType(Me._Objects(curObject), IAmp).RxBundles(rxNum) Then Return CInt(0)
+					If commBundle <> CType(Me._Objects(curObject), IAmp).RxBundles.BundleNum(rxNum) Then Return CInt(0)
 				Next
 				Return CInt(commBundle)
 			Else
@@ -1460,7 +1469,7 @@ Public Class CICArray
 			If rxNum > 0 And rxNum < 3 AndAlso _
 					Me._Objects.Count > 0 Then
 				For curObject As Integer = 0 To Me._Objects.Count - 1
-					CType(Me._Objects(curObject), IAmp).RxBundles(rxNum) = value
+					CType(Me._Objects(curObject), IAmp).RxBundles.BundleNum(rxNum) = value
 					' Each device writes all its bundle values right after the change, so the
 					' array is updated at once.
 					CType(Me._Objects(curObject), IAmp).RxBundles.WriteAllValues()
@@ -1655,9 +1664,9 @@ Public Class CICArray
 			Dim myAmp As IAmp = CType(curObj, IAmp)
 
 			' Devices with an empty address are skipped.
-			If myAmp(0) <> "" Then
+			If myAmp.MACAddress(0) <> "" Then
 				For x As Byte = 0 To CType(CType(myAmp, IIconyx).Drivers / 8 - 1, Byte)
-					myAmp.CommController.IconyxComm.SendVolume(myAmp(0), x, gainVal, inverted)
+					myAmp.CommController.IconyxComm.SendVolume(myAmp.MACAddress(0), x, gainVal, inverted)
 				Next
 			End If
 		Next
@@ -1667,9 +1676,9 @@ Public Class CICArray
 		For Each curObj In Me._Objects
 			Dim myAmp As IAmp = CType(curObj, IAmp)
 
-			If myAmp(0) <> "" Then
+			If myAmp.MACAddress(0) <> "" Then
 				For x As Byte = 0 To CType(CType(myAmp, IIconyx).Drivers / 8 - 1, Byte)
-					myAmp.CommController.IconyxComm.SendDelay(myAmp(0), x, delayLeft, delayRight)
+					myAmp.CommController.IconyxComm.SendDelay(myAmp.MACAddress(0), x, delayLeft, delayRight)
 				Next
 			End If
 		Next
@@ -1689,7 +1698,7 @@ Public Class CICArray
 			Dim myIconyx As IIconyx = CType(myAmp, IIconyx)
 
 			For x As Byte = 0 To CType(myIconyx.Drivers / 8 - 1, Byte)
-				myAmp.CommController.IconyxComm.WriteDSPDataBlock(myAmp(0), x, curPreset, dspAdd, data)
+				myAmp.CommController.IconyxComm.WriteDSPDataBlock(myAmp.MACAddress(0), x, curPreset, dspAdd, data)
 			Next
 		Next
 	End Sub
@@ -1764,8 +1773,8 @@ Public Class CICArray
 	Private Function FetchHardwareStatus(ByVal device As UInteger) As Object
 		' The device index must be in range and the device must have an address. Otherwise a
 		' single Byte is returned rather than a buffer.
-		If CUInt(device) >= 0 And CUInt(device) < Me._Objects.Count AndAlso CType(Me._Objects(CInt(device)), IAmp)(0) <> "" Then
-			Return CType(Me._Objects(CInt(device)), IAmp).CommController.IconyxComm.FetchHardwareStatus(CType(Me._Objects(CInt(device)), IAmp)(0), 0)
+		If CUInt(device) >= 0 And CUInt(device) < Me._Objects.Count AndAlso CType(Me._Objects(CInt(device)), IAmp).MACAddress(0) <> "" Then
+			Return CType(Me._Objects(CInt(device)), IAmp).CommController.IconyxComm.FetchHardwareStatus(CType(Me._Objects(CInt(device)), IAmp).MACAddress(0), 0)
 		End If
 		Return New Byte
 	End Function

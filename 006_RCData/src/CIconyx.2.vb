@@ -21,7 +21,7 @@ Partial Public Class CIconyx
             outfile.WriteAttributeString("version", DSPversion)
             outfile.WriteAttributeString("drivers", [Drivers])
             ' Only the first MAC address is stored.
-            outfile.WriteElementString("MAC", get_MACAddress(0))
+            outfile.WriteElementString("MAC", MACAddress(0))
             outfile.WriteElementString("name", Name)
             outfile.WriteElementString("location", Location)
             outfile.WriteElementString("locationX", FormLocation.X)
@@ -181,7 +181,7 @@ Partial Public Class CIconyx
             For x = 0 To Math.Round(Drivers / 8 - 1)
 
                 WaitOne()
-                status = _CommController.IconyxComm.FetchHardwareStatus(get_MACAddress(0), x)
+                status = _CommController.IconyxComm.FetchHardwareStatus(MACAddress(0), x)
                 Release()
 
                 If isValidHardwareStatus(status) Then
@@ -241,7 +241,7 @@ Partial Public Class CIconyx
                         nIndex = Convert.ToInt32(status(22) Mod 10)
                         If _sevenSegDisplayNum <> nIndex Then
                             _sevenSegDisplayNum = nIndex
-                            RaiseEvent SevenSegNumChanged()
+                            RaiseEvent SevenSegNumChanged(_sevenSegDisplayNum)
                         End If
 
                         cb = (status(17) And &H80) >> 7
@@ -360,13 +360,13 @@ Partial Public Class CIconyx
                         cb = (pbs And &H1) >> 0
                         If cb Then
                             WaitOne()
-                            _CommController.IconyxComm.ToggleMute(get_MACAddress(0), x)
+                            _CommController.IconyxComm.ToggleMute(MACAddress(0), x)
                             Release()
                         End If
                         cb = (pbs And &H2) >> 1
                         If cb Then
                             WaitOne()
-                            _CommController.IconyxComm.ToggleInputPad(get_MACAddress(0), x)
+                            _CommController.IconyxComm.ToggleInputPad(MACAddress(0), x)
                             Release()
                         End If
                     End If
@@ -482,7 +482,7 @@ Partial Public Class CIconyx
                         EnforceSerialFormat()
                         EnforceSerialBaudRate(57600)
 
-                        Me.CommController.IconyxComm.AddDevice(get_MACAddress(0))
+                        Me.CommController.IconyxComm.AddDevice(MACAddress(0))
                         SetSerialMACs(Me.CommController.SerialAdapterMAC)
                     End If
                 End If

@@ -117,7 +117,7 @@ Partial Public Class CIconyx
         Dim SevenSegNumDetected As Integer = CInt((GenIWVal(1) >> 24) Mod 10)
         If _sevenSegDisplayNum <> SevenSegNumDetected Then
             _sevenSegDisplayNum = SevenSegNumDetected
-            RaiseEvent SevenSegNumChanged()
+            RaiseEvent SevenSegNumChanged(_sevenSegDisplayNum)
         End If
 
         'InputGainSwap
@@ -593,7 +593,7 @@ EndOfFetchHardwareStatus:
         ' call blocks for 6 s.
         If Not IsNewBoard(0) Then
             _ignoreRestarts = True
-            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf IgnoreRestartsWorker, Nothing)
+            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf AcceptRestarts, Nothing)
         End If
         If AESEBUOn Then
             _CommController.IconyxComm.SwitchCalriLixToAES(MacAddress, 0)
@@ -619,20 +619,20 @@ EndOfFetchHardwareStatus:
         MyBase.ReadModel()
         Select Case SpeakerModel
             Case "ICLive", "ICL-F"
-                _Array.ArrayType = RHArrayType.Patton16x7
+                _Array.ArrayType = RHArrayType.ICLive8
             Case "Iconyx", "Iconyx-II"
                 ' An unlisted amp model leaves the array type unchanged.
                 Select Case AmpModel
                     Case "IC16/8R"
-                        _Array.ArrayType = RHArrayType.x96
+                        _Array.ArrayType = RHArrayType.IC168
                     Case "ICR"
-                        _Array.ArrayType = RHArrayType.x12
+                        _Array.ArrayType = RHArrayType.IC8
                 End Select
 
             Case "ICSquare", "ICSquared"
-                _Array.ArrayType = RHArrayType.IC16Square
+                _Array.ArrayType = RHArrayType.ICSquared8
             Case "ICL-LM", "ICL-LM-F"
-                _Array.ArrayType = RHArrayType.Patton18x8Lightweight
+                _Array.ArrayType = RHArrayType.ICLLM8
         End Select
 
         ' Characters 1-4 are parsed, so the leading character is skipped and at least 5 characters

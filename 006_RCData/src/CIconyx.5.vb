@@ -230,7 +230,7 @@ Partial Public Class CIconyx
 
             Dim SNMPsuccess As Boolean
 
-            Dim BWstatus As ComponentModel.BackgroundWorker = CType(sender, ComponentModel.BackgroundWorker)
+            Dim BWstatus As BackgroundWorker = CType(sender, BackgroundWorker)
             Dim myMemData() As Byte = Nothing
             Dim myMemExtraData() As Byte = Nothing
             Dim myDSPCacheQueue As New Queue(Of Byte())

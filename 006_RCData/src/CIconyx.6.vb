@@ -45,7 +45,7 @@ Partial Public Class CIconyx
                                 ' version whose last four characters are 2.13 gives revCode 2.13.
                                 ' A parse failure clears the version, which leaves revCode at 0
                                 ' and keeps open-coil trust false.
-                                revCode = BeamWare2.Utils.ParseDouble(_MicroCversion(d).Substring(1, 4))
+                                revCode = Utils.ParseDouble(_MicroCversion(d).Substring(1, 4))
                             Catch ex As Exception
                                 _MicroCversion(d) = ""
                             End Try
@@ -674,7 +674,7 @@ Partial Public Class CIconyx
                     ' Parsed the same way as the micro version. Below 1.07 the packets are
                     ' stripped 2560-byte segments, below 1.2 they are full 2560-byte segments, and
                     ' otherwise 8192; so 1.10 gets 2560.
-                    revCode = BeamWare2.Utils.ParseDouble(_MicroBLversion.Substring(1, 4))
+                    revCode = Utils.ParseDouble(_MicroBLversion.Substring(1, 4))
                 Else
                     bw.ReportProgress(100, "Failure!")
                     e.Result = "Failure -- Determining Bootloader version"

@@ -15,14 +15,14 @@ Partial Public Class CIconyx
     Implements IIconyx
 
     Public Event ICDriverBlown(col As Integer, driver As Integer) Implements IIconyx.ICDriverBlown
-    Public Event ICOpenDriverDataReady(col As Integer) Implements IIconyx.ICOpenDriverDataReady
+    Public Event ICOpenDriverDataReady(ByRef sender As Object) Implements IIconyx.ICOpenDriverDataReady
     Public Event PresetsMetaDataReady() Implements IIconyx.PresetsMetaDataReady
 
     Public Event ResetOccurred(ByVal Cause As IIconyx.ResetCause) Implements IIconyx.ResetOccurred
     Public Event SevenSegNumChanged(ByVal sevenSegmentNum As Integer) Implements IIconyx.SevenSegNumChanged
     Public Event ColumnCommOK(ByVal column As Integer) Implements IIconyx.ColumnCommOK
     Public Event ColumnCommProblem(ByVal column As Integer) Implements IIconyx.ColumnCommProblem
-    Public Event SteeringMismatch(ByVal deviceSteering As Boolean) Implements IIconyx.SteeringMismatch
+    Public Event SteeringMismatch(ByVal hwDataFromFile As Byte(), ByVal hwExtraFromFile As Byte()) Implements IIconyx.SteeringMismatch
 
     Private _Array As RHArray
 

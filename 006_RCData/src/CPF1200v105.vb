@@ -666,8 +666,8 @@ Public Class CPF1200v105
         ' The last character of the MAC picks the delay budget: N to Z gets the full chip budget.
         ' Any other ending jumps to nofull with a non-empty MAC, so the budget becomes 0. A
         ' missing or empty MAC reaches nofull through the Else and still gets the full budget.
-        If Not MACAddress(Nothing) = Nothing And Not MACAddress(Nothing) = "" Then
-            Select Case MACAddress(Nothing).Chars(MACAddress(Nothing).Length - 1)
+        If Not _FPGAversion = Nothing And Not _FPGAversion = "" Then
+            Select Case _FPGAversion.Chars(_FPGAversion.Length - 1)
                 Case "N"c To "Z"c
                     ' The budget scales inversely with sample rate: 170 at 48000 and 85 at 96000.
                     ' TotalDelay is not assigned on this branch.

@@ -554,8 +554,8 @@ Public Class CPF1200v114
     Protected Overrides Sub CalcMaxDelay()
         ' The Chars access below is reached only when DSPversion is neither Nothing nor empty, so
         ' Length - 1 is at least 0.
-        If (Not Object.Equals(Me.DSPversion, Nothing) And Not Object.Equals(Me.DSPversion, "")) Then
-            Dim lastChar As Char = Me.DSPversion.Chars(Me.DSPversion.Length - 1)
+        If (Not Object.Equals(Me._FPGAversion, Nothing) And Not Object.Equals(Me._FPGAversion, "")) Then
+            Dim lastChar As Char = Me._FPGAversion.Chars(Me._FPGAversion.Length - 1)
             ' Only an uppercase final character from N through Z qualifies. Lowercase letters,
             ' digits and anything up to M fall through to the checks below.
             If lastChar > "M"c And lastChar <= "Z"c Then 'version N and beyond have the same max delay

@@ -739,11 +739,11 @@ Public Class CPF1500v105
     ''' </summary>
     Protected Overrides Sub CalcMaxDelay()
         ' Both tests are Equals calls, so the non-short-circuit And never indexes a null or empty
-        ' bb. The indexing happens only inside the If.
-        If Not Equals(bb, Nothing) And Not Equals(bb, "") Then
+        ' _FPGAversion. The indexing happens only inside the If.
+        If Not Equals(_FPGAversion, Nothing) And Not Equals(_FPGAversion, "") Then
             ' Char ranges compare by code point, so only an uppercase H through Z as the last
             ' character takes this branch.
-            Select Case bb(bb.Length - 1)
+            Select Case _FPGAversion(_FPGAversion.Length - 1)
                 Case "H"c To "Z"c
 
                     'There's no way to determine what srate the unit is this is the most flexible thing I can think of.
@@ -754,7 +754,7 @@ Public Class CPF1500v105
             End Select
         End If
 
-        ' A unit with no MAC gets the rate-scaled maximum. A unit with a MAC whose bb does not end
+        ' A unit with no MAC gets the rate-scaled maximum. A unit with a MAC whose _FPGAversion does not end
         ' in H to Z gets 0.
         If MACAddress(0) = "" Then
             _MaxDelayForChipChannel = CUShort(170 / (SampleRate / 48000))

@@ -896,35 +896,35 @@ Public Class CPF1500v114
     End Sub
 
     Protected Overrides Sub CalcMaxDelay()
-        'Last character of chip = G through Z = chip (every other channel) = new max delay
-        'Last character of chip = A through F = no new chip
-        If (Not Object.Equals(chip, Nothing)) And (Not Object.Equals(chip, "")) Then
-            ' The check above guarantees chip is non-empty, so its last character always exists.
-            ' And evaluates both sides even when chip is Nothing, which Object.Equals tolerates.
-            Select Case chip.Chars(chip.Length - 1)
+        'Last character of _FPGAversion = G through Z = _FPGAversion (every other channel) = new max delay
+        'Last character of _FPGAversion = A through F = no new _FPGAversion
+        If (Not Object.Equals(_FPGAversion, Nothing)) And (Not Object.Equals(_FPGAversion, "")) Then
+            ' The check above guarantees _FPGAversion is non-empty, so its last character always exists.
+            ' And evaluates both sides even when _FPGAversion is Nothing, which Object.Equals tolerates.
+            Select Case _FPGAversion.Chars(_FPGAversion.Length - 1)
                 ' Only upper-case G to Z match here; a lower-case last character falls to Case
-                ' Else and counts as no chip. The limit scales inversely with the sample rate: 170
+                ' Else and counts as no _FPGAversion. The limit scales inversely with the sample rate: 170
                 ' at 48000, 85 at 96000, and 185 at 44100 once CUShort rounds 185.03. SampleRate
                 ' must be non-zero here.
                 Case "G"c To "Z"c
-                    'amp is a chip
+                    'amp is a _FPGAversion
                     _MaxDelayForChipChannel = CUShort(170 / (SampleRate / 48000))
 
                     UserDelay.ReadAllValues()
 
                     SendFetchDelayChipVals()
-                    ' This path leaves TotalDelay untouched; only the no-chip path below copies
+                    ' This path leaves TotalDelay untouched; only the no-_FPGAversion path below copies
                     ' UserDelay.Value into it.
                     Return
                 Case Else
-                    'No chip
+                    'No _FPGAversion
 
             End Select
         End If
-        'no chip
+        'no _FPGAversion
         If MACAddress(0) <> "" Then
-            ' A unit built by New() has an empty MAC, so it keeps the chip-channel limit below;
-            ' every unit with a MAC and no chip gets 0.
+            ' A unit built by New() has an empty MAC, so it keeps the _FPGAversion-channel limit below;
+            ' every unit with a MAC and no _FPGAversion gets 0.
             _MaxDelayForChipChannel = 0
         Else
             _MaxDelayForChipChannel = CUShort(170 / (SampleRate / 48000))

@@ -631,11 +631,11 @@ Public Class CPF2500v105
     Protected Overrides Sub CalcMaxDelay()
         ' And does not short-circuit, but both Equals calls accept Nothing. The Chars access below
         ' runs only for a non-empty string.
-        If Not Equals(bb, Nothing) And Not Equals(bb, "") Then
+        If Not Equals(_FPGAversion, Nothing) And Not Equals(_FPGAversion, "") Then
             ' The test uses only the last character: it must lie from H through Z inclusive, since
             ' > "G"c excludes G. This path returns early, fetching chip delay values instead of
             ' setting TotalDelay.
-            If bb.Chars(bb.Length - 1) > "G"c And bb.Chars(bb.Length - 1) <= "Z"c Then
+            If _FPGAversion.Chars(_FPGAversion.Length - 1) > "G"c And _FPGAversion.Chars(_FPGAversion.Length - 1) <= "Z"c Then
                 ' The limit scales inversely with rate: 48000 gives 170 / 1 = 170, and 96000 gives
                 ' 170 / 2 = 85.
                 _MaxDelayForChipChannel = 170 / (SampleRate / 48000) ' 170 is roughly the max delay in the chip

@@ -338,10 +338,10 @@ Public Class CPF2500v160
 
     '**************    Private Functions    ************
     Protected Overrides Sub CalcMaxDelay()
-        ' If bb is set and ends in a character above 'G' and up to 'Z', the limit scales with the
+        ' If _FPGAversion is set and ends in a character above 'G' and up to 'Z', the limit scales with the
         ' sample rate. For example, 48000 gives 170 / 1 = 170 and 96000 gives 170 / 2 = 85.
-        If Not Object.Equals(bb, Nothing) And Not Object.Equals(bb, "") Then
-            Dim temp As Char = bb.Chars(bb.Length - 1)
+        If Not Object.Equals(_FPGAversion, Nothing) And Not Object.Equals(_FPGAversion, "") Then
+            Dim temp As Char = _FPGAversion.Chars(_FPGAversion.Length - 1)
             If temp > "G"c And temp <= "Z"c Then
                 _MaxDelayForChipChannel = 170 / (SampleRate / 48000)
                 UserDelay.ReadAllValues()

@@ -647,7 +647,7 @@ Public Class CPFPNv300
 #End Region
 
     Protected Overrides Sub CalcMaxDelay()
-        If Not Equals(_MACAddress, Nothing) And Not Equals(_MACAddress, "") Then
+        If Not Equals(_FPGAversion, Nothing) And Not Equals(_FPGAversion, "") Then
             Dim LastChar As Char
             Dim Chip As Char = "Z"c
             ' Each amp model sets a cutoff letter. Unknown models keep "Z", which no last
@@ -663,7 +663,7 @@ Public Class CPFPNv300
             ' Chars compare by code point. Only uppercase letters after the cutoff and up to "Z"
             ' qualify; digits, lowercase and letters at or below the cutoff do not. Example: a
             ' "PF1-500R" ending in "H" qualifies, one ending in "G" does not.
-            LastChar = _MACAddress(_MACAddress.Length - 1)
+            LastChar = _FPGAversion(_FPGAversion.Length - 1)
             If ((LastChar > Chip) And (LastChar <= "Z"c)) Then
                 ' Delay limit is 170 at 48 kHz, scaled inversely with sample rate: 48000 gives
                 ' 170, 96000 gives 170 / 2 = 85.

@@ -354,7 +354,7 @@ Public Class CPMxv105
         End If
         _RxBundles.ReadAllValues()
         _TxBundles.ReadAllValues()
-        TxBundles.GetAllSubCounts()
+        _TxBundles.GetAllSubCounts()
         SendFetchPassword()                 'Doesn't seem to replay (in VI) or have RO offset (Carbon)
         SendFetchHwRev()                    'Doesn't seem to replay (in VI) or have RO offset (Carbon)
         SendFetchAlarmStatus()
@@ -663,16 +663,16 @@ Public Class CPMxv105
         Dim chipChannel As Char
         Dim firstOutChipChannel As Char
 
-        If (Not Equals(Me.MicroCversion, Nothing)) And (Not Equals(Me.MicroCversion, "")) Then
+        If (Not Equals(Me._FPGAversion, Nothing)) And (Not Equals(Me._FPGAversion, "")) Then
             ' The last character of MicroCversion is the chip channel. It qualifies when it lies
             ' between firstOutChipChannel and "Z", compared by character code.
-            chipChannel = Me.MicroCversion.Chars(Me.MicroCversion.Length - 1)
+            chipChannel = Me._FPGAversion.Chars(Me._FPGAversion.Length - 1)
             ' With the default "Z" only channel Z qualifies. "128" is tested before "1541", so a
             ' string containing both uses "M".
             firstOutChipChannel = "Z"c
-            If Me.MicroCversion.Contains("128") Then
+            If Me._FPGAversion.Contains("128") Then
                 firstOutChipChannel = "M"c
-            ElseIf Me.MicroCversion.Contains("1541") Then
+            ElseIf Me._FPGAversion.Contains("1541") Then
                 firstOutChipChannel = "A"c
             End If
             If (chipChannel >= firstOutChipChannel) And (chipChannel <= "Z"c) Then

@@ -594,8 +594,8 @@ Public Class CPN1v105
 
 #Region "DCX DSP Bug"
     Protected Overrides Sub CalcMaxDelay()
-        If Not Object.Equals(MACAddress(0), Nothing) And Not Object.Equals(MACAddress(0), "") Then
-            If MACAddress(0)(MACAddress(0).Length - 1) > "D"c And MACAddress(0)(MACAddress(0).Length - 1) <= "Z"c Then
+        If Not Object.Equals(_FPGAversion, Nothing) And Not Object.Equals(_FPGAversion, "") Then
+            If _FPGAversion(_FPGAversion.Length - 1) > "D"c And _FPGAversion(_FPGAversion.Length - 1) <= "Z"c Then
                 ' The 170 limit scales inversely with sample rate: 48000 gives 170, 96000 gives
                 ' 85, and 44100 gives 185 after CUShort rounds 185.03. A SampleRate of 0 makes the
                 ' divisor 0, and the conversion then overflows.

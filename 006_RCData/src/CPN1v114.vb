@@ -617,8 +617,8 @@ Public Class CPN1v114
 
         ' And does not short-circuit, but Object.Equals accepts Nothing, so both tests are safe to
         ' evaluate. Chars is reached only with a non-empty MAC.
-        If Not Object.Equals(MyBase.MACAddress(0), Nothing) And Not Object.Equals(MyBase.MACAddress(0), "") Then
-            Dim MacEnd As Char = MyBase.MACAddress(0).Chars(MyBase.MACAddress(0).Length - 1)
+        If Not Object.Equals(Me._FPGAversion, Nothing) And Not Object.Equals(Me._FPGAversion, "") Then
+            Dim MacEnd As Char = Me._FPGAversion.Chars(Me._FPGAversion.Length - 1)
             ' Only an uppercase G through Z qualifies. Digits, A to F and lowercase letters all
             ' fall outside this range.
             If MacEnd > "F"c And MacEnd <= "Z"c Then

@@ -14,7 +14,7 @@ Public Class CPass
     Private _Bypass As Boolean
     Private _OffsetFrequency As String, _OffsetType As String, _OffsetSlope As String, _OffsetBypass As String
 
-    Sub New(ByRef ParentAmp As IAmp, ByVal isHigh As Boolean, ByVal Slope As Integer)
+    Sub New(ByRef ParentAmp As IAmp, Optional ByVal isHigh As Boolean = True, Optional ByVal Slope As Integer = 24)
         _Parent = ParentAmp
         _isHigh = isHigh
         _Slope = Slope

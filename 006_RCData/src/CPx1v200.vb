@@ -597,14 +597,14 @@ Public Class CPx1v200
 #End Region
 #Region "Related To Delay"
     ''' <summary>
-    ''' Sets _MaxDelayForChipChannel from bb, AmpModel and SampleRate, then rereads the user
+    ''' Sets _MaxDelayForChipChannel from _FPGAversion, AmpModel and SampleRate, then rereads the user
     ''' delay.
     ''' </summary>
     Protected Overrides Sub CalcMaxDelay()
 
-        ' And evaluates both tests. The empty-string test is what keeps bb.Length - 1 from
+        ' And evaluates both tests. The empty-string test is what keeps _FPGAversion.Length - 1 from
         ' indexing at -1 below.
-        If Not Object.Equals(Me.bb, Nothing) And Not Object.Equals(Me.bb, "") Then
+        If Not Object.Equals(Me._FPGAversion, Nothing) And Not Object.Equals(Me._FPGAversion, "") Then
             Dim CutOff As Char 'Cut Off before Max Delay Limit
             Dim LastDigit As Char 'Last Digit
 
@@ -620,8 +620,8 @@ Public Class CPx1v200
                     CutOff = "D"c
             End Select
 
-            LastDigit = Me.bb(Me.bb.Length - 1)
-            ' Ordinal comparison on the last character of bb: the chip limit applies only to
+            LastDigit = Me._FPGAversion(Me._FPGAversion.Length - 1)
+            ' Ordinal comparison on the last character of _FPGAversion: the chip limit applies only to
             ' letters after CutOff up to "Z". When AmpModel matches no case, CutOff stays "Z",
             ' nothing can be greater and also at most "Z", so the code always falls through to
             ' the limits below. Lowercase letters sort above "Z" and also fall through.

@@ -35,13 +35,13 @@ Public Interface IIconyx
     End Enum
 
     Event ICDriverBlown(ByVal col As Integer, ByVal driver As Integer)
-    Event ICOpenDriverDataReady(ByVal col As Integer)
+    Event ICOpenDriverDataReady(ByRef sender As Object)
     Event PresetsMetaDataReady()
     Event ResetOccurred(ByVal Cause As ResetCause)
     Event SevenSegNumChanged(ByVal sevenSegmentNum As Integer)
     Event ColumnCommOK(ByVal column As Integer)
     Event ColumnCommProblem(ByVal column As Integer)
-    Event SteeringMismatch(ByVal deviceSteering As Boolean)
+    Event SteeringMismatch(ByVal hwDataFromFile As Byte(), ByVal hwExtraFromFile As Byte())
 
     ReadOnly Property RHArray() As RHArray
     Property Drivers() As Integer
@@ -105,6 +105,7 @@ Public Interface IIconyx
     Sub LoadPreset(ByVal preset As Byte)
     Sub ExportPresets(ByRef outfile As System.Xml.XmlWriter, ByVal presets() As PresetData)
     Function WriteData(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String
+    Function WritePreset(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String
     Function WriteDSPPreset(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) As String
     Sub CopyPreset(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
     Sub EraseSavedData(ByVal column As Byte)
