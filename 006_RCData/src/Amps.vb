@@ -54,10 +54,11 @@ Public Class AmpFactory
         ' Or evaluates both sides, so TryParseDouble runs even when Version is empty.
         If Utils.TryParseDouble(Version, tmp) = True Or Version = "" Then
 
-            ' Every model below 1.04 gets the warning and CAllv104 before its name is looked at.
+            ' Every model with a version below 1.04 gets the warning and CAllv104 before its name is
+            ' looked at; an empty version goes on to the model rules.
             ' This overload does not return Nothing for old firmware, unlike the one that queries
             ' the device.
-            If tmp < 1.04 Then
+            If tmp < 1.04 And Version <> "" Then
 
                 MsgBox("Your DALROTO Amplifier requires DSP firmware updating. Please do so by right-clicking and selecting ""Update DSP firmware""...")
                 Return New CAllv104
@@ -76,8 +77,10 @@ Public Class AmpFactory
                             Return New CPN1v105
                         Case tmp >= 1.4 AndAlso tmp < 1.6
                             Return New CPN1v140
-                        Case tmp >= 1.6
+                        Case tmp >= 1.6 AndAlso tmp < 2
                             Return New CPx1v200
+                        Case tmp >= 2
+                            Return New CPFPNv300
                     End Select
                 Case "PF1-200R"
                     Select Case True
@@ -92,8 +95,10 @@ Public Class AmpFactory
                             Return New CPF1200v105
                         Case tmp >= 1.4 AndAlso tmp < 1.6
                             Return New CPF1200v140
-                        Case tmp >= 1.6
+                        Case tmp >= 1.6 AndAlso tmp < 2
                             Return New CPx1v200
+                        Case tmp >= 2
+                            Return New CPFPNv300
                     End Select
                 Case "PF1-500R"
                     Select Case True
@@ -105,8 +110,10 @@ Public Class AmpFactory
                             Return New CPF1500v105
                         Case tmp >= 1.4 AndAlso tmp < 1.6
                             Return New CPF1500v140
-                        Case tmp >= 1.6
+                        Case tmp >= 1.6 AndAlso tmp < 2
                             Return New CPx1v200
+                        Case tmp >= 2
+                            Return New CPFPNv300
                     End Select
                 Case "PF2-500R"
                     Select Case True
@@ -116,8 +123,10 @@ Public Class AmpFactory
                             Return New CPF2500v105
                         Case tmp >= 1.4 AndAlso tmp < 1.6
                             Return New CPF2500v140
-                        Case tmp >= 1.6
+                        Case tmp >= 1.6 AndAlso tmp < 2
                             Return New CPF2500v160
+                        Case tmp >= 2
+                            Return New CPFPNv300
                     End Select
                 Case "PM3R", "PM2R", "PM2LR", "PM1LR"
                     Select Case True
@@ -127,14 +136,16 @@ Public Class AmpFactory
                             Return New CPMxv105
                         Case tmp >= 1.4 AndAlso tmp < 2 'op
                             Return New CPMxv140
-                        Case tmp >= 2
+                        Case tmp >= 2 AndAlso tmp < 3
                             Return New CPMxv200
+                        Case tmp >= 3
+                            Return New CPMxv300
                     End Select
             End Select
 
             ' Exact model names are tried first, and only names they miss reach these prefix
-            ' rules. UnitModel needs at least two characters here or Substring throws.
-            Select Case UnitModel.Substring(0, 2)
+            ' rules.
+            Select Case Left(UnitModel, 2)
                 Case "PN"
 
                     'Check for a 1.04 DSP firmware - this version did not have an updated sysDescr string
@@ -154,8 +165,10 @@ Public Class AmpFactory
                                 Return New CPMxv105
                             Case tmp >= 1.4 AndAlso tmp < 2 'op
                                 Return New CPMxv140
-                            Case tmp >= 2
+                            Case tmp >= 2 AndAlso tmp < 3
                                 Return New CPMxv200
+                            Case tmp >= 3
+                                Return New CPMxv300
                         End Select
                     End If
 
@@ -179,8 +192,10 @@ Public Class AmpFactory
                             Return New CPN1v105
                         Case tmp >= 1.4 AndAlso tmp < 1.6
                             Return New CPN1v140
-                        Case tmp >= 1.6
+                        Case tmp >= 1.6 AndAlso tmp < 2
                             Return New CPx1v200
+                        Case tmp >= 2
+                            Return New CPFPNv300
                     End Select
                 Case "ST"
                     Select Case True
@@ -190,8 +205,10 @@ Public Class AmpFactory
                             Return New CPMxv105
                         Case tmp >= 1.4 AndAlso tmp < 2 'op
                             Return New CPMxv140
-                        Case tmp >= 2
+                        Case tmp >= 2 AndAlso tmp < 3
                             Return New CPMxv200
+                        Case tmp >= 3
+                            Return New CPMxv300
                     End Select
                 Case "CF", "SG", "VA", "CS"
                     ' Matches on the last three characters, so names need at least three of them.
@@ -207,8 +224,10 @@ Public Class AmpFactory
                                     Return New CPF1200v105
                                 Case tmp >= 1.4 AndAlso tmp < 1.6
                                     Return New CPF1200v140
-                                Case tmp >= 1.6
+                                Case tmp >= 1.6 AndAlso tmp < 2
                                     Return New CPx1v200
+                                Case tmp >= 2
+                                    Return New CPFPNv300
                             End Select
                         Case "-5R"
                             Select Case True
@@ -220,8 +239,10 @@ Public Class AmpFactory
                                     Return New CPF1500v105
                                 Case tmp >= 1.4 AndAlso tmp < 1.6
                                     Return New CPF1500v140
-                                Case tmp >= 1.6
+                                Case tmp >= 1.6 AndAlso tmp < 2
                                     Return New CPx1v200
+                                Case tmp >= 2
+                                    Return New CPFPNv300
                             End Select
                         Case "52R"
                             Select Case True
@@ -231,8 +252,10 @@ Public Class AmpFactory
                                     Return New CPF2500v105
                                 Case tmp >= 1.4 AndAlso tmp < 1.6
                                     Return New CPF2500v140
-                                Case tmp >= 1.6
+                                Case tmp >= 1.6 AndAlso tmp < 2
                                     Return New CPF2500v160
+                                Case tmp >= 2
+                                    Return New CPFPNv300
                             End Select
                     End Select
 
@@ -244,8 +267,10 @@ Public Class AmpFactory
                             Return New CPMxv105
                         Case tmp >= 1.4 AndAlso tmp < 2 'op
                             Return New CPMxv140
-                        Case tmp >= 2
+                        Case tmp >= 2 AndAlso tmp < 3
                             Return New CPMxv200
+                        Case tmp >= 3
+                            Return New CPMxv300
                     End Select
 
                 Case "VL"
@@ -256,8 +281,10 @@ Public Class AmpFactory
                             Return New CPMxv105
                         Case tmp >= 1.4 AndAlso tmp < 2 'op
                             Return New CPMxv140
-                        Case tmp >= 2
+                        Case tmp >= 2 AndAlso tmp < 3
                             Return New CPMxv200
+                        Case tmp >= 3
+                            Return New CPMxv300
                     End Select
 
                 Case "Ic", "IC"
@@ -286,8 +313,10 @@ Public Class AmpFactory
                                 Return New CPMxv105
                             Case tmp >= 1.4 AndAlso tmp < 2 'op
                                 Return New CPMxv140
-                            Case tmp >= 2
+                            Case tmp >= 2 AndAlso tmp < 3
                                 Return New CPMxv200
+                            Case tmp >= 3
+                                Return New CPMxv300
                         End Select
                     End If
 
@@ -340,8 +369,10 @@ Public Class AmpFactory
                                 Return New CPMxv105
                             Case tmp >= 1.4 AndAlso tmp < 2 'op
                                 Return New CPMxv140
-                            Case tmp >= 2
+                            Case tmp >= 2 AndAlso tmp < 3
                                 Return New CPMxv200
+                            Case tmp >= 3
+                                Return New CPMxv300
                         End Select
                     End If
 
@@ -416,8 +447,7 @@ Public Class AmpFactory
                             Case tmp >= 1.6 AndAlso tmp < 2 'Used for op.
                                 Return New CPx1v200(AmpMAC, CommController)
                             Case tmp >= 2
-                                ' From 2 up, this overload maps to CPFPNv300, a tier the
-                                ' descr-string overload lacks; there, 2 and up stays on CPx1v200.
+                                ' From 2 up, both overloads map to CPFPNv300.
                                 Return New CPFPNv300(AmpMAC, CommController)
                         End Select
                     Case "PF1-200R"
@@ -471,8 +501,7 @@ Public Class AmpFactory
                                 Return New CPMxv105(AmpMAC, CommController)
                             Case tmp >= 1.4 AndAlso tmp < 2 'Used for op.
                                 Return New CPMxv140(AmpMAC, CommController)
-                            ' 3 and up gets CPMxv300 here, a class the descr-string overload never
-                            ' returns.
+                            ' 3 and up gets CPMxv300, in both overloads.
                             Case tmp >= 2 AndAlso tmp < 3
                                 Return New CPMxv200(AmpMAC, CommController)
                             Case tmp >= 3
