@@ -4,6 +4,9 @@ Imports System.Threading
 Partial Public Class BusinessLogic
 
     Private _ExternalCommController As ExternalComms.ExternalCommController
+    Private _SpeakerSystem As IGroup
+    Private _Sources As List(Of CSource)
+    Private _CommController As CommController
 
     Private _vc As Int32
     Private _changesPollPeriod As Int32 = 1000

@@ -15,7 +15,7 @@ Public Class CDucker
 
     End Sub
 
-    Private _Parent As IAmp
+    Protected _Parent As IAmp
     Public Property Parent() As IAmp
         Get
             Return _Parent
@@ -62,7 +62,7 @@ Public Class CDucker
             _AttackTime = value
         End Set
     End Property
-    Private _AttackTime As Double = 10.0   'min 1, max 1000
+    Protected _AttackTime As Double = 10.0   'min 1, max 1000
 
     ''' <summary>
     ''' If True, DucKer has been disabled
@@ -78,7 +78,7 @@ Public Class CDucker
             _Bypass = value
         End Set
     End Property
-    Private _Bypass As Boolean = True
+    Protected _Bypass As Boolean = True
 
     ''' <summary>
     ''' Maximum attenuation of the DucKer in the non-active state, in dB
@@ -94,7 +94,7 @@ Public Class CDucker
             _Depth = value
         End Set
     End Property
-    Private _Depth As Double = -80.0   'min -45, max 0
+    Protected _Depth As Double = -80.0   'min -45, max 0
 
     ''' <summary>
     ''' Time, in ms, between signal dropping below the threshold and the DucKer becoming inactive
@@ -110,7 +110,7 @@ Public Class CDucker
             _HoldTime = value
         End Set
     End Property
-    Private _HoldTime As Double = 1500   'min 10, max 10000
+    Protected _HoldTime As Double = 1500   'min 10, max 10000
 
     ''' <summary>
     ''' Amp memory location for the current state; Read-only
@@ -238,7 +238,7 @@ Public Class CDucker
             _ReleaseTime = value
         End Set
     End Property
-    Private _ReleaseTime As Double = 1000.0   'min 10, max 10000
+    Protected _ReleaseTime As Double = 1000.0   'min 10, max 10000
 
     ''' <summary>
     ''' Input signal threshold, in dB, that will trigger the DucKer 
@@ -254,7 +254,7 @@ Public Class CDucker
             _Threshold = value
         End Set
     End Property
-    Private _Threshold As Double = -30.0    'min -45, max 0
+    Protected _Threshold As Double = -30.0    'min -45, max 0
 
 
     '''<summary>

@@ -1,4 +1,8 @@
 Partial Public Class CMixer
+    Private _Parent As IAmp
+    Private _Ins, _Outs As Integer
+    Private _InGains(), _OldGains() As Double
+    Private _OffsetIns() As String
 
 #Region " Start Up "
     ''' <summary>

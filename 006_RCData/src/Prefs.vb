@@ -17,10 +17,16 @@ Public Class Prefs
         TenThousandEntries
         OneHundredThousandEntries
         OneMillionEntries
+        MB_01 = 0
+        MB_10 = 1
+        MB_100 = 2
+        GB_01 = 3
+        UNLIMITED = 4
     End Enum
     Enum MeausurementSystem
         Metric
         Imperial
+        FEET = Imperial
     End Enum
     Public Adapter As Int32
     Public AllowTesting As Boolean = False
@@ -78,6 +84,11 @@ Public Class Prefs
     Public ShowThirds As Boolean = False
 
     Public EnableAutoEQ As Boolean = False
+
+    ''' <summary>
+    ''' Folder of the DSP firmware images; set by the program at start, not saved in the file.
+    ''' </summary>
+    Public FirmwareFolder As String
 
     ''' <summary>
     ''' Adds a recipient with every fault flag off, since a new Faults starts with all flags False.

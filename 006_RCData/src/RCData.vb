@@ -4,6 +4,7 @@ Partial Public Class SpeakerSystem
     ''' Unnamed, so it serializes callers only within this process.
     ''' </summary>
     Private Shared _mu As New System.Threading.Mutex
+    Private Shared __System As CGroup
     ''' <summary>
     ''' Private so no instances are made; the group is reached only through GetInstance.
     ''' </summary>
