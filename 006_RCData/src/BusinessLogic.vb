@@ -25,7 +25,7 @@ Partial Public Class BusinessLogic
 
     End Sub
     Public Sub InitializeComm(ByVal Preferences As Prefs)
-        Inventory.maxAge = Preferences.MaxAge * 1000
+        If Preferences.MaxAge > 0 Then Inventory.maxAge = Preferences.MaxAge * 1000
         Dim adapterStrings() As String = _CommController.GetDiscoAdapterNames()
         If adapterStrings.Length <> 0 Then
             If _CommController.InitDisco(Preferences.Adapter, Preferences.HandleIP, Preferences.IPstart, Preferences.IPend) Then
@@ -34,7 +34,7 @@ Partial Public Class BusinessLogic
             Else
                 _CommController.InitDisco(0, Preferences.HandleIP, Preferences.IPstart, Preferences.IPend)
                 _CommController.InitSerial(0)
-                _CommController.InitIconyxComm(Preferences.Adapter)
+                _CommController.InitIconyxComm(0)
             End If
             _CommController.InitWatchPoller(Preferences.SNMPtimeout, Preferences.SNMPretries, Preferences.PollPeriod, Preferences.Threads)
             _CommController.InitFirmwareUpdater(Preferences.FirmwareFolder)
@@ -92,7 +92,7 @@ Partial Public Class BusinessLogic
     Public Function HasSourceMAC(ByVal testMAC As String) As Boolean
 
         For Each tempsource As IAmp In _Sources
-            If (Object.Equals(tempsource(0), testMAC) And Not testMAC.Equals("") And Not testMAC.Equals(Nothing)) Then Return True
+            If (Object.Equals(tempsource.MACAddress(0), testMAC) And Not testMAC.Equals("") And Not testMAC.Equals(Nothing)) Then Return True
         Next
         Return False
 

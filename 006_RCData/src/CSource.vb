@@ -33,6 +33,7 @@ Public Class CSource
         ' The Elapsed handler stops the timer and checks once, so it must be started again for
         ' another check.
         onlineTimer.AutoReset = False
+        onlineTimer.Start()
     End Sub
 
     ''' <summary>
@@ -87,6 +88,24 @@ Public Class CSource
         Return True
     End Function
 
+    ''' <summary>
+    ''' Reads what WriteProjectStats wrote, from the Source start tag on, and stops on the Source
+    ''' end tag so the project reader does not take the end tag for another source.
+    ''' </summary>
+    Public Overrides Sub ReadProjectStats(ByRef infile As System.Xml.XmlReader)
+        Dim location As Point = FormLocation
+        Do While infile.Read()
+            If infile.NodeType = Xml.XmlNodeType.EndElement And infile.Name = "Source" Then Exit Do
+            Select Case infile.Name
+                Case "MAC" : MACAddress(0) = infile.ReadString()
+                Case "name" : Name = infile.ReadString()
+                Case "locationX" : location.X = CInt(infile.ReadString())
+                Case "locationY" : location.Y = CInt(infile.ReadString())
+            End Select
+        Loop
+        FormLocation = location
+    End Sub
+
     Protected Overrides Sub CheckBlown()
         CheckBlownNone()
     End Sub
@@ -104,21 +123,16 @@ Public Class CSource
         End If
     End Sub
 
+    ''' <summary>
+    ''' Checks once a period, from the first check on; a source read from a project waits for its
+    ''' CommController.
+    ''' </summary>
     Private Sub onlineTimer_Elapsed(ByVal sender As System.Object, ByVal e As System.Timers.ElapsedEventArgs) Handles onlineTimer.Elapsed
         onlineTimer.Stop()
-        CheckOnline()
+        If CommController IsNot Nothing Then CheckOnline()
+        onlineTimer.Start()
     End Sub
 
-    Public Event AmpOnline()
-    Public Overrides Sub Online()
-        Alive = True
-        RaiseEvent AmpOnline()
-    End Sub
-    Public Event AmpOffline()
-    Public Overrides Sub Offline()
-        Alive = False
-        RaiseEvent AmpOffline()
-    End Sub
     Public Event DeviceNeeded(ByVal MatchName As String, ByVal MatchLocation As String)
 
     Protected Overrides Sub CalcMaxDelay()

@@ -5,7 +5,7 @@ Imports System.Xml
 ''' every member that has not got the attribute in use itself.
 ''' </summary>
 Public Interface IGroup
-    Inherits IAdjustable
+    Inherits IAdjustable, IDisposable
 
     Event ItemAdded(ByRef NewItem As IAdjustable)
     Event ItemInserted(ByRef NewItem As IAdjustable)
