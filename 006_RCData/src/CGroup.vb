@@ -106,6 +106,10 @@ Public Class CGroup
         Return result
     End Function
 
+    Protected Sub Wait(ByVal ms As Integer)
+        Thread.Sleep(ms)
+    End Sub
+
     Private Function SubGroups() As List(Of IGroup)
         Return Members().OfType(Of IGroup).ToList
     End Function
@@ -858,7 +862,7 @@ Public Class CGroup
         ForAll(Sub(a)
                    a.UserGain.Value += Diff
                    a.UserGain.WriteGain()
-                   a.RelativeGain = a.UserGain.Value
+                   CType(a, IAdjustable).RelativeGain = a.UserGain.Value
                End Sub,
                Sub(g)
                    g.Gain += Diff

@@ -92,7 +92,7 @@ Public Class CSource
     ''' Reads what WriteProjectStats wrote, from the Source start tag on, and stops on the Source
     ''' end tag so the project reader does not take the end tag for another source.
     ''' </summary>
-    Public Overrides Sub ReadProjectStats(ByRef infile As System.Xml.XmlReader)
+    Public Overrides Function ReadProjectStats(ByRef infile As System.Xml.XmlReader) As Boolean
         Dim location As Point = FormLocation
         Do While infile.Read()
             If infile.NodeType = Xml.XmlNodeType.EndElement And infile.Name = "Source" Then Exit Do
@@ -104,7 +104,8 @@ Public Class CSource
             End Select
         Loop
         FormLocation = location
-    End Sub
+        Return True
+    End Function
 
     Protected Overrides Sub CheckBlown()
         CheckBlownNone()
