@@ -266,7 +266,7 @@ Public Class CommController
     Public Sub SetDeviceIP(ByVal MAC As String, ByVal IP As Object)
         If _DiscoAdapter Is Nothing Then Exit Sub
         Try
-            CObj(_DiscoAdapter).device_set_ip(MAC, IPText(IP))
+            _DiscoAdapter.device_set_ip(MAC, IPText(IP))
         Catch
         End Try
     End Sub
@@ -513,6 +513,23 @@ Public Class CommController
         Return "000000000000"
     End Function
 
+    ''' <summary>
+    ''' The link carries a byte stream, so replies that arrived together are cut apart again
+    ''' where a frame's footer is followed by the next frame's header.
+    ''' </summary>
+    Private Shared Function SplitFrames(ByVal Data() As Byte) As List(Of Byte())
+        Dim frames As New List(Of Byte())
+        Dim start As Integer = 0
+        For i As Integer = 0 To Data.Length - 2
+            If Data(i) = SerialProtocol.Footer And Data(i + 1) = SerialProtocol.Header Then
+                frames.Add(Data.Skip(start).Take(i + 1 - start).ToArray)
+                start = i + 1
+            End If
+        Next
+        frames.Add(Data.Skip(start).ToArray)
+        Return frames
+    End Function
+
     Private Sub ReceiveSerial()
         While Not _Disposed
             Dim links As KeyValuePair(Of String, CalriLix.PASSBridge.Serial)()
@@ -522,7 +539,11 @@ Public Class CommController
             For Each link As KeyValuePair(Of String, CalriLix.PASSBridge.Serial) In links
                 Try
                     Dim depth As Integer = link.Value.rx_depth
-                    If depth > 0 Then RaiseEvent SerialDataReceived(link.Key, link.Value.receive(depth))
+                    If depth > 0 Then
+                        For Each frame As Byte() In SplitFrames(link.Value.receive(depth))
+                            RaiseEvent SerialDataReceived(link.Key, frame)
+                        Next
+                    End If
                 Catch
                 End Try
             Next
