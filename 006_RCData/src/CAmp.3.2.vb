@@ -604,7 +604,7 @@ Partial Public MustInherit Class CAmp
         Return False
     End Function
 
-    Public Function isAttributeEnabled(ByVal AttributeToFind As String) As Boolean Implements IAmp.isAttributeEnabled
+    Public Function isAttributeEnabled(ByVal AttributeToFind As String) As Boolean Implements IAmp.isAttributeEnabled, IAdjustable.isAttributeEnabled
         ' An unknown attribute reads as disabled.
         Return _EnabledTable.ContainsKey(AttributeToFind) AndAlso CBool(_EnabledTable(AttributeToFind))
     End Function

@@ -532,7 +532,7 @@ Partial Public MustInherit Class CAmp
         _DirtyTime = Date.Now
     End Sub
 
-    Public Sub CheckDirty(ByVal MaxTime As Integer) Implements IAmp.CheckDirty
+    Public Sub CheckDirty(ByVal MaxTime As Integer) Implements IAmp.CheckDirty, IAdjustable.CheckDirty
         ' Autosave requires all of these: the amp is dirty past MaxTime seconds, the router entry
         ' is 1, and no save or mode change is running.
         If _Dirty And _
@@ -547,7 +547,7 @@ Partial Public MustInherit Class CAmp
         End If
     End Sub
 
-    Public Sub UpdateGrouping() Implements IAmp.UpdateGrouping, IAdjustable.UpdateMyGrouping
+    Public Sub UpdateGrouping() Implements IAmp.UpdateGrouping, IAdjustable.UpdateMyGrouping, IAdjustable.UpdateGrouping
         RaiseEvent UpdateMyGrouping()
     End Sub
 

@@ -48,6 +48,7 @@ Partial Public MustInherit Class CAmp
     Protected _Testing As Boolean
     Protected _Updating As Boolean
     Protected _TotalDelay As Double
+    Protected _RelativeGain As Double
     Protected _iconyxBaudRate As Integer = 57600
     Protected _noniconyxBaudRate As Integer = 9600
     Protected _EnabledTable As New Hashtable
@@ -284,11 +285,11 @@ Partial Public MustInherit Class CAmp
     Public Event HFDriverOK() Implements IAmp.HFDriverOK
 
     ' The model classes raise the base events through these.
-    Protected Sub RaiseSyncStart()
+    Public Sub RaiseSyncStart() Implements IAmp.RaiseSyncStart
         _syncing = True
         RaiseEvent SyncingValStart()
     End Sub
-    Protected Sub RaiseSyncEnd()
+    Public Sub RaiseSyncEnd() Implements IAmp.RaiseSyncEnd
         _syncing = False
         RaiseEvent SyncingValEnd(amIAlive)
     End Sub
@@ -409,7 +410,7 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public Property Name() As String Implements IAmp.Name
+    Public Property Name() As String Implements IAmp.Name, IAdjustable.Name
         Get
             Return _Name
         End Get
@@ -418,7 +419,7 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public Property Location() As String Implements IAmp.Location
+    Public Property Location() As String Implements IAmp.Location, IAdjustable.Location
         Get
             Return _Location
         End Get
@@ -437,7 +438,7 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public Property Parent() As IGroup Implements IAmp.Parent
+    Public Property Parent() As IGroup Implements IAmp.Parent, IAdjustable.Parent
         Get
             Return _Parent
         End Get
@@ -652,6 +653,27 @@ Partial Public MustInherit Class CAmp
     End Property
 
     ''' <summary>
+    ''' The fault relay's state after power-up, as the board last reported it.
+    ''' </summary>
+    Public ReadOnly Property DefaultFaultOn() As Boolean Implements IAmp.DefaultFaultOn
+        Get
+            Return _DefaultFaultOn
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The user gain this amp last took from its own control, apart from what its groups add.
+    ''' </summary>
+    Public Property RelativeGain() As Double Implements IAdjustable.RelativeGain
+        Get
+            Return _RelativeGain
+        End Get
+        Set(ByVal value As Double)
+            _RelativeGain = value
+        End Set
+    End Property
+
+    ''' <summary>
     ''' True while any analog or CobraNet input carries a signal, as the last presence read found.
     ''' </summary>
     Public ReadOnly Property Presence() As Boolean Implements IAmp.Presence
@@ -776,7 +798,7 @@ Partial Public MustInherit Class CAmp
             Return _UserCompressor
         End Get
     End Property
-    Public ReadOnly Property UserHighPass() As CPass Implements IAmp.UserHighPass
+    Public ReadOnly Property UserHighPass() As CPass Implements IAmp.UserHighPass, IAdjustable.UserHighPass
         Get
             Return _UserHighPass
         End Get
@@ -786,17 +808,17 @@ Partial Public MustInherit Class CAmp
             Return _UserLowPass
         End Get
     End Property
-    Public ReadOnly Property UserHighShelf() As CShelf Implements IAmp.UserHighShelf
+    Public ReadOnly Property UserHighShelf() As CShelf Implements IAmp.UserHighShelf, IAdjustable.UserHighShelf
         Get
             Return _UserHighShelf
         End Get
     End Property
-    Public ReadOnly Property UserLowShelf() As CShelf Implements IAmp.UserLowShelf
+    Public ReadOnly Property UserLowShelf() As CShelf Implements IAmp.UserLowShelf, IAdjustable.UserLowShelf
         Get
             Return _UserLowShelf
         End Get
     End Property
-    Public ReadOnly Property UserEqualizer() As CEqualizer() Implements IAmp.UserEqualizer
+    Public ReadOnly Property UserEqualizer() As CEqualizer() Implements IAmp.UserEqualizer, IAdjustable.UserEqualizer
         Get
             Return _UserEqualizer
         End Get
@@ -1410,6 +1432,92 @@ Partial Public MustInherit Class CAmp
                 End If
         End Select
         Return True
+    End Function
+
+    ''' <summary>
+    ''' Answers a remote data request for this amp: Name, Location, Model, MAC, Gain (user gain in
+    ''' dB), Delay (total, in ms), Power, Temperature or Mute (attribute channel 1 to 3). Anything
+    ''' else gets an Error element.
+    ''' </summary>
+    Public Function ProcessRemoteDataRequest(ByVal Request As XmlNode) As XmlNode Implements IAmp.ProcessRemoteDataRequest
+        Dim doc As New XmlDocument
+        Dim answer As XmlElement = doc.CreateElement(Request.Name)
+        Select Case Request.Name
+            Case "Name" : answer.InnerText = _Name
+            Case "Location" : answer.InnerText = _Location
+            Case "Model" : answer.InnerText = _UnitModel
+            Case "MAC" : answer.InnerText = MACAddress(0)
+            Case "Gain" : answer.InnerText = CDbl(_UserGain.Value).ToString(Globalization.CultureInfo.InvariantCulture)
+            Case "Delay" : answer.InnerText = TotalDelay.ToString(Globalization.CultureInfo.InvariantCulture)
+            Case "Power" : answer.InnerText = _Power.ToString
+            Case "Temperature" : answer.InnerText = _Temp.ToString
+            Case "Mute"
+                Dim channel As Integer = RemoteChannel(Request)
+                If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
+                answer.SetAttribute("channel", (channel + 1).ToString)
+                answer.InnerText = _Mutes(channel).ToString
+            Case Else
+                Return RemoteError(doc, "UnknownDataRequest")
+        End Select
+        Return answer
+    End Function
+
+    ''' <summary>
+    ''' Carries out a remote setting request: Gain (dB), Power, or Mute (attribute channel 1 to 3, or
+    ''' all channels without it). The answer is the request read back as a data request.
+    ''' </summary>
+    Public Function ProcessRemoteSettingRequest(ByVal Request As XmlNode) As XmlNode Implements IAmp.ProcessRemoteSettingRequest
+        Dim doc As New XmlDocument
+        Try
+            Select Case Request.Name
+                Case "Gain"
+                    _UserGain.Value = Double.Parse(Request.InnerText, Globalization.CultureInfo.InvariantCulture)
+                    _UserGain.WriteGain()
+                    _RelativeGain = _UserGain.Value
+                Case "Power"
+                    _Power = Boolean.Parse(Request.InnerText)
+                    If _Power Then SendPowerOn() Else SendPowerOff()
+                Case "Mute"
+                    Dim muteOn As Boolean = Boolean.Parse(Request.InnerText)
+                    If Request.Attributes("channel") Is Nothing Then
+                        If muteOn Then SendMuteAllOn() Else SendMuteAllOff()
+                        For i As Integer = 0 To _Mutes.Length - 1
+                            _Mutes(i) = muteOn
+                        Next
+                    Else
+                        Dim channel As Integer = RemoteChannel(Request)
+                        If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
+                        Select Case channel
+                            Case 0 : If muteOn Then SendMute1On() Else SendMute1Off()
+                            Case 1 : If muteOn Then SendMute2On() Else SendMute2Off()
+                            Case 2 : If muteOn Then SendMute3On() Else SendMute3Off()
+                        End Select
+                        _Mutes(channel) = muteOn
+                    End If
+                Case Else
+                    Return RemoteError(doc, "UnknownSettingRequest")
+            End Select
+        Catch
+            Return RemoteError(doc, "BadValue")
+        End Try
+        Return ProcessRemoteDataRequest(Request)
+    End Function
+
+    ''' <summary>
+    ''' The request's channel attribute (1 to the amp's channels) as an index from 0; -1 when
+    ''' missing or out of range.
+    ''' </summary>
+    Private Function RemoteChannel(ByVal Request As XmlNode) As Integer
+        Dim channel As Integer
+        If Request.Attributes("channel") Is Nothing OrElse Not Integer.TryParse(Request.Attributes("channel").Value, channel) Then Return -1
+        If channel < 1 Or channel > _Mutes.Length Then Return -1
+        Return channel - 1
+    End Function
+
+    Private Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
+        Dim node As XmlElement = Doc.CreateElement("Error")
+        node.InnerText = Message
+        Return node
     End Function
 
     ''' <summary>

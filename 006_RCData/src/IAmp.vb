@@ -239,6 +239,7 @@ Public Interface IAmp
     ReadOnly Property Groups() As String()
     ReadOnly Property CurAlarmStatus() As AlarmStatus
     ReadOnly Property FaultRelayOnStatus() As Boolean
+    ReadOnly Property DefaultFaultOn() As Boolean
     ReadOnly Property Presence() As Boolean
     ReadOnly Property Syncing() As Boolean
     ReadOnly Property SavingToDSP() As Boolean
@@ -346,6 +347,10 @@ Public Interface IAmp
     Sub StartPushThread()
     Function WriteProjectStats(ByRef outfile As System.Xml.XmlWriter) As Boolean
     Function ReadProjectStats(ByRef infile As System.Xml.XmlReader) As Boolean
+    Function ProcessRemoteDataRequest(ByVal Request As System.Xml.XmlNode) As System.Xml.XmlNode
+    Function ProcessRemoteSettingRequest(ByVal Request As System.Xml.XmlNode) As System.Xml.XmlNode
+    Sub RaiseSyncStart()
+    Sub RaiseSyncEnd()
     Sub StartMeters()
     Sub StopMeters()
     Sub StartLEDs()
