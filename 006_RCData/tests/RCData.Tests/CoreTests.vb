@@ -326,10 +326,22 @@ End Class
 ''' </summary>
 <Collection("Device simulator")>
 Public Class CoreFileTests
+    Implements IDisposable
+
     Private ReadOnly F As SimulatorFixture
+    ''' <summary>
+    ''' Prefs keeps its file beside the program, which here is the test host; a file the tests
+    ''' made there is removed again.
+    ''' </summary>
+    Private ReadOnly PrefsFile As String = Path.Combine(Application.StartupPath, "preferences.rhp")
+    Private ReadOnly HadPrefsFile As Boolean = File.Exists(PrefsFile)
 
     Public Sub New(ByVal Fixture As SimulatorFixture)
         F = Fixture
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not HadPrefsFile Then File.Delete(PrefsFile)
     End Sub
 
     <Fact>
@@ -372,13 +384,12 @@ Public Class CoreFileTests
     ''' </summary>
     <Fact>
     Public Sub PreferencesWithoutMaxAgeKeepTheDeviceAgeLimit()
-        Dim file As String = Path.Combine(Application.StartupPath, "preferences.rhp")
         Dim p As New Prefs
         p.WritePrefs()
         Dim doc As New XmlDocument
-        doc.Load(file)
+        doc.Load(PrefsFile)
         doc.DocumentElement.RemoveChild(doc.DocumentElement("maxage"))
-        doc.Save(file)
+        doc.Save(PrefsFile)
         p.ReadPrefs()
         Assert.Equal(0, p.MaxAge)
         Dim limit As Integer = Inventory.maxAge
@@ -390,7 +401,7 @@ Public Class CoreFileTests
 
     <Fact>
     Public Sub TheInventoryIsRead()
-        Inventory.ParseBoxInventory(Path.Combine(Application.StartupPath, "inventory.xml"))
+        Inventory.ParseBoxInventory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
         Dim unit As InventoryUnit = Inventory.InventoryUnits.Find(Function(u) u.UnitName.Contains("PM2R"))
         Assert.Equal(New String() {"LF", "HF"}, unit.ChannelNames)
         Assert.Equal(3, unit.TestSineFreqs.Length)
