@@ -1326,7 +1326,7 @@ Public Class CGroup
             Case "Delay" : answer.InnerText = _Delay.ToString(CultureInfo.InvariantCulture)
             Case "Power" : answer.InnerText = _Power.ToString
             Case "Mute"
-                Dim channel As Integer = RemoteChannel(Request)
+                Dim channel As Integer = RemoteChannel(Request, _Mute.Length)
                 If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
                 answer.SetAttribute("channel", (channel + 1).ToString)
                 answer.InnerText = _Mute(channel).ToString
@@ -1362,10 +1362,10 @@ Public Class CGroup
                     Dim muteOn As Boolean = Boolean.Parse(Request.InnerText)
                     If Request.Attributes("channel") Is Nothing Then
                         MuteGroupAll(muteOn)
-                    ElseIf RemoteChannel(Request) < 0 Then
+                    ElseIf RemoteChannel(Request, _Mute.Length) < 0 Then
                         Return RemoteError(doc, "ChannelNotFound")
                     Else
-                        MuteGroupIndiv(RemoteChannel(Request) + 1, muteOn)
+                        MuteGroupIndiv(RemoteChannel(Request, _Mute.Length) + 1, muteOn)
                     End If
                 Case Else
                     Return RemoteError(doc, "UnknownSettingRequest")
@@ -1377,16 +1377,17 @@ Public Class CGroup
     End Function
 
     ''' <summary>
-    ''' The request's channel attribute (1 to 3) as an index from 0; -1 when missing or out of range.
+    ''' The request's channel attribute (1 to Channels) as an index from 0; -1 when missing or out
+    ''' of range. Amps answer their requests with the same rules.
     ''' </summary>
-    Private Function RemoteChannel(ByVal Request As XmlNode) As Integer
+    Friend Shared Function RemoteChannel(ByVal Request As XmlNode, ByVal Channels As Integer) As Integer
         Dim channel As Integer
         If Request.Attributes("channel") Is Nothing OrElse Not Integer.TryParse(Request.Attributes("channel").Value, channel) Then Return -1
-        If channel < 1 Or channel > _Mute.Length Then Return -1
+        If channel < 1 Or channel > Channels Then Return -1
         Return channel - 1
     End Function
 
-    Private Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
+    Friend Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
         Dim node As XmlElement = Doc.CreateElement("Error")
         node.InnerText = Message
         Return node
