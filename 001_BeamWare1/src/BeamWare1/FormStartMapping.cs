@@ -158,8 +158,8 @@ namespace BeamWare1
 
 
         /// <summary>
-        /// Closes the dialog with OK once the mapping has finished. The calculation thread raises
-        /// it, so the dialog is closed on its own thread.
+        /// Closes the dialog with OK once the mapping has finished. The event comes from the
+        /// calculation thread, so the close is marshalled to the UI thread.
         /// </summary>
         private void OnPressureCalculatorEvent()
         {
@@ -172,14 +172,14 @@ namespace BeamWare1
         }
 
         /// <summary>
-        /// The calculator outlives the dialog, so its handlers are taken off when the dialog closes.
+        /// The calculator outlives the dialog, so its handlers are detached when the dialog closes.
         /// </summary>
         protected override void OnFormClosed(FormClosedEventArgs e)
         {
             if (myExtendedSideview != null)
             {
-                myExtendedSideview.myPressureCalculator.PressureCalculatorProgressEvent -= new PressureCalculatorProgressDelegate(OnPressureCalculatorProgressEvent);
-                myExtendedSideview.myPressureCalculator.PressureCalculatorEvent -= new PressureCalculatorDelegate(OnPressureCalculatorEvent);
+                myExtendedSideview.myPressureCalculator.PressureCalculatorProgressEvent -= OnPressureCalculatorProgressEvent;
+                myExtendedSideview.myPressureCalculator.PressureCalculatorEvent -= OnPressureCalculatorEvent;
             }
             base.OnFormClosed(e);
         }
