@@ -149,9 +149,6 @@ namespace BeamWare2.Tests
             bool metric = SBTools.MetricUnits;
             float earHeight = LineArrayApplication.GlobalEarHeight;
             float mapping = LineArrayApplication.Settings.MappingLowerLimit;
-            // The user's own stored settings come back after the test.
-            BwBase.SBProperties stored = new BwBase.SBProperties();
-            stored.loadFromRegistry(Program.SettingsKey);
             try
             {
                 ui.Run(() =>
@@ -195,8 +192,7 @@ namespace BeamWare2.Tests
             {
                 File.Delete(second);
                 Program.Settings.setValue("ShowHorizontalOpeningAngle", 1);
-                Registry.CurrentUser.DeleteSubKeyTree(Program.SettingsKey, false);
-                stored.saveToRegistry(Program.SettingsKey);
+
             }
         }
 

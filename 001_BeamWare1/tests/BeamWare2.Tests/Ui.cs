@@ -25,9 +25,15 @@ namespace BeamWare2.Tests
         private readonly List<string> unexpected = new List<string>();
         private readonly Dictionary<Form, DateTime> seen = new Dictionary<Form, DateTime>();
         private readonly HashSet<Form> handled = new HashSet<Form>();
+        private readonly BwBase.SBProperties storedSettings = new BwBase.SBProperties();
+        private readonly bool settingsStored;
 
         public Ui()
         {
+            // The windows keep the program's settings when they close; the user's own come back at the end.
+            using (Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Program.SettingsKey))
+                settingsStored = key != null;
+            storedSettings.loadFromRegistry(Program.SettingsKey);
             BeamWare1.Tests.HostFolder.Prepare();
             string from = Path.GetDirectoryName(new Uri(typeof(Ui).Assembly.CodeBase).LocalPath);
             foreach (string f in Directory.GetFiles(from, "cfg-COM*.ini"))
@@ -168,6 +174,8 @@ namespace BeamWare2.Tests
         public void Dispose()
         {
             host.Invoke((MethodInvoker)delegate { Application.ExitThread(); });
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(Program.SettingsKey, false);
+            if (settingsStored) storedSettings.saveToRegistry(Program.SettingsKey);
         }
     }
 
