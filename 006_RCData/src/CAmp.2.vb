@@ -135,6 +135,7 @@ Partial Public MustInherit Class CAmp
             CheckBlown()
             CheckFail()
             LimitCheck()
+            RaiseEvent MeterDataReady()
 
             Return True
         End If

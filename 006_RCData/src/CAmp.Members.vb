@@ -216,6 +216,11 @@ Partial Public MustInherit Class CAmp
     Protected Sub New()
         _MACAddress = New List(Of String)
         _MACAddress.Add("")
+        ' Versions, serial number and password are empty until the device reports them.
+        _MicroCversion = ""
+        _HWversion = ""
+        _SerialNumber = ""
+        _Password = ""
     End Sub
 
 #Region "Events"
