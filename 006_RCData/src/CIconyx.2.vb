@@ -336,17 +336,17 @@ Partial Public Class CIconyx
                             ' ResetOccurred per poll.
                             If tempValue Mod 2 = 1 Then
                                 tempBoolVal = True
-                                If tempBoolVal = (tempValue And &H2) >> 1 Then
+                                If tempBoolVal = CBool((tempValue And &H2) >> 1) Then
                                     RaiseEvent ResetOccurred(IIconyx.ResetCause.PowerOn)
-                                ElseIf tempBoolVal = (tempValue And &H4) >> 2 Then
+                                ElseIf tempBoolVal = CBool((tempValue And &H4) >> 2) Then
                                     RaiseEvent ResetOccurred(IIconyx.ResetCause.MissingClock)
-                                ElseIf tempBoolVal = (tempValue And &H8) >> 3 Then
+                                ElseIf tempBoolVal = CBool((tempValue And &H8) >> 3) Then
                                     RaiseEvent ResetOccurred(IIconyx.ResetCause.WatchDog)
-                                ElseIf tempBoolVal = (tempValue And &H10) >> 4 Then
+                                ElseIf tempBoolVal = CBool((tempValue And &H10) >> 4) Then
                                     RaiseEvent ResetOccurred(IIconyx.ResetCause.SoftwareReset)
-                                ElseIf tempBoolVal = (tempValue And &H20) >> 5 Then
+                                ElseIf tempBoolVal = CBool((tempValue And &H20) >> 5) Then
                                     RaiseEvent ResetOccurred(IIconyx.ResetCause.Comparator)
-                                ElseIf tempBoolVal = (tempValue And &H40) >> 6 Then
+                                ElseIf tempBoolVal = CBool((tempValue And &H40) >> 6) Then
                                     RaiseEvent ResetOccurred(IIconyx.ResetCause.ConvertStartResetSource)
                                 End If
                             End If

@@ -453,4 +453,47 @@ Public Class ModelTests
     End Sub
 #End Region
 
+#Region "Rules"
+    ''' <summary>
+    ''' A volume the board lowered by itself is folded into the user gain, and the board is set back
+    ''' to 0 dB.
+    ''' </summary>
+    <Fact>
+    Public Sub ABoardVolumeReductionIsFoldedIntoTheUserGain()
+        Dim amp As IAmp = F.Amp(PM)
+        Dim changed As Boolean
+        AddHandler amp.GainChanged, Sub() changed = True
+        amp.UserGain.Value = -20
+        Sim(PM).Amp.DacVolume = 20
+        amp.SendDACvolReq()
+        SimulatorFixture.WaitFor(Function() changed)
+        Assert.Equal(-30.0, CDbl(amp.UserGain.Value))
+        SimulatorFixture.WaitFor(Function() Sim(PM).Amp.DacVolume = 0)
+        Assert.Equal(CByte(0), Sim(PM).Amp.DacVolume)
+        Assert.Equal(CByte(0), Sim(PM).Amp.SavedDacVolume)
+    End Sub
+
+    ''' <summary>
+    ''' A temperature reading of 370 or more is taken as a faulty sensor and dropped.
+    ''' </summary>
+    <Fact>
+    Public Sub AnImplausibleTemperatureIsDropped()
+        Dim amp As IAmp = F.Amp(PN)
+        Dim readings As New Concurrent.ConcurrentBag(Of Integer)
+        AddHandler amp.TempChanged, Sub(t) readings.Add(t)
+        Try
+            Sim(PN).Amp.Temperature = 1023
+            amp.SendStateReq()
+            SimulatorFixture.WaitFor(Function() amp.MicroCversion <> "")
+            Threading.Thread.Sleep(300)
+            Assert.Empty(readings)
+        Finally
+            Sim(PN).Amp.Temperature = 233
+        End Try
+        amp.SendStateReq()
+        SimulatorFixture.WaitFor(Function() readings.Count > 0)
+        Assert.Equal(125, amp.Temperature)
+    End Sub
+#End Region
+
 End Class
