@@ -83,6 +83,17 @@ Public Class CGroup
 
 #Region "Members"
     ''' <summary>
+    ''' A member as an Object, so callers reach an amp's own members on it directly.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal index As Integer) As Object Implements IGroup.Item
+        Get
+            SyncLock _Objects
+                Return _Objects(index)
+            End SyncLock
+        End Get
+    End Property
+
+    ''' <summary>
     ''' A copy of the member list, safe to walk while other threads add or remove members.
     ''' </summary>
     Protected Function Members() As IAdjustable()
@@ -117,14 +128,6 @@ Public Class CGroup
     Private Function DirectAmps() As List(Of IAmp)
         Return Members().OfType(Of IAmp).ToList
     End Function
-
-    Default Public ReadOnly Property Item(ByVal index As Integer) As IAdjustable Implements IGroup.Item
-        Get
-            SyncLock _Objects
-                Return _Objects(index)
-            End SyncLock
-        End Get
-    End Property
 
     Public ReadOnly Property ObjectCount() As Integer Implements IGroup.ObjectCount
         Get
@@ -189,6 +192,51 @@ Public Class CGroup
             Next
         End If
     End Sub
+
+    ''' <summary>
+    ''' Takes the amp's settings as the group's own and gives them to every other amp of the tree,
+    ''' through each amp's CopyAmpToMe; used when an array takes over its first column's settings.
+    ''' </summary>
+    Public Function CopyAmpToMe(ByRef srcAmp As IAmp) As Boolean Implements IGroup.CopyAmpToMe
+        Dim source As IAmp = srcAmp
+        Try
+            _Gain = source.UserGain.Value
+            _Delay = source.TotalDelay
+            _MainInputSelect = source.MainInputSelect(1)
+            _AuxChannelSelect = source.MainInputSelect(2)
+            With source.UserCompressor
+                _Compressor.AttackTime = .AttackTime
+                _Compressor.Bypass = .Bypass
+                _Compressor.Ratio = .Ratio
+                _Compressor.ReleaseTime = .ReleaseTime
+                _Compressor.SoftKnee = .SoftKnee
+                _Compressor.Threshold = .Threshold
+            End With
+            For i As Integer = 0 To _UserEqualizer.Length - 1
+                _UserEqualizer(i).Bandwidth = source.UserEqualizer(i).Bandwidth
+                _UserEqualizer(i).Frequency = source.UserEqualizer(i).Frequency
+                _UserEqualizer(i).Gain = source.UserEqualizer(i).Gain
+                _UserEqualizer(i).Bypass = source.UserEqualizer(i).Bypass
+            Next
+            For Each pair As CPass() In New CPass()() {New CPass() {_UserHighPass, source.UserHighPass}, New CPass() {_UserLowPass, source.UserLowPass}}
+                pair(0).Bypass = pair(1).Bypass
+                pair(0).Frequency = pair(1).Frequency
+                pair(0).Slope = pair(1).Slope
+                pair(0).Type = pair(1).Type
+            Next
+            For Each pair As CShelf() In New CShelf()() {New CShelf() {_UserHighShelf, source.UserHighShelf}, New CShelf() {_UserLowShelf, source.UserLowShelf}}
+                pair(0).Frequency = pair(1).Frequency
+                pair(0).Gain = pair(1).Gain
+                pair(0).Bypass = pair(1).Bypass
+            Next
+            ForAll(Sub(a)
+                       If a IsNot source Then a.CopyAmpToMe(source)
+                   End Sub, Sub(g) g.CopyAmpToMe(source))
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
 
     Public Function HasMAC(ByVal MAC As String) As Boolean Implements IGroup.HasMAC
         Return FetchAmp(MAC) IsNot Nothing

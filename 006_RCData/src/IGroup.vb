@@ -15,12 +15,13 @@ Public Interface IGroup
     Shadows Event UpdateMyGrouping()
 
 #Region "Members"
-    Default ReadOnly Property Item(ByVal index As Integer) As IAdjustable
+    Default ReadOnly Property Item(ByVal index As Integer) As Object
     ReadOnly Property ObjectCount() As Integer
     Sub AddToGroup(ByRef NewItem As IAdjustable)
     Sub Insert(ByVal index As Integer, ByRef NewItem As IAdjustable)
     Sub DelFromGroup(ByRef RemItem As IAdjustable)
     Sub ReplaceAmp(ByRef OldAmp As IAmp, ByRef NewAmp As IAmp)
+    Function CopyAmpToMe(ByRef srcAmp As IAmp) As Boolean
     Function HasMAC(ByVal MAC As String) As Boolean
     Function FetchAmp(ByVal MAC As String) As IAmp
     Function HasName(ByVal Name As String) As Boolean
