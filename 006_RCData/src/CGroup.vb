@@ -1121,10 +1121,11 @@ Public Class CGroup
 #Region "Devices"
     ''' <summary>
     ''' Brings amps online or offline as the network finds or loses them, follows their address
-    ''' changes and hands the controller to amps read from a project. Amps switched off by the
+    ''' changes and hands the controller to amps read from a project; also run once as
+    ''' checkAssignedIPs after a project is read or the adapter changes. Amps switched off by the
     ''' user (Killed) and amps without a MAC are left alone.
     ''' </summary>
-    Public Sub CheckChanges(ByVal Comm As CommController) Implements IGroup.CheckChanges
+    Public Sub CheckChanges(ByVal Comm As CommController) Implements IGroup.CheckChanges, IGroup.checkAssignedIPs
         For Each a As IAmp In GetAllAmps()
             Try
                 If String.IsNullOrEmpty(a.MACAddress(0)) Or a.Killed Then Continue For
@@ -1150,17 +1151,6 @@ Public Class CGroup
                 If a.Alive Then a.CheckSerial()
             Catch
             End Try
-        Next
-    End Sub
-
-    ''' <summary>
-    ''' Gives each amp the address the network now reports for its MAC.
-    ''' </summary>
-    Public Sub checkAssignedIPs(ByVal Comm As CommController) Implements IGroup.checkAssignedIPs
-        For Each a As IAmp In GetAllAmps()
-            If String.IsNullOrEmpty(a.MACAddress(0)) Then Continue For
-            Dim ip As String = Comm.GetDeviceIP(a.MACAddress(0))
-            If ip <> "" And ip <> a.IPAddress Then a.IPAddress = ip
         Next
     End Sub
 
