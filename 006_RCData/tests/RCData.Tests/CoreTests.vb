@@ -107,6 +107,15 @@ Public Class CoreTests
         Assert.Equal("Front", readAmp.Name)
         Assert.Equal(-12.0, readAmp.UserCompressor.Threshold)
         Assert.Equal(SourceMAC, sources.Single.MACAddress(0))
+
+        ' As OpenProject goes on: connect the amps, then download the project to the devices.
+        speakers.checkAssignedIPs(F.Logic.CommController)
+        Assert.True(readAmp.Alive)
+        speakers.pushAmpValues(False)
+        SimulatorFixture.WaitFor(Function() F.Logic.CommController.SetSNMPQueueEmpty)
+        readAmp.UserCompressor.Threshold = 0
+        readAmp.UserCompressor.ReadThresh()
+        Assert.Equal(-12.0, readAmp.UserCompressor.Threshold)
     End Sub
 
     <Fact>
