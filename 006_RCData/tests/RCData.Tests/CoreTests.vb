@@ -226,6 +226,22 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub ADeviceWithoutAnAddressGetsOneFromTheRange()
+        Dim cc As CommController = F.Logic.CommController
+        Dim mac As String = "001BDE0A1002", ip As String = cc.GetDeviceIP(mac)
+        cc.SetDeviceIP(mac, "0.0.0.0")
+        SimulatorFixture.WaitFor(Function() cc.GetDeviceIP(mac) = "0.0.0.0")
+        Dim handing As New CommController
+        Assert.True(handing.InitDisco(0, True, "127.0.0.30", "127.0.0.31"))
+        Assert.Equal("127.0.0.30", handing.GetDevices.Find(Function(d) d.MAC = mac).IP)
+        SimulatorFixture.WaitFor(Function() cc.GetDeviceIP(mac) = "127.0.0.30")
+        Assert.Equal("127.0.0.30", cc.GetDeviceIP(mac))
+        handing.Dispose()
+        cc.SetDeviceIP(mac, ip)
+        SimulatorFixture.WaitFor(Function() cc.GetDeviceIP(mac) = ip)
+    End Sub
+
+    <Fact>
     Public Sub SnmpWritesGoOutInOrderAndReadBack()
         Dim cc As CommController = F.Logic.CommController
         Dim oid As String = "1.3.6.1.4.1.2680.1.4.2.99.1.2.1.2.1", oid2 As String = "1.3.6.1.4.1.2680.1.4.2.99.1.2.1.2.2"
