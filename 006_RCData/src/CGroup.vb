@@ -83,6 +83,17 @@ Public Class CGroup
 
 #Region "Members"
     ''' <summary>
+    ''' A member as an Object, so callers reach an amp's own members on it directly.
+    ''' </summary>
+    Default Public ReadOnly Property Item(ByVal index As Integer) As Object Implements IGroup.Item
+        Get
+            SyncLock _Objects
+                Return _Objects(index)
+            End SyncLock
+        End Get
+    End Property
+
+    ''' <summary>
     ''' A copy of the member list, safe to walk while other threads add or remove members.
     ''' </summary>
     Protected Function Members() As IAdjustable()
@@ -117,14 +128,6 @@ Public Class CGroup
     Private Function DirectAmps() As List(Of IAmp)
         Return Members().OfType(Of IAmp).ToList
     End Function
-
-    Default Public ReadOnly Property Item(ByVal index As Integer) As IAdjustable Implements IGroup.Item
-        Get
-            SyncLock _Objects
-                Return _Objects(index)
-            End SyncLock
-        End Get
-    End Property
 
     Public ReadOnly Property ObjectCount() As Integer Implements IGroup.ObjectCount
         Get
@@ -189,6 +192,51 @@ Public Class CGroup
             Next
         End If
     End Sub
+
+    ''' <summary>
+    ''' Takes the amp's settings as the group's own and gives them to every other amp of the tree,
+    ''' through each amp's CopyAmpToMe; used when an array takes over its first column's settings.
+    ''' </summary>
+    Public Function CopyAmpToMe(ByRef srcAmp As IAmp) As Boolean Implements IGroup.CopyAmpToMe
+        Dim source As IAmp = srcAmp
+        Try
+            _Gain = source.UserGain.Value
+            _Delay = source.TotalDelay
+            _MainInputSelect = source.MainInputSelect(1)
+            _AuxChannelSelect = source.MainInputSelect(2)
+            With source.UserCompressor
+                _Compressor.AttackTime = .AttackTime
+                _Compressor.Bypass = .Bypass
+                _Compressor.Ratio = .Ratio
+                _Compressor.ReleaseTime = .ReleaseTime
+                _Compressor.SoftKnee = .SoftKnee
+                _Compressor.Threshold = .Threshold
+            End With
+            For i As Integer = 0 To _UserEqualizer.Length - 1
+                _UserEqualizer(i).Bandwidth = source.UserEqualizer(i).Bandwidth
+                _UserEqualizer(i).Frequency = source.UserEqualizer(i).Frequency
+                _UserEqualizer(i).Gain = source.UserEqualizer(i).Gain
+                _UserEqualizer(i).Bypass = source.UserEqualizer(i).Bypass
+            Next
+            For Each pair As CPass() In New CPass()() {New CPass() {_UserHighPass, source.UserHighPass}, New CPass() {_UserLowPass, source.UserLowPass}}
+                pair(0).Bypass = pair(1).Bypass
+                pair(0).Frequency = pair(1).Frequency
+                pair(0).Slope = pair(1).Slope
+                pair(0).Type = pair(1).Type
+            Next
+            For Each pair As CShelf() In New CShelf()() {New CShelf() {_UserHighShelf, source.UserHighShelf}, New CShelf() {_UserLowShelf, source.UserLowShelf}}
+                pair(0).Frequency = pair(1).Frequency
+                pair(0).Gain = pair(1).Gain
+                pair(0).Bypass = pair(1).Bypass
+            Next
+            ForAll(Sub(a)
+                       If a IsNot source Then a.CopyAmpToMe(source)
+                   End Sub, Sub(g) g.CopyAmpToMe(source))
+            Return True
+        Catch
+            Return False
+        End Try
+    End Function
 
     Public Function HasMAC(ByVal MAC As String) As Boolean Implements IGroup.HasMAC
         Return FetchAmp(MAC) IsNot Nothing
@@ -1073,10 +1121,11 @@ Public Class CGroup
 #Region "Devices"
     ''' <summary>
     ''' Brings amps online or offline as the network finds or loses them, follows their address
-    ''' changes and hands the controller to amps read from a project. Amps switched off by the
+    ''' changes and hands the controller to amps read from a project; also run once as
+    ''' checkAssignedIPs after a project is read or the adapter changes. Amps switched off by the
     ''' user (Killed) and amps without a MAC are left alone.
     ''' </summary>
-    Public Sub CheckChanges(ByVal Comm As CommController) Implements IGroup.CheckChanges
+    Public Sub CheckChanges(ByVal Comm As CommController) Implements IGroup.CheckChanges, IGroup.checkAssignedIPs
         For Each a As IAmp In GetAllAmps()
             Try
                 If String.IsNullOrEmpty(a.MACAddress(0)) Or a.Killed Then Continue For
@@ -1102,17 +1151,6 @@ Public Class CGroup
                 If a.Alive Then a.CheckSerial()
             Catch
             End Try
-        Next
-    End Sub
-
-    ''' <summary>
-    ''' Gives each amp the address the network now reports for its MAC.
-    ''' </summary>
-    Public Sub checkAssignedIPs(ByVal Comm As CommController) Implements IGroup.checkAssignedIPs
-        For Each a As IAmp In GetAllAmps()
-            If String.IsNullOrEmpty(a.MACAddress(0)) Then Continue For
-            Dim ip As String = Comm.GetDeviceIP(a.MACAddress(0))
-            If ip <> "" And ip <> a.IPAddress Then a.IPAddress = ip
         Next
     End Sub
 
@@ -1326,7 +1364,7 @@ Public Class CGroup
             Case "Delay" : answer.InnerText = _Delay.ToString(CultureInfo.InvariantCulture)
             Case "Power" : answer.InnerText = _Power.ToString
             Case "Mute"
-                Dim channel As Integer = RemoteChannel(Request)
+                Dim channel As Integer = RemoteChannel(Request, _Mute.Length)
                 If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
                 answer.SetAttribute("channel", (channel + 1).ToString)
                 answer.InnerText = _Mute(channel).ToString
@@ -1362,10 +1400,10 @@ Public Class CGroup
                     Dim muteOn As Boolean = Boolean.Parse(Request.InnerText)
                     If Request.Attributes("channel") Is Nothing Then
                         MuteGroupAll(muteOn)
-                    ElseIf RemoteChannel(Request) < 0 Then
+                    ElseIf RemoteChannel(Request, _Mute.Length) < 0 Then
                         Return RemoteError(doc, "ChannelNotFound")
                     Else
-                        MuteGroupIndiv(RemoteChannel(Request) + 1, muteOn)
+                        MuteGroupIndiv(RemoteChannel(Request, _Mute.Length) + 1, muteOn)
                     End If
                 Case Else
                     Return RemoteError(doc, "UnknownSettingRequest")
@@ -1377,16 +1415,17 @@ Public Class CGroup
     End Function
 
     ''' <summary>
-    ''' The request's channel attribute (1 to 3) as an index from 0; -1 when missing or out of range.
+    ''' The request's channel attribute (1 to Channels) as an index from 0; -1 when missing or out
+    ''' of range. Amps answer their requests with the same rules.
     ''' </summary>
-    Private Function RemoteChannel(ByVal Request As XmlNode) As Integer
+    Friend Shared Function RemoteChannel(ByVal Request As XmlNode, ByVal Channels As Integer) As Integer
         Dim channel As Integer
         If Request.Attributes("channel") Is Nothing OrElse Not Integer.TryParse(Request.Attributes("channel").Value, channel) Then Return -1
-        If channel < 1 Or channel > _Mute.Length Then Return -1
+        If channel < 1 Or channel > Channels Then Return -1
         Return channel - 1
     End Function
 
-    Private Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
+    Friend Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
         Dim node As XmlElement = Doc.CreateElement("Error")
         node.InnerText = Message
         Return node
