@@ -1457,12 +1457,12 @@ Partial Public MustInherit Class CAmp
             Case "Power" : answer.InnerText = _Power.ToString
             Case "Temperature" : answer.InnerText = _Temp.ToString
             Case "Mute"
-                Dim channel As Integer = RemoteChannel(Request)
-                If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
+                Dim channel As Integer = CGroup.RemoteChannel(Request, _Mutes.Length)
+                If channel < 0 Then Return CGroup.RemoteError(doc, "ChannelNotFound")
                 answer.SetAttribute("channel", (channel + 1).ToString)
                 answer.InnerText = _Mutes(channel).ToString
             Case Else
-                Return RemoteError(doc, "UnknownDataRequest")
+                Return CGroup.RemoteError(doc, "UnknownDataRequest")
         End Select
         Return answer
     End Function
@@ -1490,8 +1490,8 @@ Partial Public MustInherit Class CAmp
                             _Mutes(i) = muteOn
                         Next
                     Else
-                        Dim channel As Integer = RemoteChannel(Request)
-                        If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
+                        Dim channel As Integer = CGroup.RemoteChannel(Request, _Mutes.Length)
+                        If channel < 0 Then Return CGroup.RemoteError(doc, "ChannelNotFound")
                         Select Case channel
                             Case 0 : If muteOn Then SendMute1On() Else SendMute1Off()
                             Case 1 : If muteOn Then SendMute2On() Else SendMute2Off()
@@ -1500,29 +1500,12 @@ Partial Public MustInherit Class CAmp
                         _Mutes(channel) = muteOn
                     End If
                 Case Else
-                    Return RemoteError(doc, "UnknownSettingRequest")
+                    Return CGroup.RemoteError(doc, "UnknownSettingRequest")
             End Select
         Catch
-            Return RemoteError(doc, "BadValue")
+            Return CGroup.RemoteError(doc, "BadValue")
         End Try
         Return ProcessRemoteDataRequest(Request)
-    End Function
-
-    ''' <summary>
-    ''' The request's channel attribute (1 to the amp's channels) as an index from 0; -1 when
-    ''' missing or out of range.
-    ''' </summary>
-    Private Function RemoteChannel(ByVal Request As XmlNode) As Integer
-        Dim channel As Integer
-        If Request.Attributes("channel") Is Nothing OrElse Not Integer.TryParse(Request.Attributes("channel").Value, channel) Then Return -1
-        If channel < 1 Or channel > _Mutes.Length Then Return -1
-        Return channel - 1
-    End Function
-
-    Private Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
-        Dim node As XmlElement = Doc.CreateElement("Error")
-        node.InnerText = Message
-        Return node
     End Function
 
     ''' <summary>
