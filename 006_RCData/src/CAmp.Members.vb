@@ -400,10 +400,16 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public ReadOnly Property IPConflictFound() As Boolean Implements IAmp.IPConflict
+    ''' <summary>
+    ''' Set by the network scan while another device answers on the same address.
+    ''' </summary>
+    Public Property IPConflictFound() As Boolean Implements IAmp.IPConflict
         Get
             Return IPConflict
         End Get
+        Set(ByVal value As Boolean)
+            IPConflict = value
+        End Set
     End Property
 
     Public Overridable Property CommController() As CommController Implements IAmp.CommController
@@ -452,11 +458,14 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
+    ''' <summary>
+    ''' The model as the device or the project names it; a unit added offline is given its model.
+    ''' </summary>
     Public Property UnitModel() As String Implements IAmp.UnitModel
         Get
             Return _UnitModel
         End Get
-        Protected Set(ByVal value As String)
+        Set(ByVal value As String)
             _UnitModel = value
         End Set
     End Property
@@ -473,10 +482,13 @@ Partial Public MustInherit Class CAmp
         End Get
     End Property
 
-    Public ReadOnly Property DSPversion() As String Implements IAmp.DSPversion
+    Public Property DSPversion() As String Implements IAmp.DSPversion
         Get
             Return _DSPversion
         End Get
+        Set(ByVal value As String)
+            _DSPversion = value
+        End Set
     End Property
 
     Public Overridable ReadOnly Property MicroCversion() As String Implements IAmp.MicroCversion
@@ -494,22 +506,31 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public ReadOnly Property Channels() As Integer Implements IAmp.Channels
+    Public Property Channels() As Integer Implements IAmp.Channels
         Get
             Return _Channels
         End Get
+        Set(ByVal value As Integer)
+            _Channels = value
+        End Set
     End Property
 
-    Public ReadOnly Property ChannelNames() As String() Implements IAmp.ChannelNames
+    Public Property ChannelNames() As String() Implements IAmp.ChannelNames
         Get
             Return _ChannelNames
         End Get
+        Set(ByVal value As String())
+            _ChannelNames = value
+        End Set
     End Property
 
-    Public ReadOnly Property SpeakerNames() As String() Implements IAmp.SpeakerNames
+    Public Property SpeakerNames() As String() Implements IAmp.SpeakerNames
         Get
             Return _SpeakerNames
         End Get
+        Set(ByVal value As String())
+            _SpeakerNames = value
+        End Set
     End Property
 
     Public ReadOnly Property NominalResistance() As Double() Implements IAmp.NominalResistance

@@ -198,6 +198,18 @@ Partial Public Class CIconyx
     End Function
 
     ''' <summary>
+    ''' The column's reset counters, as its status block lists them.
+    ''' </summary>
+    Public Function FetchResetCounters(ByVal column As Integer) As Byte()
+        WaitOne()
+        Try
+            Return _CommController.IconyxComm.FetchResetCounters(MACAddress(0), CByte(column))
+        Finally
+            Release()
+        End Try
+    End Function
+
+    ''' <summary>
     ''' The serial poll of an Iconyx reads each column's hardware status.
     ''' </summary>
     Public Overrides Sub CheckSerial()

@@ -204,23 +204,23 @@ Public Interface IAmp
     Property IPAddress() As String
     Property Alive() As Boolean
     Property Killed() As Boolean
-    ReadOnly Property IPConflict() As Boolean
+    Property IPConflict() As Boolean
     Property CommController() As CommController
     Property Name() As String
     Property Location() As String
     Property FormLocation() As Point
     Property Parent() As IGroup
-    ReadOnly Property UnitModel() As String
+    Property UnitModel() As String
     ReadOnly Property AmpModel() As String
     ReadOnly Property SpeakerModel() As String
-    ReadOnly Property DSPversion() As String
+    Property DSPversion() As String
     ReadOnly Property MicroCversion() As String
     Property HWversion() As String
     Property SerialNumber() As String
     Property Password() As String
-    ReadOnly Property Channels() As Integer
-    ReadOnly Property ChannelNames() As String()
-    ReadOnly Property SpeakerNames() As String()
+    Property Channels() As Integer
+    Property ChannelNames() As String()
+    Property SpeakerNames() As String()
     ReadOnly Property NominalResistance() As Double()
     ReadOnly Property Kv() As Double()
     ReadOnly Property Ki() As Double()
