@@ -690,4 +690,52 @@ Partial Class SpeakerNetForm
 
     End Sub
 
+    Friend WithEvents StatusStrip As System.Windows.Forms.StatusStrip
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StatusLabel As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents SystemView As DALROTO.CSpeakerTreeView
+    Friend WithEvents FileMenuToolStripSeparator As ToolStripSeparator
+    Friend WithEvents OpenProjectItem As ToolStripMenuItem
+    Friend WithEvents SaveAsPresetItem As ToolStripMenuItem
+    Friend WithEvents NewProjectItem As ToolStripMenuItem
+    Friend WithEvents OptionsMenuItem As ToolStripMenuItem
+    Friend WithEvents PreferencesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents HelpMenuItem As ToolStripMenuItem
+    Friend WithEvents AboutDALROTOToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SystemViewToolStrip As ToolStrip
+    Friend WithEvents TopToolStrip As ToolStrip
+    Friend WithEvents AddGroupButton As ToolStripButton
+    Friend WithEvents FullScreenMenuItem As ToolStripMenuItem
+    Friend WithEvents OptionsMenuToolStripSeparator As ToolStripSeparator
+    Friend WithEvents MainScreenSplit As DALROTO.SplitContainerWButton
+    Friend WithEvents GroupPanelSplit As DALROTO.SplitContainerWButton
+    Friend WithEvents SystemGrouping As DALROTO.SystemGroupCustomContainerControl
+    Friend WithEvents ConnectModeButton As ToolStripButton
+    Friend WithEvents ControlModeButton As ToolStripButton
+    Friend WithEvents MonitorModeButton As ToolStripButton
+    Friend WithEvents SysTrayIcon As NotifyIcon
+    Friend WithEvents BackgroundImageItem As ToolStripMenuItem
+    Friend WithEvents LoadImageItem As ToolStripMenuItem
+    Friend WithEvents ClearImageItem As ToolStripMenuItem
+    Friend WithEvents BlankProjectToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewLogMenuItem As ToolStripMenuItem
+    Friend WithEvents PasswordToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents EditMenuItem As ToolStripMenuItem
+    Friend WithEvents CopyMenuItem As ToolStripMenuItem
+    Friend WithEvents PasteSelectMenuItem As ToolStripMenuItem
+    Friend WithEvents LogQueueTimer As Timer
+    Friend WithEvents AddAmpButton As ToolStripButton
+    Friend WithEvents ScanNetworkButton As ToolStripButton
+    Friend WithEvents LogAmpTempsTimer As Timer
+    Friend WithEvents LogIconyxRegsTimer As Timer
+    Friend WithEvents SavePresetItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents DALROTOOnlineHelpMenuItem As ToolStripMenuItem
+    Friend WithEvents NetworkDiscoveryItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+
 End Class
