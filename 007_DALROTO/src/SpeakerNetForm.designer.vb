@@ -617,7 +617,6 @@ Partial Class SpeakerNetForm
         Me.SystemView.AllowDrop = True
         Me.SystemView.BackColor = System.Drawing.Color.White
         Me.SystemView.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.SystemView.CheckedNodes = CType(resources.GetObject("SystemView.CheckedNodes"), System.Collections.Hashtable)
         Me.SystemView.Dock = System.Windows.Forms.DockStyle.Fill
         Me.SystemView.DragAndDropGuideColorMiddle = System.Drawing.Color.Black
         Me.SystemView.DragAndDropGuideColorNone = System.Drawing.Color.Black
@@ -633,7 +632,6 @@ Partial Class SpeakerNetForm
         Me.SystemView.PathSeparator = "\:\:\"
         Me.SystemView.RubberbandSelection = MWControlSuite.RubberbandSelectionMode.RubberbandDashed
         Me.SystemView.SelectedImageIndex = 0
-        Me.SystemView.SelNodes = CType(resources.GetObject("SystemView.SelNodes"), System.Collections.Hashtable)
         Me.SystemView.ShowNodeToolTips = True
         Me.SystemView.Size = New System.Drawing.Size(196, 516)
         Me.SystemView.TabIndex = 0
