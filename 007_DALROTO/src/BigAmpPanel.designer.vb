@@ -1,3 +1,4 @@
+
 Partial Class BigAmpPanel
     Inherits System.Windows.Forms.UserControl
 
@@ -1275,5 +1276,81 @@ Partial Class BigAmpPanel
         Me.PerformLayout()
 
     End Sub
+
+
+    Friend WithEvents MainTabs As DALROTO.CustomTabControl
+    Friend WithEvents AmpPic As System.Windows.Forms.PictureBox
+    Friend WithEvents NameText As System.Windows.Forms.TextBox
+    Friend WithEvents LabelTempDeg As DALROTO.AntiAliasLabel
+    Friend WithEvents Temperature As DALROTO.AntiAliasLabel
+    Friend WithEvents LocationText As System.Windows.Forms.TextBox
+    Friend WithEvents PowerButton As System.Windows.Forms.Button
+    Friend WithEvents LabelHztone As DALROTO.AntiAliasLabel
+    Friend WithEvents Labelfreqtone As DALROTO.AntiAliasLabel
+    Friend WithEvents TestToneFreqUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents PinkButton As System.Windows.Forms.Button
+    Friend WithEvents PinkdbLabel As DALROTO.AntiAliasLabel
+    Friend WithEvents PinklLabel As DALROTO.AntiAliasLabel
+    Friend WithEvents TestToneLevelUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents GainSlider As System.Windows.Forms.TrackBar
+    Friend WithEvents Labeldbgain As DALROTO.AntiAliasLabel
+    Friend WithEvents GainUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents VoltsButton As System.Windows.Forms.Button
+    Friend WithEvents HighMeter As DALROTO.LevelMeter
+    Friend WithEvents MidMeter As DALROTO.LevelMeter
+    Friend WithEvents LowMeter As DALROTO.LevelMeter
+    Friend WithEvents InputMeter As DALROTO.LevelMeter
+    Friend WithEvents MuteGroupBox As System.Windows.Forms.Panel
+    Friend WithEvents MuteallButton As System.Windows.Forms.Button
+    Friend WithEvents Mute1Button As System.Windows.Forms.Button
+    Friend WithEvents Mute3Button As System.Windows.Forms.Button
+    Friend WithEvents Mute2Button As System.Windows.Forms.Button
+    Friend WithEvents Labelminus35 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label35 As DALROTO.AntiAliasLabel
+    Friend WithEvents Labelm4 As DALROTO.AntiAliasLabel
+    Friend WithEvents Labelm3 As DALROTO.AntiAliasLabel
+    Friend WithEvents Labelm2 As DALROTO.AntiAliasLabel
+    Friend WithEvents Labelzerom As DALROTO.AntiAliasLabel
+    Friend WithEvents TabFilters As System.Windows.Forms.TabPage
+    Friend WithEvents TabIO As System.Windows.Forms.TabPage
+    Friend WithEvents saveToDSPButton As System.Windows.Forms.Button
+    Friend WithEvents SizeButton As System.Windows.Forms.Button
+    Friend WithEvents NameLabel As DALROTO.AntiAliasLabel
+    Friend WithEvents NameBoxLabel As DALROTO.AntiAliasLabel
+    Friend WithEvents LocationBoxLabel As DALROTO.AntiAliasLabel
+    Friend WithEvents TempLabel As DALROTO.AntiAliasLabel
+    Friend WithEvents TabXover As System.Windows.Forms.TabPage
+    Friend WithEvents TabEngineering As System.Windows.Forms.TabPage
+    Friend WithEvents Label74 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label75 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label76 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label77 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label85 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label86 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label87 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label88 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label96 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label97 As DALROTO.AntiAliasLabel
+    Friend WithEvents Label98 As DALROTO.AntiAliasLabel
+    Friend WithEvents ToggleLEDButton As System.Windows.Forms.Button
+    Friend WithEvents Label67 As DALROTO.AntiAliasLabel
+    Friend WithEvents TabAbout As DALROTO.CustomTabPage
+    Friend WithEvents InputGainInvertButton As System.Windows.Forms.Button
+    Friend WithEvents AntiAliasLabel2 As DALROTO.AntiAliasLabel
+    Friend WithEvents AntiAliasLabel3 As DALROTO.AntiAliasLabel
+    Friend WithEvents HFThermalPanel As System.Windows.Forms.Panel
+    Friend WithEvents MFThermalPanel As System.Windows.Forms.Panel
+    Friend WithEvents LFThermalPanel As System.Windows.Forms.Panel
+    Friend WithEvents HFPeakPanel As System.Windows.Forms.Panel
+    Friend WithEvents MFPeakPanel As System.Windows.Forms.Panel
+    Friend WithEvents LFPeakPanel As System.Windows.Forms.Panel
+    Friend WithEvents AntiAliasLabel7 As DALROTO.AntiAliasLabel
+    Friend WithEvents AntiAliasLabel6 As DALROTO.AntiAliasLabel
+    Friend WithEvents MetersGroupBox As System.Windows.Forms.Panel
+
+    Friend WithEvents _IconyxPanel As DALROTO.IconyxPanel
+    Friend WithEvents _SupervisePanel As DALROTO.SupervisePanel
+    Friend WithEvents _SupervisePanelIC As DALROTO.SupervisePanelIC
+    Friend WithEvents _CrossoverPanel As DALROTO.CrossoverPanel
 
 End Class
