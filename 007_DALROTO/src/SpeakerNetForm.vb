@@ -2881,6 +2881,121 @@ Partial Public Class SpeakerNetForm
         End While
     End Sub
 
+    ''' <summary>
+    ''' These put a tile on the canvas under its object's name (every lookup is
+    ''' SystemGrouping.Controls(name)) and join its events to the form's handlers. Amp, Group and
+    ''' Source redeclare the SystemGroupItem events, so the handlers are joined on the concrete
+    ''' type; selection, moving and the CalriLix Tx/Rx choice go to the canvas. A tile the user
+    ''' has just made comes to the front.
+    ''' </summary>
+    Private Sub AddAmpUI(ByVal Item As Amp, ByVal IsNew As Boolean)
+        Item.Name = Item.myAmp.Name
+        AddHandler Item.ItemPowerClicked, AddressOf PowerStatusUpdates
+        AddHandler Item.ItemMuteClicked, AddressOf MuteStatusUpdates
+        AddHandler Item.ItemSaveClicked, AddressOf SaveButtonUpdates
+        AddHandler Item.ItemDoubleClicked, AddressOf Item_DoubleClicked
+        AddHandler Item.ItemClosed, AddressOf Item_Closed
+        AddHandler Item.ControlInSysTune, AddressOf ControlInSysTune_ItemClicked
+        AddHandler Item.CopyItem, AddressOf CopyItem
+        AddHandler Item.PasteItem, AddressOf PasteSelectItem
+        AddHandler Item.DeleteItem, AddressOf DeleteItemUI
+        AddHandler Item.DeleteItems, AddressOf DeleteItemsUI
+        AddHandler Item.GroupItems, AddressOf GroupSelectedItems
+        AddHandler Item.ReplaceAmp, AddressOf ReplaceAmp
+        AddHandler Item.UpdateAmpDSP, AddressOf UpdateDSP
+        AddHandler Item.UpdateAmpMicro, AddressOf UpdateMicro
+        AddHandler Item.WidgetNameChanged, AddressOf SystemView.ChangeNodeName
+        AddHandler Item.ItemMoving, AddressOf SystemGrouping.Item_Moving
+        AddHandler Item.ItemMoved, AddressOf SystemGrouping.Item_Moved
+        AddHandler Item.ItemMouseDown, AddressOf SystemGrouping.Item_Moved
+        AddTileUI(Item, IsNew)
+    End Sub
+
+    Private Sub AddGroupUI(ByVal Item As Group, ByVal IsNew As Boolean)
+        Item.Name = Item.myGroup.Name
+        AddHandler Item.ItemPowerClicked, AddressOf PowerStatusUpdates
+        AddHandler Item.ItemMuteClicked, AddressOf MuteStatusUpdates
+        AddHandler Item.ItemSaveClicked, AddressOf SaveButtonUpdates
+        AddHandler Item.ItemDoubleClicked, AddressOf Item_DoubleClicked
+        AddHandler Item.ItemClosed, AddressOf Item_Closed
+        AddHandler Item.ControlInSysTune, AddressOf ControlInSysTune_ItemClicked
+        AddHandler Item.CopyItem, AddressOf CopyItem
+        AddHandler Item.PasteItem, AddressOf PasteSelectItem
+        AddHandler Item.DeleteItem, AddressOf DeleteItemUI
+        AddHandler Item.DeleteItems, AddressOf DeleteItemsUI
+        AddHandler Item.GroupItems, AddressOf GroupSelectedItems
+        AddHandler Item.WidgetNameChanged, AddressOf SystemView.ChangeNodeName
+        AddHandler Item.ItemMoving, AddressOf SystemGrouping.Item_Moving
+        AddHandler Item.ItemMoved, AddressOf SystemGrouping.Item_Moved
+        AddHandler Item.ItemMouseDown, AddressOf SystemGrouping.Item_Moved
+        AddTileUI(Item, IsNew)
+    End Sub
+
+    Private Sub AddSourceUI(ByVal Item As Source)
+        Item.Name = Item.myAmp.Name
+        AddHandler Item.ItemDoubleClicked, AddressOf Item_DoubleClicked
+        AddHandler Item.DeleteItem, AddressOf DeleteItemUI
+        AddHandler Item.DeleteItems, AddressOf DeleteItemsUI
+        AddHandler Item.ItemMoving, AddressOf SystemGrouping.Item_Moving
+        AddHandler Item.ItemMoved, AddressOf SystemGrouping.Item_Moved
+        AddHandler Item.ItemMouseDown, AddressOf SystemGrouping.Item_Moved
+        AddHandler Item.TxSelected, AddressOf SystemGrouping.SrcTxSelected
+        AddHandler Item.RxSelected, AddressOf SystemGrouping.RxSelected
+        AddTileUI(Item, True)
+    End Sub
+
+    Private Sub AddTileUI(ByVal Item As SystemGroupItem, ByVal IsNew As Boolean)
+        Item.NameInUse = Function(NewName As String) Logic.SpeakerSystem.HasName(NewName) OrElse Logic.HasSourceName(NewName)
+        AddHandler Item.ItemSelected, AddressOf SystemGrouping.Item_Selected
+        AddHandler Item.ItemDeselected, AddressOf SystemGrouping.Item_Deselected
+        SystemGrouping.Controls.Add(Item)
+        Select Case _AccessLevel
+            Case AccessLevel.DesignerLevel : Item.SetDesignerMode()
+            Case AccessLevel.OperatorLevel : Item.SetOperatorMode()
+            Case AccessLevel.SupervisorLevel : Item.SetSupervisorMode()
+        End Select
+        If IsNew Then
+            Item.BringToFront()
+            SystemGrouping.RedrawCanvas()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' These take a tile off the canvas, take its object out of the model (its group, or the
+    ''' sources) and dispose it; the object's AmpDisposed/GroupDisposed removes its tree node.
+    ''' "All Loudspeakers" is the speaker system itself and belongs to no group.
+    ''' </summary>
+    Private Sub DeleteAmpUI(ByVal Item As Amp)
+        SystemGrouping.Controls.Remove(Item)
+        RemoveFromModel(Item.myAmp)
+        Item.myAmp.Dispose()
+        Item.Dispose()
+        SetDirty()
+    End Sub
+
+    Private Sub DeleteGroupUI(ByVal Item As Group)
+        SystemGrouping.Controls.Remove(Item)
+        RemoveFromModel(Item.myGroup)
+        If TypeOf Item.myGroup Is IDisposable Then DirectCast(Item.myGroup, IDisposable).Dispose()
+        Item.Dispose()
+        SetDirty()
+    End Sub
+
+    Private Sub DeleteSourceUI(ByVal Item As Source)
+        SystemGrouping.Controls.Remove(Item)
+        Logic.Sources.Remove(CType(Item.myAmp, CSource))
+        Item.myAmp.Dispose()
+        Item.Dispose()
+        SetDirty()
+    End Sub
+
+    Private Sub RemoveFromModel(ByVal Obj As IAdjustable)
+        If Obj Is Logic.SpeakerSystem OrElse Obj.Name = "All Loudspeakers" Then Return
+        Dim Owner As IGroup = TryCast(Obj.Parent, IGroup)
+        If Owner Is Nothing Then Owner = Logic.SpeakerSystem
+        Owner.DelFromGroup(Obj)
+    End Sub
+
     Private Sub MoveDeletedGroupsItemsToMain(ByRef GroupToDelete As Group)
         ' Each pass handles item 0, and DelFromGroup removes it, so the loop ends once the group
         ' is empty. The object is added to SpeakerSystem before it leaves this group.
