@@ -334,7 +334,9 @@ Module GlobalFunctions
     Public OperatorDetails As New AccessDetails
     Public Sub InitializeAccessDetails()
         '   read the access levels from the registry if any listed
-        Dim registryOpList() As Byte = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "OpDetail", 0)
+        ' A fresh registry has no value (or no key): every permission is then off.
+        Dim registryOpList() As Byte = TryCast(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "OpDetail", Nothing), Byte())
+        If registryOpList Is Nothing Then registryOpList = New Byte(2) {}
         OperatorDetails.InputGain = ((registryOpList(0) >> 0) Mod 2 <> 0)
         OperatorDetails.Mutes = ((registryOpList(0) >> 1) Mod 2 <> 0)
         OperatorDetails.Power = ((registryOpList(0) >> 2) Mod 2 <> 0)
@@ -365,7 +367,9 @@ Module GlobalFunctions
 
 
         ' SupDetail uses the same bit layout as OpDetail.
-        Dim registrySupList() As Byte = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "SupDetail", 0)
+        ' A fresh registry has no value (or no key): every permission is then off.
+        Dim registrySupList() As Byte = TryCast(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "SupDetail", Nothing), Byte())
+        If registrySupList Is Nothing Then registrySupList = New Byte(2) {}
         SupervisorDetails.InputGain = ((registrySupList(0) >> 0) Mod 2 <> 0)
         SupervisorDetails.Mutes = ((registrySupList(0) >> 1) Mod 2 <> 0)
         SupervisorDetails.Power = ((registrySupList(0) >> 2) Mod 2 <> 0)

@@ -8,7 +8,7 @@ Public Class PasswordSignIn
     Private OperatorHash As String
     Private SupervisorHash As String
 
-    Private DALROTORegLoc As String = "HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO"
+    Private DALROTORegLoc As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Velletec-Privivio\DALROTO"
 
     ''' <summary>
     ''' Nothing ever sets this handle, so each Wait runs its full timeout.

@@ -97,7 +97,10 @@ Partial Public Class SpeakerNetForm
 
     Private openItems As Integer
 
-    Private _waitHandle As AutoResetEvent
+    Private _waitHandle As New AutoResetEvent(False)
+
+    ' UI-automation service (net.tcp://localhost:8002/DALROTOService); it keeps its own host
+    Private AutomationService As New DALROTO_Service
 
 #End Region
 
@@ -127,7 +130,7 @@ Partial Public Class SpeakerNetForm
     Inherits System.Windows.Forms.Form
 
     Protected _Protected As Boolean = False
-    Protected _AccessLevel As AccessLevel = AccessLevel.DesignerLevel
+    Friend _AccessLevel As AccessLevel = AccessLevel.DesignerLevel
     Public Crashed As Boolean = False
     Dim _PushWaitHandle As New AutoResetEvent(False)
     Dim _PullWaitHandle As New AutoResetEvent(False)
@@ -292,6 +295,7 @@ Partial Public Class SpeakerNetForm
             Me.MainPipe.Close()
         Catch ex As Exception
         End Try
+        AutomationService.CloseServiceHost()
         If Not Logic Is Nothing Then
             Logic.Close()
         End If
@@ -380,6 +384,8 @@ Partial Public Class SpeakerNetForm
             ManageSignIn()
         Catch
         End Try
+        ' A refused sign-in has closed the form: nothing more starts.
+        If IsDisposed Then Exit Sub
         Me.SysTrayIcon.Visible = MainPreferences.SysTrayEnabled
         ThrowExceptionMenuItem.Visible = Engineering
         CheckCommSettingsOK()
@@ -429,6 +435,15 @@ Partial Public Class SpeakerNetForm
         ' The network scan loop starts last, after the project is opened and logging is running.
         NetScanThread.Start()
 
+        ' The automation service answers once the window is up. Mono's WCF may lack net.tcp or mex:
+        ' the program then runs without it.
+        Try
+            AutomationService.OpenServiceHost()
+            AutomationService.RegisterForm(Me)
+            AutomationService.IsMainFormShown = True
+        Catch ex As Exception
+            Log("Automation service not started: " & ex.Message)
+        End Try
     End Sub
 
 #End Region
@@ -446,7 +461,7 @@ Partial Public Class SpeakerNetForm
             ' the same name throws, which usually means another copy is already running.
             MainPipe = New System.IO.Pipes.NamedPipeServerStream("DALROTO", IO.Pipes.PipeDirection.InOut)
             PipesRunning = True
-            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf MessagePump, Nothing)
+            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckPipe, Nothing)
         Catch ex As Exception
             MsgBox("There was a problem starting the SysTune plugin." & vbCrLf & vbCrLf & "Please check that another DALROTO instance is not running in Task Manager or restart your computer.", MsgBoxStyle.MsgBoxSetForeground)
         End Try
@@ -468,7 +483,7 @@ Partial Public Class SpeakerNetForm
 
     Private Sub AttachSysTune(ByVal HandleStr As String)
 
-        ' MessagePump runs on a thread-pool thread, so the call is sent back to the UI thread
+        ' CheckPipe runs on a thread-pool thread, so the call is sent back to the UI thread
         ' before the form is created or reparented.
         If Me.InvokeRequired Then
             Me.Invoke(New AttachSysTuneDelegate(AddressOf AttachSysTune), HandleStr)
@@ -641,7 +656,7 @@ Partial Public Class SpeakerNetForm
         Dim Param As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Velletec-Privivio\DALROTO", "DefaultFile", "")
         ' An empty registry value means no default file is registered. A registered default
         ' returns True even after the hash-mismatch warning.
-        If Not Param.Equals("") Then
+        If Not String.IsNullOrEmpty(Param) Then
             Dim got As String = GlobalFunctions.GetHashForFile(Application.StartupPath & "\default.rhx")
             If Not got.Equals(Param) Then
                 MsgBox("You edited the default file outside of DALROTO!", MsgBoxStyle.MsgBoxSetForeground)
@@ -680,6 +695,11 @@ Partial Public Class SpeakerNetForm
                 Me.Close()
             Else
                 enforceSignInLevel = True
+                Select Case _AccessLevel
+                    Case AccessLevel.DesignerLevel : SetDesignerMode()
+                    Case AccessLevel.OperatorLevel : SetOperatorMode()
+                    Case AccessLevel.SupervisorLevel : SetSupervisorMode()
+                End Select
             End If
         End If
     End Sub
@@ -1123,6 +1143,7 @@ Partial Public Class SpeakerNetForm
             ControlModeButton.Checked = False
             MonitorModeButton.Checked = True
             RaiseEvent ViewModeChanged(MonitorModeButton.Text)
+            SystemGrouping.ViewModeChanged(MonitorModeButton.Text)
 
             'Set the GUI elements accordingly...
             Select Case _AccessLevel
@@ -1372,6 +1393,8 @@ Partial Public Class SpeakerNetForm
             Logic.InitializeComm(MainPreferences)
             Logic.CommController.StartComm()
             Logic.ExternalCommController.StopComm()
+            InitializeExternalComm()
+            Logic.ExternalCommController.StartComm()
             Logic.SpeakerSystem.checkAssignedIPs(Logic.CommController)
             Logic.SpeakerSystem.SetDefaultRelayOn(MainPreferences.DefaultFaultOn)
             For Each obj As Control In SystemGrouping.Controls
@@ -1718,7 +1741,6 @@ Partial Public Class SpeakerNetForm
     Private Sub LogIconyxRegsTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogIconyxRegsTimer.Tick
         ' The group goes in as the WaitCallback state and is cast back to IGroup in LogIconyxRegs.
         ThreadPool.UnsafeQueueUserWorkItem(New WaitCallback(AddressOf LogIconyxRegs), Logic.SpeakerSystem)
-        LogIconyxRegs(Logic.SpeakerSystem)
     End Sub
 #End Region
 
@@ -2571,6 +2593,7 @@ Partial Public Class SpeakerNetForm
             ControlModeButton.Checked = False
             MonitorModeButton.Checked = True
             RaiseEvent ViewModeChanged(MonitorModeButton.Text)
+            SystemGrouping.ViewModeChanged(MonitorModeButton.Text)
             Select Case _AccessLevel
                 Case AccessLevel.DesignerLevel
                     SetDesignerMode()
@@ -2631,9 +2654,6 @@ Partial Public Class SpeakerNetForm
             OpenProgress.Close()
             Application.DoEvents()
             Logic.StartCheckThreads()
-        Else
-            ' A cancelled build still clears the system.
-            ClearSystem()
         End If
     End Sub
 
@@ -3118,7 +3138,7 @@ Partial Public Class SpeakerNetForm
                 AddAmpsFromGroup(Grp, tempArray, UseStoredLocation)
             End If
         Next
-        Dim grptosync As Group = CType(Me.Controls.Item(SrcGroup.Name), Group)
+        Dim grptosync As Group = CType(SystemGrouping.Controls.Item(SrcGroup.Name), Group)
         If Not IsNothing(grptosync) Then
             SrcGroup.EnforceGroupInUseAttribute()
             grptosync.SyncGroupConnectData()
