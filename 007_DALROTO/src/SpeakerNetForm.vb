@@ -4327,6 +4327,16 @@ Partial Public Class SpeakerNetForm
         End If
     End Sub
 
+    Private Sub RHAONQSGMenuItem_Click(sender As Object, e As EventArgs) Handles RHAONQSGMenuItem.Click
+        Dim manualFilePath As String = Application.StartupPath & "\QSG_DALROTO.pdf"
+        If File.Exists(manualFilePath) Then
+            Process.Start(manualFilePath)
+        Else
+            MsgBox("Unable to open manual." & vbCrLf & _
+                   "File does not exist: " & manualFilePath)
+        End If
+    End Sub
+
     Private Sub CalriLixErrorCodesMenuItem_Click(sender As Object, e As EventArgs) Handles CalriLixErrorCodesMenuItem.Click
         Dim calriLixMatrix As String = Application.StartupPath & "\CalriLix Error Codes.pdf"
         If File.Exists(calriLixMatrix) Then

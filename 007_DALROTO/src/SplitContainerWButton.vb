@@ -150,6 +150,32 @@ Public Class SplitContainerWButton
         End Set
     End Property
 
+    ''' <summary>
+    ''' Draws the button in the middle of the splitter bar, an arrow pointing the way Panel1 goes
+    ''' on a click, and records the areas the mouse handlers test: the button, and the rest of the
+    ''' bar.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        MyBase.OnPaint(e)
+        Dim bar As Rectangle = Me.SplitterRectangle
+        Dim arrow As GraphicsPath
+        If Me.Orientation = Orientation.Vertical Then
+            Dim w As Integer = Math.Max(bar.Width - 4, 4)
+            _ButtonRect = New Rectangle(bar.X + (bar.Width - w) \ 2, bar.Y + (bar.Height - 2 * w) \ 2, w, 2 * w)
+            If Collapsed Then arrow = TrianglePointingRight(_ButtonRect.Location, w) Else arrow = TrianglePointingLeft(_ButtonRect.Location, w)
+        Else
+            Dim h As Integer = Math.Max(bar.Height - 4, 4)
+            _ButtonRect = New Rectangle(bar.X + (bar.Width - 2 * h) \ 2, bar.Y + (bar.Height - h) \ 2, 2 * h, h)
+            If Collapsed Then arrow = TrianglePointingDown(_ButtonRect.Location, h) Else arrow = TrianglePointingUp(_ButtonRect.Location, h)
+        End If
+        _ButtonReg = New Region(_ButtonRect)
+        _SplitterRegion = New Region(bar)
+        _SplitterRegion.Exclude(_ButtonRect)
+        e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
+        e.Graphics.FillPath(If(_HoverOverButton, Brushes.SteelBlue, Brushes.DimGray), arrow)
+        arrow.Dispose()
+    End Sub
+
 #Region "Control Events"
 
     Private Sub NewSplitter_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles Me.MouseMove
