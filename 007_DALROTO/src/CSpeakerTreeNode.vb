@@ -280,7 +280,7 @@ Public Class CSpeakerTreeNode
                 Else
                     tmp &= "MAC Address: " & _Amp.MACAddress(0) & vbCrLf
                 End If
-                tmp &= "Current Array IP Address: " & _Amp.IPAddress & vbCrLf
+                tmp &= "Current Array IP Address: " & _Amp.IPAddress.ToString() & vbCrLf
                 tmp &= "Speaker Model: " & _Amp.SpeakerModel & vbCrLf
                 tmp &= "Amp Model: " & _Amp.AmpModel & vbCrLf
                 If Me.Parent.Name <> "Network" Then 'Don't put MAC address or drivers for an Iconyx on the network... yet.
@@ -313,7 +313,7 @@ Public Class CSpeakerTreeNode
                 tmp &= "Name: " & _Amp.Name & vbCrLf
                 tmp &= "Location: " & _Amp.Location & vbCrLf
                 tmp &= "MAC Address: " & _Amp.MACAddress(0) & vbCrLf
-                tmp &= "Current IP Address: " & _Amp.IPAddress & vbCrLf
+                tmp &= "Current IP Address: " & _Amp.IPAddress.ToString() & vbCrLf
                 tmp &= "Speaker Model: " & _Amp.SpeakerModel & vbCrLf
                 tmp &= "Amp Model: " & _Amp.AmpModel & vbCrLf
                 tmp &= "Assembly: "
@@ -339,7 +339,7 @@ Public Class CSpeakerTreeNode
         tmp &= "Name: " & _Amp.Name & vbCrLf
         tmp &= "Location: " & _Amp.Location & vbCrLf
         tmp &= "Description: " & String.Join(" ", _Amp.FetchSysDescr()) & vbCrLf
-        tmp &= "Current IP Address: " & _Amp.IPAddress & vbCrLf
+        tmp &= "Current IP Address: " & _Amp.IPAddress.ToString() & vbCrLf
         tmp &= "MAC Address: " & _Amp.MACAddress(0)
         ToolTipText = tmp
     End Sub

@@ -625,7 +625,7 @@ Partial Public Class SpeakerNetForm
                 Select Case choiceForm.ShowDialog(Me)
                     Case Windows.Forms.DialogResult.Yes
                         ' launch preferences form
-                        HandlePreferences(RCData.DALROTOUserControldialogTypeEnum.BasicSetup)
+                        HandlePreferences(0) ' the General tab: adapter and IP range
                     Case Windows.Forms.DialogResult.No
                         ' launch windows connections list
                         System.Diagnostics.Process.Start("ncpa.cpl")
@@ -2350,31 +2350,31 @@ Partial Public Class SpeakerNetForm
                     Case "IC8R", "IC16R", "IC24R", "IC32R", "IC48R", "IC64R"
                         newBWUnit.UnitModel = "IconyxR"
                         If Type.StartsWith("IC8") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Single
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC8
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                         ElseIf Type.StartsWith("IC16") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Dual
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC16
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                         ElseIf Type.StartsWith("IC24") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Triple
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC24
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                         ElseIf Type.StartsWith("IC32") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Quad
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC32
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 32
                         ElseIf Type.StartsWith("IC48") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp12
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC48
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 48
                         ElseIf Type.StartsWith("IC64") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp16
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC64
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 64
                         End If
                     Case "IC16/8R"
                         newBWUnit.UnitModel = "IC16/8R"
-                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp16_8
+                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC168
                         DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                     Case "IC32/16R"
                         newBWUnit.UnitModel = "IC32/16R"
-                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp32_16
+                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC3216
                         DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                     Case "ICLive8R", "ICLive16R", "ICLive24R"
                         newBWUnit.UnitModel = "ICLiveR"
@@ -2383,15 +2383,15 @@ Partial Public Class SpeakerNetForm
                         ' would be treated as a single.
                         Select Case True
                             Case Type.Contains("8")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_Live8
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLive8
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                                 NewNodeheader = "ICLiveR Single"
                             Case Type.Contains("16")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_Live16
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLive16
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                                 NewNodeheader = "ICLiveR Dual"
                             Case Type.Contains("24")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_Live24
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLive24
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                                 NewNodeheader = "ICLiveR Triple"
                         End Select
@@ -2399,7 +2399,7 @@ Partial Public Class SpeakerNetForm
                         newBWUnit.UnitModel = "ICLiveR"
                         Select Case Type.Contains("24")
                             Case True
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_HyperLive24
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLiveHybrid24
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                                 NewNodeheader = "ICLiveR Fixed Triple"
                         End Select
@@ -2411,39 +2411,39 @@ Partial Public Class SpeakerNetForm
                             ' The header multiplier is Drivers / 8; for example, 64 drivers gives
                             ' "IC²R x 8".
                             Case Type.EndsWith("d8R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_8
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared8
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                                 NewNodeheader = "IC²R x 1"
                             Case Type.EndsWith("d16R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_16
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared16
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                                 NewNodeheader = "IC²R x 2"
                             Case Type.EndsWith("d24R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_24
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared24
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                                 NewNodeheader = "IC²R x 3"
                             Case Type.EndsWith("d32R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_32
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared32
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 32
                                 NewNodeheader = "IC²R x 4"
                             Case Type.EndsWith("d40R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_40
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared40
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 40
                                 NewNodeheader = "IC²R x 5"
                             Case Type.EndsWith("d48R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_48
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared48
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 48
                                 NewNodeheader = "IC²R x 6"
                             Case Type.EndsWith("d64R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_64
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared64
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 64
                                 NewNodeheader = "IC²R x 8"
                             Case Type.EndsWith("d80R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_80
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared80
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 80
                                 NewNodeheader = "IC²R x 10"
                             Case Type.EndsWith("d96R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_96
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared96
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 96
                                 NewNodeheader = "IC²R x 12"
                         End Select
@@ -3205,7 +3205,7 @@ Partial Public Class SpeakerNetForm
 
                 ' With an IP conflict, no variables are registered and no pull thread is started.
                 If NewAmp.myAmp.IPConflict Then
-                    NewAmp.UpdateStatus(Color.Red, "IP conflict!", "A conflict has been detected on IP address: " & NewAmp.myAmp.IPAddress)
+                    NewAmp.UpdateStatus(Color.Red, "IP conflict!", "A conflict has been detected on IP address: " & NewAmp.myAmp.IPAddress.ToString())
                 Else
                     NewAmp.myAmp.RegisterVariables()
                     Logic.CommController.CreateSerialObject(obj.MACAddress(0))
