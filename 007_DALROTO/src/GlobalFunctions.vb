@@ -121,7 +121,12 @@ Module GlobalFunctions
         ' An empty file is created first so Notepad opens it directly. logfile must be a valid
         ' path before this is called, since "" makes File.Create throw.
         If Not System.IO.File.Exists(logfile) Then Dim fs As System.IO.FileStream = System.IO.File.Create(logfile) : fs.Close()
-        Process.Start("notepad.exe", logfile)
+        Try
+            Process.Start("notepad.exe", logfile)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' no Notepad (Linux): the desktop's viewer for text files
+            Process.Start(logfile)
+        End Try
     End Sub
     '  write a line to the log, return success or fail
     Public LogQueue As New Queue(Of String)
