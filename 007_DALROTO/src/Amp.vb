@@ -138,7 +138,7 @@ Partial Public Class Amp
         Me.TinyPanel.Location = New System.Drawing.Point(24, 552)
         Me.TinyPanel.Name = "TinyPanel"
         Me.TinyPanel.Size = New System.Drawing.Size(170, 44)
-        Me.TinyPanel.Style = RCData.ITinyAmpPanel.DisplayStyle.Amp
+        Me.TinyPanel.Style = DALROTO.ITinyAmpPanel.DisplayStyle.Amp
         Me.TinyPanel.TabIndex = 15
         '
         'TinyPanelContextMenuStrip
@@ -324,8 +324,12 @@ Partial Public Class Amp
 
         ' IIconyx units lose the About tab and get their array events; all other units lose the
         ' two IC tabs.
+        ' DraggedAddition runs this again, so the handlers of the column hooked before are removed
+        ' first and each event reaches this item once.
+        RemoveICHandlers()
         If TypeOf Me.myAmp Is RCData.IIconyx Then
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabAbout)
+            _hookedIconyx = CType(Me.myAmp, RCData.IIconyx)
             AddHandler CType(Me.myAmp, RCData.IIconyx).ICOpenDriverDataReady, AddressOf ICOpenDriverDataReady
             AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommOK, AddressOf IC_ColumnCommOK
             AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommProblem, AddressOf IC_ColumnCommProblem
@@ -1337,7 +1341,7 @@ Partial Public Class Amp
                 BigPanel._ConnectPanel.PadButton.Enabled = False
                 ' UnsafeQueueUserWorkItem does not carry the caller's execution context to the
                 ' worker.
-                System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckPadConfirm, Nothing)
+                System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf ResetPad, Nothing)
             End If
         End If
     End Sub
@@ -1804,7 +1808,7 @@ Partial Public Class Amp
             BigPanel.MuteallButton.Enabled = False
             TinyPanel.MuteButton.Enabled = False
             RoutingPanel.MuteButton.Enabled = False
-            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckMuteAllConfirm, Nothing)
+            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf ResetMutes, Nothing)
         End If
     End Sub
 
@@ -1821,7 +1825,7 @@ Partial Public Class Amp
                 myAmp.SendMute3On()
             End If
             BigPanel.Mute3Button.Enabled = False
-            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckMute3Confirm, Nothing)
+            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf ResetMutes, Nothing)
         End If
     End Sub
 
@@ -1837,7 +1841,7 @@ Partial Public Class Amp
                 myAmp.SendMute2On()
             End If
             BigPanel.Mute2Button.Enabled = False
-            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckMute2Confirm, Nothing)
+            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf ResetMutes, Nothing)
         End If
     End Sub
 
@@ -1853,7 +1857,7 @@ Partial Public Class Amp
                 myAmp.SendMute1On()
             End If
             BigPanel.Mute1Button.Enabled = False
-            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckMute1Confirm, Nothing)
+            System.Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf ResetMutes, Nothing)
         End If
     End Sub
 #End Region
@@ -2065,48 +2069,6 @@ Partial Public Class Amp
 
 #Region "EQ"
 
-#Region "Mute All"
-
-  ''' <summary>
-  ''' Does nothing while the amp is off. The red BackColor of the tiny mute button is the only
-  ''' mute-all state it reads, and MuteGains uses the same colours.
-  ''' </summary>
-  Private Sub MuteAllButtons_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-    If Not myAmp.PowerOn Then
-    Else
-      Dim i As Integer
-      Dim ctl As System.Windows.Forms.Control
-      If TinyPanel.MuteButton.BackColor <> Color.Red Then
-        For i = 0 To BigPanel.MuteGroupBox.Controls.Count - 1
-          ctl = BigPanel.MuteGroupBox.Controls(i)
-          ' CurveCornerButton controls show state by image, all other controls by BackColor.
-          If TypeOf ctl Is CurveCornerButton Then
-            ctl.BackgroundImage = My.Resources.speaker_muted
-          Else
-            ctl.BackColor = System.Drawing.Color.Red
-          End If
-        Next
-        TinyPanel.MuteButton.BackColor = System.Drawing.Color.Red
-        RoutingPanel.MuteButton.BackColor = System.Drawing.Color.Red
-        myAmp.SendMuteAllOn()
-      Else
-        For i = 0 To BigPanel.MuteGroupBox.Controls.Count - 1
-          ctl = BigPanel.MuteGroupBox.Controls(i)
-          If TypeOf ctl Is CurveCornerButton Then
-            ctl.BackgroundImage = My.Resources.speaker_on_unmute
-          Else
-            ctl.BackColor = System.Drawing.SystemColors.Control
-          End If
-        Next
-        TinyPanel.MuteButton.BackColor = System.Drawing.Color.DimGray
-        RoutingPanel.MuteButton.BackColor = System.Drawing.Color.DimGray
-        myAmp.SendMuteAllOff()
-      End If
-    End If
-
-  End Sub
-
-#End Region 'Mute All
 
 #Region "IO Panel"
 #Region "Bypass All"
@@ -2712,7 +2674,7 @@ Partial Public Class Amp
                 Exit Sub
             End If
         End If
-        AddHandler DownloadProgress.worker.DoWork, Sub(sender2, e2) IcxColumn.WriteArray(sender2, e2, BeamWriteMessageFormatter.Instance)
+        AddHandler DownloadProgress.worker.DoWork, AddressOf IcxColumn.WriteData
         Dim LowDrvPresetList As New List(Of BeamWare2.Objects.RHColumn)
         ' One RHColumn is built per eight drivers, so 24 drivers give three, at positions 1 to 3.
         ' Each takes its hardware ID from DIPOrder in the same order.
@@ -2773,7 +2735,7 @@ Partial Public Class Amp
         DirectCast(myAmp, RCData.IIconyx).Steering = False
     End Sub
 
-    Private Sub BeamAiming_WritePresetClicked() Handles BigPanel.SaveSteeringPresetButtonClicked
+    Private Sub BeamAiming_WritePresetClicked() Handles BigPanel.SaveSteeringPresetButtonClicked, _BeamAimingWindow.WriteToPreset_Clicked
         Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
         If IcxColumn.RHArray.ArrayTypeStr.Contains("Hybrid") Then
             If Not IcxColumn.DIPOrderOK Then
@@ -2852,7 +2814,7 @@ Partial Public Class Amp
             Exit Sub
         End If
         Dim PresetNum As Byte
-        AddHandler DownloadProgress.worker.DoWork, Sub(sender2, e2) IcxColumn.WriteCurArray(sender2, e2, BeamWriteMessageFormatter.Instance)
+        AddHandler DownloadProgress.worker.DoWork, AddressOf IcxColumn.WritePreset
         ' The completion handler offers to save the DSP settings into the same preset.
         AddHandler DownloadProgress.worker.RunWorkerCompleted, AddressOf BeamAiming_PostPresetWrite
 
@@ -3318,7 +3280,7 @@ Partial Public Class Amp
                         ' The window is created once, so the handler is attached only once.
                         If Me._BeamAimingWindow Is Nothing Then
                             Me._BeamAimingWindow = New BeamAimingWindow
-                            AddHandler Me._BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf ShowOptionWindow
+                            AddHandler Me._BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                             BeamWare1.LineArrayApplication.DisableCalculations = False
                         End If
                         Dim waitBox2 As New DownUpProgress
@@ -4036,29 +3998,26 @@ Partial Public Class Amp
     End Sub
 
     Private Sub LFLimterLowPassTypeChanged(ByVal NewType As String) Handles BigPanel.LFLimiterLowPassTypeChanged
-        ' These limiter filter handlers need myAmp to be a CIconyxv220; CType throws
+        ' These limiter filter handlers need myAmp to be a CPx1v200; CType throws
         ' InvalidCastException for any other type. WriteAllValues sends every field of the filter
         ' after each single change.
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.Type = NewType
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.WriteAllValues()
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.Type = NewType
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.WriteAllValues()
     End Sub
 
     Private Sub LFLimterLowPassSlopeChanged(ByVal NewSlope As Integer) Handles BigPanel.LFLimiterLowPassSlopeChanged
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.Slope = NewSlope
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.WriteAllValues()
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.Slope = NewSlope
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.WriteAllValues()
     End Sub
 
     Private Sub LFLimterLowPassFreqChanged(ByVal NewFreq As Integer) Handles BigPanel.LFLimiterLowPassFrequencyChanged
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.Frequency = NewFreq
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.WriteAllValues()
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.Frequency = NewFreq
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.WriteAllValues()
     End Sub
 
-    ''' <summary>
-    ''' This Boolean overload carries no Handles clause, so no panel event reaches it.
-    ''' </summary>
-    Private Sub LFLimterLowPassSlopeChanged(ByVal NewBypass As Boolean)
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.Bypass = NewBypass
-        CType(myAmp, RCData.CIconyxv220).LFLimitLowPass.WriteAllValues()
+    Private Sub LFLimterLowPassBypassClicked(ByVal NewBypass As Boolean) Handles BigPanel.LFLimiterLowPassBypassClicked
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.Bypass = NewBypass
+        CType(myAmp, RCData.CPx1v200).LFLimitLowPass.WriteAllValues()
     End Sub
 
     Private Sub MFExcursion_BandwidthChanged(ByVal NewBndw As Double) Handles BigPanel.MFExcursionBandwidthChanged
@@ -4160,27 +4119,24 @@ Partial Public Class Amp
     End Sub
 
     Private Sub MFLimterHighPassTypeChanged(ByVal NewType As String) Handles BigPanel.MFLimiterHighPassTypeChanged
-        ' Cast to CIconyxv220 as in the LF limiter low-pass handlers; any other amp type throws.
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.Type = NewType
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.WriteAllValues()
+        ' Cast to CPx1v200 as in the LF limiter low-pass handlers; any other amp type throws.
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.Type = NewType
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.WriteAllValues()
     End Sub
 
     Private Sub MFLimterHighPassSlopeChanged(ByVal NewSlope As Integer) Handles BigPanel.MFLimiterHighPassSlopeChanged
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.Slope = NewSlope
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.WriteAllValues()
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.Slope = NewSlope
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.WriteAllValues()
     End Sub
 
     Private Sub MFLimterHighPassFreqChanged(ByVal NewFreq As Integer) Handles BigPanel.MFLimiterHighPassFrequencyChanged
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.Frequency = NewFreq
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.WriteAllValues()
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.Frequency = NewFreq
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.WriteAllValues()
     End Sub
 
-    ''' <summary>
-    ''' Like the LF overload above, this has no Handles clause.
-    ''' </summary>
-    Private Sub MFLimterHighPassSlopeChanged(ByVal NewBypass As Boolean)
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.Bypass = NewBypass
-        CType(myAmp, RCData.CIconyxv220).MFLimitHighPass.WriteAllValues()
+    Private Sub MFLimterHighPassBypassClicked(ByVal NewBypass As Boolean) Handles BigPanel.MFLimiterHighPassBypassClicked
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.Bypass = NewBypass
+        CType(myAmp, RCData.CPx1v200).MFLimitHighPass.WriteAllValues()
     End Sub
 
     Private Sub HFExcursion_BandwidthChanged(ByVal NewBndw As Double) Handles BigPanel.HFExcursionBandwidthChanged
@@ -4466,27 +4422,38 @@ Partial Public Class Amp
    ChangeTheTemp()
    ICOpenDriverDataReady()
   ElseIf BigPanel.MainTabs.SelectedTab.Equals(BigPanel.TabAbout) Then
-   Dim amp_listenee As Amp = CType(MyBase.Parent, SystemGroupCustomContainerControl).ListeneeItem
-   Dim amp_listener As Amp = CType(MyBase.Parent, SystemGroupCustomContainerControl).ListenerItem
-
-   ' When this item is the listenee, a listener must be set. Gains in (-51, 0] go to the slider as
-   ' they are; any other value pins it to -51. For example, -12 gives -12, while -60 and +3 both
-   ' give -51. The up-down always gets the raw gain.
-   If Equals(amp_listenee, Me) Then
-    BigPanel._SupervisePanel.ListenToMeButton.BackgroundImage = My.Resources.listen_on
-    Dim gain As Double = amp_listener.myAmp.UserGain.Value
-    If Not (Equals(amp_listenee.BigPanel._SupervisePanel, Nothing)) Then
-     If (gain <= 0 And gain > -51) Then
-      BigPanel._SupervisePanel.ListenerGainSlider.Value = CInt(amp_listener.myAmp.UserGain.Value)
-     Else
-      BigPanel._SupervisePanel.ListenerGainSlider.Value = -51
-     End If
-     BigPanel._SupervisePanel.ListenerGainUpDown.Value = amp_listener.myAmp.UserGain.Value
-    End If
-
-   End If
+   EnterAboutMePage()
   End If
 
+ End Sub
+
+ ''' <summary>
+ ''' Shows the listen-to-me state on the Supervise tab: lit when this item is the listenee, with the
+ ''' listener's gain, and the listener box checked when this item is the listener. It does nothing
+ ''' while another tab is selected or the tile is not on the canvas.
+ ''' </summary>
+ Private Sub EnterAboutMePage()
+  If Not BigPanel.MainTabs.SelectedTab Is BigPanel.TabAbout OrElse BigPanel._SupervisePanel Is Nothing OrElse Not TypeOf MyBase.Parent Is SystemGroupCustomContainerControl Then Exit Sub
+  Dim amp_listenee As Amp = CType(MyBase.Parent, SystemGroupCustomContainerControl).ListeneeItem
+  Dim amp_listener As Amp = CType(MyBase.Parent, SystemGroupCustomContainerControl).ListenerItem
+
+  ' When this item is the listenee, a listener must be set. Gains in (-51, 0] go to the slider as
+  ' they are; any other value pins it to -51. For example, -12 gives -12, while -60 and +3 both
+  ' give -51. The up-down always gets the raw gain.
+  If Equals(amp_listenee, Me) Then
+   BigPanel._SupervisePanel.ListenToMeButton.BackgroundImage = My.Resources.listen_on
+   Dim gain As Double = amp_listener.myAmp.UserGain.Value
+   If Not (Equals(amp_listenee.BigPanel._SupervisePanel, Nothing)) Then
+    If (gain <= 0 And gain > -51) Then
+     BigPanel._SupervisePanel.ListenerGainSlider.Value = CInt(amp_listener.myAmp.UserGain.Value)
+    Else
+     BigPanel._SupervisePanel.ListenerGainSlider.Value = -51
+    End If
+    BigPanel._SupervisePanel.ListenerGainUpDown.Value = amp_listener.myAmp.UserGain.Value
+   End If
+
+  End If
+  BigPanel._SupervisePanel.ListenerCheck.Checked = Equals(amp_listener, Me)
  End Sub
 #End Region
 
@@ -4782,7 +4749,7 @@ Partial Public Class Amp
             MsgBox("Error disabling Transmitter " & TxNum & ".", MsgBoxStyle.MsgBoxSetForeground)
         Else
             Dim temp As System.Windows.Forms.Button = CType(RoutingPanel.Controls("Tx" & TxNum), System.Windows.Forms.Button)
-            temp.BackgroundImage = My.Resources.in_off
+            temp.BackgroundImage = My.Resources.out_off
             If TxNum = 1 Then
             End If
             If TxNum = 2 Then
@@ -4814,6 +4781,7 @@ Partial Public Class Amp
                 SyncAmpControls()
 
                 myAmp.StartPullThread()
+                CNErrorTimer.Start()
                 ' Limiters start only in the compact views, matching SetForTiny and SetForRouting.
                 If Not BigPanel.Visible Then
                     myAmp.StartLimiters()
@@ -4830,6 +4798,7 @@ Partial Public Class Amp
         Else
             Cursor = Cursors.Default
             Enabled = True
+            CNErrorTimer.Stop()
             UpdateStatus(Color.Red, "Offline", "Offline")
             BigPanel.nameLabel.BackColor = Color.Red
             LogAndNotify("offline", Name & " (" & myAmp.MACAddress(0) & ") went offline.")
@@ -5093,7 +5062,7 @@ Partial Public Class Amp
     Private Sub TestToneTimerFinished() Handles myAmp.TestToneFinished
         BigPanel.TestTone.BackgroundImage = My.Resources.Resources.wink_audio_off
     End Sub
-    Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked()
+    Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked() Handles TinyPanelContextMenuStrip.ControlInSysTuneClicked
         RaiseEvent ControlInSysTune(Me, TinyPanelContextMenuStrip.ControlInSysTuneItem.Checked)
     End Sub
     Private Sub TinyPanelContextMenuStrip_ImportFromGFBClicked() Handles multiSelectContextMenuStrip.ImportGFBClicked, TinyPanelContextMenuStrip.ImportFromGFBClicked
@@ -5731,6 +5700,1067 @@ Partial Public Class Amp
         BigPanel.MuteallButton.Enabled = False
         RoutingPanel.MuteButton.Enabled = False
     End Sub
+
+#Region "Tile Jobs"
+
+    ''' <summary>
+    ''' The Iconyx column whose events ExtraInitialize hooked, so they can be unhooked again.
+    ''' </summary>
+    Private _hookedIconyx As RCData.IIconyx
+
+    ''' <summary>
+    ''' The fault relay state last reported through FaultOn and FaultOff.
+    ''' </summary>
+    Private _faultOn As Boolean = False
+
+    ''' <summary>
+    ''' The listener's main input before it started listening to this item, put back when the
+    ''' listening stops.
+    ''' </summary>
+    Private _listenerInput As Integer = -1
+
+    Private Sub RemoveICHandlers()
+        If _hookedIconyx Is Nothing Then Exit Sub
+        RemoveHandler _hookedIconyx.ICOpenDriverDataReady, AddressOf ICOpenDriverDataReady
+        RemoveHandler _hookedIconyx.ColumnCommOK, AddressOf IC_ColumnCommOK
+        RemoveHandler _hookedIconyx.ColumnCommProblem, AddressOf IC_ColumnCommProblem
+        RemoveHandler _hookedIconyx.ResetOccurred, AddressOf ICResetOccurred
+        RemoveHandler _hookedIconyx.SteeringMismatch, AddressOf SteeringMismatch
+        RemoveHandler _hookedIconyx.SevenSegNumChanged, AddressOf SevenSegNumChanged
+        _hookedIconyx = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Stops the polling this tile started on its device, unhooks the Iconyx events and closes the
+    ''' beam steering window. Nothing is left to do when InitializeComponent never ran.
+    ''' </summary>
+    Private Sub Amp_Dispose()
+        If IOPageTimer IsNot Nothing Then IOPageTimer.Stop()
+        If CNErrorTimer IsNot Nothing Then CNErrorTimer.Stop()
+        RemoveICHandlers()
+        If myAmp IsNot Nothing Then
+            myAmp.StopMeters()
+            myAmp.StopLEDs()
+            myAmp.StopCompressor()
+            myAmp.StopLimiters()
+        End If
+        If _BeamAimingWindow IsNot Nothing Then
+            RemoveHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
+            _BeamAimingWindow.Dispose()
+            _BeamAimingWindow = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' One mute button, level meter and row of limiter lights per output channel. The second and
+    ''' third are shown only when the amp has that many channels, and each mute button's tooltip
+    ''' names its channel and the speaker on it.
+    ''' </summary>
+    Private Sub SetUpChannels(ByVal ChannelNames() As String, ByVal SpeakerNames() As String)
+        Dim MuteButtons() As Button = {BigPanel.Mute1Button, BigPanel.Mute2Button, BigPanel.Mute3Button}
+        Dim Meters() As LevelMeter = {BigPanel.LowMeter, BigPanel.MidMeter, BigPanel.HighMeter}
+        Dim LimiterPanels()() As Panel = {New Panel() {BigPanel.LFPeakPanel, BigPanel.LFThermalPanel, BigPanel.LFFailPanel}, _
+                                          New Panel() {BigPanel.MFPeakPanel, BigPanel.MFThermalPanel, BigPanel.MFFailPanel}, _
+                                          New Panel() {BigPanel.HFPeakPanel, BigPanel.HFThermalPanel, BigPanel.HFFailPanel}}
+        For i As Integer = 0 To 2
+            Dim inUse As Boolean = i < ChannelNames.Length
+            MuteButtons(i).Visible = inUse
+            Meters(i).Visible = inUse
+            For Each LimiterPanel As Panel In LimiterPanels(i)
+                LimiterPanel.Visible = inUse
+            Next
+            If inUse Then
+                Dim tip As String = "Mute " & ChannelNames(i)
+                If SpeakerNames IsNot Nothing AndAlso i < SpeakerNames.Length Then tip &= " (" & SpeakerNames(i) & ")"
+                BigPanel.BPToolTip.SetToolTip(MuteButtons(i), tip)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Status for an item with no fault to report: IP conflict, Unassigned or OK.
+    ''' </summary>
+    Private Sub ShowPlainStatus()
+        If myAmp.IPConflict Then
+            UpdateStatus(Color.Red, "IP conflict!", "A conflict has been detected on IP address: " & myAmp.IPAddress)
+        ElseIf myAmp.MACAddress(0) = "" Then
+            UpdateStatus(Color.Red, "Unassigned", "Unassigned")
+        Else
+            UpdateStatus(Color.Lime, "OK", "OK")
+        End If
+    End Sub
+
+#Region "Wink"
+    ''' <summary>
+    ''' Turns the unit's LED on or off and shows the state on all three views; the routing view
+    ''' keeps its selected look.
+    ''' </summary>
+    Private Sub ToggleLED_Click(ByVal LEDOn As Boolean) Handles BigPanel.ToggleLEDButtonClick, TinyPanel.WinkButtonClick
+        If LEDOn Then
+            myAmp.SendLEDOn()
+            BigPanel.ToggleLEDButton.BackgroundImage = My.Resources.wink_on
+            TinyPanel.WinkButton.BackgroundImage = My.Resources.small_wink_on
+            If Selected Then RoutingPanel.WinkButton.BackgroundImage = My.Resources.connect_wink_on_sel Else RoutingPanel.WinkButton.BackgroundImage = My.Resources.connect_wink_on
+            Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") set LED ON.")
+        Else
+            myAmp.SendLEDOff()
+            BigPanel.ToggleLEDButton.BackgroundImage = My.Resources.wink_off
+            TinyPanel.WinkButton.BackgroundImage = My.Resources.small_wink_off
+            If Selected Then RoutingPanel.WinkButton.BackgroundImage = My.Resources.connect_wink_off_sel Else RoutingPanel.WinkButton.BackgroundImage = My.Resources.connect_wink_off
+            Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") set LED OFF.")
+        End If
+    End Sub
+#End Region
+
+#Region "Name and Location"
+    ''' <summary>
+    ''' A new name is taken only when it is not empty and no other item uses it; otherwise the box
+    ''' shows the unit's name again. The name is written to the device.
+    ''' </summary>
+    Private Sub NameText_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.NameTextTextChanged
+        If Object.Equals(NameInUse, Nothing) Then Exit Sub
+        Dim newName As String = BigPanel.NameText.Text.Trim()
+        If newName = myAmp.Name Then Exit Sub
+        If Not String.IsNullOrEmpty(newName) AndAlso Not NameInUse.Invoke(newName) Then
+            Dim oldName As String = Name
+            Name = newName
+            myAmp.Name = newName
+            myAmp.WriteName()
+            TinyPanel.NameLabel.Text = newName
+            BigPanel.NameLabel.Text = newName
+            RoutingPanel.NameLabel.Text = newName
+            Log("Amp '" & oldName & "' (" & myAmp.MACAddress(0) & ") renamed to '" & newName & "'.")
+            RaiseEvent WidgetNameChanged(oldName, newName)
+        Else
+            BigPanel.NameText.Text = myAmp.Name
+        End If
+    End Sub
+
+    Private Sub LocationText_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.LocationTextTextChanged
+        CType(myAmp, RCData.IAdjustable).Location = BigPanel.LocationText.Text
+        myAmp.WriteLocation()
+        SetLog("location", BigPanel.LocationText.Text)
+    End Sub
+#End Region
+
+#Region "Save"
+    ''' <summary>
+    ''' Stores the working settings in the DSP's flash. The result comes back through SaveComplete.
+    ''' </summary>
+    Private Sub saveToDSPButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.saveToDSPButtonClick
+        Me.Cursor = Cursors.WaitCursor
+        myAmp.SaveToDSP(True)
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' No second save is started from the panel while one runs.
+    ''' </summary>
+    Private Sub myAmp_SaveBegin() Handles myAmp.SaveBegin
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_SaveBegin))
+        Else
+            BigPanel.saveToDSPButton.Enabled = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Runs after every save, whoever started it: a save that reached status 1 turns the save
+    ''' button off; a failed one keeps it on and reports only when asked to.
+    ''' </summary>
+    Private Sub myAmp_SaveComplete(ByVal savejob As FirmwareJobProgress, ByVal showError As Boolean) Handles myAmp.SaveComplete
+        If Me.InvokeRequired Then
+            Me.Invoke(New SaveComplete_Delegate(AddressOf myAmp_SaveComplete), New Object() {savejob, showError})
+        Else
+            If savejob IsNot Nothing AndAlso savejob.StatusCode = 1 Then
+                BigPanel.saveToDSPButton.Enabled = False
+                Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") saved its settings to the DSP.")
+            Else
+                BigPanel.saveToDSPButton.Enabled = True
+                If showError Then MsgBox("There was an error saving DSP data to Flash.", MsgBoxStyle.MsgBoxSetForeground)
+            End If
+            RaiseEvent ItemSaveClicked(Me)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The save button has just come on, so the groups holding this item show unsaved changes too.
+    ''' </summary>
+    Private Sub BigPanel_SaveButtonEnabled() Handles BigPanel.SaveButtonEnabled
+        RaiseEvent ItemSaveClicked(Me)
+    End Sub
+
+    ''' <summary>
+    ''' A user change on the big panel starts the device's autosave clock.
+    ''' </summary>
+    Private Sub BigPanel_ObjectDirty() Handles BigPanel.ObjectDirty
+        myAmp.SetDirty()
+    End Sub
+
+    ''' <summary>
+    ''' A locked unit is only run in operator mode.
+    ''' </summary>
+    Private Sub BigPanel_PasswordChanged() Handles BigPanel.PasswordChanged
+        If Not myAmp.Password = "" Then SetOperatorMode()
+    End Sub
+#End Region
+
+#Region "Test Tone"
+    Private Sub PinkButton_Click() Handles BigPanel.PinkButtonClick
+        BigPanel.TestToneLevelUpDown.Value = CDec(myAmp.PinkTone.Gain)
+        ' The selection is only sent while the tone is playing.
+        If BitMapEquals(BigPanel.TestTone.BackgroundImage, My.Resources.wink_audio_on) Then
+            myAmp.StartTestTone(IAmp.TestToneType.Pink)
+        End If
+    End Sub
+
+    Private Sub SineButton_Click() Handles BigPanel.SineButtonClick
+        BigPanel.TestToneFreqUpDown.Value = CDec(myAmp.SineTone.Frequency)
+        BigPanel.TestToneLevelUpDown.Value = CDec(myAmp.SineTone.Gain)
+        If BitMapEquals(BigPanel.TestTone.BackgroundImage, My.Resources.wink_audio_on) Then
+            myAmp.StartTestTone(IAmp.TestToneType.Sine)
+        End If
+    End Sub
+
+    Private Sub TestTone_Click(ByVal ToneOn As Boolean) Handles BigPanel.TestToneClick
+        If ToneOn Then
+            If BitMapEquals(BigPanel.PinkButton.BackgroundImage, My.Resources.wink_pink_on) Then
+                myAmp.StartTestTone(IAmp.TestToneType.Pink)
+            ElseIf BitMapEquals(BigPanel.SineButton.BackgroundImage, My.Resources.volts_watts_on) Then
+                myAmp.StartTestTone(IAmp.TestToneType.Sine)
+            End If
+            TestLog("a test tone")
+        Else
+            myAmp.StopTestTone()
+        End If
+    End Sub
+
+    Private Sub TestToneFrequency_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.TestToneFreqUpDownValueChanged
+        ' Only the sine tone has a frequency.
+        If BitMapEquals(BigPanel.SineButton.BackgroundImage, My.Resources.volts_watts_on) Then
+            myAmp.SineTone.Frequency = CInt(BigPanel.TestToneFreqUpDown.Value)
+            myAmp.SineTone.WriteFrequency()
+        End If
+    End Sub
+
+    Private Sub TestToneLevel_Changed(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.TestToneLevelUpDownValueChanged
+        If BitMapEquals(BigPanel.PinkButton.BackgroundImage, My.Resources.wink_pink_on) Then
+            myAmp.PinkTone.Gain = CInt(BigPanel.TestToneLevelUpDown.Value)
+            myAmp.PinkTone.WriteGain()
+        ElseIf BitMapEquals(BigPanel.SineButton.BackgroundImage, My.Resources.volts_watts_on) Then
+            myAmp.SineTone.Gain = CInt(BigPanel.TestToneLevelUpDown.Value)
+            myAmp.SineTone.WriteGain()
+        End If
+    End Sub
+#End Region
+
+#Region "Driver Tests"
+    Private Sub BigPanel_TestLFClicked() Handles BigPanel.TestLFClicked
+        ' The LF driver is always on mute index 0.
+        If myAmp.MutesOn(0) Then
+            MsgBox("You have muted this channel. Please Unmute and try again.", MsgBoxStyle.MsgBoxSetForeground)
+            Exit Sub
+        End If
+        Me.Enabled = False
+        Me.Cursor = Cursors.WaitCursor
+        If myAmp.TestLF() = True Then
+            If BigPanel.TabAbout Is BigPanel.MainTabs.SelectedTab Then
+                BigPanel._SupervisePanel.LFRedLight.Image = My.Resources.supervise_black
+                BigPanel._SupervisePanel.LFGreenLight.Image = My.Resources.supervise_green
+            End If
+            If myAmp.LFLimiterState = RCData.IAmp.LimiterState.Hard Then
+                HardLimitLF()
+            ElseIf myAmp.LFLimiterState = RCData.IAmp.LimiterState.Normal Then
+                SoftLimitLF()
+            ElseIf Not myAmp.MFBlown And Not myAmp.HFBlown Then
+                ShowPlainStatus()
+            End If
+            Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") tested OK for its " & myAmp.SpeakerNames(0) & " driver.")
+        Else
+            If BigPanel.TabAbout Is BigPanel.MainTabs.SelectedTab Then
+                BigPanel._SupervisePanel.LFGreenLight.Image = My.Resources.supervise_black
+                BigPanel._SupervisePanel.LFRedLight.Image = My.Resources.supervise_red
+            End If
+            UpdateStatus(Color.Red, "DRIVER OPEN", "open " & myAmp.SpeakerNames(0) & " driver.")
+            LogAndNotify("driverblown", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") tested open for its " & myAmp.SpeakerNames(0) & " driver.")
+        End If
+        Me.Enabled = True
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    Private Sub BigPanel_TestIC5Clicked() Handles BigPanel.TestIC5Clicked
+        Call TestIC(BigPanel._SupervisePanelIC.Dip5.Value)
+    End Sub
+
+    Private Sub BigPanel_TestIC6Clicked() Handles BigPanel.TestIC6Clicked
+        Call TestIC(BigPanel._SupervisePanelIC.Dip6.Value)
+    End Sub
+
+    ' Limiting is shown on the tile for the driver of that band: hard limiting, and the overload
+    ' reported while it lasts, in red; soft limiting in yellow.
+    Private Sub HardLimitLF() Handles myAmp.LFHardLimit, myAmp.LFOverload
+        ShowLimiting(0, True)
+    End Sub
+    Private Sub HardLimitMF() Handles myAmp.MFHardLimit, myAmp.MFOverload
+        ShowLimiting(1, True)
+    End Sub
+    Private Sub HardLimitHF() Handles myAmp.HFHardLimit, myAmp.HFOverload
+        ShowLimiting(2, True)
+    End Sub
+    Private Sub SoftLimitLF()
+        ShowLimiting(0, False)
+    End Sub
+    Private Sub SoftLimitMF()
+        ShowLimiting(1, False)
+    End Sub
+    Private Sub SoftLimitHF()
+        ShowLimiting(2, False)
+    End Sub
+
+    Private Sub ShowLimiting(ByVal channel As Integer, ByVal Hard As Boolean)
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Integer, Boolean)(AddressOf ShowLimiting), channel, Hard)
+        ElseIf Hard Then
+            UpdateStatus(Color.Red, "LIMITING", "hard limiting on its " & myAmp.SpeakerNames(channel) & " driver.")
+        Else
+            UpdateStatus(Color.Yellow, "LIMITING", "limiting on its " & myAmp.SpeakerNames(channel) & " driver.")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' A band's limiter, driver or amplifier came back to normal.
+    ''' </summary>
+    Private Sub BandOK() Handles myAmp.LFLimitOK, myAmp.MFLimitOK, myAmp.HFLimitOK, myAmp.LFDriverOK, myAmp.MFDriverOK, myAmp.HFDriverOK, myAmp.LFAmpOK, myAmp.MFAmpOK, myAmp.HFAmpOK
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf BandOK))
+        ElseIf Not myAmp.LFBlown And Not myAmp.MFBlown And Not myAmp.HFBlown Then
+            ShowPlainStatus()
+        End If
+    End Sub
+
+    Private Sub LFDriverBlown() Handles myAmp.LFDriverBlown
+        DriverBlown(0)
+    End Sub
+    Private Sub MFDriverBlown() Handles myAmp.MFDriverBlown
+        DriverBlown(1)
+    End Sub
+    Private Sub HFDriverBlown() Handles myAmp.HFDriverBlown
+        DriverBlown(2)
+    End Sub
+
+    Private Sub DriverBlown(ByVal channel As Integer)
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Integer)(AddressOf DriverBlown), channel)
+        Else
+            UpdateStatus(Color.Red, "DRIVER OPEN", "open " & myAmp.SpeakerNames(channel) & " driver.")
+            LogAndNotify("driverblown", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") has an open " & myAmp.SpeakerNames(channel) & " driver.")
+        End If
+    End Sub
+
+    Private Sub LFAmpFail() Handles myAmp.LFAmpFail
+        AmpFail(0)
+    End Sub
+    Private Sub MFAmpFail() Handles myAmp.MFAmpFail
+        AmpFail(1)
+    End Sub
+    Private Sub HFAmpFail() Handles myAmp.HFAmpFail
+        AmpFail(2)
+    End Sub
+
+    Private Sub AmpFail(ByVal channel As Integer)
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Integer)(AddressOf AmpFail), channel)
+        Else
+            UpdateStatus(Color.Red, "AMP FAIL", "a failed amplifier on its " & myAmp.SpeakerNames(channel) & " channel.")
+            LogAndNotify("ampfail", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") has a failed amplifier on its " & myAmp.SpeakerNames(channel) & " channel.")
+        End If
+    End Sub
+#End Region
+
+#Region "Device Status"
+    Private Sub myAmp_TempChanged(ByVal NewTemp As Integer) Handles myAmp.TempChanged
+        _newTemp = NewTemp
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf ChangeTheTemp))
+        Else
+            ChangeTheTemp()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the last reported temperature, which arrives in Fahrenheit, on the side panel:
+    ''' "--" below 55, HOT from 190 F. Going hot and cooling down again are logged.
+    ''' </summary>
+    Private Sub ChangeTheTemp()
+        Dim tempHotThreshold As Integer = 190
+        If _newTemp < 55 Then
+            BigPanel.Temperature.Text = "--"
+            Exit Sub
+        End If
+
+        ' The meter always counts in Fahrenheit.
+        If _newTemp < (BigPanel.TempMeter.MinimumValue + 1) Then
+            BigPanel.TempMeter.Peak = BigPanel.TempMeter.MinimumValue + 1
+        Else
+            BigPanel.TempMeter.Peak = _newTemp
+        End If
+        BigPanel.TempMeter.Refresh()
+
+        Dim newDisplayTemp As Integer = _newTemp
+        If MainPreferences.Measurement = Prefs.MeausurementSystem.Metric Then
+            newDisplayTemp = CType(FahrenheitToCentigrade(_newTemp), Integer)
+            tempHotThreshold = CType(FahrenheitToCentigrade(tempHotThreshold), Integer)
+        End If
+        BigPanel.Temperature.Text = newDisplayTemp.ToString
+
+        Dim wasHot As Boolean = (BigPanel.LabelTempDeg.Text = "HOT")
+        If newDisplayTemp >= tempHotThreshold Then
+            BigPanel.LabelTempDeg.BackColor = Color.Red
+            BigPanel.LabelTempDeg.Text = "HOT"
+            If Not wasHot Then LogAndNotify("hot", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") is hot: " & BigPanel.Temperature.Text & ".")
+        Else
+            BigPanel.LabelTempDeg.BackColor = Color.Transparent
+            BigPanel.LabelTempDeg.Text = "OK"
+            If wasHot Then LogAndNotify("cool", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") has cooled down: " & BigPanel.Temperature.Text & ".")
+        End If
+    End Sub
+
+    Private Sub myAmp_FaultOn() Handles myAmp.FaultOn
+        _faultOn = True
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf GotRelayData))
+        Else
+            GotRelayData()
+        End If
+        UpdateStatus(Color.Red, "FAULT", "a fault.")
+        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") reported a fault.")
+    End Sub
+
+    Private Sub myAmp_FaultOff() Handles myAmp.FaultOff
+        _faultOn = False
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_FaultOff))
+        Else
+            GotRelayData()
+            ShowPlainStatus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Shows the fault relay on the Supervise tab.
+    ''' </summary>
+    Private Sub GotRelayData() Handles myAmp.GotRelayData
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf GotRelayData))
+        ElseIf BigPanel._SupervisePanel IsNot Nothing AndAlso Not BigPanel._SupervisePanel.IsDisposed Then
+            If _faultOn Then
+                BigPanel._SupervisePanel.RelayStatus.Text = "ON"
+                BigPanel._SupervisePanel.RelayStatus.ForeColor = Color.Red
+            Else
+                BigPanel._SupervisePanel.RelayStatus.Text = "OFF"
+                BigPanel._SupervisePanel.RelayStatus.ForeColor = Color.Black
+            End If
+        End If
+    End Sub
+
+    Private Sub myAmp_LFProtectOn() Handles myAmp.LFProtectOn
+        UpdateStatus(Color.Red, "LF PROTECT", "LF protection on.")
+        LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection ON.")
+    End Sub
+
+    Private Sub myAmp_LFProtectOff() Handles myAmp.LFProtectOff
+        LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection OFF.")
+        BandOK()
+    End Sub
+
+    Private Sub myAmp_MFHFProtectOn() Handles myAmp.MFHFProtectOn
+        UpdateStatus(Color.Red, "MF/HF PROTECT", "MF/HF protection on.")
+        LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection ON.")
+    End Sub
+
+    Private Sub myAmp_MFHFProtectOff() Handles myAmp.MFHFProtectOff
+        LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection OFF.")
+        BandOK()
+    End Sub
+
+    Private Sub myAmp_ADCOverload() Handles myAmp.ADCOverload
+        LogAndNotify("adc", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") input is overloaded.")
+    End Sub
+
+    Private Sub myAmp_ADCOverloadStop() Handles myAmp.ADCOverloadStop
+        LogAndNotify("adc", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") input is no longer overloaded.")
+    End Sub
+
+    Private Sub myAmp_AlarmLineStatus(ByVal NewStatus As IAmp.AlarmStatus) Handles myAmp.AlarmLineStatus
+        If Me.InvokeRequired Then
+            Me.Invoke(New AlarmLineUpdateDelegate(AddressOf myAmp_AlarmLineStatus), New Object() {NewStatus})
+        Else
+            LogAndNotify("alarm", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") alarm line is " & NewStatus.ToString & ".")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The microcontroller version is logged once and shown on the Supervise tab.
+    ''' </summary>
+    Private Sub myAmp_GotMicroCversion() Handles myAmp.GotMicroCversion
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_GotMicroCversion))
+        Else
+            If Not loggedMicro Then
+                Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") microcontroller version " & myAmp.MicroCversion & ".")
+                loggedMicro = True
+            End If
+            If BigPanel._SupervisePanel IsNot Nothing AndAlso Not BigPanel._SupervisePanel.IsDisposed Then
+                BigPanel._SupervisePanel.versionMicro.Text = myAmp.MicroCversion
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The ducker light on the Filters tab follows the device while the ducker is switched on.
+    ''' </summary>
+    Private Sub DuckerStatusChanged(ByVal Active As Boolean) Handles myAmp.DuckerStatusChanged
+        If Me.InvokeRequired Then
+            Me.Invoke(New BooleanStatusChangedDelegate(AddressOf DuckerStatusChanged), New Object() {Active})
+        ElseIf BigPanel.MainTabs.SelectedTab Is BigPanel.TabFilters AndAlso BigPanel._ControlPanel IsNot Nothing AndAlso BigPanel._ControlPanel.DuckerOnOff.Checked Then
+            If Active Then
+                BigPanel._ControlPanel.DuckerStatusLED.BackColor = Color.Lime
+            Else
+                BigPanel._ControlPanel.DuckerStatusLED.BackColor = Color.Black
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' While the amp is online its CalriLix inputs are checked every five seconds: a main input on
+    ''' a CalriLix receiver with no carrier is shown and logged, and shown OK again when the carrier
+    ''' is back.
+    ''' </summary>
+    Private Sub CNErrorTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles CNErrorTimer.Tick
+        If Not myAmp.Alive Or myAmp.MACAddress(0) = "" Or myAmp.SavingToDSP Then Exit Sub
+        myAmp.ReadAllPresence()
+        Dim MainInput As Integer = myAmp.MainInputSelect.OutSelect(1)
+        Dim CarrierLost As Boolean = (MainInput = 1 And Not myAmp.PresenceCN1.Presence) Or (MainInput = 2 And Not myAmp.PresenceCN2.Presence)
+        If CarrierLost And TinyPanel.StatLabel.Text <> "CN ERROR" Then
+            UpdateStatus(Color.Orange, "CN ERROR", "no signal on CalriLix input " & MainInput & ".")
+            LogAndNotify("carrier", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") lost the carrier on CalriLix input " & MainInput & ".")
+        ElseIf Not CarrierLost And TinyPanel.StatLabel.Text = "CN ERROR" Then
+            ShowPlainStatus()
+            LogAndNotify("carrier", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") has the carrier back on CalriLix input " & MainInput & ".")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The I/O page indicators are refreshed twice a second while the page is shown.
+    ''' </summary>
+    Private Sub IOPageEnter(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.IOPageEnter
+        IOPageTimer.Start()
+    End Sub
+
+    Private Sub IOPageLeave(ByVal sender As Object, ByVal e As EventArgs) Handles BigPanel.IOPageLeave
+        IOPageTimer.Stop()
+    End Sub
+
+    Private Sub IOPageTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles IOPageTimer.Tick
+        If BigPanel._ConnectPanel IsNot Nothing AndAlso Not BigPanel._ConnectPanel.IsDisposed Then UpdateIOPageData()
+    End Sub
+#End Region
+
+#Region "Listen To Me"
+    ''' <summary>
+    ''' The Supervise tab polls the limiters so its driver lights and the tile status follow
+    ''' limiting; the rest of the big view runs the meters instead.
+    ''' </summary>
+    Private Sub BigPanel_AboutMeEnter() Handles BigPanel.AboutMeEnter
+        myAmp.StartLimiters()
+        EnterAboutMePage()
+        GotRelayData()
+    End Sub
+
+    Private Sub BigPanel_AboutMeLeave() Handles BigPanel.AboutMeLeave
+        myAmp.StopLimiters()
+    End Sub
+
+    ''' <summary>
+    ''' Makes this item the canvas's listener, the unit that plays what a listenee sends it, or
+    ''' stops it being one.
+    ''' </summary>
+    Private Sub ListenerCheck_Changed(ByVal MakeMeListener As Boolean) Handles BigPanel.ListenerCheck_Changed
+        Dim canvas As SystemGroupCustomContainerControl = CType(Parent, SystemGroupCustomContainerControl)
+        If MakeMeListener Then
+            canvas.ListenerItem = Me
+        ElseIf Equals(canvas.ListenerItem, Me) Then
+            canvas.ListenerItem = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The listener unit plays this item's signal, or stops and gets its own main input back.
+    ''' </summary>
+    Private Sub ListenToMe_Clicked(ByVal Listen As Boolean) Handles BigPanel.ListenToMeClicked
+        Dim canvas As SystemGroupCustomContainerControl = CType(Parent, SystemGroupCustomContainerControl)
+        Dim listener As Amp = canvas.ListenerItem
+        If Listen And (listener Is Nothing OrElse Equals(listener, Me)) Then
+            MsgBox("Please choose another speaker as the listener first.", MsgBoxStyle.MsgBoxSetForeground)
+            BigPanel._SupervisePanel.ListenToMeButton.BackgroundImage = My.Resources.listen_off
+            Exit Sub
+        End If
+        If Listen Then
+            _listenerInput = listener.myAmp.MainInputSelect.OutSelect(1)
+            listener.myAmp.ListenToAmp(myAmp)
+            canvas.ListeneeItem = Me
+            EnterAboutMePage()
+        Else
+            If listener IsNot Nothing And _listenerInput >= 0 Then
+                listener.myAmp.MainInputSelect.OutSelect(1) = _listenerInput
+                listener.myAmp.MainInputSelect.WriteRouter()
+            End If
+            If Equals(canvas.ListeneeItem, Me) Then canvas.ListeneeItem = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The listener gain on the Supervise tab is the listener unit's input gain.
+    ''' </summary>
+    Private Sub ListenerGain_Changed(ByVal NewGain As Double) Handles BigPanel.ListenerGain_Changed
+        Dim listener As Amp = CType(Parent, SystemGroupCustomContainerControl).ListenerItem
+        If listener Is Nothing Then Exit Sub
+        listener.myAmp.UserGain.Value = NewGain
+        listener.myAmp.UserGain.WriteGain()
+    End Sub
+#End Region
+
+#Region "Iconyx Presets"
+    Private Sub SteeringMismatch(ByVal hwDataFromFile As Byte(), ByVal hwExtraFromFile As Byte())
+        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") has steering that differs from the project's.")
+    End Sub
+
+    ''' <summary>
+    ''' The cabinet order set with the column numbers on the IC Supervise tab becomes the unit's DIP
+    ''' order; columns past the sixth keep theirs.
+    ''' </summary>
+    Private Sub BigPanel_DipsChanged() Handles BigPanel.DipsChanged
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Dim Dips() As NumericUpDown = {BigPanel._SupervisePanelIC.Dip1, BigPanel._SupervisePanelIC.Dip2, BigPanel._SupervisePanelIC.Dip3, BigPanel._SupervisePanelIC.Dip4, BigPanel._SupervisePanelIC.Dip5, BigPanel._SupervisePanelIC.Dip6}
+        Dim Order() As Byte = CType(IcxColumn.DIPOrder.Clone(), Byte())
+        For i As Integer = 0 To Math.Min(Order.Length, Dips.Length) - 1
+            Order(i) = CByte(Dips(i).Value)
+        Next
+        IcxColumn.DIPOrder = Order
+        ICOpenDriverDataReady()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the preset chosen on the visible panel (0-9), in the bank of the column's driver count
+    ''' on ICL units, and shows the settings it brought.
+    ''' </summary>
+    Private Sub LoadPresetButtonClicked() Handles BigPanel.LoadPresetButton_Clicked
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Dim Preset As Byte = 0
+        Try
+            If BigPanel._ConnectPanel IsNot Nothing AndAlso BigPanel._ConnectPanel.Visible Then Preset = Convert.ToByte(BigPanel._ConnectPanel.LoadPresetUpDown.Value)
+            If BigPanel._ControlPanel IsNot Nothing AndAlso BigPanel._ControlPanel.Visible Then Preset = Convert.ToByte(BigPanel._ControlPanel.LoadPresetUpDown.Value)
+            If BigPanel._IconyxPanel IsNot Nothing AndAlso BigPanel._IconyxPanel.Visible Then
+                If BigPanel._IconyxPanel.PresetsView.SelectedItems.Count > 0 Then
+                    Preset = Convert.ToByte(Integer.Parse(BigPanel._IconyxPanel.PresetsView.SelectedItems(0).SubItems(0).Text) Mod 10)
+                Else
+                    Preset = Convert.ToByte(BigPanel._IconyxPanel.SaveSteeringUpDown.Value Mod 10)
+                End If
+            End If
+        Catch ex As Exception
+        End Try
+        Preset = Preset Mod 10
+        If myAmp.AmpModel.StartsWith("ICL") And IcxColumn.Drivers > 8 Then
+            If IcxColumn.RHArray.ArrayTypeStr.Contains("Hybrid") Then
+                Preset += CByte(40)
+            Else
+                Select Case IcxColumn.Drivers
+                    Case 16
+                        Preset += CByte(10)
+                    Case 24
+                        Preset += CByte(30)
+                    Case 32
+                        Preset += CByte(40)
+                End Select
+            End If
+        End If
+
+        ' Missing, all-0xFF or all-zero DSP or beam data makes the preset (partly) empty.
+        Dim LoadIt As Boolean = True
+        Dim hasSomeData As Boolean = False
+        Dim PresetSummary As String = "This preset is partially empty." & vbCrLf & vbCrLf & "Summary:" & vbCrLf
+        Dim DSPData() As Byte = IcxColumn.PresetDSPData(0, Preset, 0)
+        If DSPData Is Nothing OrElse DSPData.All(Function(x) x = 255) OrElse DSPData.All(Function(x) x = 0) Then
+            LoadIt = False
+            PresetSummary &= "DSP data not present, "
+        Else
+            hasSomeData = True
+            PresetSummary &= "DSP data present, "
+        End If
+        Dim BeamData() As Byte = IcxColumn.HardwareExtraData(0, Preset)
+        If BeamData Is Nothing OrElse BeamData.All(Function(x) x = 255) OrElse BeamData.All(Function(x) x = 0) Then
+            LoadIt = False
+            PresetSummary &= "Beam data not present." & vbCrLf
+        Else
+            hasSomeData = True
+            PresetSummary &= "Beam data present." & vbCrLf
+        End If
+        If Not LoadIt And hasSomeData Then
+            LoadIt = MsgBox(PresetSummary & vbCrLf & "Only data present will be loaded if you proceed. Proceed?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.MsgBoxSetForeground, "DALROTO").Equals(MsgBoxResult.Yes)
+        ElseIf Not LoadIt Then
+            MsgBox("This preset is empty. Please select another to load.", MsgBoxStyle.MsgBoxSetForeground)
+        End If
+        If Not LoadIt Then Exit Sub
+
+        Me.Cursor = Cursors.WaitCursor
+        Dim LoadProgress As New DownUpProgress
+        LoadProgress.Text = "Loading Preset " & Preset.ToString & "..."
+        AddHandler LoadProgress.worker.DoWork, Sub(sender2, e2) IcxColumn.LoadPreset(CByte(e2.Argument))
+        LoadProgress.worker.RunWorkerAsync(Preset)
+        LoadProgress.ShowDialog(Me)
+        LoadProgress.Dispose()
+
+        IcxColumn.LastPresetLoaded = Preset Mod 10
+        ' Old boards have the two AES inputs crossed.
+        If Not IcxColumn.IsNewBoard(0) Then
+            If myAmp.MainInputSelect.OutSelect(1) = 4 Then
+                myAmp.MainInputSelect.OutSelect(1) = 6
+            ElseIf myAmp.MainInputSelect.OutSelect(1) = 6 Then
+                myAmp.MainInputSelect.OutSelect(1) = 4
+            End If
+        End If
+        If IcxColumn.SevenSegDisplayDefaultOn Then IcxColumn.EnableSevenSegmentDisplay() Else IcxColumn.DisableSevenSegmentDisplay()
+        SyncAmpControls()
+        BigPanel.SyncPanelToAmp(myAmp)
+        RebuildPresetsTable()
+        If _BeamAimingWindow IsNot Nothing AndAlso _BeamAimingWindow.Visible Then
+            ' The steering window is reopened so it shows the beams just loaded.
+            _BeamAimingWindow.Hide()
+            BigPanel_BeamButtonClicked()
+        End If
+        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") loaded preset " & Preset.ToString & ".")
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Writes the working DSP settings into the chosen preset (0-9, in its ICL bank).
+    ''' </summary>
+    Private Sub SaveDSPToPreset() Handles BigPanel.SavePresetButton_Clicked
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Dim pNumAsByte As Byte = 0
+        If BigPanel._ControlPanel IsNot Nothing AndAlso BigPanel._ControlPanel.Visible Then pNumAsByte = CByte(BigPanel._ControlPanel.SavePresetUpDown.Value Mod 10)
+        If BigPanel._IconyxPanel IsNot Nothing AndAlso BigPanel._IconyxPanel.Visible Then pNumAsByte = CByte(BigPanel._IconyxPanel.SaveDSPUpDown.Value Mod 10)
+        If IcxColumn.RHArray.ArrayTypeStr.Contains("Hybrid") AndAlso Not IcxColumn.DIPOrderOK Then
+            MsgBox("WARNING – The cabinets in the Array '" & myAmp.Name & "' are not configured correctly. Please check the Supervise Tab and re-order the cabinets." & vbCrLf & vbCrLf & "Refer to the User Manual for additional information.")
+            Exit Sub
+        End If
+        If myAmp.AmpModel.StartsWith("ICL") And IcxColumn.Drivers > 8 Then
+            If IcxColumn.RHArray.ArrayTypeStr.Contains("Hybrid") Then
+                pNumAsByte += CByte(40)
+            Else
+                Select Case IcxColumn.Drivers
+                    Case 16
+                        pNumAsByte += CByte(10)
+                    Case 24
+                        pNumAsByte += CByte(30)
+                    Case 32
+                        pNumAsByte += CByte(40)
+                End Select
+            End If
+        End If
+
+        Dim DownloadProgress As New DownUpProgress
+        DownloadProgress.Text = "Writing Preset to Device..."
+        AddHandler DownloadProgress.worker.DoWork, AddressOf IcxColumn.WriteDSPPreset
+        AddHandler DownloadProgress.worker.RunWorkerCompleted, AddressOf PostDSPPresetWrite
+        Me.Cursor = Cursors.WaitCursor
+        IcxColumn.EnableSevenSegmentDisplay()
+        IcxColumn.ChangeSevenSegmentDigit(pNumAsByte Mod 10)
+        ' The 0 asks for the working DSP data, not data from a file.
+        DownloadProgress.worker.RunWorkerAsync(New Object() {pNumAsByte, 0})
+        DownloadProgress.ShowDialog(Me)
+        DownloadProgress.Dispose()
+        If IcxColumn.SevenSegDisplayDefaultOn Then IcxColumn.EnableSevenSegmentDisplay() Else IcxColumn.DisableSevenSegmentDisplay()
+        If BigPanel._IconyxPanel IsNot Nothing Then
+            IcxColumn.RefreshPresetsMetaData()
+            RebuildPresetsTable()
+        End If
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' The preset numbers a unit may erase: slot 0 and every x0 slot are factory presets, and so
+    ''' are 1-3 of each bank on ICLive units.
+    ''' </summary>
+    Private Function UserPresets() As Byte()
+        Dim Banks As Integer = 1
+        Dim LowestDigit As Integer = 1
+        If myAmp.AmpModel = "ICL-FR" Or myAmp.AmpModel = "ICLiveR" Then
+            Banks = 3
+            Dim cvernum As Double = 0
+            If myAmp.MicroCversion.Length > 4 AndAlso TryParseDouble(myAmp.MicroCversion.Substring(1, 4), cvernum) AndAlso cvernum >= 2.45 Then Banks = 4
+            If myAmp.AmpModel = "ICLiveR" Then LowestDigit = 4
+        End If
+        Dim Presets As New List(Of Byte)
+        For Bank As Integer = 0 To Banks - 1
+            For Digit As Integer = If(Bank < 3, LowestDigit, 1) To 9
+                Presets.Add(CByte(Bank * 10 + Digit))
+            Next
+        Next
+        Return Presets.ToArray
+    End Function
+
+    Private Sub EraseColumnPreset(ByVal preset As Byte)
+        For col As Byte = 0 To CByte(DirectCast(myAmp, RCData.IIconyx).Drivers / 8 - 1)
+            myAmp.CommController.IconyxComm.EraseDSPSector(myAmp.MACAddress(0), col, preset)
+            myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(0), col, preset, False)
+        Next
+    End Sub
+
+    Private Sub SetADC(ByVal Enable As Boolean)
+        For col As Byte = 0 To CByte(DirectCast(myAmp, RCData.IIconyx).Drivers / 8 - 1)
+            If Enable Then myAmp.CommController.IconyxComm.EnableADC(myAmp.MACAddress(0), col) Else myAmp.CommController.IconyxComm.DisableADC(myAmp.MACAddress(0), col)
+        Next
+    End Sub
+
+    Private Sub BigPanel_DeleteAllPresetsButton_Clicked() Handles BigPanel.DeleteAllPresetsButton_Clicked
+        If MsgBox("Warning: This will delete all User-Stored Presets! Do you want to proceed?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, Nothing) <> MsgBoxResult.Yes Then Exit Sub
+        DirectCast(myAmp, RCData.IIconyx).EnableSevenSegmentDots()
+        Dim PresetsToDelete() As Byte = UserPresets()
+        Dim theProgressForm As New DownUpProgress
+        theProgressForm.Text = "Deleting Presets..."
+        theProgressForm.TaskLabel.Text = "Deleting All User Presets"
+        theProgressForm.ProgressBar.Value = 0
+        Me.Cursor = Cursors.WaitCursor
+        Me.Enabled = False
+        theProgressForm.Show(Me)
+        Application.DoEvents()
+        SetADC(False)
+        For x As Integer = 0 To PresetsToDelete.Length - 1
+            EraseColumnPreset(PresetsToDelete(x))
+            Wait(300)
+            theProgressForm.ProgressBar.Value = CInt((x + 1) / PresetsToDelete.Length * 100)
+            Application.DoEvents()
+        Next
+        SetADC(True)
+        theProgressForm.Close()
+        theProgressForm.Dispose()
+        Me.Enabled = True
+        Me.Cursor = Cursors.Default
+        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") deleted all user presets.")
+        RefreshPresetsTableButtonClicked()
+    End Sub
+
+    Private Sub BigPanel_DeletePresetButton_Clicked() Handles BigPanel.DeletePresetButton_Clicked
+        If BigPanel._IconyxPanel.PresetsView.SelectedItems.Count = 0 Then Exit Sub
+        Dim thePreset As Byte = Convert.ToByte(Integer.Parse(BigPanel._IconyxPanel.PresetsView.SelectedItems(0).SubItems(0).Text))
+        ' Every x0 preset, and 1-3 below 30 on ICLive units, is a factory preset.
+        If thePreset Mod 10 = 0 Or (myAmp.AmpModel.StartsWith("ICLive") And (thePreset Mod 10) < 4 And thePreset < 30) Then
+            MsgBox("You are not allowed to delete this preset.", MsgBoxStyle.OkOnly, Nothing)
+            Exit Sub
+        End If
+        Me.Cursor = Cursors.WaitCursor
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Dim Shown As String = thePreset.ToString
+        thePreset = thePreset Mod 10
+        If myAmp.AmpModel.StartsWith("ICL") And IcxColumn.Drivers > 8 Then
+            Select Case IcxColumn.Drivers
+                Case 16
+                    thePreset += CByte(10)
+                Case 24
+                    thePreset += CByte(30)
+                Case 32
+                    thePreset += CByte(40)
+            End Select
+        End If
+        SetADC(False)
+        EraseColumnPreset(thePreset)
+        SetADC(True)
+        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") deleted preset " & Shown & ".")
+        MsgBox("Preset " & Shown & " has been deleted.")
+        Me.Cursor = Cursors.Default
+        RefreshPresetsTableButtonClicked()
+    End Sub
+
+    ''' <summary>
+    ''' Erases the working settings and loads factory preset 0. Units whose microcontroller is older
+    ''' than 2.3 cannot do this.
+    ''' </summary>
+    Private Sub BigPanel_ResetButtonButton_Clicked() Handles BigPanel.ResetButtonButton_Clicked
+        Dim firmware As Double = 0
+        If myAmp.MicroCversion.Length < 5 OrElse Not TryParseDouble(myAmp.MicroCversion.Substring(1, 4), firmware) OrElse firmware < 2.3 Then Exit Sub
+        If MsgBox("This will reset all DSP parameters and return the device to Preset 0. No user presets will be deleted. Continue?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then Exit Sub
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Me.Cursor = Cursors.WaitCursor
+        Me.Enabled = False
+        IcxColumn.EraseSavedData(0)
+        Dim aProgress As New DownUpProgress
+        aProgress.Text = "Resetting your device..."
+        aProgress.TaskLabel.Text = "Resetting..."
+        aProgress.Show()
+        ' The unit restarts after the erase; about 40 s are allowed for it.
+        For I As Integer = 0 To 20
+            Wait(2000)
+            aProgress.ProgressBar.Value = I * 5
+            aProgress.Refresh()
+            Application.DoEvents()
+        Next
+        aProgress.Close()
+        aProgress.Dispose()
+        Dim LoadProgress As New DownUpProgress
+        LoadProgress.Text = "Loading Factory Preset..."
+        AddHandler LoadProgress.worker.DoWork, Sub(sender2, e2) IcxColumn.LoadPreset(0)
+        LoadProgress.worker.RunWorkerAsync()
+        LoadProgress.ShowDialog(Me)
+        LoadProgress.Dispose()
+        IcxColumn.LastPresetLoaded = 0
+        If IcxColumn.SevenSegDisplayDefaultOn Then IcxColumn.EnableSevenSegmentDisplay() Else IcxColumn.DisableSevenSegmentDisplay()
+        SyncAmpControls()
+        If BigPanel._IconyxPanel IsNot Nothing AndAlso BigPanel._IconyxPanel.Visible Then BigPanel.SyncPanelToAmp(myAmp)
+        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") was reset to preset 0.")
+        Me.Cursor = Cursors.Default
+        Me.Enabled = True
+    End Sub
+
+    Private Sub BigPanel_LockButtonsButton_Clicked(ByVal LockButtons As Boolean) Handles BigPanel.LockButtonsButton_Clicked
+        If LockButtons Then
+            myAmp.SendLockButtons()
+        Else
+            myAmp.SendUnlockButtons()
+        End If
+    End Sub
+
+    Private Sub BigPanel_SevenSegButton_Clicked(ByVal SevenSegOn As Boolean) Handles BigPanel.SevenSegButton_Clicked
+        If SevenSegOn Then
+            DirectCast(myAmp, RCData.IIconyx).EnableSevenSegmentDisplay()
+        Else
+            DirectCast(myAmp, RCData.IIconyx).DisableSevenSegmentDisplay()
+        End If
+    End Sub
+#End Region
+
+#Region "Paste Iconyx Presets"
+    ''' <summary>
+    ''' Copies one of this column's presets to the unit with the given MAC address.
+    ''' </summary>
+    Public Sub CopyPresetToDevice(ByVal DestinationMAC As String, ByVal preset As Byte)
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Dim theDownload As New DownUpProgress
+        theDownload.Text = "Copying Preset " & (preset Mod 10).ToString & " to Device..."
+        AddHandler theDownload.worker.DoWork, AddressOf IcxColumn.CopyPreset
+        Me.Cursor = Cursors.WaitCursor
+        ' CopyPreset reads the preset, then the destination's address.
+        theDownload.worker.RunWorkerAsync(New Object() {preset, DestinationMAC})
+        theDownload.ShowDialog(Me)
+        RemoveHandler theDownload.worker.DoWork, AddressOf IcxColumn.CopyPreset
+        theDownload.Dispose()
+        Me.Cursor = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' The beam columns for this unit, one per eight drivers, in DIP order.
+    ''' </summary>
+    Private Function SteeringColumns() As List(Of BeamWare2.Objects.RHColumn)
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        Dim Columns As New List(Of BeamWare2.Objects.RHColumn)
+        For CurColumn As Integer = 1 To CInt(IcxColumn.Drivers / 8)
+            Dim Col As New BeamWare2.Objects.RHColumn(New BeamWare2.Objects.RHProject)
+            Col.Array = IcxColumn.RHArray
+            Col.HardwareID = IcxColumn.DIPOrder(CurColumn - 1)
+            Col.PosInArray = CurColumn
+            Columns.Add(Col)
+        Next
+        Return Columns
+    End Function
+
+    ''' <summary>
+    ''' Takes another unit's steering (hardware, extra and focus-point data) into this unit's array
+    ''' and encodes it for writing.
+    ''' </summary>
+    Private Sub TakeSteering(ByVal srcHwData() As Byte, ByVal srcHwExtraData() As Byte, ByVal srcHwFPData() As Byte)
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        If _BeamAimingWindow Is Nothing Then
+            _BeamAimingWindow = New BeamAimingWindow
+            AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
+            BeamWare1.LineArrayApplication.DisableCalculations = False
+        End If
+        Dim tempData As New BeamWare2.Communication.RHColumnData(srcHwData)
+        tempData.ArrayLabel = myAmp.Name
+        If Not srcHwFPData.All(Function(x) x = &HFFS) Then tempData.DecodeFP(srcHwFPData)
+        IcxColumn.RHArray.UpdateFromHardware(tempData)
+        IcxColumn.ApplyBW1ExtraData(srcHwExtraData)
+        IcxColumn.RHArray.Description = myAmp.Name
+        If myAmp.MACAddress(0) <> "" Then IcxColumn.RHArray.ID = Convert.ToUInt32(myAmp.MACAddress(0).Substring(4), 16)
+        IcxColumn.EncodeBW1ExtraData()
+    End Sub
+
+    Private Function SupportsFocusPoint() As Boolean
+        Dim result As Double = 0
+        Return myAmp.MicroCversion.Length > 4 AndAlso TryParseDouble(myAmp.MicroCversion.Substring(1, 4), result) AndAlso result > 2.49
+    End Function
+
+    Private Function ExtendedEncoding() As Boolean
+        Dim result As Double = 0
+        Return Not (myAmp.MicroCversion.Length > 4 AndAlso TryParseDouble(myAmp.MicroCversion.Substring(1, 4), result)) OrElse result >= 4.0
+    End Function
+
+    ''' <summary>
+    ''' Writes another unit's current steering to this unit (Paste Settings, Current Steering).
+    ''' </summary>
+    Public Sub CopySteeringFromDevice(ByVal srcHwData() As Byte, ByVal srcHwExtraData() As Byte, ByVal srcHwFPData() As Byte)
+        If Me.InvokeRequired Then
+            Me.Invoke(New CopySteeringFromDevice_Delegate(AddressOf CopySteeringFromDevice), New Object() {srcHwData, srcHwExtraData, srcHwFPData})
+            Exit Sub
+        End If
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        ' All-0xFF or all-0x73 data is a failed read; equal bytes 29 and 126 mark test values.
+        If srcHwData.All(Function(x) x = &HFFS) Or srcHwData.All(Function(x) x = &H73S) Then
+            MsgBox("There was an error retrieving the steering data. Please try again.")
+            Exit Sub
+        ElseIf srcHwData(29) = srcHwData(126) Then
+            MsgBox("Your source amplifier currently has Test Preset values loaded. These cannot be copied between units.")
+            Exit Sub
+        End If
+        IcxColumn.Steering = True
+        TakeSteering(srcHwData, srcHwExtraData, srcHwFPData)
+        Dim Columns As List(Of BeamWare2.Objects.RHColumn) = SteeringColumns()
+        Dim supportFP As Boolean = SupportsFocusPoint()
+        If supportFP Then IcxColumn.HardwareFPDataFromFile = Columns(0).OfflineData.EncodeFP
+        Dim DownloadProgress As New DownUpProgress
+        DownloadProgress.Text = "Copying Beam(s) to Device..."
+        AddHandler DownloadProgress.worker.DoWork, AddressOf IcxColumn.WriteData
+        DownloadProgress.worker.RunWorkerAsync(New Object() {Columns, supportFP, True, ExtendedEncoding()})
+        DownloadProgress.ShowDialog(Me)
+        DownloadProgress.Dispose()
+        IcxColumn.Steering = False
+    End Sub
+
+    ''' <summary>
+    ''' Writes another unit's steering preset into the same preset of this unit.
+    ''' </summary>
+    Public Sub CopySteeringPresetFromDevice(ByVal srcHwData() As Byte, ByVal srcHwExtraData() As Byte, ByVal srcHwFPData() As Byte, ByVal preset As Byte)
+        If Me.InvokeRequired Then
+            Me.Invoke(New CopySteeringPresetFromDevice_Delegate(AddressOf CopySteeringPresetFromDevice), New Object() {srcHwData, srcHwExtraData, srcHwFPData, preset})
+            Exit Sub
+        End If
+        Dim IcxColumn As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
+        If srcHwData.All(Function(x) x = &H0S) Or srcHwData.All(Function(x) x = &HFFS) Then
+            MsgBox("No FIR data present in Preset " & preset.ToString)
+            Exit Sub
+        End If
+        IcxColumn.Steering = True
+        TakeSteering(srcHwData, srcHwExtraData, srcHwFPData)
+        Dim DownloadProgress As New DownUpProgress
+        DownloadProgress.Text = "Copying Preset " & (preset Mod 10).ToString & " to Device..."
+        AddHandler DownloadProgress.worker.DoWork, AddressOf IcxColumn.WritePreset
+        DownloadProgress.worker.RunWorkerAsync(New Object() {preset, SteeringColumns(), SupportsFocusPoint(), ExtendedEncoding()})
+        DownloadProgress.ShowDialog(Me)
+        DownloadProgress.Dispose()
+        IcxColumn.Steering = False
+    End Sub
+#End Region
+
+#End Region
 
 #Region "Events"
 

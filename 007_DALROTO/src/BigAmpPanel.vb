@@ -692,7 +692,7 @@ Partial Public Class BigAmpPanel
     ''' </summary>
     Private Sub AllPassFreq_ValueChanged(ByVal APnum As Integer, ByVal newFreq As Integer) Handles _CrossoverPanel.AllPass_FreqChanged
         Dirty(_CrossoverPanel.TabAllPass.Controls("APBox" + APnum.ToString).Controls("AllPassFreq" + APnum.ToString))
-        RaiseEvent AllPass_QChanged(APnum, newFreq)
+        RaiseEvent AllPass_FreqChanged(APnum, newFreq)
     End Sub
 
 #End Region
@@ -1422,24 +1422,15 @@ Partial Public Class BigAmpPanel
     End Sub
     '''<summary>Raises LFLimiterLowPassFrequencyChanged when the LF Limiter LowPass Filter Frequency changes</summary>
     '''<param name="NewFreq">The new value that is passed to LFLimiterLowPassFrequencyChanged</param>
-    Private Sub LFLowPass_FreqChanged(ByVal NewFreq As String)
-        ' This marking runs before the conversion below. If NewFreq cannot be converted, the
-        ' control is still marked unsaved even though the host never hears of the change.
+    Private Sub LFLowPass_FreqChanged(ByVal NewFreq As Integer) Handles _EngineeringPanel.LFLowPassFrequencyChanged
         Dirty(_EngineeringPanel.LFLowPassFreq)
-        ' CInt rounds half to even, so "250.5" becomes 250 and "251.5" becomes 252. An empty or
-        ' non-numeric string throws InvalidCastException, and no event is raised.
-        RaiseEvent LFLimiterLowPassFrequencyChanged(CInt(NewFreq))
+        RaiseEvent LFLimiterLowPassFrequencyChanged(NewFreq)
     End Sub
     '''<summary>Raises LFLimiterLowPassBypassClicked when the LF Limiter LowPass Filter bypass changes</summary>
     '''<param name="NewBypass">The new value that is passed to LFLimiterLowPassBypassClicked</param>
-    Private Sub LFLowPass_BypassChanged(ByVal NewBypass As String)
-        ' The marking happens before CBool runs, so a string that fails to convert still leaves
-        ' this control marked unsaved.
+    Private Sub LFLowPass_BypassChanged(ByVal NewBypass As Boolean) Handles _EngineeringPanel.LFLowPassBypassClicked
         Dirty(_EngineeringPanel.LFLowPassBypass)
-        ' CBool accepts "True" or "False" in any letter case. It also accepts numeric text, where
-        ' "0" gives False and any other number, such as "1" or "-1", gives True. Empty or other
-        ' text throws InvalidCastException after the control is already marked.
-        RaiseEvent LFLimiterLowPassBypassClicked(CBool(NewBypass))
+        RaiseEvent LFLimiterLowPassBypassClicked(NewBypass)
     End Sub
 
     'MF Excursion
@@ -1577,13 +1568,13 @@ Partial Public Class BigAmpPanel
     End Sub
 
     Public Event MFLimiterHighPassFrequencyChanged As MFLimiterHighPassFrequencyChangedEventHandler
-    Private Sub MFHighPass_FreqChanged(ByVal NewFreq As String)
+    Private Sub MFHighPass_FreqChanged(ByVal NewFreq As Integer) Handles _EngineeringPanel.MFHighPassFrequencyChanged
         Dirty(_EngineeringPanel.MFHighPassFreq)
         RaiseEvent MFLimiterHighPassFrequencyChanged(NewFreq)
     End Sub
 
     Public Event MFLimiterHighPassBypassClicked As MFLimiterHighPassBypassClickedEventHandler
-    Private Sub MFHighPass_BypassChanged(ByVal NewBypass As String)
+    Private Sub MFHighPass_BypassChanged(ByVal NewBypass As Boolean) Handles _EngineeringPanel.MFHighPassBypassClicked
         Dirty(_EngineeringPanel.MFHighPassBypass)
         RaiseEvent MFLimiterHighPassBypassClicked(NewBypass)
     End Sub
@@ -1953,19 +1944,16 @@ Partial Public Class BigAmpPanel
     Public Delegate Sub CNRxBundleChangedEventHandler(ByVal RxNum As Integer, ByVal NewBundle As Integer)
     Public Delegate Sub CNTxBRChangedEventHandler(ByVal TxNum As Integer, ByVal ChNum As Integer, ByVal NewBR As RCData.IBundles.BitResolution)
     Public Delegate Sub CNTxBundleChangedEventHandler(ByVal TxNum As Integer, ByVal NewBundle As Integer)
-    Public Delegate Sub CompressorCheck_ChangedEventHandler(ByVal Checked As Boolean)
     Public Delegate Sub DelayUpDownValueChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub DeleteAllPresetsButton_ClickedEventHandler()
     Public Delegate Sub DeletePresetButton_ClickedEventHandler()
     Public Delegate Sub DipsChangedEventHandler()
     Public Delegate Sub DuckerAttack_ChangedEventHandler(ByVal NewValue As Double)
-    Public Delegate Sub DuckerCheck_ChangedEventHandler(ByVal Checked As Boolean)
     Public Delegate Sub DuckerHold_ChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub DuckerOnOffCheck_ChangedEventHandler(ByVal DuckerOn As Boolean)
     Public Delegate Sub DuckerRelease_ChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub DuckerThreshold_ChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub EQBypassClickEventHandler(ByVal EQnum As Integer, ByVal BypassOn As Boolean)
-    Public Delegate Sub EQCheck_ChangedEventHandler(ByVal EQNum As Integer, ByVal Checked As Boolean)
     Public Delegate Sub ExportPresetsToFileClickedEventHandler()
     Public Delegate Sub FreqPEQValueChangedEventHandler(ByVal EQNum As Integer, ByVal NewValue As Integer)
     Public Delegate Sub GainPEQValueChangedEventHandler(ByVal EQNum As Integer, ByVal NewValue As Double)
@@ -2335,7 +2323,6 @@ Partial Public Class BigAmpPanel
     Public Delegate Sub HFThermalSetNewLimitEventHandler()
     Public Delegate Sub HFThermalSoftKneeChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub HighPassBypassClickEventHandler(ByVal Bypassed As Boolean)
-    Public Delegate Sub HighPassCheck_ChangedEventHandler(ByVal Checked As Boolean)
     ''' <summary>
     ''' Frequencies and slopes travel as whole numbers, so a Double from a control must be converted
     ''' to Integer first. Visual Basic rounds half to even, so 62.5 becomes 62.
@@ -2348,7 +2335,6 @@ Partial Public Class BigAmpPanel
     ''' </summary>
     Public Delegate Sub HighPassTypeChangedEventHandler(ByVal NewType As String)
     Public Delegate Sub HighShelfBypassClickEventHandler(ByVal BypassOn As Boolean)
-    Public Delegate Sub HighShelfCheck_ChangedEventHandler(ByVal Checked As Boolean)
     Public Delegate Sub HighShelfFreqChangedEventHandler(ByVal NewValue As Integer)
     Public Delegate Sub HighShelfGainChangedEventHandler(ByVal NewValue As Double)
     ''' <summary>
@@ -2358,7 +2344,6 @@ Partial Public Class BigAmpPanel
     Public Delegate Sub IOPageEnterEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub IOPageLeaveEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub ImportPresetsFromFileClickedEventHandler()
-    Public Delegate Sub InputCheck_ChangedEventHandler(ByVal Checked As Boolean)
     Public Delegate Sub InputGainInvertEventHandler(ByVal InvertOn As Boolean)
     Public Delegate Sub LFDelayChangedEventHandler(ByVal NewValue As Double)
     ''' <summary>
@@ -2407,19 +2392,14 @@ Partial Public Class BigAmpPanel
     Public Delegate Sub LFThermalReleaseTimeChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub LFThermalSetNewLimitEventHandler()
     Public Delegate Sub LFThermalSoftKneeChangedEventHandler(ByVal NewValue As Double)
-    Public Delegate Sub ListenToMeClickedEventHandler(ByVal Listen As Boolean)
-    Public Delegate Sub ListenerCheck_ChangedEventHandler(ByVal MakeMeListener As Boolean)
-    Public Delegate Sub ListenerGain_ChangedEventHandler(ByVal NewGain As Double)
     Public Delegate Sub LoadPresetButton_ClickedEventHandler()
     Public Delegate Sub LocationTextTextChangedEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub LockButtonsButton_ClickedEventHandler(ByVal LockButtons As Boolean)
     Public Delegate Sub LowPassBypassClickEventHandler(ByVal BypassOn As Boolean)
-    Public Delegate Sub LowPassCheck_ChangedEventHandler(ByVal Checked As Boolean)
     Public Delegate Sub LowPassFreqChangedEventHandler(ByVal NewValue As Integer)
     Public Delegate Sub LowPassSlopeChangedEventHandler(ByVal NewValue As Integer)
     Public Delegate Sub LowPassTypeChangedEventHandler(ByVal NewType As String)
     Public Delegate Sub LowShelfBypassClickEventHandler(ByVal BypassOn As Boolean)
-    Public Delegate Sub LowShelfCheck_ChangedEventHandler(ByVal Checked As Boolean)
     Public Delegate Sub LowShelfFreqChangedEventHandler(ByVal NewValue As Integer)
     Public Delegate Sub LowShelfGainChangedEventHandler(ByVal NewValue As Double)
     Public Delegate Sub MFDelayChangedEventHandler(ByVal NewValue As Double)
@@ -2523,15 +2503,12 @@ Partial Public Class BigAmpPanel
     Public Delegate Sub SinelevelUpDownValueChangedEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub SizeButtonClickEventHandler(ByVal sender As Object, ByVal e As System.EventArgs)
     Public Delegate Sub SoftUpDownValueChangedEventHandler(ByVal NewValue As Double)
-    Public Delegate Sub TestHFClickedEventHandler()
     Public Delegate Sub TestIC1ClickedEventHandler()
     Public Delegate Sub TestIC2ClickedEventHandler()
     Public Delegate Sub TestIC3ClickedEventHandler()
     Public Delegate Sub TestIC4ClickedEventHandler()
     Public Delegate Sub TestIC5ClickedEventHandler()
     Public Delegate Sub TestIC6ClickedEventHandler()
-    Public Delegate Sub TestLFClickedEventHandler()
-    Public Delegate Sub TestMFClickedEventHandler()
     ''' <summary>
     ''' TestTone passes the on state, but the Pink, Sine and Test click events pass nothing, so
     ''' their handlers must work out the current state themselves.

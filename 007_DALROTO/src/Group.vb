@@ -966,7 +966,7 @@ Partial Public Class Group
 
     End Function
 
-    Private Sub infopanel_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub infopanel_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TinyPanel.MouseUp, BigPanel.MouseUp
         If dragging Then
             dragging = False
         End If
@@ -1643,7 +1643,7 @@ Partial Public Class Group
 
     End Sub
 
-    Private Sub Ratio_Changed(ByVal NewRatio As Integer)
+    Private Sub Ratio_Changed(ByVal NewRatio As Integer) Handles BigPanel.RatioUpDownValueChanged
 
         myGroup.SetRatio(NewRatio)
         SyncGroupControlData()
@@ -1800,7 +1800,7 @@ Partial Public Class Group
 
     End Sub
 
-    Private Sub Input_Changed()
+    Private Sub Input_Changed() Handles BigPanel.MainInputChanged
 
         Dim MainChoice As Integer
         ' If no radio button is checked, MainChoice keeps its default of 0, the same value as
@@ -1824,7 +1824,7 @@ Partial Public Class Group
 
     End Sub
 
-    Private Sub Ducker_Changed()
+    Private Sub Ducker_Changed() Handles BigPanel.PriorityInputChanged
 
         Dim DuckerChoice As Integer
         ' If no radio button is checked, DuckerChoice keeps its default of 0, the same value as
@@ -2281,9 +2281,9 @@ Partial Public Class Group
 
     Public Event ControlInSysTune As ControlInSysTuneEventHandler
     Public Event CopyItem As CopyItemEventHandler
-    Private Event PasteItem As PasteItemEventHandler
-    Private Event DeleteItem As DeleteItemEventHandler
-    Private Event DeleteItems As DeleteItemsEventHandler
+    Public Event PasteItem As PasteItemEventHandler
+    Public Event DeleteItem As DeleteItemEventHandler
+    Public Event DeleteItems As DeleteItemsEventHandler
 
 #End Region
 
@@ -2414,7 +2414,7 @@ Partial Public Class Group
         End If
     End Sub
 
-    Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked()
+    Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked() Handles TinyPanelContextMenuStrip.ControlInSysTuneClicked
         If Not Equals(TopLevelControl, Nothing) Then
             RaiseEvent ControlInSysTune(Me, TinyPanelContextMenuStrip.ControlInSysTuneItem.Checked)
         End If
@@ -2478,7 +2478,7 @@ Partial Public Class Group
 
         If closeMe Then
             Application.DoEvents()
-            ThreadPool.UnsafeQueueUserWorkItem(AddressOf db, Nothing)
+            ThreadPool.UnsafeQueueUserWorkItem(AddressOf BeamAimingWindow_Closed_Cleanup, Nothing)
             _BeamAimingWindow.Hide()
         End If
     End Sub
@@ -2575,7 +2575,7 @@ Partial Public Class Group
         aCIC.Steering = False
     End Sub
 
-    Private Sub _BeamAimingWindow_WriteToPreset_Clicked() Handles BigPanel.SaveSteeringPresetButtonClicked
+    Private Sub _BeamAimingWindow_WriteToPreset_Clicked() Handles BigPanel.SaveSteeringPresetButtonClicked, _BeamAimingWindow.WriteToPreset_Clicked
         Dim aArr As CICArray = CType(myGroup, CICArray)
         'This check partially validates all cabinets are in order for networked cabinets. 
         If aArr.ICType.Contains("Hybrid") Then
@@ -3769,7 +3769,7 @@ Partial Public Class Group
                         ' is added only once.
                         If _BeamAimingWindow Is Nothing Then
                             _BeamAimingWindow = New BeamAimingWindow
-                            AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf _BeamAimingWkrShowOptions
+                            AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                             BeamWare1.LineArrayApplication.DisableCalculations = False
                         End If
 
@@ -4008,7 +4008,7 @@ Partial Public Class Group
             Dim tempArray As RCData.CICArray = DirectCast(myGroup, RCData.CICArray)
             If _BeamAimingWindow Is Nothing Then
                 _BeamAimingWindow = New BeamAimingWindow
-                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf bw1_ShowOptions
+                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                 BeamWare1.LineArrayApplication.DisableCalculations = False
             End If
             tempArray.Steering = True
@@ -4096,7 +4096,7 @@ Partial Public Class Group
             Dim tempArray As RCData.CICArray = DirectCast(myGroup, RCData.CICArray)
             If _BeamAimingWindow Is Nothing Then
                 _BeamAimingWindow = New BeamAimingWindow
-                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf bw1_ShowOptions
+                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                 BeamWare1.LineArrayApplication.DisableCalculations = False
             End If
             DirectCast(myGroup, RCData.CICArray).Steering = True
