@@ -1179,12 +1179,23 @@ Partial Public Class Group
             ElseIf BitMapEquals(BigPanel.SineButton.BackgroundImage, My.Resources.volts_watts_on) Then
                 myGroup.setTestSelect(2) ' 2 == sine
             End If
+            toneTimer.Start()
         Else
             ' Turning the tone off sends 1.
+            toneTimer.Stop()
             myGroup.setTestSelect(1)
         End If
 
     End Sub
+    ''' <summary>
+    ''' A group's wink with audio ends by itself after the timer's five seconds.
+    ''' </summary>
+    Private Sub toneTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles toneTimer.Tick
+        toneTimer.Stop()
+        myGroup.setTestSelect(1)
+        BigPanel.TestTone.BackgroundImage = My.Resources.wink_audio_off
+    End Sub
+
     Private Sub TestToneFrequency_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles BigPanel.TestToneFreqUpDownValueChanged
 
         ' Frequency changes are ignored while pink is lit.

@@ -162,8 +162,9 @@ Public Class RoutingSource
     Private Sub NewLatencySelected(ByVal NewLatency As RCData.IAmp.LatencyType) Handles RoutingContextMenuStrip.NewLatencySelect
         RaiseEvent NewLatencySelect(NewLatency)
     End Sub
+    Public Event NewSampleRateSelect(ByVal NewRate As Integer)
     Private Sub NewSRSelect(ByVal NewRate As Integer) Handles RoutingContextMenuStrip.NewSampleRateSelect
-
+        RaiseEvent NewSampleRateSelect(NewRate)
     End Sub
     <System.ComponentModel.DefaultValue(True)> _
     Public Property AllowSelect() As Boolean = True

@@ -192,14 +192,16 @@ Public Class Source
         If Not myAmp.RxBundles.SetBundle(RxNum, 0) Then
             MsgBox("Error disabling Receiver " & RxNum & ".")
         Else
-            Me.Controls.Item("Rx" & RxNum).BackgroundImage = My.Resources.in_off
-            ' The menu is found by name, e.g. RxNum 2 looks up "RxContextMenuStrip2".
-            Dim rxMenu As RxContextMenuStrip = CType(RoutingPanel.Controls.Item("RxContextMenuStrip" & RxNum.ToString), RxContextMenuStrip)
+            ' The receiver buttons live on the routing panel and carry their menus, e.g. RxNum 2 is
+            ' "Rx2" with RxContextMenuStrip2.
+            Dim rxButton As Button = CType(RoutingPanel.Controls("Rx" & RxNum), Button)
+            rxButton.BackgroundImage = My.Resources.in_off
+            Dim rxMenu As RxContextMenuStrip = CType(rxButton.ContextMenuStrip, RxContextMenuStrip)
             rxMenu.NewBundleItem.Text = "0"
             rxMenu.NewBundleItem.ForeColor = Color.Black
 
             ' Parent must be a SystemGroupCustomContainerControl, or this cast throws.
-            CType(Parent, SystemGroupCustomContainerControl).CNCanvas.RemoveByRx(CType(Me.Controls.Item("Rx" & RxNum), Button))
+            CType(Parent, SystemGroupCustomContainerControl).CNCanvas.RemoveByRx(rxButton)
             CType(Parent, SystemGroupCustomContainerControl).Refresh()
 
         End If
@@ -218,7 +220,7 @@ Public Class Source
         If Not myAmp.TxBundles.SetBundle(TxNum, 0) Then
             MsgBox("Error disabling Transmitter " & TxNum & ".")
         Else
-            Dim txMenu As TxContextMenuStrip = CType(RoutingPanel.Controls.Item("TxContextMenuStrip" & TxNum.ToString), TxContextMenuStrip)
+            Dim txMenu As TxContextMenuStrip = CType(RoutingPanel.Controls("Tx" & TxNum).ContextMenuStrip, TxContextMenuStrip)
             RoutingPanel.Controls.Item("Tx" & TxNum).BackgroundImage = My.Resources.out_off
             txMenu.NewBundleItem.Text = "0"
             txMenu.NewBundleItem.ForeColor = Color.Black
@@ -244,7 +246,7 @@ Public Class Source
         End If
     End Sub
 
-    Private Sub NewSRSelect(ByVal NewRate As Integer)
+    Private Sub NewSRSelect(ByVal NewRate As Integer) Handles RoutingPanel.NewSampleRateSelect
         myAmp.SampleRate = NewRate
         If Not myAmp.SetModeRate(False) Then
             MsgBox("Error setting the new sample rate.")
