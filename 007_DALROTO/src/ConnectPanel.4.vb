@@ -582,6 +582,7 @@ Partial Public Class ConnectPanel
                 ' Set before Value changes, so it is already True when ValueChanged handlers run.
                 FocusLost = True
                 DirectCast(sender, NumericUpDown).Value = DirectCast(sender, NumericUpDown).Text
+                FocusLost = False
             Else
                 DirectCast(sender, NumericUpDown).Text = DirectCast(sender, NumericUpDown).Value
             End If

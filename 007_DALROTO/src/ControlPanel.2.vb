@@ -38,9 +38,9 @@ Partial Public Class ControlPanel
         For i = 0 To 7
             Me.FilterGraph.AddEQ(1, 0, 1000)
             ' Chart items are 1-based, so loop step i refers to band i + 1.
-            Me.FilterGraph.Chart.Item(i + 1).Bypass = True
+            Me.FilterGraph.Chart.EQ(i + 1).Bypass = True
             ' EQColors is indexed from 0 and needs at least eight entries.
-            Me.FilterGraph.Chart.Item(i + 1).Color = BigAmpPanel.EQColors(i)
+            Me.FilterGraph.Chart.EQ(i + 1).Color = BigAmpPanel.EQColors(i)
         Next
 
         Me.FilterGraph.Chart.SelectedEQ = 1
@@ -83,11 +83,11 @@ Partial Public Class ControlPanel
             ' The bypass state is read from the button image, so the image must always be eq_on or
             ' eq_off.
             If GlobalFunctions.BitMapEquals(t.BackgroundImage, My.Resources.eq_on) Then
-                Me.FilterGraph.Chart.Item(index).Bypass = True
+                Me.FilterGraph.Chart.EQ(index).Bypass = True
                 t.BackgroundImage = My.Resources.eq_off
                 RaiseEvent EQBypassClick(index, True)
             Else
-                Me.FilterGraph.Chart.Item(index).Bypass = False
+                Me.FilterGraph.Chart.EQ(index).Bypass = False
                 t.BackgroundImage = My.Resources.eq_on
                 RaiseEvent EQBypassClick(index, False)
                 ' Turning any band back on switches the bypass-all button to its off appearance.
@@ -108,7 +108,7 @@ Partial Public Class ControlPanel
             Dim index As Integer = Integer.Parse(t.Name.Substring(7))
             ' The band is selected first, and the next line sets the gain through SelectedEQ.
             Me.FilterGraph.Chart.SelectedEQ = index
-            Me.FilterGraph.Chart.Item(Me.FilterGraph.Chart.SelectedEQ).Gain = t.Value
+            Me.FilterGraph.Chart.EQ(Me.FilterGraph.Chart.SelectedEQ).Gain = t.Value
             RaiseEvent GainPEQValueChanged(index, t.Value)
         End If
     End Sub

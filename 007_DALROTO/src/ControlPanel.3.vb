@@ -174,8 +174,8 @@ Partial Public Class ControlPanel
 
             ' If we are chaging to linkwitz-riley...
             If (HightypeListBox.SelectedItem.ToString = "Linkwitz-Riley" And (HighSlopeListBox.SelectedIndex Mod 2 = 0)) Then
-                ' ...and the slope is odd, ramp it up by one
-                HighSlopeListBox.SelectedIndex += 1
+                ' ...and the slope is odd, ramp it up by one; FocusLost lets the slope handler send it
+                FocusLost = True : HighSlopeListBox.SelectedIndex += 1 : FocusLost = False
             End If
 
             FilterGraph.Chart.HighPass.Type = HightypeListBox.SelectedItem.ToString
@@ -262,8 +262,8 @@ Partial Public Class ControlPanel
 
             ' If we are chaging to linkwitz-riley...
             If (LowtypeListBox.SelectedItem.ToString = "Linkwitz-Riley" And (LowSlopeListBox.SelectedIndex Mod 2 = 0)) Then
-                ' ...and the slope is odd, ramp it up by one
-                LowSlopeListBox.SelectedIndex += 1
+                ' ...and the slope is odd, ramp it up by one; FocusLost lets the slope handler send it
+                FocusLost = True : LowSlopeListBox.SelectedIndex += 1 : FocusLost = False
             End If
 
             FilterGraph.Chart.LowPass.Type = LowtypeListBox.SelectedItem.ToString

@@ -3,78 +3,6 @@ Imports RCData
 Partial Public Class ControlPanel
     Inherits System.Windows.Forms.UserControl
 
-    Friend WithEvents ReductionMeter As DALROTO.LevelMeter
-    Friend WithEvents ReductionLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents MakeUpGainUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents DuckerStatusLED As System.Windows.Forms.Label
-    Friend WithEvents DuckerOnOff As System.Windows.Forms.CheckBox
-    Friend WithEvents DuckerAttackmsLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents CompressorCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents DuckerStatusLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerHoldLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerThresholdLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerReleaseLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerAttackLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerThresholdUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents DuckerAttackUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents DuckerHoldUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents DuckerReleaseUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents DuckerSettingsLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents KneeRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents AbRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents signalLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents BelowRadioButton As System.Windows.Forms.RadioButton
-    Friend WithEvents DelayUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents DelaySlider As System.Windows.Forms.TrackBar
-    Friend WithEvents DuckerThresholddBLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerReleasemsLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents DuckerHoldmsLabel As DALROTO.AntiAliasLabel
-    Friend WithEvents SoftUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ReleaseUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents RatioUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents ThresholdUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents AttackUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents MakeUpGainSlider As System.Windows.Forms.TrackBar
-    Friend WithEvents Reduction0 As DALROTO.AntiAliasLabel
-    Friend WithEvents Reduction_minus35 As DALROTO.AntiAliasLabel
-    Friend WithEvents ReductionPanel As System.Windows.Forms.PictureBox
-    Friend WithEvents BypassCompressorButton As System.Windows.Forms.Button
-    Friend WithEvents DuckerStatusBorder As System.Windows.Forms.PictureBox
-    Friend WithEvents EQPanel As System.Windows.Forms.Panel
-    Friend WithEvents LowPassBypass As System.Windows.Forms.Button
-    Friend WithEvents HighShelfBypass As System.Windows.Forms.Button
-    Friend WithEvents LowShelfBypass As System.Windows.Forms.Button
-    Friend WithEvents HighPassBypass As System.Windows.Forms.Button
-    Friend WithEvents BypassAllFiltersButton As System.Windows.Forms.Button
-    Friend WithEvents FilterGraph As DALROTO.FilterGraph
-    Friend WithEvents LowshelfFrequency As System.Windows.Forms.NumericUpDown
-    Friend WithEvents LowshelfGain As System.Windows.Forms.NumericUpDown
-    Friend WithEvents FreqlowListbox As System.Windows.Forms.NumericUpDown
-    Friend WithEvents LowtypeListBox As System.Windows.Forms.DomainUpDown
-    Friend WithEvents HighSlopeListBox As System.Windows.Forms.DomainUpDown
-    Friend WithEvents HightypeListBox As System.Windows.Forms.DomainUpDown
-    Friend WithEvents FreqhighListBox As System.Windows.Forms.NumericUpDown
-    Friend WithEvents LowSlopeListBox As System.Windows.Forms.DomainUpDown
-    Friend WithEvents HighshelfFrequency As System.Windows.Forms.NumericUpDown
-    Friend WithEvents HighshelfGain As System.Windows.Forms.NumericUpDown
-    Friend WithEvents LowShelfCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents LowPassCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents HighShelfCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ8Check As System.Windows.Forms.CheckBox
-    Friend WithEvents HighPassCheck As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ7Check As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ6Check As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ5Check As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ1Check As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ2Check As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ4Check As System.Windows.Forms.CheckBox
-    Friend WithEvents EQ3Check As System.Windows.Forms.CheckBox
-    Friend WithEvents ControlSeperator4 As System.Windows.Forms.Panel
-    Friend WithEvents LoadPresetUpDown As System.Windows.Forms.NumericUpDown
-    Friend WithEvents LoadPresetButton As System.Windows.Forms.Button
-    Friend WithEvents SavePresetButton As System.Windows.Forms.Button
-    Friend WithEvents SavePresetUpDown As System.Windows.Forms.NumericUpDown
-
     ''' <summary>
     ''' Loads one amp's values into the panel, then hides or disables what the amp does not offer.
     ''' Layout is suspended for the whole pass.
@@ -381,10 +309,10 @@ Partial Public Class ControlPanel
             For eq As Integer = 1 To 8
                 ' The chart's collections are indexed from 1, while UserEqualizer is indexed from
                 ' 0.
-                FilterGraph.Chart.PEQ(eq).Bandwidth = amp.UserEqualizer(eq - 1).Bandwidth
-                FilterGraph.Chart.PEQ(eq).Gain = amp.UserEqualizer(eq - 1).Gain
-                FilterGraph.Chart.PEQ(eq).Frequency = amp.UserEqualizer(eq - 1).Frequency
-                FilterGraph.Chart.PEQ(eq).Bypass = amp.UserEqualizer(eq - 1).Bypass
+                FilterGraph.Chart.EQ(eq).Bandwidth = amp.UserEqualizer(eq - 1).Bandwidth
+                FilterGraph.Chart.EQ(eq).Gain = amp.UserEqualizer(eq - 1).Gain
+                FilterGraph.Chart.EQ(eq).Frequency = amp.UserEqualizer(eq - 1).Frequency
+                FilterGraph.Chart.EQ(eq).Bypass = amp.UserEqualizer(eq - 1).Bypass
 
                 ' The band controls are found by name in EQPanel, so BndwPEQn, FreqPEQn, GainPEQn
                 ' and EQBypassn must exist for n = 1..8. A missing one fails the lookup and ends
@@ -509,7 +437,7 @@ Partial Public Class ControlPanel
 
         'if array level, change label to SIGNAL*
         If TypeOf group Is CICArray Then
-            signalLabel.Text &= "Signal*"
+            signalLabel.Text = "Signal*"
             DuckerStatusLabel.Text = "Active*"
             ReductionLabel.Text = "Reduction*"
 

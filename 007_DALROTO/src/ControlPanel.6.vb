@@ -480,6 +480,7 @@ Partial Public Class ControlPanel
 					' ValueChanged fires. The range test above keeps this assignment from throwing
 					' ArgumentOutOfRangeException.
 					sendingObject.Value = sendingObject.Text
+					FocusLost = False
 				Else 'number not within range
 					' Text that is out of range or not a number is replaced by the last committed
 					' Value, so the box never shows text that differs from its value.

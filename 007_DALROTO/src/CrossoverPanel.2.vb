@@ -43,7 +43,7 @@ Partial Public Class CrossoverPanel
         If numUpDown.Focused Or FocusLost Then
             ' "AllPassFreq" is 11 characters, so "AllPassFreq2" yields index 2.
             Dim index As Integer = Integer.Parse(numUpDown.Name.Substring(11))
-            RaiseEvent AllPass_FreqChanged(index, Convert.ToDouble(numUpDown.Value))
+            RaiseEvent AllPass_FreqChanged(index, Convert.ToInt32(numUpDown.Value))
         End If
     End Sub
 

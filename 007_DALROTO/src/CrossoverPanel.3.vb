@@ -207,6 +207,7 @@ Partial Public Class CrossoverPanel
                     ' FocusLost is True. The control is no longer focused here.
                     Me.FocusLost = True
                     CType(sender, NumericUpDown).Value = CType(CType(sender, NumericUpDown).Text, Decimal)
+                    Me.FocusLost = False
                 Else
                     CType(sender, NumericUpDown).Text = CStr(CType(sender, NumericUpDown).Value)
                 End If

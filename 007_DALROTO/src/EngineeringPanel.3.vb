@@ -79,6 +79,7 @@ Partial Public Class EngineeringPanel
                     ' ValueChanged at once and the box no longer has focus.
                     FocusLost = True
                     CType(sender, NumericUpDown).Value = CType(sender, NumericUpDown).Text
+                    FocusLost = False
                 Else
                     CType(sender, NumericUpDown).Text = CType(sender, NumericUpDown).Value
                 End If

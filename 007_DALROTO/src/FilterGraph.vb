@@ -149,25 +149,25 @@ Public Class FilterGraph
             End Get
         End Property
 
-        Public ReadOnly Property LowShelf(ByVal LSNum As Integer) As LowShelfGraph
+        Public ReadOnly Property LowShelf(Optional ByVal LSNum As Integer = 1) As LowShelfGraph
             Get
                 Return DirectCast(Me.Controls("LowShelf" & CStr(LSNum)), LowShelfGraph)
             End Get
         End Property
 
-        Public ReadOnly Property HighShelf(ByVal HSNum As Integer) As HighShelfGraph
+        Public ReadOnly Property HighShelf(Optional ByVal HSNum As Integer = 1) As HighShelfGraph
             Get
                 Return DirectCast(Me.Controls("HighShelf" & CStr(HSNum)), HighShelfGraph)
             End Get
         End Property
 
-        Public ReadOnly Property LowPass(ByVal LPNum As Integer) As LowPassGraph
+        Public ReadOnly Property LowPass(Optional ByVal LPNum As Integer = 1) As LowPassGraph
             Get
                 Return DirectCast(Me.Controls("LowPass" & CStr(LPNum)), LowPassGraph)
             End Get
         End Property
 
-        Public ReadOnly Property HighPass(ByVal HPNum As Integer) As HighPassGraph
+        Public ReadOnly Property HighPass(Optional ByVal HPNum As Integer = 1) As HighPassGraph
             Get
                 Return DirectCast(Me.Controls("HighPass" & CStr(HPNum)), HighPassGraph)
             End Get
@@ -239,6 +239,54 @@ Public Class FilterGraph
             Me.Controls.Add(SumLine)
         End Sub
 
+#End Region
+
+#Region "Painting"
+        ''' <summary>
+        ''' Draws the grid, then every un-bypassed curve of the kinds Display selects, then the
+        ''' summation line on top. The curves are transparent children, so this drawing shows
+        ''' through them.
+        ''' </summary>
+        Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
+            MyBase.OnPaint(e)
+            Dim g As Graphics = e.Graphics
+            ' The chart shows the three decades from 20 Hz to 20 kHz, so the four decades from
+            ' 10 Hz that FrequencyPosition spreads over BigRect reach past both edges.
+            Dim Decade As Single = Me.Width / 3.0F
+            BigRect = New Rectangle(CInt(-Math.Log10(2) * Decade), 0, CInt(4 * Decade) + 1, Me.Height)
+
+            Using GridPen As New Pen(_linecolor, _linewidth)
+                For dB As Integer = -_DBrange To _DBrange Step _DBstep
+                    g.DrawLine(GridPen, 0, ResponsePosition(dB), Me.Width, ResponsePosition(dB))
+                Next
+                For Each DecadeStart As Integer In New Integer() {10, 100, 1000, 10000}
+                    For Multiple As Integer = 1 To 9
+                        Dim Freq As Integer = DecadeStart * Multiple
+                        If Freq >= 20 And Freq <= 20000 Then g.DrawLine(GridPen, FrequencyPosition(Freq), 0, FrequencyPosition(Freq), Me.Height)
+                    Next
+                Next
+            End Using
+
+            Dim Sum As Filters = Nothing
+            For Each Curve As Filters In Me.Controls
+                Dim Kind As DisplayMode = DisplayMode.Pass
+                If TypeOf Curve Is SummationLine Then
+                    Sum = Curve
+                    Continue For
+                ElseIf TypeOf Curve Is EQGraph Then
+                    Kind = DisplayMode.PEQ
+                ElseIf TypeOf Curve Is LowShelfGraph Or TypeOf Curve Is HighShelfGraph Then
+                    Kind = DisplayMode.Shelf
+                End If
+                ' The sum reads the responses of every un-bypassed curve, shown or not.
+                If Curve.NeedsRefresh Then Curve.RefreshPath()
+                If Not Curve.Bypass And (_Display And Kind) = Kind Then Curve.Draw(g)
+            Next
+            If Sum IsNot Nothing Then
+                Sum.NeedsRefresh = True
+                Sum.Draw(g)
+            End If
+        End Sub
 #End Region
 
 #Region "Resp to Position routines, also Freq to posn"

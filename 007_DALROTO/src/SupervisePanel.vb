@@ -158,6 +158,7 @@ Public Class SupervisePanel
                     'update last so that the slider gets displayed on max/min current
                     FocusLost = True
                     A.Value = A.Text
+                    FocusLost = False
                 Else
                     A.Text = A.Value
                 End If
@@ -181,7 +182,7 @@ Public Class SupervisePanel
     Private Sub ErrorsDetected_Click(sender As System.Object, e As System.EventArgs) Handles ErrorsDetected.Click
         ' The PDF is looked for in the application's startup folder and opened with the default
         ' viewer.
-        Dim pdfFilename As String = Application.StartupPath + "\CalriLix Error Codes.pdf"
+        Dim pdfFilename As String = IO.Path.Combine(Application.StartupPath, "CalriLix Error Codes.pdf")
 
         If (IO.File.Exists(pdfFilename)) Then
             System.Diagnostics.Process.Start(pdfFilename)

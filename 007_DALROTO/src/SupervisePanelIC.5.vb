@@ -190,6 +190,13 @@ Partial Class SupervisePanelIC
             Dip4.Value = CInt(stick.DIPOrder(3))
             Dip4.Maximum = stick.DIPOrder.Length - 1
         End If
+        ' Columns 5 to 12 of the larger sticks take their dips the same way.
+        For n As Integer = 5 To Math.Min(12, stick.DIPOrder.Length)
+            Dim Dip As NumericUpDown = CType(Me.Controls.Find("Dip" & n, True)(0), NumericUpDown)
+            Dip.Visible = True
+            Dip.Maximum = stick.DIPOrder.Length - 1
+            Dip.Value = CInt(stick.DIPOrder(n - 1))
+        Next
         Select Case stick.Drivers
             Case 8
                 SetSize8()
@@ -417,6 +424,26 @@ Partial Class SupervisePanelIC
             RaiseEvent ToggleICLEDButtonClick(theAmp, False)
         End If
     End Sub
+    ''' <summary>
+    ''' Columns 5 to 12 work as columns 1 to 4: the address sent is the value of the column's dip.
+    ''' </summary>
+    Private Sub ToggleLEDButtonIC_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleLEDButtonIC5.Click, ToggleLEDButtonIC6.Click, ToggleLEDButtonIC7.Click, ToggleLEDButtonIC8.Click, ToggleLEDButtonIC9.Click, ToggleLEDButtonIC10.Click, ToggleLEDButtonIC11.Click, ToggleLEDButtonIC12.Click
+        Dim LEDButton As Button = CType(sender, Button)
+        Dim theAmp As Byte = CType(CType(Me.Controls.Find(LEDButton.Name.Replace("ToggleLEDButtonIC", "Dip"), True)(0), NumericUpDown).Value, Byte)
+        Dim LEDOn As Boolean = BitMapEquals(LEDButton.BackgroundImage, My.Resources.wink_off_IC)
+        LEDButton.BackgroundImage = If(LEDOn, My.Resources.wink_on_IC, My.Resources.wink_off_IC)
+        RaiseEvent ToggleICLEDButtonClick(theAmp, LEDOn)
+    End Sub
+    Private Sub TestICButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TestIC7Button.Click, TestIC8Button.Click, TestIC9Button.Click, TestIC10Button.Click, TestIC11Button.Click, TestIC12Button.Click
+        Select Case CType(sender, Button).Name
+            Case "TestIC7Button" : RaiseEvent TestIC7Clicked()
+            Case "TestIC8Button" : RaiseEvent TestIC8Clicked()
+            Case "TestIC9Button" : RaiseEvent TestIC9Clicked()
+            Case "TestIC10Button" : RaiseEvent TestIC10Clicked()
+            Case "TestIC11Button" : RaiseEvent TestIC11Clicked()
+            Case "TestIC12Button" : RaiseEvent TestIC12Clicked()
+        End Select
+    End Sub
     Private Sub NumericUpDown_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TestToneLevel.KeyPress, TestToneFrequency.KeyPress
         With CType(sender, NumericUpDown)
             ' Any key other than Enter turns the text red to mark an uncommitted edit; Enter
@@ -472,6 +499,11 @@ Partial Class SupervisePanelIC
     Private Sub Dip4_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Dip4.ValueChanged
         ManageDipColors()
         If Dip4.Focused Then RaiseEvent DipsChanged()
+    End Sub
+
+    Private Sub Dip_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Dip5.ValueChanged, Dip6.ValueChanged, Dip7.ValueChanged, Dip8.ValueChanged, Dip9.ValueChanged, Dip10.ValueChanged, Dip11.ValueChanged, Dip12.ValueChanged
+        ManageDipColors()
+        If CType(sender, NumericUpDown).Focused Then RaiseEvent DipsChanged()
     End Sub
 
 End Class

@@ -13,6 +13,12 @@ Partial Public Class SupervisePanelIC
   Public Delegate Sub TestIC4ClickedEventHandler()
   Public Delegate Sub TestIC5ClickedEventHandler()
   Public Delegate Sub TestIC6ClickedEventHandler()
+  Public Delegate Sub TestIC7ClickedEventHandler()
+  Public Delegate Sub TestIC8ClickedEventHandler()
+  Public Delegate Sub TestIC9ClickedEventHandler()
+  Public Delegate Sub TestIC10ClickedEventHandler()
+  Public Delegate Sub TestIC11ClickedEventHandler()
+  Public Delegate Sub TestIC12ClickedEventHandler()
   Public Delegate Sub ToggleICLEDButtonClickEventHandler(ByVal column As Byte, ByVal LEDOn As Boolean)
   Public Delegate Sub ViewLogButtonClickedEventHandler()
 
@@ -20,7 +26,7 @@ Partial Public Class SupervisePanelIC
   ''' Highlights a dip value red if a value is duplicated within the array of displayed dips
   ''' </summary>
   Private Sub ManageDipColors()
-    Dim dips As NumericUpDown() = New NumericUpDown() {Dip1, Dip2, Dip3, Dip4}
+    Dim dips As NumericUpDown() = New NumericUpDown() {Dip1, Dip2, Dip3, Dip4, Dip5, Dip6, Dip7, Dip8, Dip9, Dip10, Dip11, Dip12}
 
     For Each this As NumericUpDown In dips
       ' Reset first, so a box whose duplicate was changed or hidden loses its red.
@@ -41,7 +47,7 @@ Partial Public Class SupervisePanelIC
 
   Private Sub ErrorsDetected_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ErrorsDetected.Click
 
-    Dim fliz As String = Application.StartupPath & "\CalriLix Error Codes.pdf"
+    Dim fliz As String = Path.Combine(Application.StartupPath, "CalriLix Error Codes.pdf")
 
     ' Checked first so that a missing document shows its path in a message.
     If File.Exists(fliz) Then

@@ -91,6 +91,12 @@ Partial Public Class SupervisePanelIC
     Public Event TestIC5Clicked As TestIC5ClickedEventHandler
 
     Public Event TestIC6Clicked As TestIC6ClickedEventHandler
+    Public Event TestIC7Clicked As TestIC7ClickedEventHandler
+    Public Event TestIC8Clicked As TestIC8ClickedEventHandler
+    Public Event TestIC9Clicked As TestIC9ClickedEventHandler
+    Public Event TestIC10Clicked As TestIC10ClickedEventHandler
+    Public Event TestIC11Clicked As TestIC11ClickedEventHandler
+    Public Event TestIC12Clicked As TestIC12ClickedEventHandler
 
     ''' <summary>
     ''' The control fields are Friend and cannot be reached outside this assembly. Code in other

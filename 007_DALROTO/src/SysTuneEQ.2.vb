@@ -31,7 +31,7 @@ Partial Public Class SysTuneEQ
         Me.HighPassBypass = New System.Windows.Forms.Button
         Me.BypassAllFiltersButton = New System.Windows.Forms.Button
         Me.EQBypass8 = New System.Windows.Forms.Button
-        Me.FilterGraph = New bw.Audio.FilterGraph
+        Me.FilterGraph = New DALROTO.FilterGraph
         Me.LowShelfFreq = New System.Windows.Forms.NumericUpDown
         Me.LowShelfGain = New System.Windows.Forms.NumericUpDown
         Me.LowPassFreq = New System.Windows.Forms.NumericUpDown

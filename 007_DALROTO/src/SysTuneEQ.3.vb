@@ -484,7 +484,7 @@ Partial Public Class SysTuneEQ
             ' For Linkwitz-Riley an even slope index is moved up to the next odd one before the
             ' type is sent.
             If HighPassType.SelectedItem.ToString = "Linkwitz-Riley" And HighPassSlope.SelectedIndex Mod 2 = 0 Then
-                HighPassSlope.SelectedIndex += 1
+                FocusLost = True : HighPassSlope.SelectedIndex += 1 : FocusLost = False
             End If
             ' The chart, amp and group all get the type text as shown in the list.
             Me.FilterGraph.Chart.HighPass(1).Type = HighPassType.SelectedItem.ToString()

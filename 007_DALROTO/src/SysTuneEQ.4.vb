@@ -117,7 +117,7 @@ Partial Public Class SysTuneEQ
             ' change only if LowPassSlope is focused or FocusLost is set.
             If LowPassType.SelectedItem.ToString() = "Linkwitz-Riley" And _
             LowPassSlope.SelectedIndex Mod 2 = 0 Then
-                LowPassSlope.SelectedIndex = LowPassSlope.SelectedIndex + 1
+                FocusLost = True : LowPassSlope.SelectedIndex += 1 : FocusLost = False
             End If
             Me.FilterGraph.Chart.LowPass(1).Type = LowPassType.SelectedItem.ToString()
 
