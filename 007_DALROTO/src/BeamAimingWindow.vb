@@ -8,6 +8,16 @@ Public Class BeamAimingWindow
 	Dim HPFClicked As Boolean
 	Private setupLegacyMode As Boolean
 
+	Public Sub New()
+		InitializeComponent()
+		' The beam count enables the write controls and the pre-EQ boxes bring up the first-use
+		' notice, so both follow the editor's own controls.
+		AddHandler LineArrayApplication.panelICConfiguration.comboBoxLobeCount.SelectedIndexChanged, AddressOf CheckBeamAmount
+		AddHandler LineArrayApplication.panelICConfiguration.checkBoxPreEQ1.CheckedChanged, AddressOf AudioChanged
+		AddHandler LineArrayApplication.panelICConfiguration.checkBoxPreEQ2.CheckedChanged, AddressOf AudioChanged
+		AddHandler LineArrayApplication.panelICConfiguration.checkBoxPreEQ3.CheckedChanged, AddressOf AudioChanged
+	End Sub
+
 	''' <summary>
 	''' Starts in legacy mode, so if any check below throws, the exception is swallowed and legacy
 	''' mode stays on.
@@ -138,7 +148,7 @@ Public Class BeamAimingWindow
 		LineArrayApplication.panelICConfiguration.buttonAutoFocus.Enabled = doit
 	End Sub
 
-	Private Sub BeamAimingWindow_Shown(sender As Object, e As EventArgs)
+	Private Sub BeamAimingWindow_Shown(sender As Object, e As EventArgs) Handles Me.Shown
 
 		LineArrayApplication.panelICConfiguration.label1.Visible = False
 		LineArrayApplication.panelICConfiguration.comboBoxArrays.Visible = False
@@ -167,6 +177,37 @@ Public Class BeamAimingWindow
 
 	End Sub
 
+
+	Private Const BeamDataFilter As String = "Beam Data (*.txt)|*.txt|All files (*.*)|*.*"
+
+	''' <summary>
+	''' Saves the beam setup in the editor to a file, in the text form the project keeps it in.
+	''' </summary>
+	Private Sub ExportSetupButton_Click(sender As Object, e As EventArgs) Handles ExportSetupButton.Click
+		Dim SaveDialog As New SaveFileDialog With {.Filter = BeamDataFilter}
+		If SaveDialog.ShowDialog(Me) = DialogResult.OK Then ExportBeamData(SaveDialog.FileName)
+	End Sub
+
+	Friend Sub ExportBeamData(ByVal FileName As String)
+		IO.File.WriteAllText(FileName, LineArrayApplication.getProjectProperties.saveToString())
+	End Sub
+
+	''' <summary>
+	''' Loads a beam setup saved by Export Beam Data into the editor. It reaches the device only
+	''' when written to working memory or a preset.
+	''' </summary>
+	Private Sub ImportSetupButton_Click(sender As Object, e As EventArgs) Handles ImportSetupButton.Click
+		Dim OpenDialog As New OpenFileDialog With {.Filter = BeamDataFilter}
+		If OpenDialog.ShowDialog(Me) = DialogResult.OK Then ImportBeamData(OpenDialog.FileName)
+	End Sub
+
+	Friend Sub ImportBeamData(ByVal FileName As String)
+		Dim Setup As New BwBase.SBProperties
+		Setup.loadFromString(IO.File.ReadAllText(FileName))
+		LineArrayApplication.setProjectProperties(Setup)
+		LineArrayApplication.Project.changeMade = True
+		CheckBeamAmount()
+	End Sub
 
 	Private Sub BeamAimingWindow_FormClosing(sender As Object, e As FormClosingEventArgs)
 

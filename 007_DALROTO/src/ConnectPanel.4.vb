@@ -347,6 +347,38 @@ Partial Public Class ConnectPanel
         If amp.MainInputSelect.OutSelect(2) = 5 Then RadioPriorityAnalog1.Checked = True
         If amp.MainInputSelect.OutSelect(2) = 6 Then RadioPriorityAnalog2.Checked = True
     End Sub
+
+    ''' <summary>
+    ''' Firmware from 8.32 on numbers the inputs as InputNum does, and each name is the end of its
+    ''' radio's name. The radio is checked from code, so no change is sent back to the amp; codes
+    ''' InputNum does not know check nothing.
+    ''' </summary>
+    Private Sub MainInputChangedInternal(ByVal InputCode As Integer)
+        If [Enum].IsDefined(GetType(InputNum), InputCode) Then CType(PanelMain.Controls("RadioMain" & CType(InputCode, InputNum).ToString), RadioButton).Checked = True
+    End Sub
+
+    Private Sub PriorityInputChangedInternal(ByVal InputCode As Integer)
+        If [Enum].IsDefined(GetType(InputNum), InputCode) Then CType(PanelPriority.Controls("RadioPriority" & CType(InputCode, InputNum).ToString), RadioButton).Checked = True
+    End Sub
+
+    ''' <summary>
+    ''' Names the monitor outputs after the amp's channels and hides those of channels it does not
+    ''' have.
+    ''' </summary>
+    Private Sub SetUpChannels(ByVal amp As IAmp)
+        If amp.ChannelNames Is Nothing Then Exit Sub
+        Dim Labels As AntiAliasLabel() = {LabelCNOutFB1, LabelCNOutFB2, LabelCNOutFB3}
+        Dim Out1 As RadioButton() = {RadioCNOut1FB1, RadioCNOut1FB2, RadioCNOut1FB3}
+        Dim Out2 As RadioButton() = {RadioCNOut2FB1, RadioCNOut2FB2, RadioCNOut2FB3}
+        For Channel As Integer = 0 To 2
+            Dim Present As Boolean = Channel < amp.ChannelNames.Length
+            Labels(Channel).Visible = Present
+            Out1(Channel).Visible = Present
+            Out2(Channel).Visible = Present
+            If Present Then Labels(Channel).Text = "Monitor (" & amp.ChannelNames(Channel) & ")"
+        Next
+    End Sub
+
     Public Sub SyncToGroup(ByVal group As RCData.IGroup)
         ' Hides all amp-only controls first. Only a CICArray shows the pad, presence indicators
         ' and routing panel again, so any other group gets just the input choice.

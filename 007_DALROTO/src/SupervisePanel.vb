@@ -133,6 +133,58 @@ Public Class SupervisePanel
         ListenerGainUpDown.Enabled = SupervisorDetails.InputGain
     End Sub
 
+    ''' <summary>
+    ''' Shows the amp's supervision state, as SupervisePanelIC does for a column: one status panel
+    ''' per driver with its light, the alarm, relay, network and error status, the firmware and
+    ''' the temperature.
+    ''' </summary>
+    Public Sub SyncToAmp(ByVal amp As RCData.IAmp)
+        Dim StatusPanels As Panel() = {LFStatusPanel, MFStatusPanel, HFStatusPanel}
+        Dim StatusLabels As AntiAliasLabel() = {LFStatusLabel, MFStatusLabel, HFStatusLabel}
+        Dim GreenLights As Label() = {LFGreenLight, MFGreenLight, HFGreenLight}
+        Dim RedLights As Label() = {LFRedLight, MFRedLight, HFRedLight}
+        Dim Blown As Boolean() = {amp.LFBlown, amp.MFBlown, amp.HFBlown}
+        For Driver As Integer = 0 To 2
+            ' Drivers the amp does not have are hidden; the others are named after its speakers.
+            If amp.SpeakerNames IsNot Nothing Then
+                StatusPanels(Driver).Visible = Driver < amp.SpeakerNames.Length
+                If StatusPanels(Driver).Visible Then StatusLabels(Driver).Text = amp.SpeakerNames(Driver)
+            End If
+            ' An open driver shows red, a good one green, the same images the driver tests set.
+            GreenLights(Driver).Image = If(Blown(Driver), My.Resources.supervise_black, My.Resources.supervise_green)
+            RedLights(Driver).Image = If(Blown(Driver), My.Resources.supervise_red, My.Resources.supervise_black)
+        Next
+
+        Select Case amp.CurAlarmStatus
+            Case RCData.IAmp.AlarmStatus.Unknown
+                VoltageStatus.Text = "UNKNOWN"
+            Case RCData.IAmp.AlarmStatus.High
+                VoltageStatus.Text = "HIGH"
+            Case RCData.IAmp.AlarmStatus.Low
+                VoltageStatus.Text = "LOW"
+        End Select
+        RelayStatus.Text = If(amp.FaultRelayOnStatus, "ON", "OFF")
+        Select Case amp.NIC
+            Case 1
+                NICStatus.Text = "PRIMARY"
+            Case 2
+                NICStatus.Text = "SECONDARY"
+        End Select
+        ' Only the low byte of the code is shown, and no code keeps "NONE".
+        If amp.ErrorDisplay > 0 Then ErrorsDetected.Text = "ECode " & (amp.ErrorDisplay Mod 256).ToString
+        versionDSP.Text = amp.DSPversion
+        versionMicro.Text = amp.MicroCversion
+        ' Temperatures arrive in Fahrenheit; Measurement 1 shows Celsius.
+        If MainPreferences.Measurement = 1 Then
+            TempLabel.Text = Math.Round(((amp.Temperature - 32) * 5) / 9) & " C"
+        Else
+            TempLabel.Text = amp.Temperature & " F"
+        End If
+        password.Text = amp.Password
+        password.Visible = Engineering
+        PasswordLabel.Visible = Engineering
+    End Sub
+
     Private Sub NumericUpDown_KeyPress(ByVal sender As Object, ByVal e As KeyPressEventArgs) Handles ListenerGainUpDown.KeyPress
         Dim A As NumericUpDown = sender
         ' Enter confirms the typed value; any other key marks it pending in red.

@@ -221,17 +221,38 @@ Partial Public Class SysTuneEQ
         End If
     End Sub
 
+    ''' <summary>
+    ''' The filters bypass-all switched off, so that releasing it switches back only those.
+    ''' </summary>
+    Private BypassAllList As New List(Of Button)
+
     Private Sub BypassAllFiltersButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BypassAllFiltersButton.Click
-        ' Only the button's look toggles here. Red text with bypass_compress_on marks it engaged;
-        ' white with mute_all_off marks it off, which matches the ForeColor check in the bypass
-        ' handlers.
+        ' Red text with bypass_compress_on marks it engaged; white with mute_all_off marks it off,
+        ' which matches the ForeColor check in the bypass handlers. Each filter is switched
+        ' through its own bypass button, which writes it to the amp or group.
         If BitMapEquals(CType(BypassAllFiltersButton.BackgroundImage, Bitmap), My.Resources.mute_all_off) Then
+            Dim OnImages As New Dictionary(Of Button, Bitmap) From {{HighPassBypass, My.Resources.high_pass_on}, {LowShelfBypass, My.Resources.low_shelf_on},
+                {HighShelfBypass, My.Resources.high_shelf_on}, {LowPassBypass, My.Resources.low_pass_on}, {EQBypass1, My.Resources.eq_on}, {EQBypass2, My.Resources.eq_on},
+                {EQBypass3, My.Resources.eq_on}, {EQBypass4, My.Resources.eq_on}, {EQBypass5, My.Resources.eq_on}, {EQBypass6, My.Resources.eq_on},
+                {EQBypass7, My.Resources.eq_on}, {EQBypass8, My.Resources.eq_on}}
+            BypassAllList = OnImages.Keys.Where(Function(FilterButton) FilterButton.Enabled AndAlso BitMapEquals(CType(FilterButton.BackgroundImage, Bitmap), OnImages(FilterButton))).ToList()
+            ClickBypassAllList()
             BypassAllFiltersButton.BackgroundImage = My.Resources.bypass_compress_on
             BypassAllFiltersButton.ForeColor = Drawing.Color.Red
         Else
             BypassAllFiltersButton.BackgroundImage = My.Resources.mute_all_off
             BypassAllFiltersButton.ForeColor = Drawing.Color.White
+            ClickBypassAllList()
+            BypassAllList.Clear()
         End If
+    End Sub
+
+    Private Sub ClickBypassAllList()
+        FocusLost = True
+        For Each FilterButton As Button In BypassAllList
+            InvokeOnClick(FilterButton, EventArgs.Empty)
+        Next
+        FocusLost = False
     End Sub
 
     Private Function ActivePEQ() As Int32
