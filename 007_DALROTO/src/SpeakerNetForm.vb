@@ -97,7 +97,10 @@ Partial Public Class SpeakerNetForm
 
     Private openItems As Integer
 
-    Private _waitHandle As AutoResetEvent
+    Private _waitHandle As New AutoResetEvent(False)
+
+    ' UI-automation service (net.tcp://localhost:8002/DALROTOService); it keeps its own host
+    Private AutomationService As New DALROTO_Service
 
 #End Region
 
@@ -127,7 +130,7 @@ Partial Public Class SpeakerNetForm
     Inherits System.Windows.Forms.Form
 
     Protected _Protected As Boolean = False
-    Protected _AccessLevel As AccessLevel = AccessLevel.DesignerLevel
+    Friend _AccessLevel As AccessLevel = AccessLevel.DesignerLevel
     Public Crashed As Boolean = False
     Dim _PushWaitHandle As New AutoResetEvent(False)
     Dim _PullWaitHandle As New AutoResetEvent(False)
@@ -292,6 +295,7 @@ Partial Public Class SpeakerNetForm
             Me.MainPipe.Close()
         Catch ex As Exception
         End Try
+        AutomationService.CloseServiceHost()
         If Not Logic Is Nothing Then
             Logic.Close()
         End If
@@ -380,6 +384,8 @@ Partial Public Class SpeakerNetForm
             ManageSignIn()
         Catch
         End Try
+        ' A refused sign-in has closed the form: nothing more starts.
+        If IsDisposed Then Exit Sub
         Me.SysTrayIcon.Visible = MainPreferences.SysTrayEnabled
         ThrowExceptionMenuItem.Visible = Engineering
         CheckCommSettingsOK()
@@ -429,6 +435,15 @@ Partial Public Class SpeakerNetForm
         ' The network scan loop starts last, after the project is opened and logging is running.
         NetScanThread.Start()
 
+        ' The automation service answers once the window is up. Mono's WCF may lack net.tcp or mex:
+        ' the program then runs without it.
+        Try
+            AutomationService.OpenServiceHost()
+            AutomationService.RegisterForm(Me)
+            AutomationService.IsMainFormShown = True
+        Catch ex As Exception
+            Log("Automation service not started: " & ex.Message)
+        End Try
     End Sub
 
 #End Region
@@ -446,7 +461,7 @@ Partial Public Class SpeakerNetForm
             ' the same name throws, which usually means another copy is already running.
             MainPipe = New System.IO.Pipes.NamedPipeServerStream("DALROTO", IO.Pipes.PipeDirection.InOut)
             PipesRunning = True
-            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf MessagePump, Nothing)
+            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf CheckPipe, Nothing)
         Catch ex As Exception
             MsgBox("There was a problem starting the SysTune plugin." & vbCrLf & vbCrLf & "Please check that another DALROTO instance is not running in Task Manager or restart your computer.", MsgBoxStyle.MsgBoxSetForeground)
         End Try
@@ -468,7 +483,7 @@ Partial Public Class SpeakerNetForm
 
     Private Sub AttachSysTune(ByVal HandleStr As String)
 
-        ' MessagePump runs on a thread-pool thread, so the call is sent back to the UI thread
+        ' CheckPipe runs on a thread-pool thread, so the call is sent back to the UI thread
         ' before the form is created or reparented.
         If Me.InvokeRequired Then
             Me.Invoke(New AttachSysTuneDelegate(AddressOf AttachSysTune), HandleStr)
@@ -610,7 +625,7 @@ Partial Public Class SpeakerNetForm
                 Select Case choiceForm.ShowDialog(Me)
                     Case Windows.Forms.DialogResult.Yes
                         ' launch preferences form
-                        HandlePreferences(RCData.DALROTOUserControldialogTypeEnum.BasicSetup)
+                        HandlePreferences(0) ' the General tab: adapter and IP range
                     Case Windows.Forms.DialogResult.No
                         ' launch windows connections list
                         System.Diagnostics.Process.Start("ncpa.cpl")
@@ -641,7 +656,7 @@ Partial Public Class SpeakerNetForm
         Dim Param As String = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Velletec-Privivio\DALROTO", "DefaultFile", "")
         ' An empty registry value means no default file is registered. A registered default
         ' returns True even after the hash-mismatch warning.
-        If Not Param.Equals("") Then
+        If Not String.IsNullOrEmpty(Param) Then
             Dim got As String = GlobalFunctions.GetHashForFile(Application.StartupPath & "\default.rhx")
             If Not got.Equals(Param) Then
                 MsgBox("You edited the default file outside of DALROTO!", MsgBoxStyle.MsgBoxSetForeground)
@@ -680,6 +695,11 @@ Partial Public Class SpeakerNetForm
                 Me.Close()
             Else
                 enforceSignInLevel = True
+                Select Case _AccessLevel
+                    Case AccessLevel.DesignerLevel : SetDesignerMode()
+                    Case AccessLevel.OperatorLevel : SetOperatorMode()
+                    Case AccessLevel.SupervisorLevel : SetSupervisorMode()
+                End Select
             End If
         End If
     End Sub
@@ -1123,6 +1143,7 @@ Partial Public Class SpeakerNetForm
             ControlModeButton.Checked = False
             MonitorModeButton.Checked = True
             RaiseEvent ViewModeChanged(MonitorModeButton.Text)
+            SystemGrouping.ViewModeChanged(MonitorModeButton.Text)
 
             'Set the GUI elements accordingly...
             Select Case _AccessLevel
@@ -1372,6 +1393,8 @@ Partial Public Class SpeakerNetForm
             Logic.InitializeComm(MainPreferences)
             Logic.CommController.StartComm()
             Logic.ExternalCommController.StopComm()
+            InitializeExternalComm()
+            Logic.ExternalCommController.StartComm()
             Logic.SpeakerSystem.checkAssignedIPs(Logic.CommController)
             Logic.SpeakerSystem.SetDefaultRelayOn(MainPreferences.DefaultFaultOn)
             For Each obj As Control In SystemGrouping.Controls
@@ -1718,7 +1741,6 @@ Partial Public Class SpeakerNetForm
     Private Sub LogIconyxRegsTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogIconyxRegsTimer.Tick
         ' The group goes in as the WaitCallback state and is cast back to IGroup in LogIconyxRegs.
         ThreadPool.UnsafeQueueUserWorkItem(New WaitCallback(AddressOf LogIconyxRegs), Logic.SpeakerSystem)
-        LogIconyxRegs(Logic.SpeakerSystem)
     End Sub
 #End Region
 
@@ -2328,31 +2350,31 @@ Partial Public Class SpeakerNetForm
                     Case "IC8R", "IC16R", "IC24R", "IC32R", "IC48R", "IC64R"
                         newBWUnit.UnitModel = "IconyxR"
                         If Type.StartsWith("IC8") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Single
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC8
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                         ElseIf Type.StartsWith("IC16") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Dual
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC16
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                         ElseIf Type.StartsWith("IC24") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Triple
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC24
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                         ElseIf Type.StartsWith("IC32") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.Quad
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC32
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 32
                         ElseIf Type.StartsWith("IC48") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp12
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC48
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 48
                         ElseIf Type.StartsWith("IC64") Then
-                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp16
+                            DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC64
                             DirectCast(newBWUnit, RCData.IIconyx).Drivers = 64
                         End If
                     Case "IC16/8R"
                         newBWUnit.UnitModel = "IC16/8R"
-                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp16_8
+                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC168
                         DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                     Case "IC32/16R"
                         newBWUnit.UnitModel = "IC32/16R"
-                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp32_16
+                        DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC3216
                         DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                     Case "ICLive8R", "ICLive16R", "ICLive24R"
                         newBWUnit.UnitModel = "ICLiveR"
@@ -2361,15 +2383,15 @@ Partial Public Class SpeakerNetForm
                         ' would be treated as a single.
                         Select Case True
                             Case Type.Contains("8")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_Live8
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLive8
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                                 NewNodeheader = "ICLiveR Single"
                             Case Type.Contains("16")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_Live16
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLive16
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                                 NewNodeheader = "ICLiveR Dual"
                             Case Type.Contains("24")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_Live24
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLive24
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                                 NewNodeheader = "ICLiveR Triple"
                         End Select
@@ -2377,7 +2399,7 @@ Partial Public Class SpeakerNetForm
                         newBWUnit.UnitModel = "ICLiveR"
                         Select Case Type.Contains("24")
                             Case True
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_HyperLive24
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICLiveHybrid24
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                                 NewNodeheader = "ICLiveR Fixed Triple"
                         End Select
@@ -2389,39 +2411,39 @@ Partial Public Class SpeakerNetForm
                             ' The header multiplier is Drivers / 8; for example, 64 drivers gives
                             ' "IC²R x 8".
                             Case Type.EndsWith("d8R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_8
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared8
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 8
                                 NewNodeheader = "IC²R x 1"
                             Case Type.EndsWith("d16R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_16
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared16
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 16
                                 NewNodeheader = "IC²R x 2"
                             Case Type.EndsWith("d24R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_24
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared24
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 24
                                 NewNodeheader = "IC²R x 3"
                             Case Type.EndsWith("d32R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_32
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared32
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 32
                                 NewNodeheader = "IC²R x 4"
                             Case Type.EndsWith("d40R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_40
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared40
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 40
                                 NewNodeheader = "IC²R x 5"
                             Case Type.EndsWith("d48R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_48
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared48
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 48
                                 NewNodeheader = "IC²R x 6"
                             Case Type.EndsWith("d64R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_64
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared64
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 64
                                 NewNodeheader = "IC²R x 8"
                             Case Type.EndsWith("d80R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_80
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared80
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 80
                                 NewNodeheader = "IC²R x 10"
                             Case Type.EndsWith("d96R")
-                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.sp_IC2_96
+                                DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.ICSquared96
                                 DirectCast(newBWUnit, RCData.IIconyx).Drivers = 96
                                 NewNodeheader = "IC²R x 12"
                         End Select
@@ -2571,6 +2593,7 @@ Partial Public Class SpeakerNetForm
             ControlModeButton.Checked = False
             MonitorModeButton.Checked = True
             RaiseEvent ViewModeChanged(MonitorModeButton.Text)
+            SystemGrouping.ViewModeChanged(MonitorModeButton.Text)
             Select Case _AccessLevel
                 Case AccessLevel.DesignerLevel
                     SetDesignerMode()
@@ -2631,9 +2654,6 @@ Partial Public Class SpeakerNetForm
             OpenProgress.Close()
             Application.DoEvents()
             Logic.StartCheckThreads()
-        Else
-            ' A cancelled build still clears the system.
-            ClearSystem()
         End If
     End Sub
 
@@ -3118,7 +3138,7 @@ Partial Public Class SpeakerNetForm
                 AddAmpsFromGroup(Grp, tempArray, UseStoredLocation)
             End If
         Next
-        Dim grptosync As Group = CType(Me.Controls.Item(SrcGroup.Name), Group)
+        Dim grptosync As Group = CType(SystemGrouping.Controls.Item(SrcGroup.Name), Group)
         If Not IsNothing(grptosync) Then
             SrcGroup.EnforceGroupInUseAttribute()
             grptosync.SyncGroupConnectData()
@@ -3185,7 +3205,7 @@ Partial Public Class SpeakerNetForm
 
                 ' With an IP conflict, no variables are registered and no pull thread is started.
                 If NewAmp.myAmp.IPConflict Then
-                    NewAmp.UpdateStatus(Color.Red, "IP conflict!", "A conflict has been detected on IP address: " & NewAmp.myAmp.IPAddress)
+                    NewAmp.UpdateStatus(Color.Red, "IP conflict!", "A conflict has been detected on IP address: " & NewAmp.myAmp.IPAddress.ToString())
                 Else
                     NewAmp.myAmp.RegisterVariables()
                     Logic.CommController.CreateSerialObject(obj.MACAddress(0))
@@ -4299,6 +4319,16 @@ Partial Public Class SpeakerNetForm
 
     Private Sub ICSquaredRManualItem_Click(sender As Object, e As EventArgs) Handles ICSquaredRManualItem.Click
         Dim manualFilePath As String = Application.StartupPath & "\UM-IC².pdf"
+        If File.Exists(manualFilePath) Then
+            Process.Start(manualFilePath)
+        Else
+            MsgBox("Unable to open manual." & vbCrLf & _
+                   "File does not exist: " & manualFilePath)
+        End If
+    End Sub
+
+    Private Sub RHAONQSGMenuItem_Click(sender As Object, e As EventArgs) Handles RHAONQSGMenuItem.Click
+        Dim manualFilePath As String = Application.StartupPath & "\QSG_DALROTO.pdf"
         If File.Exists(manualFilePath) Then
             Process.Start(manualFilePath)
         Else
