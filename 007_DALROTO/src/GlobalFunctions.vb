@@ -121,7 +121,12 @@ Module GlobalFunctions
         ' An empty file is created first so Notepad opens it directly. logfile must be a valid
         ' path before this is called, since "" makes File.Create throw.
         If Not System.IO.File.Exists(logfile) Then Dim fs As System.IO.FileStream = System.IO.File.Create(logfile) : fs.Close()
-        Process.Start("notepad.exe", logfile)
+        Try
+            Process.Start("notepad.exe", logfile)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' no Notepad (Linux): the desktop's viewer for text files
+            Process.Start(logfile)
+        End Try
     End Sub
     '  write a line to the log, return success or fail
     Public LogQueue As New Queue(Of String)
@@ -334,7 +339,9 @@ Module GlobalFunctions
     Public OperatorDetails As New AccessDetails
     Public Sub InitializeAccessDetails()
         '   read the access levels from the registry if any listed
-        Dim registryOpList() As Byte = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "OpDetail", 0)
+        ' A fresh registry has no value (or no key): every permission is then off.
+        Dim registryOpList() As Byte = TryCast(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "OpDetail", Nothing), Byte())
+        If registryOpList Is Nothing Then registryOpList = New Byte(2) {}
         OperatorDetails.InputGain = ((registryOpList(0) >> 0) Mod 2 <> 0)
         OperatorDetails.Mutes = ((registryOpList(0) >> 1) Mod 2 <> 0)
         OperatorDetails.Power = ((registryOpList(0) >> 2) Mod 2 <> 0)
@@ -365,7 +372,9 @@ Module GlobalFunctions
 
 
         ' SupDetail uses the same bit layout as OpDetail.
-        Dim registrySupList() As Byte = My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "SupDetail", 0)
+        ' A fresh registry has no value (or no key): every permission is then off.
+        Dim registrySupList() As Byte = TryCast(My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\SOFTWARE\ObveVan\DALROTO", "SupDetail", Nothing), Byte())
+        If registrySupList Is Nothing Then registrySupList = New Byte(2) {}
         SupervisorDetails.InputGain = ((registrySupList(0) >> 0) Mod 2 <> 0)
         SupervisorDetails.Mutes = ((registrySupList(0) >> 1) Mod 2 <> 0)
         SupervisorDetails.Power = ((registrySupList(0) >> 2) Mod 2 <> 0)
