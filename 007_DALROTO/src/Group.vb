@@ -966,7 +966,7 @@ Partial Public Class Group
 
     End Function
 
-    Private Sub infopanel_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub infopanel_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles TinyPanel.MouseUp, BigPanel.MouseUp
         If dragging Then
             dragging = False
         End If
@@ -1179,12 +1179,23 @@ Partial Public Class Group
             ElseIf BitMapEquals(BigPanel.SineButton.BackgroundImage, My.Resources.volts_watts_on) Then
                 myGroup.setTestSelect(2) ' 2 == sine
             End If
+            toneTimer.Start()
         Else
             ' Turning the tone off sends 1.
+            toneTimer.Stop()
             myGroup.setTestSelect(1)
         End If
 
     End Sub
+    ''' <summary>
+    ''' A group's wink with audio ends by itself after the timer's five seconds.
+    ''' </summary>
+    Private Sub toneTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles toneTimer.Tick
+        toneTimer.Stop()
+        myGroup.setTestSelect(1)
+        BigPanel.TestTone.BackgroundImage = My.Resources.wink_audio_off
+    End Sub
+
     Private Sub TestToneFrequency_Changed(ByVal sender As Object, ByVal e As System.EventArgs) Handles BigPanel.TestToneFreqUpDownValueChanged
 
         ' Frequency changes are ignored while pink is lit.
@@ -1643,7 +1654,7 @@ Partial Public Class Group
 
     End Sub
 
-    Private Sub Ratio_Changed(ByVal NewRatio As Integer)
+    Private Sub Ratio_Changed(ByVal NewRatio As Integer) Handles BigPanel.RatioUpDownValueChanged
 
         myGroup.SetRatio(NewRatio)
         SyncGroupControlData()
@@ -1800,7 +1811,7 @@ Partial Public Class Group
 
     End Sub
 
-    Private Sub Input_Changed()
+    Private Sub Input_Changed() Handles BigPanel.MainInputChanged
 
         Dim MainChoice As Integer
         ' If no radio button is checked, MainChoice keeps its default of 0, the same value as
@@ -1824,7 +1835,7 @@ Partial Public Class Group
 
     End Sub
 
-    Private Sub Ducker_Changed()
+    Private Sub Ducker_Changed() Handles BigPanel.PriorityInputChanged
 
         Dim DuckerChoice As Integer
         ' If no radio button is checked, DuckerChoice keeps its default of 0, the same value as
@@ -2281,9 +2292,9 @@ Partial Public Class Group
 
     Public Event ControlInSysTune As ControlInSysTuneEventHandler
     Public Event CopyItem As CopyItemEventHandler
-    Private Event PasteItem As PasteItemEventHandler
-    Private Event DeleteItem As DeleteItemEventHandler
-    Private Event DeleteItems As DeleteItemsEventHandler
+    Public Event PasteItem As PasteItemEventHandler
+    Public Event DeleteItem As DeleteItemEventHandler
+    Public Event DeleteItems As DeleteItemsEventHandler
 
 #End Region
 
@@ -2414,7 +2425,7 @@ Partial Public Class Group
         End If
     End Sub
 
-    Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked()
+    Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked() Handles TinyPanelContextMenuStrip.ControlInSysTuneClicked
         If Not Equals(TopLevelControl, Nothing) Then
             RaiseEvent ControlInSysTune(Me, TinyPanelContextMenuStrip.ControlInSysTuneItem.Checked)
         End If
@@ -2478,7 +2489,7 @@ Partial Public Class Group
 
         If closeMe Then
             Application.DoEvents()
-            ThreadPool.UnsafeQueueUserWorkItem(AddressOf db, Nothing)
+            ThreadPool.UnsafeQueueUserWorkItem(AddressOf BeamAimingWindow_Closed_Cleanup, Nothing)
             _BeamAimingWindow.Hide()
         End If
     End Sub
@@ -2575,7 +2586,7 @@ Partial Public Class Group
         aCIC.Steering = False
     End Sub
 
-    Private Sub _BeamAimingWindow_WriteToPreset_Clicked() Handles BigPanel.SaveSteeringPresetButtonClicked
+    Private Sub _BeamAimingWindow_WriteToPreset_Clicked() Handles BigPanel.SaveSteeringPresetButtonClicked, _BeamAimingWindow.WriteToPreset_Clicked
         Dim aArr As CICArray = CType(myGroup, CICArray)
         'This check partially validates all cabinets are in order for networked cabinets. 
         If aArr.ICType.Contains("Hybrid") Then
@@ -3769,7 +3780,7 @@ Partial Public Class Group
                         ' is added only once.
                         If _BeamAimingWindow Is Nothing Then
                             _BeamAimingWindow = New BeamAimingWindow
-                            AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf _BeamAimingWkrShowOptions
+                            AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                             BeamWare1.LineArrayApplication.DisableCalculations = False
                         End If
 
@@ -4008,7 +4019,7 @@ Partial Public Class Group
             Dim tempArray As RCData.CICArray = DirectCast(myGroup, RCData.CICArray)
             If _BeamAimingWindow Is Nothing Then
                 _BeamAimingWindow = New BeamAimingWindow
-                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf bw1_ShowOptions
+                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                 BeamWare1.LineArrayApplication.DisableCalculations = False
             End If
             tempArray.Steering = True
@@ -4096,7 +4107,7 @@ Partial Public Class Group
             Dim tempArray As RCData.CICArray = DirectCast(myGroup, RCData.CICArray)
             If _BeamAimingWindow Is Nothing Then
                 _BeamAimingWindow = New BeamAimingWindow
-                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf bw1_ShowOptions
+                AddHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
                 BeamWare1.LineArrayApplication.DisableCalculations = False
             End If
             DirectCast(myGroup, RCData.CICArray).Steering = True
