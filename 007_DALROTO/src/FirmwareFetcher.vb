@@ -11,7 +11,8 @@ Public Class FirmwareFetcher
     Private dspList As New List(Of String)
     Private microList As New List(Of String)
 
-    Private Const rhServer As String = "ftp.contoso-audio.example"
+    ' the FirmwareServer setting of DALROTO.exe.config (127.0.0.1 for the stand-in server)
+    Private ReadOnly rhServer As String = My.Settings.FirmwareServer
 
     Private worker As BackgroundWorker
     Private percent As Integer

@@ -43,6 +43,16 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        '''<summary>Host (and :port) of the firmware FTP server that Check for New Firmware reads.</summary>
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("ftp.contoso-audio.example")>  _
+        Public ReadOnly Property FirmwareServer() As String
+            Get
+                Return CType(Me("FirmwareServer"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
