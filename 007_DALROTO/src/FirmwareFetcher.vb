@@ -89,7 +89,7 @@ Public Class FirmwareFetcher
         Dim files() As String = Directory.GetFiles(Application.StartupPath & folder)
         For Each myFileName As String In files
             Try
-                localList.Add(myFileName.Replace(Application.StartupPath & folder & "\", ""))
+                localList.Add(Path.GetFileName(myFileName))
             Catch
             End Try
         Next
@@ -224,7 +224,7 @@ Public Class FirmwareFetcher
 
         Dim outputStream As New FileStream(filePath & "\" & shortFileName, FileMode.Create)
 
-        Dim request As FtpWebRequest = FtpWebRequest.Create(New Uri("ftp://" & rhServer & "/" & fileName))
+        Dim request As FtpWebRequest = FtpWebRequest.Create(New Uri("ftp://" & rhServer & fileName))
         request.Method = WebRequestMethods.Ftp.DownloadFile
 
         request.UseBinary = True
