@@ -6,6 +6,7 @@ using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.Threading;
+using System.Threading.Tasks;
 
 namespace DeviceSimulator
 {
@@ -82,7 +83,7 @@ namespace DeviceSimulator
         private void OnSnmpWritten(string[] oids)
         {
             if (oids.Contains(SnmpAgent.FlashWrite) && Snmp[SnmpAgent.FlashWrite].ToString() != "0")
-                new Timer(_ => Snmp[SnmpAgent.FlashWrite] = SnmpValue.Int(0), null, 400, Timeout.Infinite);
+                Task.Delay(400).ContinueWith(_ => Snmp[SnmpAgent.FlashWrite] = SnmpValue.Int(0));
             if (oids.Contains(SnmpAgent.LatencyWrite))
                 Snmp[SnmpAgent.LatencyRead] = Snmp[SnmpAgent.LatencyWrite];
         }
@@ -150,12 +151,20 @@ namespace DeviceSimulator
 
         private void Listen(IPAddress address, int port, Action<byte[], EndPoint, Socket> handler)
         {
-            Socket s = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            Socket s = Exclusive();
             s.Bind(new IPEndPoint(address, port));
             lock (sockets)
                 sockets.Add(s);
             Thread t = new Thread(() => Receive(s, handler)) { IsBackground = true, Name = IP + ":" + port };
             t.Start();
+        }
+
+        /// <summary>A UDP socket whose bind fails while another socket holds the address (Mono sets SO_REUSEADDR by default).</summary>
+        internal static Socket Exclusive()
+        {
+            Socket s = new Socket(AddressFamily.InterNetwork, SocketType.Dgram, ProtocolType.Udp);
+            s.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, false);
+            return s;
         }
 
         internal static void Receive(Socket s, Action<byte[], EndPoint, Socket> handler)
