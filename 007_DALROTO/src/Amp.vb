@@ -27,9 +27,8 @@ Imports System.Timers
 Imports RCData.EnumExtender
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Xml.Serialization.XmlSerializer
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Drawing.Design
-Imports DALROTO.SpeakerNetForm
+
 Imports System.IO.Ports
 Imports BeamWare2.Communication
 
@@ -5288,10 +5287,10 @@ Partial Public Class Amp
                         If MainPreferences.Measurement = 1 Then
                             ' Temperatures arrive in Fahrenheit. Measurement 1 shows Celsius, e.g.
                             ' 104 gives (72 * 5) / 9 = 40. Math.Round rounds halves to even.
-                            myTemp.Text = Math.Round(((myIC.Temperatures.Item(i - 1) - 32) * 5) / 9)
+                            myTemp.Text = Math.Round(((myIC.Temperatures(i - 1) - 32) * 5) / 9)
                             myTempLabel.Text = "C"
                         Else
-                            myTemp.Text = myIC.Temperatures.Item(i - 1)
+                            myTemp.Text = myIC.Temperatures(i - 1)
                             myTempLabel.Text = "F"
                         End If
                         If myIC.LEDOn(i - 1) Then
@@ -5456,27 +5455,27 @@ Partial Public Class Amp
                 ' rail is bad.
                 Dim myPSOutString As String = "Array '" & DirectCast(myAmp, RCData.IAdjustable).Name & "' Power Supplies: "
                 For i = 0 To (myIconyxAmp.Drivers / 8 - 1)
-                    If myIconyxAmp.PlusFiveVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusFiveVoltBad(i) = False Then
                         myPSOutString &= "Col " & i.ToString & " [" & "+5V: GOOD" & ", "
                     Else
                         myPSOutString &= "Col " & i.ToString & " [" & "+5V: BAD" & ", "
                     End If
-                    If myIconyxAmp.PlusTwelveVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusTwelveVoltBad(i) = False Then
                         myPSOutString &= "+12V: GOOD" & ", "
                     Else
                         myPSOutString &= "+12V: BAD" & ", "
                     End If
-                    If myIconyxAmp.PlusOnePointEightVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusOnePointEightVoltBad(i) = False Then
                         myPSOutString &= "+1.8V: GOOD" & ", "
                     Else
                         myPSOutString &= "+1.8V: BAD" & ", "
                     End If
-                    If myIconyxAmp.MinusTwelveVoltBad.Item(i) = False Then
+                    If myIconyxAmp.MinusTwelveVoltBad(i) = False Then
                         myPSOutString &= "-12V: GOOD" & ", "
                     Else
                         myPSOutString &= "-12V: BAD" & ", "
                     End If
-                    If myIconyxAmp.PlusThreePointThreeVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusThreePointThreeVoltBad(i) = False Then
                         myPSOutString &= "+3.3V: GOOD ],"
                     Else
                         myPSOutString &= "+3.3V: BAD ], "
@@ -5616,8 +5615,8 @@ Partial Public Class Amp
         For i As Byte = 0 To myIC.Drivers / 8 - 1
             ' Hardware and FP data are fetched before the sector erase so they can be written back
             ' beside the new metadata.
-            Dim myHarewareData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(, PresetNum)
-            Dim myFPData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(, PresetNum)
+            Dim myHarewareData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum)
+            Dim myFPData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(i, PresetNum)
             myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(), i, PresetNum, True)
             myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum, myHarewareData)
             myAmp.CommController.IconyxComm.WriteHardwareExtraData(myAmp.MACAddress(), i, PresetNum, newMetaData.ToArray)
@@ -5626,8 +5625,8 @@ Partial Public Class Amp
             ' Locations 10 through 29 have a companion 10 higher that is rewritten with the same
             ' new metadata.
             If PresetNum > 9 And PresetNum < 30 Then
-                Dim myHarewareDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(, PresetNum + 10)
-                Dim myFPDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(, PresetNum + 10)
+                Dim myHarewareDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum + 10)
+                Dim myFPDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(i, PresetNum + 10)
                 myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(), i, PresetNum + 10, True)
                 myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum + 10, myHarewareDataNL)
                 myAmp.CommController.IconyxComm.WriteHardwareExtraData(myAmp.MACAddress(), i, PresetNum + 10, newMetaData.ToArray)

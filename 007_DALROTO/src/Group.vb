@@ -1928,10 +1928,10 @@ Partial Public Class Group
             End If
 
             'Only unfold into beamware form if it's been done fresh
-            If arrayGroup.HWDataMatch And Not (DirectCast(arrayGroup(0), IIconyx)).HardwareData.All(Function(e) e = 0) Then
-                Dim bam As Byte() = DirectCast(arrayGroup(0), IIconyx).HardwareData
-                Dim bamExtra As Byte() = DirectCast(arrayGroup(0), IIconyx).HardwareExtraData
-                Dim FPData As Byte() = DirectCast(arrayGroup(0), IIconyx).HardwareFPData
+            If arrayGroup.HWDataMatch And Not (DirectCast(arrayGroup.Item(0), IIconyx)).HardwareData(0).All(Function(e) e = 0) Then
+                Dim bam As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareData(0)
+                Dim bamExtra As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareExtraData(0)
+                Dim FPData As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareFPData(0)
                 ' The low five bits of byte 6 are read as the array type.
                 Dim BarfType As RHArrayType = (bam(6) And &H1F)
                 Dim colData As New BeamWare2.Communication.RHColumnData(bam)
@@ -2635,9 +2635,9 @@ Partial Public Class Group
                 ' Only the low five bits of byte 6 hold the steering style; for example 0x47 And
                 ' 31 = 7.
                 Dim HWBeamSteeringStyle As RHArrayType = HWData(6) And 31
-                ' An Unknown style is accepted as the project's own type only when bytes 29 and
+                ' An Undefined style is accepted as the project's own type only when bytes 29 and
                 ' 126 match.
-                If HWBeamSteeringStyle = RHArrayType.Unknown And HWData(29) = HWData(126) Then HWBeamSteeringStyle = aArr.RHArray.ArrayType
+                If HWBeamSteeringStyle = RHArrayType.Undefined And HWData(29) = HWData(126) Then HWBeamSteeringStyle = aArr.RHArray.ArrayType
                 ' A style mismatch only aborts while the unit is alive; offline, the stored
                 ' hardware data is decoded anyway.
                 If Not HWBeamSteeringStyle = aArr.RHArray.ArrayType And aArr.Alive Then
@@ -3039,7 +3039,7 @@ Partial Public Class Group
         If Not DebugMode Then
             ' Missing or all-0xFF data counts as not present, and all-zero data as not matching.
             ' Either case blocks a silent load.
-            Dim DSPData() As Byte = myIC.PresetDSPData(Preset)
+            Dim DSPData() As Byte = myIC.PresetDSPData(Preset, 0)
             If DSPData Is Nothing Then
                 LoadPreset = False
                 PresetSummary = PresetSummary & "DSP data not present, "
@@ -3083,9 +3083,9 @@ Partial Public Class Group
                                                "Are you sure you want to proceed with the new array order?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + vbMsgBoxSetForeground, "ARRAY ORDER MISMATCH").Equals(MsgBoxResult.Yes)
         End If
         If LoadPreset Or DebugMode Then
-            ' The recall command runs on a pool thread so the UI thread can keep pumping messages
-            ' during the progress loop below.
-            ThreadPool.QueueUserWorkItem(Sub() myIC.sendcmd(myIC.GenerateRecallPresetCmd(Preset)))
+            ' Every column recalls the preset on a pool thread, so the UI thread can keep pumping
+            ' messages during the progress loop below.
+            myIC.LoadPreset(Preset)
 
 
             Wait(100)
@@ -3118,12 +3118,12 @@ Partial Public Class Group
 
             ' Only the digit is stored. RebuildPresetsTable adds the driver offset again.
             myIC.LastPresetLoaded = Preset Mod 10
-            If (myIC.IsNewBoard(0) = False) Then
+            If (CType(myIC.Item(0), IIconyx).IsNewBoard(0) = False) Then
                 'Switch inputs...
-                If (myIC.item(0).MainInputSelect.OutSelect(1) = 4) Then
-                    myIC.item(0).MainInputSelect.OutSelect(1) = 6
-                ElseIf (myIC.item(0).MainInputSelect.OutSelect(1) = 6) Then
-                    myIC.item(0).MainInputSelect.OutSelect(1) = 4
+                If (CType(myIC.Item(0), IAmp).MainInputSelect.OutSelect(1) = 4) Then
+                    CType(myIC.Item(0), IAmp).MainInputSelect.OutSelect(1) = 6
+                ElseIf (CType(myIC.Item(0), IAmp).MainInputSelect.OutSelect(1) = 6) Then
+                    CType(myIC.Item(0), IAmp).MainInputSelect.OutSelect(1) = 4
                 End If
             End If
 
@@ -3348,7 +3348,7 @@ Partial Public Class Group
             For x As Integer = 0 To PresetsToDelete.Length - 1
                 Dim preset As Byte = PresetsToDelete(x)
                 myICArr.EraseDSPSector(preset)
-                myICArr.EraseFIRSector(preset)
+                myICArr.EraseFIRSector(preset, False)
                 Wait(300)
                 ' For example, the 9th of 27 slots gives 9 / 27 * 100, which rounds to 33.
                 theProgressForm.ProgressBar.Value = CInt((x + 1) / PresetsToDelete.Length * 100)
@@ -3396,11 +3396,11 @@ Partial Public Class Group
 
             myIC.DisableADC()
             myIC.EraseDSPSector(thePreset)
-            myIC.EraseFIRSector(thePreset)
+            myIC.EraseFIRSector(thePreset, False)
             'Temp fix to remove ICLIVE wav file presets....
             If thePreset >= 10 And thePreset < 30 Then
                 myIC.EraseDSPSector(thePreset + 10)
-                myIC.EraseFIRSector(thePreset + 10)
+                myIC.EraseFIRSector(thePreset + 10, False)
             End If
             myIC.EnableADC()
 

@@ -118,7 +118,7 @@ Public Class Source
     Private Sub infopanel_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RoutingPanel.MouseMove, BigPanel.MouseMove
 
         'if button is pressed down and mouse is moving...
-        If e.Button = Windows.Forms.MouseButtons.Left And Me.myAmp.Groups.Item(1) = "" Then
+        If e.Button = Windows.Forms.MouseButtons.Left And Me.myAmp.Groups(1) = "" Then
             SetDirty()
 
             Me.dragging = True
