@@ -5708,11 +5708,6 @@ Partial Public Class Amp
     Private _hookedIconyx As RCData.IIconyx
 
     ''' <summary>
-    ''' The fault relay state last reported through FaultOn and FaultOff.
-    ''' </summary>
-    Private _faultOn As Boolean = False
-
-    ''' <summary>
     ''' The listener's main input before it started listening to this item, put back when the
     ''' listening stops.
     ''' </summary>
@@ -6125,18 +6120,12 @@ Partial Public Class Amp
     End Sub
 
     Private Sub myAmp_FaultOn() Handles myAmp.FaultOn
-        _faultOn = True
-        If Me.InvokeRequired Then
-            Me.Invoke(New MethodInvoker(AddressOf GotRelayData))
-        Else
-            GotRelayData()
-        End If
+        GotRelayData()
         UpdateStatus(Color.Red, "FAULT", "a fault.")
         Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") reported a fault.")
     End Sub
 
     Private Sub myAmp_FaultOff() Handles myAmp.FaultOff
-        _faultOn = False
         If Me.InvokeRequired Then
             Me.Invoke(New MethodInvoker(AddressOf myAmp_FaultOff))
         Else
@@ -6152,7 +6141,7 @@ Partial Public Class Amp
         If Me.InvokeRequired Then
             Me.Invoke(New MethodInvoker(AddressOf GotRelayData))
         ElseIf BigPanel._SupervisePanel IsNot Nothing AndAlso Not BigPanel._SupervisePanel.IsDisposed Then
-            If _faultOn Then
+            If myAmp.FaultRelayOnStatus Then
                 BigPanel._SupervisePanel.RelayStatus.Text = "ON"
                 BigPanel._SupervisePanel.RelayStatus.ForeColor = Color.Red
             Else
