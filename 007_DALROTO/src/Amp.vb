@@ -6120,9 +6120,13 @@ Partial Public Class Amp
     End Sub
 
     Private Sub myAmp_FaultOn() Handles myAmp.FaultOn
-        GotRelayData()
-        UpdateStatus(Color.Red, "FAULT", "a fault.")
-        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") reported a fault.")
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_FaultOn))
+        Else
+            GotRelayData()
+            UpdateStatus(Color.Red, "FAULT", "a fault.")
+            Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") reported a fault.")
+        End If
     End Sub
 
     Private Sub myAmp_FaultOff() Handles myAmp.FaultOff
@@ -6152,23 +6156,39 @@ Partial Public Class Amp
     End Sub
 
     Private Sub myAmp_LFProtectOn() Handles myAmp.LFProtectOn
-        UpdateStatus(Color.Red, "LF PROTECT", "LF protection on.")
-        LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection ON.")
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_LFProtectOn))
+        Else
+            UpdateStatus(Color.Red, "LF PROTECT", "LF protection on.")
+            LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection ON.")
+        End If
     End Sub
 
     Private Sub myAmp_LFProtectOff() Handles myAmp.LFProtectOff
-        LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection OFF.")
-        BandOK()
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_LFProtectOff))
+        Else
+            LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection OFF.")
+            BandOK()
+        End If
     End Sub
 
     Private Sub myAmp_MFHFProtectOn() Handles myAmp.MFHFProtectOn
-        UpdateStatus(Color.Red, "MF/HF PROTECT", "MF/HF protection on.")
-        LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection ON.")
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_MFHFProtectOn))
+        Else
+            UpdateStatus(Color.Red, "MF/HF PROTECT", "MF/HF protection on.")
+            LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection ON.")
+        End If
     End Sub
 
     Private Sub myAmp_MFHFProtectOff() Handles myAmp.MFHFProtectOff
-        LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection OFF.")
-        BandOK()
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_MFHFProtectOff))
+        Else
+            LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection OFF.")
+            BandOK()
+        End If
     End Sub
 
     Private Sub myAmp_ADCOverload() Handles myAmp.ADCOverload
