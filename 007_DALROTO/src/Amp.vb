@@ -329,12 +329,12 @@ Partial Public Class Amp
         If TypeOf Me.myAmp Is RCData.IIconyx Then
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabAbout)
             _hookedIconyx = CType(Me.myAmp, RCData.IIconyx)
-            AddHandler CType(Me.myAmp, RCData.IIconyx).ICOpenDriverDataReady, AddressOf ICOpenDriverDataReady
-            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommOK, AddressOf IC_ColumnCommOK
-            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommProblem, AddressOf IC_ColumnCommProblem
+            AddHandler CType(Me.myAmp, RCData.IIconyx).ICOpenDriverDataReady, _icOpenDriverDataReady
+            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommOK, _icColumnCommOK
+            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommProblem, _icColumnCommProblem
             AddHandler CType(Me.myAmp, RCData.IIconyx).ResetOccurred, AddressOf ICResetOccurred
             AddHandler CType(Me.myAmp, RCData.IIconyx).SteeringMismatch, AddressOf SteeringMismatch
-            AddHandler CType(Me.myAmp, RCData.IIconyx).SevenSegNumChanged, AddressOf SevenSegNumChanged
+            AddHandler CType(Me.myAmp, RCData.IIconyx).SevenSegNumChanged, _icSevenSegNumChanged
         Else
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabSuperviseIC)
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabControlIC)
@@ -5707,6 +5707,13 @@ Partial Public Class Amp
     ''' </summary>
     Private _hookedIconyx As RCData.IIconyx
 
+    ' The handlers whose parameters differ from their events', kept so that the same delegates
+    ' can be removed again.
+    Private ReadOnly _icOpenDriverDataReady As RCData.IIconyx.ICOpenDriverDataReadyEventHandler = AddressOf ICOpenDriverDataReady
+    Private ReadOnly _icColumnCommOK As RCData.IIconyx.ColumnCommOKEventHandler = AddressOf IC_ColumnCommOK
+    Private ReadOnly _icColumnCommProblem As RCData.IIconyx.ColumnCommProblemEventHandler = AddressOf IC_ColumnCommProblem
+    Private ReadOnly _icSevenSegNumChanged As RCData.IIconyx.SevenSegNumChangedEventHandler = AddressOf SevenSegNumChanged
+
     ''' <summary>
     ''' The listener's main input before it started listening to this item, put back when the
     ''' listening stops.
@@ -5715,12 +5722,12 @@ Partial Public Class Amp
 
     Private Sub RemoveICHandlers()
         If _hookedIconyx Is Nothing Then Exit Sub
-        RemoveHandler _hookedIconyx.ICOpenDriverDataReady, AddressOf ICOpenDriverDataReady
-        RemoveHandler _hookedIconyx.ColumnCommOK, AddressOf IC_ColumnCommOK
-        RemoveHandler _hookedIconyx.ColumnCommProblem, AddressOf IC_ColumnCommProblem
+        RemoveHandler _hookedIconyx.ICOpenDriverDataReady, _icOpenDriverDataReady
+        RemoveHandler _hookedIconyx.ColumnCommOK, _icColumnCommOK
+        RemoveHandler _hookedIconyx.ColumnCommProblem, _icColumnCommProblem
         RemoveHandler _hookedIconyx.ResetOccurred, AddressOf ICResetOccurred
         RemoveHandler _hookedIconyx.SteeringMismatch, AddressOf SteeringMismatch
-        RemoveHandler _hookedIconyx.SevenSegNumChanged, AddressOf SevenSegNumChanged
+        RemoveHandler _hookedIconyx.SevenSegNumChanged, _icSevenSegNumChanged
         _hookedIconyx = Nothing
     End Sub
 
@@ -5739,7 +5746,6 @@ Partial Public Class Amp
             myAmp.StopLimiters()
         End If
         If _BeamAimingWindow IsNot Nothing Then
-            RemoveHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
             _BeamAimingWindow.Dispose()
             _BeamAimingWindow = Nothing
         End If
