@@ -27,9 +27,8 @@ Imports System.Timers
 Imports RCData.EnumExtender
 Imports System.Runtime.Serialization.Formatters.Binary
 Imports System.Xml.Serialization.XmlSerializer
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports System.Drawing.Design
-Imports DALROTO.SpeakerNetForm
+
 Imports System.IO.Ports
 Imports BeamWare2.Communication
 
@@ -330,12 +329,12 @@ Partial Public Class Amp
         If TypeOf Me.myAmp Is RCData.IIconyx Then
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabAbout)
             _hookedIconyx = CType(Me.myAmp, RCData.IIconyx)
-            AddHandler CType(Me.myAmp, RCData.IIconyx).ICOpenDriverDataReady, AddressOf ICOpenDriverDataReady
-            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommOK, AddressOf IC_ColumnCommOK
-            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommProblem, AddressOf IC_ColumnCommProblem
+            AddHandler CType(Me.myAmp, RCData.IIconyx).ICOpenDriverDataReady, _icOpenDriverDataReady
+            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommOK, _icColumnCommOK
+            AddHandler CType(Me.myAmp, RCData.IIconyx).ColumnCommProblem, _icColumnCommProblem
             AddHandler CType(Me.myAmp, RCData.IIconyx).ResetOccurred, AddressOf ICResetOccurred
             AddHandler CType(Me.myAmp, RCData.IIconyx).SteeringMismatch, AddressOf SteeringMismatch
-            AddHandler CType(Me.myAmp, RCData.IIconyx).SevenSegNumChanged, AddressOf SevenSegNumChanged
+            AddHandler CType(Me.myAmp, RCData.IIconyx).SevenSegNumChanged, _icSevenSegNumChanged
         Else
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabSuperviseIC)
             BigPanel.MainTabs.TabPages.Remove(BigPanel.TabControlIC)
@@ -5288,10 +5287,10 @@ Partial Public Class Amp
                         If MainPreferences.Measurement = 1 Then
                             ' Temperatures arrive in Fahrenheit. Measurement 1 shows Celsius, e.g.
                             ' 104 gives (72 * 5) / 9 = 40. Math.Round rounds halves to even.
-                            myTemp.Text = Math.Round(((myIC.Temperatures.Item(i - 1) - 32) * 5) / 9)
+                            myTemp.Text = Math.Round(((myIC.Temperatures(i - 1) - 32) * 5) / 9)
                             myTempLabel.Text = "C"
                         Else
-                            myTemp.Text = myIC.Temperatures.Item(i - 1)
+                            myTemp.Text = myIC.Temperatures(i - 1)
                             myTempLabel.Text = "F"
                         End If
                         If myIC.LEDOn(i - 1) Then
@@ -5456,27 +5455,27 @@ Partial Public Class Amp
                 ' rail is bad.
                 Dim myPSOutString As String = "Array '" & DirectCast(myAmp, RCData.IAdjustable).Name & "' Power Supplies: "
                 For i = 0 To (myIconyxAmp.Drivers / 8 - 1)
-                    If myIconyxAmp.PlusFiveVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusFiveVoltBad(i) = False Then
                         myPSOutString &= "Col " & i.ToString & " [" & "+5V: GOOD" & ", "
                     Else
                         myPSOutString &= "Col " & i.ToString & " [" & "+5V: BAD" & ", "
                     End If
-                    If myIconyxAmp.PlusTwelveVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusTwelveVoltBad(i) = False Then
                         myPSOutString &= "+12V: GOOD" & ", "
                     Else
                         myPSOutString &= "+12V: BAD" & ", "
                     End If
-                    If myIconyxAmp.PlusOnePointEightVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusOnePointEightVoltBad(i) = False Then
                         myPSOutString &= "+1.8V: GOOD" & ", "
                     Else
                         myPSOutString &= "+1.8V: BAD" & ", "
                     End If
-                    If myIconyxAmp.MinusTwelveVoltBad.Item(i) = False Then
+                    If myIconyxAmp.MinusTwelveVoltBad(i) = False Then
                         myPSOutString &= "-12V: GOOD" & ", "
                     Else
                         myPSOutString &= "-12V: BAD" & ", "
                     End If
-                    If myIconyxAmp.PlusThreePointThreeVoltBad.Item(i) = False Then
+                    If myIconyxAmp.PlusThreePointThreeVoltBad(i) = False Then
                         myPSOutString &= "+3.3V: GOOD ],"
                     Else
                         myPSOutString &= "+3.3V: BAD ], "
@@ -5616,8 +5615,8 @@ Partial Public Class Amp
         For i As Byte = 0 To myIC.Drivers / 8 - 1
             ' Hardware and FP data are fetched before the sector erase so they can be written back
             ' beside the new metadata.
-            Dim myHarewareData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(, PresetNum)
-            Dim myFPData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(, PresetNum)
+            Dim myHarewareData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum)
+            Dim myFPData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(i, PresetNum)
             myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(), i, PresetNum, True)
             myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum, myHarewareData)
             myAmp.CommController.IconyxComm.WriteHardwareExtraData(myAmp.MACAddress(), i, PresetNum, newMetaData.ToArray)
@@ -5626,8 +5625,8 @@ Partial Public Class Amp
             ' Locations 10 through 29 have a companion 10 higher that is rewritten with the same
             ' new metadata.
             If PresetNum > 9 And PresetNum < 30 Then
-                Dim myHarewareDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(, PresetNum + 10)
-                Dim myFPDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(, PresetNum + 10)
+                Dim myHarewareDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum + 10)
+                Dim myFPDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(i, PresetNum + 10)
                 myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(), i, PresetNum + 10, True)
                 myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum + 10, myHarewareDataNL)
                 myAmp.CommController.IconyxComm.WriteHardwareExtraData(myAmp.MACAddress(), i, PresetNum + 10, newMetaData.ToArray)
@@ -5708,10 +5707,12 @@ Partial Public Class Amp
     ''' </summary>
     Private _hookedIconyx As RCData.IIconyx
 
-    ''' <summary>
-    ''' The fault relay state last reported through FaultOn and FaultOff.
-    ''' </summary>
-    Private _faultOn As Boolean = False
+    ' The handlers whose parameters differ from their events', kept so that the same delegates
+    ' can be removed again.
+    Private ReadOnly _icOpenDriverDataReady As RCData.IIconyx.ICOpenDriverDataReadyEventHandler = AddressOf ICOpenDriverDataReady
+    Private ReadOnly _icColumnCommOK As RCData.IIconyx.ColumnCommOKEventHandler = AddressOf IC_ColumnCommOK
+    Private ReadOnly _icColumnCommProblem As RCData.IIconyx.ColumnCommProblemEventHandler = AddressOf IC_ColumnCommProblem
+    Private ReadOnly _icSevenSegNumChanged As RCData.IIconyx.SevenSegNumChangedEventHandler = AddressOf SevenSegNumChanged
 
     ''' <summary>
     ''' The listener's main input before it started listening to this item, put back when the
@@ -5721,12 +5722,12 @@ Partial Public Class Amp
 
     Private Sub RemoveICHandlers()
         If _hookedIconyx Is Nothing Then Exit Sub
-        RemoveHandler _hookedIconyx.ICOpenDriverDataReady, AddressOf ICOpenDriverDataReady
-        RemoveHandler _hookedIconyx.ColumnCommOK, AddressOf IC_ColumnCommOK
-        RemoveHandler _hookedIconyx.ColumnCommProblem, AddressOf IC_ColumnCommProblem
+        RemoveHandler _hookedIconyx.ICOpenDriverDataReady, _icOpenDriverDataReady
+        RemoveHandler _hookedIconyx.ColumnCommOK, _icColumnCommOK
+        RemoveHandler _hookedIconyx.ColumnCommProblem, _icColumnCommProblem
         RemoveHandler _hookedIconyx.ResetOccurred, AddressOf ICResetOccurred
         RemoveHandler _hookedIconyx.SteeringMismatch, AddressOf SteeringMismatch
-        RemoveHandler _hookedIconyx.SevenSegNumChanged, AddressOf SevenSegNumChanged
+        RemoveHandler _hookedIconyx.SevenSegNumChanged, _icSevenSegNumChanged
         _hookedIconyx = Nothing
     End Sub
 
@@ -5745,7 +5746,6 @@ Partial Public Class Amp
             myAmp.StopLimiters()
         End If
         If _BeamAimingWindow IsNot Nothing Then
-            RemoveHandler _BeamAimingWindow.LineArrayApplication.ShowOptions, AddressOf RaiseShowIconyxOptions
             _BeamAimingWindow.Dispose()
             _BeamAimingWindow = Nothing
         End If
@@ -6126,18 +6126,16 @@ Partial Public Class Amp
     End Sub
 
     Private Sub myAmp_FaultOn() Handles myAmp.FaultOn
-        _faultOn = True
         If Me.InvokeRequired Then
-            Me.Invoke(New MethodInvoker(AddressOf GotRelayData))
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_FaultOn))
         Else
             GotRelayData()
+            UpdateStatus(Color.Red, "FAULT", "a fault.")
+            Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") reported a fault.")
         End If
-        UpdateStatus(Color.Red, "FAULT", "a fault.")
-        Log("Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") reported a fault.")
     End Sub
 
     Private Sub myAmp_FaultOff() Handles myAmp.FaultOff
-        _faultOn = False
         If Me.InvokeRequired Then
             Me.Invoke(New MethodInvoker(AddressOf myAmp_FaultOff))
         Else
@@ -6153,7 +6151,7 @@ Partial Public Class Amp
         If Me.InvokeRequired Then
             Me.Invoke(New MethodInvoker(AddressOf GotRelayData))
         ElseIf BigPanel._SupervisePanel IsNot Nothing AndAlso Not BigPanel._SupervisePanel.IsDisposed Then
-            If _faultOn Then
+            If myAmp.FaultRelayOnStatus Then
                 BigPanel._SupervisePanel.RelayStatus.Text = "ON"
                 BigPanel._SupervisePanel.RelayStatus.ForeColor = Color.Red
             Else
@@ -6164,23 +6162,39 @@ Partial Public Class Amp
     End Sub
 
     Private Sub myAmp_LFProtectOn() Handles myAmp.LFProtectOn
-        UpdateStatus(Color.Red, "LF PROTECT", "LF protection on.")
-        LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection ON.")
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_LFProtectOn))
+        Else
+            UpdateStatus(Color.Red, "LF PROTECT", "LF protection on.")
+            LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection ON.")
+        End If
     End Sub
 
     Private Sub myAmp_LFProtectOff() Handles myAmp.LFProtectOff
-        LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection OFF.")
-        BandOK()
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_LFProtectOff))
+        Else
+            LogAndNotify("lfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") LF protection OFF.")
+            BandOK()
+        End If
     End Sub
 
     Private Sub myAmp_MFHFProtectOn() Handles myAmp.MFHFProtectOn
-        UpdateStatus(Color.Red, "MF/HF PROTECT", "MF/HF protection on.")
-        LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection ON.")
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_MFHFProtectOn))
+        Else
+            UpdateStatus(Color.Red, "MF/HF PROTECT", "MF/HF protection on.")
+            LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection ON.")
+        End If
     End Sub
 
     Private Sub myAmp_MFHFProtectOff() Handles myAmp.MFHFProtectOff
-        LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection OFF.")
-        BandOK()
+        If Me.InvokeRequired Then
+            Me.Invoke(New MethodInvoker(AddressOf myAmp_MFHFProtectOff))
+        Else
+            LogAndNotify("mfhfprotect", "Amp '" & Me.Name & "' (" & myAmp.MACAddress(0) & ") MF/HF protection OFF.")
+            BandOK()
+        End If
     End Sub
 
     Private Sub myAmp_ADCOverload() Handles myAmp.ADCOverload
