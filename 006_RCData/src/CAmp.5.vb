@@ -126,7 +126,7 @@ Partial Public MustInherit Class CAmp
     ''' <summary>
     ''' Must stay in step with ByteToPassType. Unknown names map to 0.
     ''' </summary>
-    Private Function PassTypeToByte(ByVal type As String) As Byte
+    Friend Function PassTypeToByte(ByVal type As String) As Byte
         Select Case type
             Case "Bessel"
                 Return 1
@@ -138,7 +138,7 @@ Partial Public MustInherit Class CAmp
                 Return 0
         End Select
     End Function
-    Private Function ByteToPassType(ByVal typeByte As Byte) As String
+    Friend Function ByteToPassType(ByVal typeByte As Byte) As String
         Select Case typeByte
             Case 1
                 Return "Bessel"
@@ -158,9 +158,9 @@ Partial Public MustInherit Class CAmp
     Private Function CleanTempArea() As Boolean
 
         Dim apppath As String = Application.StartupPath
-        Dim FolderToClean As String = apppath & "\temp\"
+        Dim FolderToClean As String = IO.Path.Combine(apppath, "temp")
         For i As Integer = 0 To partNums.Length - 1
-            IO.File.Delete(FolderToClean & partNums(i) & ".bin")
+            IO.File.Delete(IO.Path.Combine(FolderToClean, partNums(i) & ".bin"))
         Next
 
         IO.Directory.Delete(FolderToClean)
@@ -591,13 +591,14 @@ TheEnd:
 
     End Sub
     Protected Sub BootLoaderProgress(ByVal sender As Object, _
-                                   ByVal e As System.ComponentModel.ProgressChangedEventArgs)
+                                   ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles _HexFileDownloader.ProgressChanged
         RaiseEvent ReportMicroProgress(e.ProgressPercentage, e.UserState)
     End Sub
     ''' <summary>
-    ''' Cancelled or faulted runs raise no finished event.
+    ''' Cancelled or faulted runs raise no finished event. Either way the bootloader is idle again.
     ''' </summary>
-    Protected Sub BootLoaderFinished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+    Protected Sub BootLoaderFinished(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles _HexFileDownloader.RunWorkerCompleted
+        BootLoaderMode = IAmp.BootLoaderMode.Idle
 
         If e.Cancelled Then
         Else
@@ -632,8 +633,8 @@ TheEnd:
     End Sub
 
     ''' <summary>
-    ''' A blank line directly after BL_EOF is cut off, and the EOF line is checked again. Blank
-    ''' lines anywhere else fail validation. An empty file returns True.
+    ''' A blank line directly after BL_EOF cuts the file there, and the EOF line is checked
+    ''' again. Blank lines anywhere else fail validation. An empty file returns True.
     ''' </summary>
     Protected Function isHexFileValid(ByVal filename As String) As Boolean
         Dim lines() As String = IO.File.ReadAllLines(filename)
@@ -643,7 +644,7 @@ TheEnd:
             If (lines(index) = "" And index > 0) AndAlso lines(index - 1) = BL_EOF Then
                 Array.Resize(lines, index)
                 index -= 1
-                lineCount -= 1
+                lineCount = lines.Length
             End If
 
             If Not isHexFileLineValid(lines(index)) Then
@@ -724,7 +725,7 @@ TheEnd:
         Dim MemoryStartAddresses As UInt16 = &HFF00
         Dim TotalBytesWritten As Integer = 0
         ' Reading stops at BL_EOF, and the EOF record itself is not turned into a command.
-        Do Until ((lines(i).Equals(BL_EOF) Or (i >= lines.Length)))
+        Do Until i >= lines.Length OrElse lines(i).Equals(BL_EOF)
             line = lines(i)
             ByteCount = Convert.ToByte(line.Substring(1, 2), 16)
             TotalBytesWritten += ByteCount
@@ -799,7 +800,7 @@ TheEnd:
         Me.UserGain.WriteGain()
 
         Me.UserCompressor.AttackTime = srcAmp.UserCompressor.AttackTime
-        Me.UserCompressor.AttackTime = srcAmp.UserCompressor.Bypass
+        Me.UserCompressor.Bypass = srcAmp.UserCompressor.Bypass
         Me.UserCompressor.Ratio = srcAmp.UserCompressor.Ratio
         Me.UserCompressor.ReleaseTime = srcAmp.UserCompressor.ReleaseTime
         Me.UserCompressor.SoftKnee = srcAmp.UserCompressor.SoftKnee
@@ -850,7 +851,7 @@ TheEnd:
         Try
             If srcGroup.isAttributeEnabled("Compressor") Then
                 Me.UserCompressor.AttackTime = srcGroup.Compressor.AttackTime
-                Me.UserCompressor.AttackTime = srcGroup.Compressor.Bypass
+                Me.UserCompressor.Bypass = srcGroup.Compressor.Bypass
                 Me.UserCompressor.Ratio = srcGroup.Compressor.Ratio
                 Me.UserCompressor.ReleaseTime = srcGroup.Compressor.ReleaseTime
                 Me.UserCompressor.SoftKnee = srcGroup.Compressor.SoftKnee
@@ -920,6 +921,7 @@ TheEnd:
         StartTestTone(IAmp.TestToneType.Pink)
         Wait(MeterSlowTime)
         StopTestTone()
+        RaiseEvent TestToneFinished()
     End Sub
 
     ''' <summary>
