@@ -41,9 +41,9 @@ Partial Public Class EngineeringPanel
             If amp.ChannelNames.Length > 1 Then SyncBand("MF", 1, amp, amp.MFExcursion, amp.MFThermal, amp.MFPeak)
             If amp.ChannelNames.Length > 2 Then SyncBand("HF", 2, amp, amp.HFExcursion, amp.HFThermal, amp.HFPeak)
 
-            ' Only these columns have the limit-band filters the host writes.
-            If TypeOf amp Is RCData.CIconyxv220 Then
-                With CType(amp, RCData.CIconyxv220)
+            ' Only these amps have the limit-band filters the host writes.
+            If TypeOf amp Is RCData.CPx1v200 Then
+                With CType(amp, RCData.CPx1v200)
                     LFLowPassBox.Visible = True
                     LFLowPassType.SelectedItem = .LFLimitLowPass.Type
                     LFLowPassSlope.SelectedIndex = .LFLimitLowPass.Slope - 1

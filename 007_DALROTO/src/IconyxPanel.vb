@@ -238,8 +238,8 @@ Public Class IconyxPanel
 
                 ' The built row always carries four strings, matching the #, Description, Beams
                 ' and DSP? columns. It is keyed "WM" so the lookup below finds it.
-                Dim data As Byte() = .HardwareData()
-                Dim extraData As Byte() = .HardwareExtraData()
+                Dim data As Byte() = .HardwareData(0)
+                Dim extraData As Byte() = .HardwareExtraData(0)
 
                 Dim presetView As New List(Of String)
                 presetView.Add("WM")
