@@ -247,6 +247,16 @@ Public Class FilterGraph
         ''' summation line on top. The curves are transparent children, so this drawing shows
         ''' through them.
         ''' </summary>
+        ''' <summary>
+        ''' The chart is see-through onto its owner's colour only: the owner's axis labels, drawn
+        ''' around the chart, are not painted into it.
+        ''' </summary>
+        Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
+            Using Back As New SolidBrush(If(Parent Is Nothing, BackColor, Parent.BackColor))
+                e.Graphics.FillRectangle(Back, ClientRectangle)
+            End Using
+        End Sub
+
         Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
             MyBase.OnPaint(e)
             Dim g As Graphics = e.Graphics
