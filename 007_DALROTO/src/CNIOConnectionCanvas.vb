@@ -3,8 +3,8 @@ Option Strict On
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 ''' <summary>
-''' Overlay panel for CNIOConnection lines between any two controls. Mouse input passes through to
-''' the controls beneath.
+''' Panel for CNIOConnection lines between any two controls; it lies behind them, so mouse input
+''' reaches the controls.
 ''' </summary>
 Public Class CNIOConnectionCanvas
     Inherits System.Windows.Forms.Panel
@@ -188,6 +188,16 @@ Public Class CNIOConnectionCanvas
             cnnX = rcnnX.Current
             cnnX.Draw(e.Graphics, scrollOff)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Mono does not ask WM_NCHITTEST before a click, so an overlay above the routing controls
+    ''' would take their clicks. Once its parent is filled the canvas goes behind its siblings and
+    ''' draws its lines between them.
+    ''' </summary>
+    Protected Overrides Sub OnCreateControl()
+        MyBase.OnCreateControl()
+        SendToBack()
     End Sub
 
     Protected Overrides ReadOnly Property CreateParams() As CreateParams

@@ -190,9 +190,9 @@ Public Class NetworkDiscovery
                         If theErrorCount Is Nothing Then
                             theItem.SubItems(7).Text = "Timeout"
                         Else
-                            ' With a baseline of 0 or -1 this branch is skipped, and the column
-                            ' keeps its previous text.
-                            If deviceErrors(theMAC) > 0 Then 'To prevent race conditions while resetting error count
+                            ' With a baseline of -1 this branch is skipped, and the column keeps
+                            ' its previous text.
+                            If deviceErrors(theMAC) >= 0 Then 'To prevent race conditions while resetting error count
                                 Dim tmp As Integer = -1
                                 ' Non-numeric text such as "Timeout" is first replaced by "0". The
                                 ' difference only appears on the next refresh.

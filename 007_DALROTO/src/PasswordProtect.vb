@@ -251,6 +251,12 @@ Public Class PasswordProtect
             Log("Operator-Level Password authenticated.")
             Exit Sub
         End If
+        If SupervisorHash.Equals(GetHashForString(PasswordText.Text)) Then
+            UnlockForSupervisor()
+            PassStatusLabel.Text = "Supervisor-Level Password authenticated."
+            Log("Supervisor-Level Password authenticated.")
+            Exit Sub
+        End If
         PassStatusLabel.Text = "Incorrect Password."
         Log("Incorrect User Level Password entered.")
     End Sub
@@ -420,14 +426,16 @@ Public Class PasswordProtect
             MsgBox("Please enter a password for locking amps.")
             Exit Sub
         End If
-        While UnlockedBoxes.Items.Count > 0
-            Dim workingAmp As RCData.IAmp = FindAmp(SpeakerSystem, UnlockedBoxes.Items(0))
+        Dim Base = 0
+        While UnlockedBoxes.Items.Count > Base
+            Dim workingAmp As RCData.IAmp = FindAmp(SpeakerSystem, UnlockedBoxes.Items(Base))
             If workingAmp Is Nothing Then
+                Base += 1
             Else
                 workingAmp.Password = BoxPassword.Text
                 workingAmp.SendPassword()
-                LockedBoxes.Items.Add(UnlockedBoxes.Items(0))
-                UnlockedBoxes.Items.Remove(UnlockedBoxes.Items(0))
+                LockedBoxes.Items.Add(UnlockedBoxes.Items(Base))
+                UnlockedBoxes.Items.RemoveAt(Base)
                 Dim a() As String
                 a = {"Speaker '", CType(workingAmp, RCData.IAdjustable).Name, "' (", workingAmp.MACAddress(0), ") locked."}
                 Log(String.Concat(a))

@@ -196,7 +196,6 @@ Partial Class PreferencesMenu
 
         MainPreferences.StartSignin = CheckSignIn.Checked
 
-        MaxLogSizeCombo.SelectedIndex = 0
         MainPreferences.SysTrayEnabled = CheckUseSysTray.Checked
         ' A disabled box counts as unchecked, so the option is saved only while it can be changed.
         MainPreferences.MinimizeToSysTray = CheckMinimizeToSysTray.Checked And CheckMinimizeToSysTray.Enabled
@@ -450,11 +449,11 @@ Partial Class PreferencesMenu
 		'Get addresses of this computer
 		Dim myIPs() As System.Net.IPAddress = System.Net.Dns.GetHostAddresses(System.Net.Dns.GetHostName)
 		
-		' The drop-down index is used directly as an index into the system interfaces. Out of
-		' range leaves SelectedNIC as Nothing.
-		If AdaptersDrop.SelectedIndex < NICs.Length And AdaptersDrop.SelectedIndex >= 0 Then
-			SelectedNIC = NICs(AdaptersDrop.SelectedIndex)
-		End If
+		' The system interface of the chosen adapter is the one of the same name. An adapter with
+		' no such interface leaves SelectedNIC as Nothing.
+		For Each NIC As Net.NetworkInformation.NetworkInterface In NICs
+			If NIC.Name.Equals(AdaptersDrop.SelectedItem) Or NIC.Description.Equals(AdaptersDrop.SelectedItem) Then SelectedNIC = NIC
+		Next
 		
 		' The message needs all three conditions: a matched interface, an interface that is not
 		' up, and an address of 0.0.0.0. Otherwise the range is rebuilt from strIPAddy.
@@ -482,7 +481,8 @@ Partial Class PreferencesMenu
 		End If
 	End Sub
 	Private Sub ClearLogButton_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ClearLogButton.Click
-        Dim logFile As IO.FileInfo = New IO.FileInfo(Application.StartupPath & "\DALROTO.log")
+        ' The log being written is the one the logger opened at start (logfile).
+        Dim logFile As IO.FileInfo = New IO.FileInfo(GlobalFunctions.logfile)
         ' An empty log has nothing to save, so nothing is done.
         If logFile.Length > 0 Then
             Dim userResponse As System.Windows.Forms.DialogResult = MsgBox("The log file is not empty. Would you like to save it first?", MsgBoxStyle.YesNoCancel)
@@ -503,7 +503,7 @@ Partial Class PreferencesMenu
                             Case Windows.Forms.DialogResult.OK
                                 ' Overwrite is on, so choosing an existing file replaces it
                                 ' instead of throwing.
-                                System.IO.File.Copy(Application.StartupPath & "\DALROTO.log", .FileName, True)
+                                System.IO.File.Copy(GlobalFunctions.logfile, .FileName, True)
                             Case Windows.Forms.DialogResult.Cancel
                                 ' Cancelling the save dialog keeps the log rather than clearing it
                                 ' unsaved.
@@ -513,10 +513,10 @@ Partial Class PreferencesMenu
                 Case Windows.Forms.DialogResult.Cancel
                     Exit Sub
             End Select
-            System.IO.File.Delete(Application.StartupPath & "\DALROTO.log")
+            System.IO.File.Delete(GlobalFunctions.logfile)
             ' An empty log is recreated. Dispose releases the handle that File.Create returns, so
             ' the file is not left open.
-            System.IO.File.Create(Application.StartupPath & "\DALROTO.log").Dispose()
+            System.IO.File.Create(GlobalFunctions.logfile).Dispose()
 
         End If
 

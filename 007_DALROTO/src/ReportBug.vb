@@ -31,11 +31,10 @@ Public Class ReportBug
     Private Sub ReportBug_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         ' set version                        
         Dim about As AboutDALROTO = New AboutDALROTO                                            ' DALROTO 1.0-beta (build/1.00.47) (Developer)
-        ' Takes four characters of the second word, skipping its first. A third word not starting
-        ' with "(" is appended after a space. For example, "DALROTO v1.00 beta (x)" gives "1.00
-        ' beta". The label needs at least three words and a second word of five or more
-        ' characters, or Load throws.
-        version = about.VersionLabel.Text.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(1).Substring(1, 4)
+        ' Takes the second word without its leading "v". A third word not starting with "(" is
+        ' appended after a space. For example, "DALROTO v2.1.5 (64-bit)" gives "2.1.5". The label
+        ' needs at least three words, or Load throws.
+        version = about.VersionLabel.Text.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(1).Substring(1)
         If Not about.VersionLabel.Text.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(2).StartsWith("(") Then
             version += " " + about.VersionLabel.Text.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(2)      ' add BUILD or VERSION letters
         End If

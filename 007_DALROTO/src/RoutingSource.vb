@@ -20,10 +20,7 @@ Public Class RoutingSource
         AddHandler Me.NameLabel.DoubleClick, AddressOf NonClick_DoubleClick
         AddHandler Me.StatLabel.DoubleClick, AddressOf NonClick_DoubleClick
         AddHandler MyBase.DoubleClick, AddressOf NonClick_DoubleClick
-        AddHandler MyBase.MouseDown, AddressOf Anything_MouseDown
-        AddHandler MyBase.MouseMove, AddressOf Anything_MouseMove
         AddHandler Me.Tx1.MouseMove, AddressOf Anything_MouseMove
-        AddHandler MyBase.MouseUp, AddressOf Anything_MouseUp
     End Sub
 
     Private Sub NonClick_Click(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -165,7 +165,15 @@ Public Class Source
         End If
     End Sub
 
+    ''' <summary>
+    ''' Opens the routing matrix in place, as an Amp opens its big panel; its size button puts the
+    ''' small panel back where it was.
+    ''' </summary>
     Private Sub smallInfoPanel_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RoutingPanel.DoubleClick
+        SmallTinyLoc = Me.Location - CType(CType(Me.Parent, ScrollableControl).AutoScrollPosition, Size)
+        Me.SetForBig()
+        CType(Me.Parent, ScrollableControl).AutoScroll = True
+        CType(Me.Parent, ScrollableControl).ScrollControlIntoView(Me)
     End Sub
 
 
@@ -182,7 +190,7 @@ Public Class Source
         multiSelectContextMenuStrip.GroupItems.Enabled = False
     End Sub
 
-    Private Sub NewRxBundle(ByVal RxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewRxBundleChosen
+    Private Sub NewRxBundle(ByVal RxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewRxBundleChosen, BigPanel.CNRxBundleChanged
         If Not myAmp.RxBundles.SetBundle(RxNum, NewBundle) Then
             MsgBox("Error setting Receiver " & RxNum & " to Bundle " & NewBundle & ".")
         End If
@@ -206,9 +214,14 @@ Public Class Source
 
         End If
     End Sub
-    Private Sub NewTxBundle(ByVal TxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewTxBundleChosen
+    Private Sub NewTxBundle(ByVal TxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewTxBundleChosen, BigPanel.CNTxBundleChanged
         If Not myAmp.TxBundles.SetBundle(TxNum, NewBundle) Then
             MsgBox("Error setting Transmitter " & TxNum & " to Bundle " & NewBundle & ".")
+        End If
+    End Sub
+    Private Sub NewTxResolution(ByVal TxNum As Integer, ByVal ChannelNum As Integer, ByVal NewResolution As RCData.IBundles.BitResolution) Handles BigPanel.CNTxBRChanged
+        If Not myAmp.TxBundles.SetResolution(TxNum, ChannelNum, NewResolution) Then
+            MsgBox("Error setting new bit resolution on Transmitter " & TxNum & ", Channel " & ChannelNum & ".")
         End If
     End Sub
     Private Sub NewTxMaxUnicast(ByVal TxNum As Integer, ByVal NewMaxUnicast As Integer) Handles RoutingPanel.NewTxMaxUnicastChosen

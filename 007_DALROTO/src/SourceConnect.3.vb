@@ -258,7 +258,7 @@ Partial Public Class SourceConnect
     ''' </summary>
     Private Sub CNIn_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles CNIn1.Click, CNIn2.Click, CNIn3.Click, CNIn4.Click, CNIn5.Click, CNIn6.Click, _
-        CNIn7.Click, CNIn8.Click, CNInCanvas.Click
+        CNIn7.Click, CNIn8.Click
         Dim modCtrl As Control = DirectCast(sender, Control)
         If modCtrl.BackColor = Color.IndianRed Then
             modCtrl.BackColor = Color.Tomato
@@ -291,7 +291,7 @@ Partial Public Class SourceConnect
 
     Private Sub CNOut_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles CNOut1.Click, CNOut2.Click, CNOut3.Click, CNOut4.Click, CNOut5.Click, CNOut6.Click, _
-        CNOut7.Click, CNOut8.Click, CNOutCanvas.Click
+        CNOut7.Click, CNOut8.Click
         Dim modCtrl As Control = DirectCast(sender, Control)
         If modCtrl.BackColor = Color.MediumSeaGreen Then
             modCtrl.BackColor = Color.PaleGreen
@@ -326,7 +326,7 @@ Partial Public Class SourceConnect
 #Region "Rx/Tx Bundles"
 
     Private Sub CNRxBundle_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
-            Handles CNRx1Bundle.ValueChanged, CNRx2Bundle.ValueChanged
+            Handles CNRx1Bundle.ValueChanged, CNRx2Bundle.ValueChanged, CNRx3Bundle.ValueChanged, CNRx4Bundle.ValueChanged
         Dim ctrl As NumericUpDown = DirectCast(sender, NumericUpDown)
         Dim RxNum As Integer = Integer.Parse(ctrl.Name.Substring(4, 1))
         ' Only user edits are reported. Values set by SyncToAmp are not echoed back to the host.
@@ -338,7 +338,7 @@ Partial Public Class SourceConnect
 
 
     Private Sub CNTxBundle_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _
-            CNTx1Bundle.ValueChanged, CNTx2Bundle.ValueChanged
+            CNTx1Bundle.ValueChanged, CNTx2Bundle.ValueChanged, CNTx3Bundle.ValueChanged, CNTx4Bundle.ValueChanged
         Dim ctrl As NumericUpDown = DirectCast(sender, NumericUpDown)
         Dim TxNum As Integer = Integer.Parse(ctrl.Name.Substring(4, 1))
         ' Same focus rule as for the Rx bundles. For example, "CNTx1Bundle" gives TxNum 1.

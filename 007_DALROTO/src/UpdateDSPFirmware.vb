@@ -80,7 +80,7 @@ Public Class UpdateDSPFirmware
             Else
                 Dim checkTime As DateTime = DateTime.Now
                 Dim elapsed As TimeSpan = checkTime.Subtract(startTime)
-                If elapsed.Seconds > GlobalFunctions.Timeout Then
+                If elapsed.TotalSeconds > GlobalFunctions.Timeout Then
                     Exit While
                 End If
             End If
@@ -322,7 +322,7 @@ Public Class UpdateDSPFirmware
             Else
                 Dim checkTime As DateTime = DateTime.Now
                 Dim elapsed As TimeSpan = checkTime.Subtract(startTime)
-                If elapsed.Seconds > GlobalFunctions.Timeout Then Exit While
+                If elapsed.TotalSeconds > GlobalFunctions.Timeout Then Exit While
             End If
             If stopNow Then Application.DoEvents()
             Wait(10)
@@ -635,7 +635,7 @@ Public Class UpdateDSPFirmware
             Do While Not amp.CommController.DeviceOnline(amp.MACAddress(0))
                 Dim checkTime As DateTime = DateTime.Now
                 Dim elapsed As TimeSpan = checkTime.Subtract(startTime)
-                If elapsed.Seconds > GlobalFunctions.Timeout Then
+                If elapsed.TotalSeconds > GlobalFunctions.Timeout Then
                     MsgBox("Connection to the DSP has timed out. Please reconnect before proceeding.")
                     Me.Cursor = Cursors.Default
                     Return False

@@ -127,7 +127,7 @@ Public Class UpdateMicroFirmware
         For Each file In FirmwareList
             Try
                 If file.Contains(AmpModelString) Then
-                    rawName = file.Replace(Application.StartupPath & "\MicroC_Firmware\", "")
+                    rawName = Path.GetFileName(file)
                     ' Drops a four-character extension such as ".hex".
                     rawName = rawName.Substring(0, rawName.Length - 4)
 
@@ -266,7 +266,7 @@ Public Class UpdateMicroFirmware
                     Dim stopTime As DateTime = DateTime.Now()
                     ' Polls every 500 ms until the board answers with a non-empty assembly
                     ' revision or 30 seconds pass.
-                    While assemblyRevBytes.Length = 0 And (DateTime.Now() - stopTime).Seconds < 30
+                    While assemblyRevBytes.Length = 0 And (DateTime.Now() - stopTime).TotalSeconds < 30
                         Me.Wait(500)
                         assemblyRevBytes = Me.amp.CommController.IconyxComm.FetchMicroC_AssemblyRev(Me.amp.MACAddress(0), CByte(Me.dipUpDown.Value))
                     End While
