@@ -16,7 +16,7 @@ Partial Public MustInherit Class CAmp
         UserCompressor.ReadReduction()
         RaiseEvent CompressorDataReady()
     End Sub
-    Private Sub GetMeterData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub GetMeterData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles _meterTimer.Elapsed
         If wasIKilled Then
             wasIKilled = False
         End If
@@ -39,7 +39,7 @@ Partial Public MustInherit Class CAmp
         End If
         _meterTimer.Enabled = _metersEnabled
     End Sub
-    Private Sub GetCompressorData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Private Sub GetCompressorData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles _compressorTimer.Elapsed
         ' The timer is held off during the read so that ticks do not overlap. It is re-armed
         ' from the flag, so a stop requested mid-read sticks.
         _compressorTimer.Enabled = False
@@ -404,13 +404,14 @@ Partial Public MustInherit Class CAmp
     Protected Sub CheckBlownNone()
         ' DO NOTHING
     End Sub
-    Protected Overridable Sub GetLEDData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs)
+    Protected Overridable Sub GetLEDData(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles _LEDTimer.Elapsed
         ' LEDDataReady is raised even when the reads were skipped during a DSP save, so
         ' listeners may see unchanged status.
         If Not _SavingToDSP Then
             ReadAllPresence()
             RxBundles.UpdateAllStatus()
             TxBundles.UpdateAllStatus()
+            If Not _Ducker Is Nothing Then RaiseEvent DuckerStatusChanged(_Ducker.Active)
         End If
         _LEDTimer.Enabled = _LEDEnabled
         RaiseEvent LEDDataReady()
@@ -431,6 +432,11 @@ Partial Public MustInherit Class CAmp
             _PresenceA2.Presence = objData(1)(1).Equals(1)
             _PresenceCN1.Presence = objData(2)(1).Equals(1)
             _PresenceCN2.Presence = objData(3)(1).Equals(1)
+            Dim anyPresence As Boolean = _PresenceA1.Presence Or _PresenceA2.Presence Or _PresenceCN1.Presence Or _PresenceCN2.Presence
+            If anyPresence <> _Presence Then
+                _Presence = anyPresence
+                RaiseEvent PresenceChanged(_Presence)
+            End If
         End If
     End Sub
 #End Region
@@ -445,7 +451,7 @@ Partial Public MustInherit Class CAmp
     End Function
 #End Region
 #Region "Import/Export"
-    Public Sub ExportToGFB(ByVal filename As String)
+    Public Sub ExportToGFB(ByVal filename As String) Implements IAmp.ExportToGFB
         Dim GFBL As New GFBLib.GFBLib
         ' The file always holds 12 filters in this fixed order: high pass, low shelf, eight
         ' equalizers, high shelf, low pass.
@@ -471,7 +477,7 @@ Partial Public MustInherit Class CAmp
         If success <> 0 Then MsgBox("Failure / Error occurred during save. Please try again.", MsgBoxStyle.MsgBoxSetForeground)
     End Sub
 
-    Public Sub ImportFromGFB(ByVal filename As String)
+    Public Sub ImportFromGFB(ByVal filename As String) Implements IAmp.ImportFromGFB
         Dim GFBL As New GFBLib.GFBLib
         Dim GFBbank As GFBLib.FilterBankStruct
         GFBbank = New GFBLib.FilterBankStruct
@@ -564,7 +570,7 @@ Partial Public MustInherit Class CAmp
     End Sub
 #End Region
 #Region "attributes"
-    Public Function EnableAttribute(ByVal AttributeToEnable As String) As Boolean
+    Public Function EnableAttribute(ByVal AttributeToEnable As String) As Boolean Implements IAmp.EnableAttribute
         ' Unknown attributes are never added. The False return tells the caller the key was
         ' absent.
         If _EnabledTable.ContainsKey(AttributeToEnable) Then
@@ -574,7 +580,7 @@ Partial Public MustInherit Class CAmp
         Return False
     End Function
 
-    Public Function EnableAllAttributes() As Boolean
+    Public Function EnableAllAttributes() As Boolean Implements IAmp.EnableAllAttributes
         ' The keys are copied first because assigning into the table while enumerating its
         ' Keys would throw.
         For Each attributeKey As Object In New ArrayList(_EnabledTable.Keys)
@@ -583,14 +589,14 @@ Partial Public MustInherit Class CAmp
         Return True
     End Function
 
-    Public Function DisableAllAttributes() As Boolean
+    Public Function DisableAllAttributes() As Boolean Implements IAmp.DisableAllAttributes
         For Each attributeKey As Object In New ArrayList(_EnabledTable.Keys)
             _EnabledTable(attributeKey) = False
         Next
         Return True
     End Function
 
-    Public Function DisableAttribute(ByVal AttributeToDisable As String) As Boolean
+    Public Function DisableAttribute(ByVal AttributeToDisable As String) As Boolean Implements IAmp.DisableAttribute
         If _EnabledTable.ContainsKey(AttributeToDisable) Then
             _EnabledTable(AttributeToDisable) = False
             Return True
@@ -598,7 +604,7 @@ Partial Public MustInherit Class CAmp
         Return False
     End Function
 
-    Public Function isAttributeEnabled(ByVal AttributeToFind As String) As Boolean
+    Public Function isAttributeEnabled(ByVal AttributeToFind As String) As Boolean Implements IAmp.isAttributeEnabled, IAdjustable.isAttributeEnabled
         ' An unknown attribute reads as disabled.
         Return _EnabledTable.ContainsKey(AttributeToFind) AndAlso CBool(_EnabledTable(AttributeToFind))
     End Function

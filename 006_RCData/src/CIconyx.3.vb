@@ -117,7 +117,7 @@ Partial Public Class CIconyx
         Dim SevenSegNumDetected As Integer = CInt((GenIWVal(1) >> 24) Mod 10)
         If _sevenSegDisplayNum <> SevenSegNumDetected Then
             _sevenSegDisplayNum = SevenSegNumDetected
-            RaiseEvent SevenSegNumChanged()
+            RaiseEvent SevenSegNumChanged(_sevenSegDisplayNum)
         End If
 
         'InputGainSwap
@@ -551,14 +551,14 @@ EndOfFetchHardwareStatus:
         Return result
     End Function
 
-    Public Overloads Function SendLEDOn(ByVal column As Byte) As Integer
+    Public Overloads Function SendLEDOn(ByVal column As Byte) As Integer Implements IIconyx.SendLEDOn
         ' The cached LED state changes even when there is no controller.
         _LEDs(column) = True
         If _CommController Is Nothing Then Return 0
         Return _CommController.IconyxComm.WinkLedOn(MacAddress, column)
     End Function
 
-    Public Overloads Function SendLEDOff(ByVal column As Byte) As Integer
+    Public Overloads Function SendLEDOff(ByVal column As Byte) As Integer Implements IIconyx.SendLEDOff
         _LEDs(column) = False
         If _CommController Is Nothing Then Return 0
         Return _CommController.IconyxComm.WinkLedOff(MacAddress, column)
@@ -593,7 +593,7 @@ EndOfFetchHardwareStatus:
         ' call blocks for 6 s.
         If Not IsNewBoard(0) Then
             _ignoreRestarts = True
-            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf IgnoreRestartsWorker, Nothing)
+            Threading.ThreadPool.UnsafeQueueUserWorkItem(AddressOf AcceptRestarts, Nothing)
         End If
         If AESEBUOn Then
             _CommController.IconyxComm.SwitchCalriLixToAES(MacAddress, 0)
@@ -619,20 +619,20 @@ EndOfFetchHardwareStatus:
         MyBase.ReadModel()
         Select Case SpeakerModel
             Case "ICLive", "ICL-F"
-                _Array.ArrayType = RHArrayType.Patton16x7
+                _Array.ArrayType = RHArrayType.ICLive8
             Case "Iconyx", "Iconyx-II"
                 ' An unlisted amp model leaves the array type unchanged.
                 Select Case AmpModel
                     Case "IC16/8R"
-                        _Array.ArrayType = RHArrayType.x96
+                        _Array.ArrayType = RHArrayType.IC168
                     Case "ICR"
-                        _Array.ArrayType = RHArrayType.x12
+                        _Array.ArrayType = RHArrayType.IC8
                 End Select
 
             Case "ICSquare", "ICSquared"
-                _Array.ArrayType = RHArrayType.IC16Square
+                _Array.ArrayType = RHArrayType.ICSquared8
             Case "ICL-LM", "ICL-LM-F"
-                _Array.ArrayType = RHArrayType.Patton18x8Lightweight
+                _Array.ArrayType = RHArrayType.ICLLM8
         End Select
 
         ' Characters 1-4 are parsed, so the leading character is skipped and at least 5 characters
@@ -659,7 +659,7 @@ EndOfFetchHardwareStatus:
         UserDelay.ReadAllValues()
     End Sub
 
-    Public ReadOnly Property RHArray() As RHArray
+    Public ReadOnly Property RHArray() As RHArray Implements IIconyx.RHArray
         Get
             Return _Array
         End Get
