@@ -9,7 +9,7 @@ Partial Public Class CIconyx
     ''' <summary>
     ''' Set free while no hardware-status poll runs; FetchHardwareStatus waits on it.
     ''' </summary>
-    Private AutoResetEvent As AutoResetEvent
+    Public AutoResetEvent As AutoResetEvent
     ''' <summary>
     ''' The signal-present bit of column 0's last status; the supply-voltage flags are only taken
     ''' while it is set.

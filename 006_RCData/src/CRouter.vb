@@ -5,6 +5,7 @@ Imports System.Xml
 ''' holds the selected input's number in one variable per output, 0 for none.
 ''' </summary>
 Public Class CRouter
+    Implements IAttribute
     Private _Parent As IAmp
     Private _Ins As Integer
     Private _Outs As Integer
@@ -67,7 +68,7 @@ Public Class CRouter
         _Parent.setVarBulk(vals.ToArray)
     End Sub
 
-    Public Sub ReadAllValues()
+    Public Sub ReadAllValues() Implements IAttribute.ReadAllValues
         If _Parent Is Nothing OrElse _OffsetOuts Is Nothing Then Exit Sub
         Dim vals()() As Object = Nothing
         If _Parent.getVarBulk(vals, _OffsetOuts) Then

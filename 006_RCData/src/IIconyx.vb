@@ -98,6 +98,12 @@ Public Interface IIconyx
     Function TotalColumns() As Integer
     Function DIPOrderOK() As Boolean
     Sub FindSlaves()
+    ''' <summary>
+    ''' Switches a column's control from the network to its RS-485 port, and back; with Save the
+    ''' column keeps the choice after a restart.
+    ''' </summary>
+    Sub EnableRS485(ByVal column As Byte, ByVal save As Boolean)
+    Sub DisableRS485(ByVal column As Byte, ByVal save As Boolean)
     Sub FetchMicroVersionAssemblyRev()
     Function FetchPowerSupplyVals(ByVal column As Byte) As Byte()
     Sub RefreshPresetsMetadata()

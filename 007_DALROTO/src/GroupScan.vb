@@ -99,7 +99,7 @@ Public Class GroupScan
 
                     ' Refresh the array data from hardware first, because Drivers and ArrayType
                     ' below are read from it.
-                    Unit.RHArray.UpdateFromHardware(New RHColumnData(Unit.HardwareData))
+                    Unit.RHArray.UpdateFromHardware(New RHColumnData(Unit.HardwareData(0)))
                     '***! This code is gross, because the Iconyx reports back that they are RHArray.A_1x8 when in all master configuration! ***
                     If Unit.Drivers = 8 Then
                         ' the following test is to prevent arrays with regular columns only from being considered as all-master arrays.

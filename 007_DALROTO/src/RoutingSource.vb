@@ -99,7 +99,7 @@ Public Class RoutingSource
                 txStrip.Items.RemoveAt(txStrip.Items.Count - 1)
             Next
             'Adjust the MHR to the current setting
-            Dim MaxUnicast As Integer = myAmp.TxBundles.MaxUnicast(i)
+            Dim MaxUnicast As Integer = CType(myAmp.TxBundles, RCData.CTxBundles).MaxUnicast(i)
 
             ' The combo index is zero-based, so a MaxUnicast of 3 selects index 2. Values outside
             ' 1 to 4 leave the current selection unchanged.
