@@ -259,11 +259,13 @@ Module GlobalFunctions
         Try
             ' The key comes only from the code word, with no salt and an all-zero 8-byte IV, so
             ' the same secret gives the same key and the same hash on every run. Changing
-            ' hashFileCode or hashStringCode changes every stored hash. If derivation throws, the
-            ' error goes to stderr and the transform keeps the key it was created with.
+            ' hashFileCode or hashStringCode changes every stored hash. Where the CryptoAPI
+            ' derivation is missing (Mono), the key is the SHA-256 of the code word instead.
             Dim baseSecret As New Security.Cryptography.PasswordDeriveBytes(secret, Nothing)
             Dim key As Byte() = baseSecret.CryptDeriveKey("TripleDES", "SHA1", 192, New Byte(7) {})
             transform.Key = key
+        Catch ex As NotSupportedException
+            transform.Key = New Security.Cryptography.SHA256Managed().ComputeHash(Text.Encoding.UTF8.GetBytes(secret))
         Catch ex As Exception
             Console.Error.WriteLine(ex.ToString())
         End Try
