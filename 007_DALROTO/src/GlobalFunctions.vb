@@ -265,7 +265,7 @@ Module GlobalFunctions
             Dim key As Byte() = baseSecret.CryptDeriveKey("TripleDES", "SHA1", 192, New Byte(7) {})
             transform.Key = key
         Catch ex As NotSupportedException
-            transform.Key = New Security.Cryptography.SHA256Managed().ComputeHash(Text.Encoding.UTF8.GetBytes(secret))
+            transform.Key = New Security.Cryptography.SHA256Managed().ComputeHash(System.Text.Encoding.UTF8.GetBytes(secret))
         Catch ex As Exception
             Console.Error.WriteLine(ex.ToString())
         End Try
