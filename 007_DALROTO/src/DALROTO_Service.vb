@@ -63,15 +63,19 @@ Public Class DALROTO_Service
 
         Try
             'Enable metadata publishing.
-            Dim smb As ServiceMetadataBehavior = New ServiceMetadataBehavior
-            smb.MetadataExporter.PolicyVersion = PolicyVersion.Policy15
-            _ServiceHost.Description.Behaviors.Add(smb)
+            Try
+                AddMetadataBehavior()
+            Catch ex As MissingMethodException
+                ' Mono's WCF has no policy version to set: metadata is published without it.
+                _ServiceHost.Description.Behaviors.Add(New ServiceMetadataBehavior)
+            End Try
 
             'Create a TCP binding
             Dim _NetTcpBinding As New NetTcpBinding(SecurityMode.None)
             _NetTcpBinding.ReceiveTimeout = New TimeSpan(0, 10, 0)
             _NetTcpBinding.SendTimeout = New TimeSpan(0, 10, 0)
-            _NetTcpBinding.ReliableSession.Enabled = False
+            ' Mono's binding has no reliable session at all.
+            If _NetTcpBinding.ReliableSession IsNot Nothing Then _NetTcpBinding.ReliableSession.Enabled = False
             _NetTcpBinding.HostNameComparisonMode = HostNameComparisonMode.Exact
             _NetTcpBinding.Security.Message.ClientCredentialType = MessageCredentialType.None
             _NetTcpBinding.Security.Transport.ClientCredentialType = TcpClientCredentialType.None
@@ -80,10 +84,12 @@ Public Class DALROTO_Service
             'Add an endpoint with the TCP binding.
             _ServiceHost.AddServiceEndpoint(GetType(IRHAON_ServiceContract), _NetTcpBinding, _BaseAddress(0))
 
-            'Add Mex for service description
-            Dim _MexTcpBinding As CustomBinding = DirectCast(MetadataExchangeBindings.CreateMexTcpBinding, CustomBinding)
-            _MexTcpBinding.Elements.Find(Of TcpTransportBindingElement)().HostNameComparisonMode = HostNameComparisonMode.Exact
-            _ServiceHost.AddServiceEndpoint("IMetadataExchange", _MexTcpBinding, "mex")
+            'Add Mex for service description (Mono's net.tcp cannot share the service's port with it)
+            If Type.GetType("Mono.Runtime") Is Nothing Then
+                Dim _MexTcpBinding As CustomBinding = DirectCast(MetadataExchangeBindings.CreateMexTcpBinding, CustomBinding)
+                _MexTcpBinding.Elements.Find(Of TcpTransportBindingElement)().HostNameComparisonMode = HostNameComparisonMode.Exact
+                _ServiceHost.AddServiceEndpoint("IMetadataExchange", _MexTcpBinding, "mex")
+            End If
 
             _ServiceHost.Open()
 
@@ -97,6 +103,12 @@ Public Class DALROTO_Service
         Return True
 
     End Function
+
+    Private Sub AddMetadataBehavior()
+        Dim smb As ServiceMetadataBehavior = New ServiceMetadataBehavior
+        smb.MetadataExporter.PolicyVersion = PolicyVersion.Policy15
+        _ServiceHost.Description.Behaviors.Add(smb)
+    End Sub
 
     Public Sub CloseServiceHost()
         If _ServiceHost Is Nothing Then Exit Sub

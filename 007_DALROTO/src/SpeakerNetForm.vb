@@ -2871,7 +2871,8 @@ Partial Public Class SpeakerNetForm
 
     Private Sub DeleteItemUI(ByRef ItemToDelete As SystemGroupItem)
         ' Removing the item from the selection first is what lets DeleteItemsUI finish its loop.
-        SystemGrouping.SelectedItem.Remove(ItemToDelete)
+        ' A tile deleted from the tree need not be selected.
+        If SystemGrouping.SelectedItem.Contains(ItemToDelete) Then SystemGrouping.SelectedItem.Remove(ItemToDelete)
         Select Case True
             Case TypeOf ItemToDelete Is Amp
                 DeleteAmpUI(CType(ItemToDelete, Amp))

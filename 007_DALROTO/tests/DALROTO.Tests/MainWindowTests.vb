@@ -1,0 +1,333 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports Xunit
+
+''' <summary>
+''' The program as it starts: the device simulator, then SpeakerNetForm with its own message loop
+''' (as My.Application runs it) on a UI thread. Tests act on the window through Ui/BeginUi and
+''' answer its modal boxes with Answer.
+''' </summary>
+Public Class MainWindowFixture
+    Implements IDisposable
+
+    Public ReadOnly Sim As DeviceSimulator.Simulator
+    Public Form As SpeakerNetForm
+    Private ReadOnly UiThread As Thread
+
+    Public Sub New()
+        Sim = New DeviceSimulator.Simulator(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
+        Sim.Start()
+        ' The program reads its files beside the executable, which here is the test host.
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"), Path.Combine(Application.StartupPath, "inventory.xml"), True)
+        Dim shown As New ManualResetEvent(False)
+        UiThread = New Thread(Sub()
+                                  Form = New SpeakerNetForm
+                                  AddHandler Form.Shown, Sub() shown.Set()
+                                  Application.Run(Form)
+                              End Sub)
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.IsBackground = True
+        UiThread.Start()
+        If Not shown.WaitOne(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("the main window was not shown")
+    End Sub
+
+    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Return CType(Form.Invoke(f), T)
+    End Function
+
+    Public Sub Ui(ByVal a As Action)
+        Form.Invoke(a)
+    End Sub
+
+    ''' <summary>Starts an action that opens a modal box, without waiting for it.</summary>
+    Public Sub BeginUi(ByVal a As Action)
+        Form.BeginInvoke(a)
+    End Sub
+
+    Public Shared Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 30) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(Seconds)
+        While DateTime.Now < until
+            If Condition() Then Return True
+            Thread.Sleep(100)
+        End While
+        Return Condition()
+    End Function
+
+    ''' <summary>An open window other than the main one, of type T (any type when T is Form).</summary>
+    Public Function Dialog(Of T As Form)(Optional ByVal Seconds As Integer = 30) As T
+        Dim found As T = Nothing
+        WaitFor(Function()
+                    found = Ui(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f IsNot Form AndAlso f.Visible))
+                    Return found IsNot Nothing
+                End Function, Seconds)
+        Return found
+    End Function
+
+    ''' <summary>Clicks the button with this text on the open box; False when no box shows one.</summary>
+    Public Function Answer(ByVal ButtonText As String, Optional ByVal Seconds As Integer = 30) As Boolean
+        Return WaitFor(Function() Ui(Function()
+                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                             If f Is Form OrElse Not f.Visible Then Continue For
+                                             Dim b As Button = FindButton(f, ButtonText)
+                                             If b IsNot Nothing Then
+                                                 b.PerformClick()
+                                                 Return True
+                                             End If
+                                         Next
+                                         Return False
+                                     End Function), Seconds)
+    End Function
+
+    '''<summary>Types the file name into the open file dialog and confirms it.</summary>
+    Public Sub ChooseFile(ByVal FileName As String)
+        Dim dlg As Form = Nothing
+        WaitFor(Function()
+                    dlg = Ui(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().DeclaringType Is GetType(CommonDialog)))
+                    Return dlg IsNot Nothing
+                End Function)
+        ' Mono's file dialog: the editable combo box takes the file name
+        Ui(Sub() FindAll(dlg).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName)
+        Answer("Open")
+    End Sub
+
+    Private Shared Iterator Function FindAll(ByVal c As Control) As IEnumerable(Of Control)
+        For Each child As Control In c.Controls
+            Yield child
+            For Each grandChild As Control In FindAll(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
+
+    Private Shared Function FindButton(ByVal c As Control, ByVal Text As String) As Button
+        For Each child As Control In c.Controls
+            If TypeOf child Is Button AndAlso child.Text.Replace("&", "").StartsWith(Text) Then Return DirectCast(child, Button)
+            Dim b As Button = FindButton(child, Text)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Calls a protected or private member of the program, as the framework would.</summary>
+    Public Shared Function Member(ByVal Target As Object, ByVal Name As String, ParamArray Args() As Object) As Object
+        Dim m As MethodInfo = Target.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).First(Function(x) x.Name = Name AndAlso x.GetParameters().Length = Args.Length)
+        Return m.Invoke(Target, Args)
+    End Function
+
+    Public Shared Sub SetField(ByVal Target As Object, ByVal Name As String, ByVal Value As Object)
+        Dim t As Type = Target.GetType()
+        While t.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public) Is Nothing
+            t = t.BaseType
+        End While
+        t.GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).SetValue(Target, Value)
+    End Sub
+
+    ''' <summary>The drag payload the tree gives for these nodes.</summary>
+    Public Shared Function NodeDrag(ByVal ParamArray Nodes() As TreeNode) As DataObject
+        Dim list As New ArrayList
+        For Each n As TreeNode In Nodes
+            list.Add(New MWControlSuite.MWTreeNodeWrapper(n))
+        Next
+        Dim data As New DataObject
+        data.SetData(GetType(ArrayList).ToString, list)
+        Return data
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        BeginUi(Sub() Form.Close())
+        While UiThread.IsAlive AndAlso Answer("No", 5)
+        End While
+        UiThread.Join(TimeSpan.FromSeconds(60))
+        Sim.Stop()
+    End Sub
+End Class
+
+<CollectionDefinition("Main window")>
+Public Class MainWindowCollection
+    Implements ICollectionFixture(Of MainWindowFixture)
+End Class
+
+<Collection("Main window")>
+Public Class MainWindowTests
+    Private ReadOnly App As MainWindowFixture
+    Private ReadOnly Form As SpeakerNetForm
+
+    Public Sub New(ByVal Fixture As MainWindowFixture)
+        App = Fixture
+        Form = Fixture.Form
+    End Sub
+
+    Private Function NetworkNode(ByVal Model As String) As CSpeakerTreeNode
+        Dim node As CSpeakerTreeNode = Nothing
+        MainWindowFixture.WaitFor(Function()
+                                      node = App.Ui(Function() Form.SystemView.Nodes("Network").Nodes.Cast(Of CSpeakerTreeNode)().FirstOrDefault(Function(n) n.Text.StartsWith(Model)))
+                                      Return node IsNot Nothing
+                                  End Function)
+        Return node
+    End Function
+
+    ''' <summary>Drops a Network node on the canvas, as a drag from the tree does.</summary>
+    Private Function DropOnCanvas(ByVal Node As CSpeakerTreeNode) As Amp
+        App.Ui(Sub()
+                   Dim at As Point = Form.SystemGrouping.PointToScreen(New Point(400, 300))
+                   MainWindowFixture.Member(Form.SystemGrouping, "OnDragDrop", New DragEventArgs(MainWindowFixture.NodeDrag(Node), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
+               End Sub)
+        Return App.Ui(Function() TryCast(Form.SystemGrouping.Controls(Node.Name), Amp))
+    End Function
+
+    <Fact>
+    Public Sub Start_ShowsTheWindowLogsAndListsTheScannedDevicesUnderNetwork()
+        Assert.True(App.Ui(Function() Form.Visible))
+        Assert.Equal({"Speaker System", "Sources", "Network"}, App.Ui(Function() Form.SystemView.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Name).ToArray()))
+        Assert.NotNull(App.Ui(Function() Form.SystemGrouping.Controls("All Loudspeakers")))
+        ' every simulated device is listed (under Network, or where another test moved it)
+        For Each device As DeviceSimulator.SimDevice In App.Sim.Devices
+            Dim mac As String = String.Join(":", Enumerable.Range(0, 6).Select(Function(i) device.Mac.Substring(2 * i, 2)))
+            Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() Form.SystemView.Nodes.Cast(Of CSpeakerTreeNode)().Any(Function(n) n.HasMACInTree(mac) OrElse n.HasMACInTree(device.Mac)))), device.Mac)
+        Next
+        Assert.True(MainWindowFixture.WaitFor(Function() File.Exists(GlobalFunctions.logfile) AndAlso File.ReadAllText(GlobalFunctions.logfile).Contains("opened")))
+    End Sub
+
+    <Fact>
+    Public Sub SignIn_GrantsTheLevelOfTheSetPasswordAndRefusesAWrongOne()
+        Const Key As String = "HKEY_LOCAL_MACHINE\SOFTWARE\Velletec-Privivio\DALROTO"
+        My.Computer.Registry.SetValue(Key, "Operator", GlobalFunctions.GetHashForString("op-pass"))
+        Try
+            Dim signIn As PasswordSignIn = App.Ui(Function() New PasswordSignIn(Form))
+            App.Ui(Sub()
+                       signIn.Show()
+                       signIn.PasswordText.Text = "wrong"
+                       signIn.AuthenticateButton.PerformClick()
+                   End Sub)
+            Assert.Equal("Incorrect Password.", App.Ui(Function() signIn.PassStatusLabel.Text))
+            Assert.Equal(SpeakerNetForm.AccessLevel.DesignerLevel, Form._AccessLevel)
+            App.Ui(Sub()
+                       signIn.PasswordText.Text = "op-pass"
+                       signIn.AuthenticateButton.PerformClick()
+                   End Sub)
+            Assert.Equal(SpeakerNetForm.AccessLevel.OperatorLevel, Form._AccessLevel)
+            Assert.Equal(DialogResult.OK, App.Ui(Function() signIn.DialogResult))
+        Finally
+            Form._AccessLevel = SpeakerNetForm.AccessLevel.DesignerLevel
+            Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\Velletec-Privivio\DALROTO", True)
+                k.DeleteValue("Operator", False)
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NodeDroppedOnCanvas_BecomesATileOfTheSystem()
+        Dim node As CSpeakerTreeNode = NetworkNode("PM2R")
+        Assert.NotNull(node)
+        Dim tile As Amp = DropOnCanvas(node)
+        Assert.NotNull(tile)
+        Assert.Same(node.MyObject, tile.myAmp)
+        Assert.Equal("Speaker System", App.Ui(Function() node.Parent.Name))
+        Assert.True(App.Ui(Function() Form.SystemGrouping.Controls.Contains(tile)))
+    End Sub
+
+    <Fact>
+    Public Sub AddGroup_AddsAGroupTileAndNode()
+        Dim before As Integer = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Count())
+        App.Ui(Sub() Form.AddGroupButton.PerformClick())
+        Dim groups As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
+        Assert.Equal(before + 1, groups.Count)
+        Dim added As Group = groups.Last(Function(g) g.Name <> "All Loudspeakers")
+        Assert.NotEmpty(App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes.Find(added.Name, False)))
+    End Sub
+
+    <Fact>
+    Public Sub AddVirtualDevices_AddsOfflineUnitsOfTheChosenType()
+        App.BeginUi(Sub() Form.AddAmpButton.PerformClick())
+        Dim menu As AddNewSpeakerMenu = App.Dialog(Of AddNewSpeakerMenu)()
+        Assert.NotNull(menu)
+        Dim before As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().ToList())
+        App.Ui(Sub()
+                   menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find("CF61-2R", True)(0)
+                   menu.AddAmount.Value = 2
+                   menu.AddButton.PerformClick()
+               End Sub)
+        App.Ui(Sub() menu.CloseButton.PerformClick())
+        Dim added As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().Except(before).ToList())
+        Assert.Equal(2, added.Count)
+        Assert.All(added, Sub(a) Assert.Equal("", a.myAmp.MACAddress(0)))
+    End Sub
+
+    <Fact>
+    Public Sub TreeDragDrop_MovesAnAmpIntoAGroup()
+        Dim tile As Amp = DropOnCanvas(NetworkNode("PN1R"))
+        App.Ui(Sub() Form.AddGroupButton.PerformClick())
+        Dim group As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Last(Function(g) g.Name <> "All Loudspeakers"))
+        App.Ui(Sub()
+                   Dim ampNode As TreeNode = Form.SystemView.Nodes("Speaker System").Nodes(tile.Name)
+                   Dim groupNode As TreeNode = Form.SystemView.Nodes("Speaker System").Nodes(group.Name)
+                   MainWindowFixture.SetField(Form.SystemView, "tnDragAndDropOldParent", ampNode.Parent)
+                   Dim b As Rectangle = groupNode.Bounds
+                   Dim at As Point = Form.SystemView.PointToScreen(New Point(b.X + 5, b.Y + b.Height \ 2))
+                   Dim e As New DragEventArgs(MainWindowFixture.NodeDrag(ampNode), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move)
+                   MainWindowFixture.Member(Form.SystemView, "OnDragDrop", e)
+               End Sub)
+        Assert.True(App.Ui(Function() group.myGroup.HasName(tile.Name)))
+        Assert.True(App.Ui(Function() tile.AmTiny))
+        Assert.Equal(group.Name, App.Ui(Function() Form.SystemView.Nodes.Find(tile.Name, True)(0).Parent.Name))
+    End Sub
+
+    <Fact>
+    Public Sub RenameByLabelEdit_WritesTheNameToTheDeviceAndTheTile()
+        Dim node As CSpeakerTreeNode = NetworkNode("PF1-200R")
+        Dim tile As Amp = DropOnCanvas(node)
+        Dim mac As String = tile.myAmp.MACAddress(0)
+        App.Ui(Sub() MainWindowFixture.Member(Form.SystemView, "OnAfterLabelEdit", New NodeLabelEditEventArgs(node, "Stage Left")))
+        Assert.Equal("Stage Left", App.Ui(Function() tile.Name))
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Sim.Device(mac).Snmp(DeviceSimulator.SnmpAgent.SysName).ToString() = "Stage Left"))
+    End Sub
+
+    <Fact>
+    Public Sub DeleteNode_RemovesTileNodeAndModelObject()
+        Dim tile As Amp = DropOnCanvas(NetworkNode("Iconyx"))
+        Dim node As CSpeakerTreeNode = App.Ui(Function() CType(Form.SystemView.Nodes("Speaker System").Nodes(tile.Name), CSpeakerTreeNode))
+        App.Ui(Sub() Form.SystemView.RequestNodeDelete(node))
+        Assert.False(App.Ui(Function() Form.SystemGrouping.Controls.Contains(tile)))
+        Assert.Null(App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes(tile.Name)))
+        Dim logic As RCData.BusinessLogic = CType(GetType(SpeakerNetForm).GetField("Logic", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), RCData.BusinessLogic)
+        Assert.False(App.Ui(Function() logic.SpeakerSystem.HasName(tile.Name)))
+    End Sub
+
+    <Fact>
+    Public Sub ViewModes_SwitchEveryTileAndTheCanvas()
+        App.Ui(Sub() Form.ControlModeButton.PerformClick())
+        Dim group As Group = App.Ui(Function() CType(Form.SystemGrouping.Controls("All Loudspeakers"), Group))
+        Assert.True(App.Ui(Function() Form.ControlModeButton.Checked AndAlso Not Form.SystemGrouping.CNCanvas.Visible))
+        App.Ui(Sub() Form.ConnectModeButton.PerformClick())
+        Assert.True(App.Ui(Function() Form.ConnectModeButton.Checked AndAlso Form.SystemGrouping.CNCanvas.Visible))
+        Assert.True(App.Ui(Function() group.RoutingPanel.Visible OrElse group.TinyPanel.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub BackgroundImage_ReplacesTheLogoUntilCleared()
+        Dim logo As Image = App.Ui(Function() Form.SystemGrouping.BackgroundImage)
+        Dim picture As String = Path.Combine(Path.GetTempPath(), "dalroto-background.bmp")
+        Using b As New Bitmap(40, 30)
+            b.Save(picture, Imaging.ImageFormat.Bmp)
+        End Using
+        App.BeginUi(Sub() Form.LoadImageItem.PerformClick())
+        App.ChooseFile(picture)
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() Form.ClearImageItem.Enabled)))
+        Assert.Null(App.Ui(Function() Form.SystemGrouping.BackgroundImage))
+        Assert.True(App.Ui(Function() Form.SystemGrouping.BackgroundPanel.Visible))
+        App.Ui(Sub() Form.ClearImageItem.PerformClick())
+        Assert.Same(logo, App.Ui(Function() Form.SystemGrouping.BackgroundImage))
+        Assert.False(App.Ui(Function() Form.SystemGrouping.BackgroundPanel.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub AutomationService_AnswersOnLocalhost()
+        Dim factory As New ServiceModel.ChannelFactory(Of IRHAON_ServiceContract)(New ServiceModel.NetTcpBinding(ServiceModel.SecurityMode.None), "net.tcp://localhost:8002/DALROTOService")
+        Dim service As IRHAON_ServiceContract = factory.CreateChannel()
+        service.operation_WaitForShownEvent()
+        Assert.Equal(App.Ui(Function() Form.Text), service.operation_GetObjectValue_string("0.Text"))
+        Assert.True(service.operation_GetObjectValue_bool("0.Visible"))
+        factory.Close()
+    End Sub
+End Class
