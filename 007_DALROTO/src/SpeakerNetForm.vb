@@ -509,7 +509,11 @@ Partial Public Class SpeakerNetForm
         ' A zero handle means there is no parent window, so the form is created but never shown.
         If Not ParentPtr = 0 Then
             'Make the SysTune window a child of DALROTO and position at top
-            SetParent(SysTuneEQForm.Handle, ParentPtr)
+            Try
+                SetParent(SysTuneEQForm.Handle, ParentPtr)
+            Catch ex As Exception When TypeOf ex Is DllNotFoundException OrElse TypeOf ex Is EntryPointNotFoundException
+                ' user32 exists only on Windows: elsewhere the window stays a top-level one.
+            End Try
             ' The handle and size go to standard output as one line, e.g. "handle=1312
             ' minwidth=640 minheight=480".
             SysTuneOutString = "handle=" & SysTuneEQForm.Handle.ToString() & " minwidth=" & SysTuneEQForm.Width.ToString() & " minheight=" & SysTuneEQForm.Height.ToString()
@@ -2982,30 +2986,33 @@ Partial Public Class SpeakerNetForm
     End Sub
 
     ''' <summary>
-    ''' These take a tile off the canvas, take its object out of the model (its group, or the
-    ''' sources) and dispose it; the object's AmpDisposed/GroupDisposed removes its tree node.
-    ''' "All Loudspeakers" is the speaker system itself and belongs to no group.
+    ''' These take a tile off the canvas, its object out of the model (its group, or the sources)
+    ''' and its node out of the tree. "All Loudspeakers" is the speaker system itself and belongs to
+    ''' no group. The device object is not disposed here: RCData's check thread may still be polling
+    ''' it (an Iconyx closes its semaphore on Dispose).
     ''' </summary>
     Private Sub DeleteAmpUI(ByVal Item As Amp)
-        SystemGrouping.Controls.Remove(Item)
+        RemoveTileUI(Item)
         RemoveFromModel(Item.myAmp)
-        Item.myAmp.Dispose()
-        Item.Dispose()
-        SetDirty()
     End Sub
 
     Private Sub DeleteGroupUI(ByVal Item As Group)
-        SystemGrouping.Controls.Remove(Item)
+        RemoveTileUI(Item)
         RemoveFromModel(Item.myGroup)
-        If TypeOf Item.myGroup Is IDisposable Then DirectCast(Item.myGroup, IDisposable).Dispose()
-        Item.Dispose()
-        SetDirty()
     End Sub
 
     Private Sub DeleteSourceUI(ByVal Item As Source)
-        SystemGrouping.Controls.Remove(Item)
+        RemoveTileUI(Item)
         Logic.Sources.Remove(CType(Item.myAmp, CSource))
-        Item.myAmp.Dispose()
+    End Sub
+
+    Private Sub RemoveTileUI(ByVal Item As SystemGroupItem)
+        SystemGrouping.Controls.Remove(Item)
+        If Item.Name <> "All Loudspeakers" Then
+            For Each node As TreeNode In SystemView.Nodes.Find(Item.Name, True)
+                If node.Parent IsNot SystemView.Nodes("Network") Then node.Remove()
+            Next
+        End If
         Item.Dispose()
         SetDirty()
     End Sub

@@ -80,7 +80,7 @@ Public Class MainWindowFixture
     End Function
 
     '''<summary>Types the file name into the open file dialog and confirms it.</summary>
-    Public Sub ChooseFile(ByVal FileName As String)
+    Public Sub ChooseFile(ByVal FileName As String, Optional ByVal ButtonText As String = "Open")
         Dim dlg As Form = Nothing
         WaitFor(Function()
                     dlg = Ui(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().DeclaringType Is GetType(CommonDialog)))
@@ -88,7 +88,7 @@ Public Class MainWindowFixture
                 End Function)
         ' Mono's file dialog: the editable combo box takes the file name
         Ui(Sub() FindAll(dlg).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName)
-        Answer("Open")
+        Answer(ButtonText)
     End Sub
 
     Private Shared Iterator Function FindAll(ByVal c As Control) As IEnumerable(Of Control)
@@ -229,11 +229,9 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub AddGroup_AddsAGroupTileAndNode()
-        Dim before As Integer = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Count())
+        Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
         App.Ui(Sub() Form.AddGroupButton.PerformClick())
-        Dim groups As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
-        Assert.Equal(before + 1, groups.Count)
-        Dim added As Group = groups.Last(Function(g) g.Name <> "All Loudspeakers")
+        Dim added As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
         Assert.NotEmpty(App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes.Find(added.Name, False)))
     End Sub
 
@@ -257,12 +255,14 @@ Public Class MainWindowTests
     <Fact>
     Public Sub TreeDragDrop_MovesAnAmpIntoAGroup()
         Dim tile As Amp = DropOnCanvas(NetworkNode("PN1R"))
+        Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
         App.Ui(Sub() Form.AddGroupButton.PerformClick())
-        Dim group As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Last(Function(g) g.Name <> "All Loudspeakers"))
+        Dim group As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
         App.Ui(Sub()
                    Dim ampNode As TreeNode = Form.SystemView.Nodes("Speaker System").Nodes(tile.Name)
                    Dim groupNode As TreeNode = Form.SystemView.Nodes("Speaker System").Nodes(group.Name)
                    MainWindowFixture.SetField(Form.SystemView, "tnDragAndDropOldParent", ampNode.Parent)
+                   groupNode.EnsureVisible()
                    Dim b As Rectangle = groupNode.Bounds
                    Dim at As Point = Form.SystemView.PointToScreen(New Point(b.X + 5, b.Y + b.Height \ 2))
                    Dim e As New DragEventArgs(MainWindowFixture.NodeDrag(ampNode), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move)
@@ -329,5 +329,131 @@ Public Class MainWindowTests
         Assert.Equal(App.Ui(Function() Form.Text), service.operation_GetObjectValue_string("0.Text"))
         Assert.True(service.operation_GetObjectValue_bool("0.Visible"))
         factory.Close()
+    End Sub
+    <Fact>
+    Public Sub SaveAsNewAndOpen_RestoreTheProjectAfterThePushPullChoice()
+        Dim tile As Amp = DropOnCanvas(NetworkNode("ICLive"))
+        Dim name As String = tile.Name
+        Dim project As String = Path.Combine(Path.GetTempPath(), "dalroto-test.rhx")
+        File.Delete(project)
+        App.BeginUi(Sub() Form.SaveAsPresetItem.PerformClick())
+        App.ChooseFile(project, "Save")
+        Assert.True(MainWindowFixture.WaitFor(Function() File.Exists(project) AndAlso App.Ui(Function() Form.Text.Contains("dalroto-test.rhx") AndAlso Not Form.Text.EndsWith("*"))))
+        Assert.Contains(name, File.ReadAllText(project))
+
+        App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
+        Assert.Null(App.Ui(Function() Form.SystemGrouping.Controls(name)))
+        Assert.Equal("DALROTO -- [Untitled]", App.Ui(Function() Form.Text))
+
+        App.BeginUi(Sub() Form.OpenProjectItem.PerformClick())
+        App.ChooseFile(project)
+        ' the device is online: upload its settings (or its presets) into the project (pull)
+        Assert.True(App.Answer("Upload"))
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() TypeOf Form.SystemGrouping.Controls(name) Is Amp), 60))
+        Assert.True(App.Ui(Function() Form.MonitorModeButton.Checked))
+        Assert.Contains("dalroto-test.rhx", App.Ui(Function() Form.Text))
+    End Sub
+
+    <Fact>
+    Public Sub ScanNetwork_ListsTheDevicesThatAreNotInTheSystem()
+        App.BeginUi(Sub() Form.SystemView.RefreshNetworkItem.PerformClick())
+        App.Answer("OK", 5)
+        Dim listed As Func(Of Integer) = Function() App.Ui(Function() Form.SystemView.Nodes("Network").Nodes.Count + Form.SystemView.Nodes("Speaker System").Nodes.Cast(Of CSpeakerTreeNode)().Count(Function(n) TypeOf n.MyObject Is RCData.IAmp AndAlso CType(n.MyObject, RCData.IAmp).MACAddress(0) <> ""))
+        Assert.True(MainWindowFixture.WaitFor(Function() listed() >= App.Sim.Devices.Count))
+    End Sub
+
+    <Fact>
+    Public Sub AddArray_AddsAnIconyxArrayGroup()
+        Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
+        App.Ui(Sub() Form.AddEmptyArrayStripButton.PerformClick())
+        Dim added As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
+        Assert.IsType(Of RCData.CICArray)(added.myGroup)
+        Assert.Equal(App.Ui(Function() Form.SystemView.ImageList.Images.IndexOfKey("ICArray")), App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes(added.Name).ImageIndex))
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndPasteSettings_CopyTheGainToTheSelectedTile()
+        App.BeginUi(Sub() Form.AddAmpButton.PerformClick())
+        Dim menu As AddNewSpeakerMenu = App.Dialog(Of AddNewSpeakerMenu)()
+        Dim before As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().ToList())
+        App.Ui(Sub()
+                   menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find("CF61-2R", True)(0)
+                   menu.AddAmount.Value = 2
+                   menu.AddButton.PerformClick()
+                   menu.CloseButton.PerformClick()
+               End Sub)
+        Dim pair As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().Except(before).ToList())
+        Dim source As Amp = pair(0), target As Amp = pair(1)
+        App.Ui(Sub()
+                   source.myAmp.UserGain.Value = -7
+                   source.SetSelected()
+                   Form.CopyMenuItem.PerformClick()
+                   target.SetSelected()
+               End Sub)
+        Assert.Same(source, App.Ui(Function() Form.SystemGrouping.CopyItem))
+        Assert.True(App.Ui(Function() Form.PasteSelectMenuItem.Enabled))
+        App.BeginUi(Sub() Form.PasteSelectMenuItem.PerformClick())
+        Dim paste As PasteSelectMenu = App.Dialog(Of PasteSelectMenu)()
+        App.Ui(Sub()
+                   paste.CheckGain.Checked = True
+                   paste.ButtonOK.PerformClick()
+               End Sub)
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() target.myAmp.UserGain.Value) = -7))
+    End Sub
+
+    <Fact>
+    Public Sub PreferencesOK_RestartsTheRemoteControlServer()
+        MainPreferences.SocketOn = True
+        App.BeginUi(Sub() Form.PreferencesToolStripMenuItem.PerformClick())
+        Dim preferences As PreferencesMenu = App.Dialog(Of PreferencesMenu)()
+        App.Ui(Sub() preferences.OKButton.PerformClick())
+        Assert.True(MainWindowFixture.WaitFor(Function()
+                                                  Try
+                                                      Using client As New Net.Sockets.TcpClient("127.0.0.1", MainPreferences.SocketPort)
+                                                          Return True
+                                                      End Using
+                                                  Catch ex As Net.Sockets.SocketException
+                                                      Return False
+                                                  End Try
+                                              End Function))
+    End Sub
+
+    <Fact>
+    Public Sub PipeAttach_OpensTheSysTuneWindowAndRepliesWithItsHandle()
+        Using pipe As New IO.Pipes.NamedPipeClientStream("DALROTO")
+            pipe.Connect(10000)
+            Dim writer As New StreamWriter(pipe) With {.AutoFlush = True}
+            writer.WriteLine("-attach=4242")
+            Dim reply As String = New StreamReader(pipe).ReadLine()
+            Assert.StartsWith("handle=", reply)
+            Assert.Contains("minwidth=", reply)
+        End Using
+        Assert.True(App.Ui(Function() Application.OpenForms.OfType(Of SysTuneEQ)().Any(Function(f) f.Visible)))
+    End Sub
+
+    <Fact>
+    Public Sub SecondInstance_ForwardsItsAttachArgument()
+        Dim args As New ObjectModel.ReadOnlyCollection(Of String)({"-attach=4343"})
+        App.Ui(Sub() MainWindowFixture.Member(Form, "NextHandler", Nothing, New ApplicationServices.StartupNextInstanceEventArgs(args, True)))
+        Assert.True(App.Ui(Function() Application.OpenForms.OfType(Of SysTuneEQ)().Any(Function(f) f.Visible)))
+    End Sub
+
+    <Fact>
+    Public Sub BuildArraysCancel_KeepsTheCanvas()
+        Dim before As Integer = App.Ui(Function() Form.SystemGrouping.Controls.Count)
+        App.BeginUi(Sub() Form.ScanAndBuildStripButton.PerformClick())
+        Assert.NotNull(App.Dialog(Of GroupScan)())
+        Assert.True(App.Answer("Cancel"))
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() Application.OpenForms.OfType(Of GroupScan)().Count()) = 0))
+        Assert.Equal(before, App.Ui(Function() Form.SystemGrouping.Controls.Count))
+        Assert.NotNull(App.Ui(Function() Form.SystemGrouping.Controls("All Loudspeakers")))
+    End Sub
+
+    <Fact>
+    Public Sub About_ShowsTheVersion()
+        App.BeginUi(Sub() Form.AboutDALROTOToolStripMenuItem.PerformClick())
+        Dim about As AboutDALROTO = App.Dialog(Of AboutDALROTO)()
+        Assert.StartsWith("DALROTO v1.6.1", App.Ui(Function() about.VersionLabel.Text))
+        App.Ui(Sub() about.Close())
     End Sub
 End Class
