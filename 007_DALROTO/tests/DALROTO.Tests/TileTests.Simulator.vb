@@ -1,16 +1,24 @@
 Imports RCData
 Imports Xunit
 
+' The tests of this project start device simulators bound to the same addresses, so their
+' collections run one after another.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The device simulator for the tile tests, with the program's BusinessLogic started on it as the
-''' main window starts it. Test classes that talk to devices join the "Device simulator"
-''' collection, so they run one after another.
+''' main window starts it, and one main window whose canvas holds the tiles. The window lives on a
+''' thread of its own that runs a message loop; tests run their bodies there through OnUI. Test
+''' classes that talk to devices join the "Device simulator" collection, so they run one after
+''' another.
 ''' </summary>
 Public Class TileFixture
     Implements IDisposable
 
     Public ReadOnly Sim As DeviceSimulator.Simulator
     Public ReadOnly Logic As BusinessLogic
+    Public Window As SpeakerNetForm
+    Private ReadOnly UIThread As Threading.Thread
 
     Public Sub New()
         Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
@@ -23,32 +31,80 @@ Public Class TileFixture
         Logic.CommController.StartComm()
         GlobalFunctions.SetDirty = Sub()
                                    End Sub
+        Dim ready As New Threading.ManualResetEvent(False)
+        UIThread = New Threading.Thread(Sub()
+                                            Window = New SpeakerNetForm
+                                            ' Reading the handle creates it, so the window takes Invoke calls unshown.
+                                            Dim handle As IntPtr = Window.Handle
+                                            ready.Set()
+                                            Windows.Forms.Application.Run(New Windows.Forms.ApplicationContext)
+                                        End Sub)
+        UIThread.IsBackground = True
+        UIThread.Start()
+        ready.WaitOne()
     End Sub
 
     ''' <summary>
-    ''' A tile on the canvas of a main window for a device of the simulator, set up as a device
-    ''' dropped from the Network branch is: alive, in the speaker system, pulled and online.
+    ''' Runs a test's body on the window's thread. A message box the program shows meanwhile is
+    ''' answered with Yes and fails the test, unless the body expects dialogs and answers them
+    ''' itself.
     ''' </summary>
-    Public Function AmpTile(ByVal MAC As String) As Amp
+    Public Sub OnUI(ByVal Body As Action)
+        Window.Invoke(Sub()
+                          Using answers As New DialogAnswerer
+                              Body()
+                              Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
+                          End Using
+                      End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A unit of the simulator, connected as the network scan connects it. The simulator's DSP
+    ''' registers start at 0, so the test tone and the user filters first get the values a unit
+    ''' leaves the factory with.
+    ''' </summary>
+    Public Function Unit(ByVal MAC As String) As IAmp
         Dim device As IAmp = AmpFactory.CreateUnit(MAC, Logic.CommController)
-        ' The simulator's DSP registers start at 0; the test tone gets the values a unit leaves
-        ' the factory with.
         device.SineTone.Frequency = 1000
         device.SineTone.WriteFrequency()
         device.SineTone.Gain = -20
         device.SineTone.WriteGain()
         device.PinkTone.Gain = -20
         device.PinkTone.WriteGain()
+        If device.UserLowShelf IsNot Nothing Then
+            device.UserLowShelf.Frequency = 100
+            device.UserLowShelf.WriteFrequency()
+            device.UserHighShelf.Frequency = 10000
+            device.UserHighShelf.WriteFrequency()
+            For Each band As CEqualizer In device.UserEqualizer
+                band.Frequency = 1000
+                band.WriteFrequency()
+                band.Bandwidth = 1
+                band.WriteBandwidth()
+            Next
+            device.UserHighPass.Slope = 1
+            device.UserHighPass.Frequency = 20
+            device.UserHighPass.WriteFilter()
+            device.UserLowPass.Slope = 1
+            device.UserLowPass.Frequency = 20000
+            device.UserLowPass.WriteFilter()
+        End If
+        Return device
+    End Function
+
+    ''' <summary>
+    ''' A tile on the canvas of the main window for a device of the simulator, set up as a device
+    ''' dropped from the Network branch is: alive, in the speaker system, registered and pulled.
+    ''' </summary>
+    Public Function AmpTile(ByVal MAC As String, Optional ByVal System As IGroup = Nothing) As Amp
         Dim answers As New DialogAnswerer
-        Dim form As New SpeakerNetForm
-        form.CreateControl()
-        Dim tile As New Amp(device)
+        Dim tile As New Amp(Unit(MAC))
         tile.myAmp.Alive = True
         tile.myAmp.Killed = False
-        Dim system As New CGroup
-        system.AddToGroup(tile.myAmp)
-        form.SystemGrouping.Controls.Add(tile)
-        tile.CreateControl()
+        If System Is Nothing Then System = New CGroup
+        System.AddToGroup(tile.myAmp)
+        Window.SystemGrouping.Controls.Add(tile)
+        Dim tileHandle As IntPtr = tile.Handle
         tile.myAmp.RegisterVariables()
         Logic.CommController.CreateSerialObject(MAC)
         Dim synced As Boolean = False
@@ -61,7 +117,20 @@ Public Class TileFixture
     End Function
 
     ''' <summary>
-    ''' Runs the tile's messages (device events come back through Invoke) until the condition holds.
+    ''' Takes every tile off the canvas and disposes it, as deleting them does.
+    ''' </summary>
+    Public Sub ClearCanvas()
+        OnUI(Sub()
+                 For Each tile As SystemGroupItem In Window.SystemGrouping.Controls.OfType(Of SystemGroupItem).ToList
+                     Window.SystemGrouping.Controls.Remove(tile)
+                     tile.Dispose()
+                 Next
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the window's messages (device events come back through Invoke) until the condition
+    ''' holds.
     ''' </summary>
     Public Shared Sub Pump(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 15)
         Dim until As DateTime = DateTime.Now.AddSeconds(Seconds)
@@ -73,6 +142,7 @@ Public Class TileFixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Window.Invoke(Sub() Windows.Forms.Application.ExitThread())
         Logic.Close()
         Sim.Stop()
     End Sub
