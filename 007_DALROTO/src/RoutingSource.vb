@@ -20,10 +20,7 @@ Public Class RoutingSource
         AddHandler Me.NameLabel.DoubleClick, AddressOf NonClick_DoubleClick
         AddHandler Me.StatLabel.DoubleClick, AddressOf NonClick_DoubleClick
         AddHandler MyBase.DoubleClick, AddressOf NonClick_DoubleClick
-        AddHandler MyBase.MouseDown, AddressOf Anything_MouseDown
-        AddHandler MyBase.MouseMove, AddressOf Anything_MouseMove
         AddHandler Me.Tx1.MouseMove, AddressOf Anything_MouseMove
-        AddHandler MyBase.MouseUp, AddressOf Anything_MouseUp
     End Sub
 
     Private Sub NonClick_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -102,7 +99,7 @@ Public Class RoutingSource
                 txStrip.Items.RemoveAt(txStrip.Items.Count - 1)
             Next
             'Adjust the MHR to the current setting
-            Dim MaxUnicast As Integer = myAmp.TxBundles.MaxUnicast(i)
+            Dim MaxUnicast As Integer = CType(myAmp.TxBundles, RCData.CTxBundles).MaxUnicast(i)
 
             ' The combo index is zero-based, so a MaxUnicast of 3 selects index 2. Values outside
             ' 1 to 4 leave the current selection unchanged.
