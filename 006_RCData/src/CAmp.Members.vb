@@ -653,6 +653,27 @@ Partial Public MustInherit Class CAmp
     End Property
 
     ''' <summary>
+    ''' The network port the device is reached on: 1 primary, 2 secondary, 0 offline. Discovery
+    ''' reports no port, so a device that answers counts as reached on its primary one.
+    ''' </summary>
+    Public ReadOnly Property NIC() As Integer Implements IAmp.NIC
+        Get
+            Return If(Alive, 1, 0)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The device's error code register (the one Network Manager lists), 0 when it cannot be read.
+    ''' </summary>
+    Public ReadOnly Property ErrorDisplay() As Integer Implements IAmp.ErrorDisplay
+        Get
+            Dim Code As Integer = 0
+            If Alive AndAlso _CommController IsNot Nothing Then _CommController.GetSNMPInt(IPAddress, "1.3.6.1.4.1.2680.1.1.3.3.0", Code)
+            Return Code
+        End Get
+    End Property
+
+    ''' <summary>
     ''' The fault relay's state after power-up, as the board last reported it.
     ''' </summary>
     Public ReadOnly Property DefaultFaultOn() As Boolean Implements IAmp.DefaultFaultOn

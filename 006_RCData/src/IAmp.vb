@@ -239,6 +239,8 @@ Public Interface IAmp
     ReadOnly Property Groups() As String()
     ReadOnly Property CurAlarmStatus() As AlarmStatus
     ReadOnly Property FaultRelayOnStatus() As Boolean
+    ReadOnly Property NIC() As Integer
+    ReadOnly Property ErrorDisplay() As Integer
     ReadOnly Property DefaultFaultOn() As Boolean
     ReadOnly Property Presence() As Boolean
     ReadOnly Property Syncing() As Boolean
