@@ -1,0 +1,94 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+''' <summary>
+''' The device simulator and the program's communication, started as the main window starts them,
+''' and a canvas on a shown window where the tiles are put as the main window puts them. Test
+''' classes that talk to devices join the "DALROTO devices" collection and run one after another.
+''' </summary>
+Public Class PanelFixture
+    Implements IDisposable
+
+    Public ReadOnly Sim As DeviceSimulator.Simulator
+    Public ReadOnly Logic As New RCData.BusinessLogic
+    Public ReadOnly Window As New Form With {.Size = New Drawing.Size(1000, 800)}
+    Public ReadOnly Canvas As New SystemGroupCustomContainerControl With {.Dock = DockStyle.Fill}
+    Public ProjectChanged As Boolean
+
+    Public Sub New()
+        RCData.Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
+        Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
+        Sim.Start()
+        ' The main window marks its project changed when a tile reports an edit.
+        SetDirty = Sub() ProjectChanged = True
+        ' No modal warnings: the tests act as a user who has turned them off.
+        MainPreferences.GroupWarnDisabled = True
+        MainPreferences.BeamSteerWarnDisable = True
+        MainPreferences.SNMPtimeout = 500
+        MainPreferences.SNMPretries = 1
+        Logic.InitializeComm(MainPreferences)
+        Logic.CommController.StartComm()
+        Logic.InitializeDeviceCollections()
+        Window.Controls.Add(Canvas)
+        Window.Show()
+    End Sub
+
+    ''' <summary>
+    ''' A tile for one simulated amp or column on the canvas, shown big with the given tab open.
+    ''' </summary>
+    Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage)) As Amp
+        WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
+        Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
+        Logic.SpeakerSystem.AddToGroup(Unit)
+        ' The tile shows the unit's state once its microcontroller has reported it.
+        Unit.SendStateReq()
+        WaitFor(Function() Unit.PowerOn)
+        Dim Tile As New Amp(Unit)
+        Canvas.Controls.Add(Tile)
+        Tile.SetForBig()
+        Tile.BigPanel.MainTabs.SelectedTab = Tab(Tile.BigPanel)
+        Application.DoEvents()
+        Return Tile
+    End Function
+
+    ''' <summary>
+    ''' What a user does: the control gets the focus, then its value changes.
+    ''' </summary>
+    Public Shared Sub UserSets(ByVal Box As NumericUpDown, ByVal Value As Decimal)
+        Box.Focus()
+        Box.Value = Value
+    End Sub
+
+    Public Shared Sub UserClicks(ByVal Button As Button)
+        Button.Focus()
+        Button.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' The value the simulated device holds at the DSP register of an offset.
+    ''' </summary>
+    Public Shared Function DeviceValue(ByVal Unit As RCData.IAmp, ByVal Offset As String) As String
+        Dim Value As String = Nothing
+        Unit.getVar(Value, Offset)
+        Return Value
+    End Function
+
+    Public Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 15)
+        Dim Until As DateTime = DateTime.Now.AddSeconds(Seconds)
+        While Not Condition() And DateTime.Now < Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Window.Close()
+        Logic.Close()
+        Sim.Stop()
+    End Sub
+End Class
+
+<CollectionDefinition("DALROTO devices")>
+Public Class PanelCollection
+    Implements ICollectionFixture(Of PanelFixture)
+End Class
