@@ -23,4 +23,67 @@ Public Class PanelTests
         Assert.Equal(CInt(6 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
     End Sub
 
+    <Fact>
+    Public Sub FiltersLinkwitzRileySendsAnEvenSlope()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        Panel.HightypeListBox.Focus()
+        Panel.HightypeListBox.SelectedItem = "Butterworth"
+        Panel.HighSlopeListBox.Focus()
+        Panel.HighSlopeListBox.SelectedIndex = 2
+        Panel.HightypeListBox.Focus()
+        Panel.HightypeListBox.SelectedItem = "Linkwitz-Riley"
+        Assert.Equal(3, Panel.HighSlopeListBox.SelectedIndex)
+        Assert.Equal("4", Panel.FilterGraph.Chart.HighPass.Order)
+        With Tile.myAmp.UserHighPass
+            .Slope = 1 : .Type = ""
+            .ReadAllValues()
+            Assert.Equal(4, .Slope)
+            Assert.Equal("Linkwitz-Riley", .Type)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub FiltersBypassAllBypassesEveryBandOnTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        PanelFixture.UserSets(Panel.GainPEQ1, 4)
+        If Not BitMapEquals(Panel.EQBypass1.BackgroundImage, DALROTO.My.Resources.eq_on) Then PanelFixture.UserClicks(Panel.EQBypass1)
+        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
+        Assert.True(Tile.myAmp.UserEqualizer(0).Bypass)
+        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
+        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+    End Sub
+
+    <Fact>
+    Public Sub FiltersDynamicsAndDelayReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        PanelFixture.UserSets(Panel.ThresholdUpDown, -12)
+        PanelFixture.UserSets(Panel.DelayUpDown, 10)
+        Unit.UserCompressor.Threshold = 0 : Unit.UserCompressor.ReadThresh()
+        Assert.Equal(-12.0, Unit.UserCompressor.Threshold)
+        Unit.UserDelay.Value = 0 : Unit.UserDelay.ReadDelay()
+        Assert.Equal(10.0, Unit.UserDelay.Value)
+    End Sub
+
+    <Fact>
+    Public Sub FiltersValueSetByCodeAfterATypedEditIsNotSent()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        ' The user types 5 and moves on: the typed value is committed and sent.
+        Panel.GainPEQ5.Focus()
+        Panel.GainPEQ5.ForeColor = Drawing.Color.Red
+        Panel.GainPEQ5.Text = "5"
+        Panel.GainPEQ6.Focus()
+        Application.DoEvents()
+        Assert.Equal(CInt(5 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(4).OffsetGain))
+        ' A value the program puts in another box afterwards stays on the screen.
+        Panel.GainPEQ7.Value = 3
+        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(6).OffsetGain))
+    End Sub
+
 End Class
