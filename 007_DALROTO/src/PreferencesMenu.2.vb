@@ -82,8 +82,10 @@ Partial Public Class PreferencesMenu
             Exit Sub
         End If
 
-        ' Without OK, nothing is copied back and the dialog's edits are discarded.
-        If okPressed Then
+        ' Without OK, nothing is copied back and the dialog's edits are discarded. Mono closes a
+        ' modal form as soon as the OK button sets its DialogResult, before the button's Click
+        ' handler sets okPressed, so the DialogResult counts as well.
+        If okPressed Or DialogResult = Windows.Forms.DialogResult.OK Then
             CopyGUIToPrefs()
 
             ' This clears only this form's copy of the reference, even though the constructor

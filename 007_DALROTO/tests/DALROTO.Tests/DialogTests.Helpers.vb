@@ -1,0 +1,115 @@
+Imports System.Net
+Imports System.Net.Sockets
+
+Public Module Dialogs
+    ''' <summary>
+    ''' Runs the dialog modally, as the program shows it; Drive runs once it is shown and must close
+    ''' it. An exception in Drive closes the dialog and is thrown again here.
+    ''' </summary>
+    Public Function ShowDriven(ByVal Dialog As Form, ByVal Drive As Action, Optional ByVal Owner As IWin32Window = Nothing) As DialogResult
+        Dim failure As Exception = Nothing
+        AddHandler Dialog.Shown, Sub()
+                                     Try
+                                         Drive()
+                                     Catch ex As Exception
+                                         failure = ex
+                                         Dialog.Close()
+                                     End Try
+                                 End Sub
+        Dim result As DialogResult = Dialog.ShowDialog(Owner)
+        If failure IsNot Nothing Then Throw New Exception("The dialog failed: " & failure.ToString(), failure)
+        Return result
+    End Function
+End Module
+
+''' <summary>
+''' Answers the message boxes that a dialog shows while a test drives it: each box is answered
+''' with the next of the given buttons ("Yes", "No", ...; its first button when none is left) and
+''' its text is kept in Texts. Create it on the test's thread, before the dialog is driven.
+''' </summary>
+Public Class MessageBoxes
+    Implements IDisposable
+
+    Public ReadOnly Texts As New List(Of String)
+    Private ReadOnly Answers As Queue(Of String)
+    Private WithEvents Ticker As New Timer With {.Interval = 50}
+
+    Public Sub New(ByVal ParamArray Answers As String())
+        Me.Answers = New Queue(Of String)(Answers)
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not box.GetType().Name.StartsWith("MessageBox") Then Continue For
+            Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
+            Dim buttons As List(Of Button) = box.Controls.OfType(Of Button)().ToList()
+            Dim answer As String = If(Answers.Count > 0, Answers.Dequeue(), "")
+            Dim chosen As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = answer)
+            If chosen Is Nothing Then chosen = buttons.OrderBy(Function(b) b.TabIndex).First()
+            chosen.PerformClick()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' An SMTP server on this machine that keeps each message it is given (envelope and data).
+''' </summary>
+Public Class SmtpSink
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Public ReadOnly Port As Integer
+    Private ReadOnly Listener As New TcpListener(IPAddress.Loopback, 0)
+
+    Public Sub New()
+        Listener.Start()
+        Port = CType(Listener.LocalEndpoint, IPEndPoint).Port
+        Threading.ThreadPool.QueueUserWorkItem(AddressOf Serve)
+    End Sub
+
+    Private Sub Serve(ByVal state As Object)
+        Try
+            Do
+                Using client As TcpClient = Listener.AcceptTcpClient(), stream As NetworkStream = client.GetStream(),
+                      reader As New IO.StreamReader(stream), writer As New IO.StreamWriter(stream) With {.AutoFlush = True, .NewLine = vbCrLf}
+                    Dim message As New Text.StringBuilder
+                    writer.WriteLine("220 localhost")
+                    Dim line As String = reader.ReadLine()
+                    While line IsNot Nothing
+                        message.AppendLine(line)
+                        If line.StartsWith("DATA") Then
+                            writer.WriteLine("354 go ahead")
+                            line = reader.ReadLine()
+                            While line <> "."
+                                message.AppendLine(line)
+                                line = reader.ReadLine()
+                            End While
+                            SyncLock Messages
+                                Messages.Add(message.ToString())
+                            End SyncLock
+                            writer.WriteLine("250 kept")
+                        ElseIf line.StartsWith("QUIT") Then
+                            writer.WriteLine("221 bye")
+                            Exit While
+                        Else
+                            writer.WriteLine("250 ok")
+                        End If
+                        line = reader.ReadLine()
+                    End While
+                End Using
+            Loop
+        Catch
+            ' Dispose stopped the listener.
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Listener.Stop()
+    End Sub
+End Class

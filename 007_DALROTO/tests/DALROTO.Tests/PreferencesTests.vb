@@ -1,0 +1,56 @@
+Imports Xunit
+
+''' <summary>
+''' Preferences, opened on the program's comm controller as Options › Preferences opens it.
+''' </summary>
+<Collection("Device simulator")>
+Public Class PreferencesTests
+    Private ReadOnly F As SimulatorFixture
+
+    Public Sub New(ByVal Fixture As SimulatorFixture)
+        F = Fixture
+    End Sub
+
+    <Fact>
+    Public Sub EveryTabIsKeptInThePreferencesFile()
+        Dim dlg As New PreferencesMenu(F.Logic.CommController)
+        Dim result = ShowDriven(dlg, Sub()
+                                         dlg.PowerOnSeqDrop.SelectedIndex = 3
+                                         dlg.MaxLogSizeCombo.SelectedItem = "10MB"
+                                         dlg.InstallationName.Text = "Hall"
+                                         dlg.CheckAllowTests.Checked = Not MainPreferences.AllowTesting
+                                         dlg.Controls.Find("textBoxEarHeight", True)(0).Text = "1.70"
+                                         dlg.OKButton.PerformClick()
+                                     End Sub)
+        Assert.Equal(DialogResult.OK, result)
+        MainPreferences.WritePrefs()
+        Dim saved As New RCData.Prefs
+        saved.ReadPrefs()
+        Assert.Equal(1500, saved.PowerOnDelay)
+        Assert.Equal(RCData.Prefs.LogSize.MB_10, saved.ErrorLogSize)
+        Assert.Equal("Hall", saved.InstallationName)
+        Assert.Equal(MainPreferences.AllowTesting, saved.AllowTesting)
+        Assert.Equal(1.7, saved.EarHeight, 2)
+    End Sub
+
+    <Fact>
+    Public Sub TheTestEmailGoesToTheSmtpServer()
+        Using sink As New SmtpSink, boxes As New MessageBoxes
+            Dim dlg As New PreferencesMenu(F.Logic.CommController)
+            ShowDriven(dlg, Sub()
+                                dlg.NewNotifName.Text = "Desk"
+                                dlg.NewNotifEmail.Text = "desk@example.com"
+                                dlg.AddNotifButton.PerformClick()
+                                dlg.Notifiees.SelectedIndex = dlg.Notifiees.Items.IndexOf("Desk")
+                                dlg.SMTPHost.Text = "127.0.0.1"
+                                dlg.SMTPPort.Text = sink.Port.ToString()
+                                dlg.SMTPAuthCheck.Checked = False
+                                dlg.SendTestEmail.PerformClick()
+                                dlg.Cancel_Button.PerformClick()
+                            End Sub)
+            Assert.Contains("Send successful. Please check your Inbox!", boxes.Texts)
+            Assert.Contains("RCPT TO:<desk@example.com>", sink.Messages.Single())
+            Assert.Contains("Testing, Testing... 1, 2, 3...", sink.Messages.Single())
+        End Using
+    End Sub
+End Class
