@@ -20,6 +20,13 @@ Public Module Dialogs
         If failure IsNot Nothing Then Throw New Exception("The dialog failed: " & failure.ToString(), failure)
         Return result
     End Function
+
+    ''' <summary>
+    ''' A control of the dialog by its name, for the ones the designer made Private.
+    ''' </summary>
+    Public Function Child(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
+        Return CType(Parent.Controls.Find(Name, True).Single(), T)
+    End Function
 End Module
 
 ''' <summary>

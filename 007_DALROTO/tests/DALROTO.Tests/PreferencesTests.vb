@@ -19,7 +19,7 @@ Public Class PreferencesTests
                                          dlg.MaxLogSizeCombo.SelectedItem = "10MB"
                                          dlg.InstallationName.Text = "Hall"
                                          dlg.CheckAllowTests.Checked = Not MainPreferences.AllowTesting
-                                         dlg.Controls.Find("textBoxEarHeight", True)(0).Text = "1.70"
+                                         Child(Of TextBox)(dlg, "textBoxEarHeight").Text = "1.70"
                                          dlg.OKButton.PerformClick()
                                      End Sub)
         Assert.Equal(DialogResult.OK, result)

@@ -1,6 +1,10 @@
 Imports System.IO
 Imports Xunit
 
+' The tests drive windows, and Mono's Windows Forms wants one at a time: no two test classes run
+' at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' One device simulator for the whole test run (its addresses can be bound once), with the
 ''' program's BusinessLogic started on it over MainPreferences, as the main window starts it. Test
