@@ -165,13 +165,6 @@ Public Class CNIOConnectionCanvas
     End Property
 
     ''' <summary>
-    ''' Left empty so the controls beneath stay visible.
-    ''' </summary>
-    Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
-
-    End Sub
-
-    ''' <summary>
     ''' MyBase.OnPaint is not called here, so handlers of this panel's Paint event are never raised.
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -191,9 +184,10 @@ Public Class CNIOConnectionCanvas
     End Sub
 
     ''' <summary>
-    ''' Mono does not ask WM_NCHITTEST before a click, so an overlay above the routing controls
-    ''' would take their clicks. Once its parent is filled the canvas goes behind its siblings and
-    ''' draws its lines between them.
+    ''' Mono does not ask WM_NCHITTEST before a click, and paints a panel without background black,
+    ''' so an overlay above the routing controls would hide them and take their clicks. Once its
+    ''' parent is filled the canvas goes behind its siblings, paints its own background and draws
+    ''' its lines between them.
     ''' </summary>
     Protected Overrides Sub OnCreateControl()
         MyBase.OnCreateControl()

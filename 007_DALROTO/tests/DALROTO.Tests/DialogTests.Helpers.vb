@@ -22,6 +22,13 @@ Public Module Dialogs
     End Function
 
     ''' <summary>
+    ''' A click on a control that has no PerformClick (labels, panels), as the mouse gives it.
+    ''' </summary>
+    Public Sub ClickOn(ByVal Target As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
     ''' A control of the dialog by its name, for the ones the designer made Private.
     ''' </summary>
     Public Function Child(Of T As Control)(ByVal Parent As Control, ByVal Name As String) As T
