@@ -3,19 +3,26 @@ Imports System.Net.Sockets
 
 Public Module Dialogs
     ''' <summary>
-    ''' Runs the dialog modally, as the program shows it; Drive runs once it is shown and must close
-    ''' it. An exception in Drive closes the dialog and is thrown again here.
+    ''' Runs the dialog modally, as the program shows it (again, for the ones it keeps); Drive runs
+    ''' once it is shown and must close it. An exception in Drive closes the dialog and is thrown
+    ''' again here.
     ''' </summary>
     Public Function ShowDriven(ByVal Dialog As Form, ByVal Drive As Action, Optional ByVal Owner As IWin32Window = Nothing) As DialogResult
         Dim failure As Exception = Nothing
-        AddHandler Dialog.Shown, Sub()
-                                     Try
-                                         Drive()
-                                     Catch ex As Exception
-                                         failure = ex
-                                         Dialog.Close()
-                                     End Try
-                                 End Sub
+        Dim shown As EventHandler = Nothing
+        shown = Sub()
+                    If Not Dialog.Visible Then Return
+                    RemoveHandler Dialog.VisibleChanged, shown
+                    Dialog.BeginInvoke(New Action(Sub()
+                                                      Try
+                                                          Drive()
+                                                      Catch ex As Exception
+                                                          failure = ex
+                                                          Dialog.Close()
+                                                      End Try
+                                                  End Sub))
+                End Sub
+        AddHandler Dialog.VisibleChanged, shown
         Dim result As DialogResult = Dialog.ShowDialog(Owner)
         If failure IsNot Nothing Then Throw New Exception("The dialog failed: " & failure.ToString(), failure)
         Return result
@@ -35,6 +42,21 @@ Public Module Dialogs
         Return CType(Parent.Controls.Find(Name, True).Single(), T)
     End Function
 End Module
+
+''' <summary>
+''' Puts the startup folder's preferences.rhp back as it was (or away) when disposed, for tests that
+''' let a dialog write it.
+''' </summary>
+Public Class PreferencesFileKept
+    Implements IDisposable
+
+    Private ReadOnly File As String = IO.Path.Combine(Application.StartupPath, "preferences.rhp")
+    Private ReadOnly Before As Byte() = If(IO.File.Exists(File), IO.File.ReadAllBytes(File), Nothing)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Before Is Nothing Then IO.File.Delete(File) Else IO.File.WriteAllBytes(File, Before)
+    End Sub
+End Class
 
 ''' <summary>
 ''' Answers the message boxes that a dialog shows while a test drives it: each box is answered

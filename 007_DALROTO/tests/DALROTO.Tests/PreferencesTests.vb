@@ -13,6 +13,12 @@ Public Class PreferencesTests
 
     <Fact>
     Public Sub EveryTabIsKeptInThePreferencesFile()
+        Using New PreferencesFileKept
+            TabsKept()
+        End Using
+    End Sub
+
+    Private Sub TabsKept()
         Dim dlg As New PreferencesMenu(F.Logic.CommController)
         Dim result = ShowDriven(dlg, Sub()
                                          dlg.PowerOnSeqDrop.SelectedIndex = 3

@@ -1,0 +1,92 @@
+Imports Xunit
+
+''' <summary>
+''' The small dialogs: data mismatch, group warning, progress, add virtual speakers.
+''' </summary>
+Public Class SmallDialogTests
+
+    <Fact>
+    Public Sub DataMismatchAnswersWithItsButtons()
+        Dim dlg As New DataMismatchDialog
+        Assert.Equal(DialogResult.Yes, ShowDriven(dlg, Sub() dlg.OverwriteDSPButton.PerformClick()))
+        Assert.Equal(DialogResult.No, ShowDriven(dlg, Sub() dlg.ReadSettingsButton.PerformClick()))
+        Assert.Equal(DialogResult.Cancel, ShowDriven(dlg, Sub() dlg.Button1.PerformClick()))
+    End Sub
+
+    ''' <summary>
+    ''' "Don't show again" is kept for group attributes while No is shown, for beam steering while
+    ''' it is hidden.
+    ''' </summary>
+    <Fact>
+    Public Sub GroupWarningKeepsDontShowAgain()
+        Using New PreferencesFileKept
+            GroupWarningKeptInPreferences()
+        End Using
+        MainPreferences.GroupWarnDisabled = False
+        MainPreferences.BeamSteerWarnDisable = False
+    End Sub
+
+    Private Sub GroupWarningKeptInPreferences()
+        MainPreferences.GroupWarnDisabled = False
+        MainPreferences.BeamSteerWarnDisable = False
+        GroupWarning.NoButton.Visible = True
+        Assert.Equal(DialogResult.No, ShowDriven(GroupWarning, Sub()
+                                                                   GroupWarning.NoShowAgainCheck.Focus()
+                                                                   GroupWarning.NoShowAgainCheck.Checked = True
+                                                                   GroupWarning.NoButton.PerformClick()
+                                                               End Sub))
+        Assert.True(MainPreferences.GroupWarnDisabled)
+        Assert.False(MainPreferences.BeamSteerWarnDisable)
+        GroupWarning.NoButton.Visible = False
+        Assert.Equal(DialogResult.Yes, ShowDriven(GroupWarning, Sub()
+                                                                    GroupWarning.NoShowAgainCheck.Focus()
+                                                                    GroupWarning.NoShowAgainCheck.Checked = False
+                                                                    GroupWarning.NoShowAgainCheck.Checked = True
+                                                                    GroupWarning.YesButton.PerformClick()
+                                                                End Sub))
+        Assert.True(MainPreferences.BeamSteerWarnDisable)
+        Dim saved As New RCData.Prefs
+        saved.ReadPrefs()
+        Assert.True(saved.GroupWarnDisabled)
+        Assert.True(saved.BeamSteerWarnDisable)
+    End Sub
+
+    ''' <summary>
+    ''' As Check for New Firmware runs its fetch: the window shows the work's progress and closes
+    ''' with its result.
+    ''' </summary>
+    <Fact>
+    Public Sub ProgressFollowsItsWorkAndClosesWithTheResult()
+        Dim progress As New DownUpProgress
+        Dim seen As New List(Of String)
+        AddHandler progress.worker.DoWork, Sub(sender, e)
+                                               progress.worker.ReportProgress(-1, "Fetching")
+                                               progress.worker.ReportProgress(50, "Half way")
+                                               Threading.Thread.Sleep(300)
+                                               e.Result = "done"
+                                           End Sub
+        AddHandler progress.worker.ProgressChanged, Sub(sender, e) seen.Add(progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
+        progress.worker.RunWorkerAsync()
+        progress.ShowDialog()
+        Assert.Equal("done", progress.Result)
+        Assert.Equal("Fetching/Half way/50", seen.Last())
+    End Sub
+
+    <Fact>
+    Public Sub AddVirtualSpeakersNamesTheModelAndAmount()
+        Dim menu As New AddNewSpeakerMenu
+        Dim added As New List(Of String)
+        AddHandler menu.AddSpeakers, Sub(amount, model) added.Add(amount & " " & model)
+        ShowDriven(menu, Sub()
+                             menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find("CF Series", True).FirstOrDefault()
+                             If menu.InventoryTree.SelectedNode Is Nothing Then menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes(0)
+                             menu.AddButton.PerformClick()
+                             Assert.Equal("Please select a speaker type to add.", menu.ErrorMsg.Text)
+                             menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find("CF61-2R", True).Single()
+                             menu.AddAmount.Value = 3
+                             menu.AddButton.PerformClick()
+                             menu.CloseButton.PerformClick()
+                         End Sub)
+        Assert.Equal({"3 CF61-2R"}, added)
+    End Sub
+End Class
