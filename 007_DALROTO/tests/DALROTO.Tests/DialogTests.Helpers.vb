@@ -28,6 +28,21 @@ Public Module Dialogs
         Return result
     End Function
 
+    Private _MainWindow As SpeakerNetForm
+
+    ''' <summary>
+    ''' One main window (not shown) for the dialogs that are handed it. Its constructor names the
+    ''' thread it runs on, which can be done once a thread, so it is made on a thread of its own.
+    ''' </summary>
+    Public Function MainWindow() As SpeakerNetForm
+        If _MainWindow Is Nothing Then
+            Dim maker As New Threading.Thread(Sub() _MainWindow = New SpeakerNetForm)
+            maker.Start()
+            maker.Join()
+        End If
+        Return _MainWindow
+    End Function
+
     ''' <summary>
     ''' A click on a control that has no PerformClick (labels, panels), as the mouse gives it.
     ''' </summary>
@@ -42,6 +57,42 @@ Public Module Dialogs
         Return CType(Parent.Controls.Find(Name, True).Single(), T)
     End Function
 End Module
+
+''' <summary>
+''' Drives the first dialog of type T that the program itself opens (modally) while this lives;
+''' an exception in Drive closes that dialog and is thrown again at Dispose.
+''' </summary>
+Public Class WhenShown(Of T As Form)
+    Implements IDisposable
+
+    Public Ran As Boolean
+    Private Failure As Exception
+    Private ReadOnly Drive As Action(Of T)
+    Private WithEvents Ticker As New Timer With {.Interval = 50}
+
+    Public Sub New(ByVal Drive As Action(Of T))
+        Me.Drive = Drive
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible)
+        If dialog Is Nothing Then Return
+        Ticker.Stop()
+        Ran = True
+        Try
+            Drive(dialog)
+        Catch ex As Exception
+            Failure = ex
+            dialog.Close()
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Dispose()
+        If Failure IsNot Nothing Then Throw New Exception("The dialog failed: " & Failure.ToString(), Failure)
+    End Sub
+End Class
 
 ''' <summary>
 ''' Puts the startup folder's preferences.rhp back as it was (or away) when disposed, for tests that

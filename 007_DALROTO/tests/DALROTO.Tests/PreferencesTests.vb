@@ -21,6 +21,7 @@ Public Class PreferencesTests
     Private Sub TabsKept()
         Dim dlg As New PreferencesMenu(F.Logic.CommController)
         Dim result = ShowDriven(dlg, Sub()
+                                         dlg.RadioTempC.Checked = True
                                          dlg.PowerOnSeqDrop.SelectedIndex = 3
                                          dlg.MaxLogSizeCombo.SelectedItem = "10MB"
                                          dlg.InstallationName.Text = "Hall"
@@ -32,6 +33,7 @@ Public Class PreferencesTests
         MainPreferences.WritePrefs()
         Dim saved As New RCData.Prefs
         saved.ReadPrefs()
+        Assert.Equal(RCData.Prefs.MeausurementSystem.Metric, saved.Measurement)
         Assert.Equal(1500, saved.PowerOnDelay)
         Assert.Equal(RCData.Prefs.LogSize.MB_10, saved.ErrorLogSize)
         Assert.Equal("Hall", saved.InstallationName)
@@ -44,6 +46,7 @@ Public Class PreferencesTests
         Using sink As New SmtpSink, boxes As New MessageBoxes
             Dim dlg As New PreferencesMenu(F.Logic.CommController)
             ShowDriven(dlg, Sub()
+                                dlg.PrefsTabs.SelectedTab = dlg.ErrorNotifTab
                                 dlg.NewNotifName.Text = "Desk"
                                 dlg.NewNotifEmail.Text = "desk@example.com"
                                 dlg.AddNotifButton.PerformClick()

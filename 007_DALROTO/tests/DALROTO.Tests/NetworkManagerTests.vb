@@ -1,0 +1,65 @@
+Imports Xunit
+
+''' <summary>
+''' File › Network Manager: the device list, the IP dialog opened on a device, the Commands menu.
+''' </summary>
+<Collection("Device simulator")>
+Public Class NetworkManagerTests
+    Private Const MAC As String = "001BDE0A1003"
+    Private Const StartupOID As String = "1.3.6.1.4.1.2680.1.1.9.2.1.0"
+    Private Const ErrorCountOID As String = "1.3.6.1.4.1.2680.1.1.3.4.0"
+    Private ReadOnly F As SimulatorFixture
+
+    Public Sub New(ByVal Fixture As SimulatorFixture)
+        F = Fixture
+    End Sub
+
+    Private Function Stored(ByVal OID As String) As String
+        Return F.Sim.Device(MAC).Snmp(OID)?.ToString()
+    End Function
+
+    <Fact>
+    Public Sub DevicesListedAndTheirAddressesSet()
+        Dim device = F.Sim.Device(MAC)
+        device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
+        Dim manager As New NetworkDiscovery(F.Logic)
+        manager.Show()
+        Dim row As Func(Of ListViewItem) = Function() If(manager.DevicesView.Items.ContainsKey(MAC), manager.DevicesView.Items(MAC), Nothing)
+        SimulatorFixture.WaitFor(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
+        Assert.Equal(F.Sim.Devices.Count, manager.DevicesView.Items.Count)
+        Assert.Equal(device.IP, row().SubItems(3).Text)
+        Assert.Equal(device.SysDescr, row().SubItems(5).Text)
+        ' Errors counted from the first reading on, also when that was 0.
+        device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(3)
+        SimulatorFixture.WaitFor(Function() row().SubItems(7).Text = "3")
+        Assert.Equal("3", row().SubItems(7).Text)
+
+        Using ipDialog As New WhenShown(Of ManageIPDialog)(Sub(d)
+                                                                  Assert.Equal(device.IP, d.CurrentIP.Text)
+                                                                  d.NewStartupIP.Text = "127.0.0.44"
+                                                                  d.SetStartupIPButton.PerformClick()
+                                                                  Assert.Equal("Startup IP Set.", d.StatusLabel.Text)
+                                                                  d.NewCurrentIP.Text = "127.0.0.14"
+                                                                  d.SetCurrentIPButton.PerformClick()
+                                                                  Assert.Equal("Current IP Set.", d.StatusLabel.Text)
+                                                                  Assert.Equal("127.0.0.14", device.IP)
+                                                                  d.NewCurrentIP.Text = "127.0.0.4"
+                                                                  d.SetCurrentIPButton.PerformClick()
+                                                                  d.OK_Button.PerformClick()
+                                                              End Sub)
+            row().Selected = True
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(manager.DevicesView, {EventArgs.Empty})
+            Assert.True(ipDialog.Ran)
+        End Using
+        Assert.Equal("127.0.0.44", Stored(StartupOID))
+        Assert.Equal("127.0.0.4", device.IP)
+
+        manager.SetAllStaticItem.PerformClick()
+        SimulatorFixture.WaitFor(Function() Stored(StartupOID) = "127.0.0.4")
+        Assert.Equal("127.0.0.4", Stored(StartupOID))
+        manager.ResetAllStaticItem.PerformClick()
+        SimulatorFixture.WaitFor(Function() Stored(StartupOID) = "0.0.0.0")
+        Assert.Equal("0.0.0.0", Stored(StartupOID))
+        manager.Close()
+    End Sub
+End Class
