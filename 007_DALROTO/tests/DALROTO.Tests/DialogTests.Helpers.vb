@@ -1,5 +1,10 @@
 Imports System.Net
 Imports System.Net.Sockets
+Imports Xunit
+
+' The tests drive windows, and Mono's Windows Forms wants one at a time: no two test classes run
+' at once.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Module Dialogs
     ''' <summary>

@@ -8,9 +8,9 @@ Public Class NetworkManagerTests
     Private Const MAC As String = "001BDE0A1003"
     Private Const StartupOID As String = "1.3.6.1.4.1.2680.1.1.9.2.1.0"
     Private Const ErrorCountOID As String = "1.3.6.1.4.1.2680.1.1.3.4.0"
-    Private ReadOnly F As SimulatorFixture
+    Private ReadOnly F As TileFixture
 
-    Public Sub New(ByVal Fixture As SimulatorFixture)
+    Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
     End Sub
 
@@ -25,13 +25,13 @@ Public Class NetworkManagerTests
         Dim manager As New NetworkDiscovery(F.Logic)
         manager.Show()
         Dim row As Func(Of ListViewItem) = Function() If(manager.DevicesView.Items.ContainsKey(MAC), manager.DevicesView.Items(MAC), Nothing)
-        SimulatorFixture.WaitFor(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
+        TileFixture.Pump(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
         Assert.Equal(F.Sim.Devices.Count, manager.DevicesView.Items.Count)
         Assert.Equal(device.IP, row().SubItems(3).Text)
         Assert.Equal(device.SysDescr, row().SubItems(5).Text)
         ' Errors counted from the first reading on, also when that was 0.
         device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(3)
-        SimulatorFixture.WaitFor(Function() row().SubItems(7).Text = "3")
+        TileFixture.Pump(Function() row().SubItems(7).Text = "3")
         Assert.Equal("3", row().SubItems(7).Text)
 
         Using ipDialog As New WhenShown(Of ManageIPDialog)(Sub(d)
@@ -55,10 +55,10 @@ Public Class NetworkManagerTests
         Assert.Equal("127.0.0.4", device.IP)
 
         manager.SetAllStaticItem.PerformClick()
-        SimulatorFixture.WaitFor(Function() Stored(StartupOID) = "127.0.0.4")
+        TileFixture.Pump(Function() Stored(StartupOID) = "127.0.0.4")
         Assert.Equal("127.0.0.4", Stored(StartupOID))
         manager.ResetAllStaticItem.PerformClick()
-        SimulatorFixture.WaitFor(Function() Stored(StartupOID) = "0.0.0.0")
+        TileFixture.Pump(Function() Stored(StartupOID) = "0.0.0.0")
         Assert.Equal("0.0.0.0", Stored(StartupOID))
         manager.Close()
     End Sub

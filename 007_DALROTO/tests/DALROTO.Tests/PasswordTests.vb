@@ -10,9 +10,9 @@ Imports Xunit
 Public Class PasswordTests
     Private Const AmpMAC As String = "001BDE0A1001"
     Private Const Key As String = "SOFTWARE\Velletec-Privivio\DALROTO"
-    Private ReadOnly F As SimulatorFixture
+    Private ReadOnly F As TileFixture
 
-    Public Sub New(ByVal Fixture As SimulatorFixture)
+    Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
     End Sub
 
@@ -36,7 +36,7 @@ Public Class PasswordTests
         ForgetPasswords()
         Dim main As SpeakerNetForm = MainWindow()
         Dim system As New RCData.CGroup
-        Dim amp As RCData.IAmp = F.Amp(AmpMAC)
+        Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
         amp.Password = ""
         system.AddToGroup(amp)
         Dim mutes As Boolean = OperatorDetails.Mutes
@@ -55,14 +55,14 @@ Public Class PasswordTests
                                     dlg.UnlockedBoxes.SelectedItem = amp.Name
                                     dlg.BoxPassword.Text = "1234"
                                     dlg.LockSpeakerButton.PerformClick()
-                                    SimulatorFixture.WaitFor(Function() F.Sim.Device(AmpMAC).Amp.Password = "1234", 5)
+                                    TileFixture.Pump(Function() F.Sim.Device(AmpMAC).Amp.Password = "1234", 5)
                                     dlg.LockedBoxes.SelectedItem = amp.Name
                                     dlg.BoxPassword.Text = "4321"
                                     dlg.UnlockSpeakerButton.PerformClick()
                                     Assert.Equal("1234", F.Sim.Device(AmpMAC).Amp.Password)
                                     dlg.BoxPassword.Text = "1234"
                                     dlg.UnlockSpeakerButton.PerformClick()
-                                    SimulatorFixture.WaitFor(Function() F.Sim.Device(AmpMAC).Amp.Password = "", 5)
+                                    TileFixture.Pump(Function() F.Sim.Device(AmpMAC).Amp.Password = "", 5)
                                     dlg.TabPassControls.SelectedIndex = 0
                                     dlg.CurOperatorRadio.Checked = True
                                     dlg.ApplyAccessButton.PerformClick()

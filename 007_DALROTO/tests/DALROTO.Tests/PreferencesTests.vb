@@ -5,9 +5,9 @@ Imports Xunit
 ''' </summary>
 <Collection("Device simulator")>
 Public Class PreferencesTests
-    Private ReadOnly F As SimulatorFixture
+    Private ReadOnly F As TileFixture
 
-    Public Sub New(ByVal Fixture As SimulatorFixture)
+    Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
     End Sub
 
