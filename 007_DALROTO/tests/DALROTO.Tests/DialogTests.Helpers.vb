@@ -49,10 +49,11 @@ Public Module Dialogs
     End Function
 
     ''' <summary>
-    ''' A click on a control that has no PerformClick (labels, panels), as the mouse gives it.
+    ''' A click of the left mouse button on a control: Click, then MouseClick.
     ''' </summary>
     Public Sub ClickOn(ByVal Target As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
     End Sub
 
     ''' <summary>

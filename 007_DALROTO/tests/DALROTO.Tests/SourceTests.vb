@@ -1,0 +1,102 @@
+Imports Xunit
+
+''' <summary>
+''' The CalriLix source item on the canvas, made for the simulated source as the main window makes
+''' it: its small panel (Rx/Tx buttons and menus, latency menu) and, on a double-click, its routing
+''' matrix. What it sets is read back from the device by a second connection.
+''' </summary>
+<Collection("Device simulator")>
+Public Class SourceTests
+    Private Const MAC As String = "00602B0C0001"
+    Private ReadOnly F As TileFixture
+
+    Public Sub New(ByVal Fixture As TileFixture)
+        F = Fixture
+    End Sub
+
+    Private Function Device() As RCData.IAmp
+        Dim source As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, F.Logic.CommController)
+        source.RxBundles.ReadAllValues()
+        source.TxBundles.ReadAllValues()
+        CType(source.TxBundles, RCData.CTxBundles).GetAllMaxUnicasts()
+        source.ReadLatencySRate()
+        Return source
+    End Function
+
+    Private Shared Sub PressEnter(ByVal Box As ToolStripTextBox, ByVal Text As String)
+        Box.Text = Text
+        GetType(ToolStripControlHost).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Box, {New KeyEventArgs(Keys.Enter)})
+    End Sub
+
+    Private Function SourceOnCanvas(ByVal Host As Form) As Source
+        Dim canvas As New SystemGroupCustomContainerControl With {.Dock = DockStyle.Fill}
+        Host.Controls.Add(canvas)
+        Dim tile As New Source(RCData.AmpFactory.CreateUnit(MAC, F.Logic.CommController))
+        canvas.Controls.Add(tile)
+        AddHandler tile.TxSelected, AddressOf canvas.SrcTxSelected
+        AddHandler tile.RxSelected, AddressOf canvas.RxSelected
+        Host.Show()
+        Application.DoEvents()
+        Return tile
+    End Function
+
+    <Fact>
+    Public Sub TheSmallPanelSetsBundlesAndLatency()
+        Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+            Dim tile As Source = SourceOnCanvas(host)
+            Dim panel As RoutingSource = tile.RoutingPanel
+            PressEnter(panel.RxContextMenuStrip2.NewBundleItem, "300")
+            PressEnter(panel.TxContextMenuStrip1.NewBundleItem, "301")
+            Assert.Equal(300, Device().RxBundles.BundleNum(2))
+            Assert.Equal(301, Device().TxBundles.BundleNum(1))
+
+            panel.TxContextMenuStrip1.MaxUnicastComboBox.SelectedIndex = 2
+            Assert.Equal(3, CType(Device().TxBundles, RCData.CTxBundles).MaxUnicast(1))
+
+            ' A transmitter armed on this device refuses its own receivers.
+            ClickOn(panel.Tx1)
+            Assert.True(BitMapEquals(CType(panel.Tx1.BackgroundImage, Bitmap), DALROTO.My.Resources.out_on))
+            ClickOn(panel.Rx2)
+            Assert.Equal("You cannot transmit to a receiver on the same device.", boxes.Texts.Last())
+
+            panel.RxContextMenuStrip2.DisableItem.PerformClick()
+            Assert.Equal(0, Device().RxBundles.BundleNum(2))
+            Assert.Equal("0", panel.RxContextMenuStrip2.NewBundleItem.Text)
+
+            panel.RoutingContextMenuStrip.LowLatencyMenuItem.PerformClick()
+            Assert.Equal("New Latency set.", boxes.Texts.Last())
+            Assert.Equal(RCData.IAmp.LatencyType.Low, Device().Latency)
+            Assert.False(panel.RoutingContextMenuStrip.StandardLatencyMenuItem.Checked)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheRoutingMatrixLinksChannelsAndSetsBundlesAndResolution()
+        Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+            Dim tile As Source = SourceOnCanvas(host)
+            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tile.RoutingPanel, {EventArgs.Empty})
+            Dim matrix As SourceConnect = tile.BigPanel
+            Assert.True(matrix.Visible)
+            Assert.Equal(matrix.Size, tile.Size)
+
+            ClickOn(matrix.CNRx3Ch4)
+            ClickOn(matrix.CNIn5)
+            Dim linked = Device().RxBundles.IOAssignments(5).Single()
+            Assert.Equal(3, linked.Transceiver)
+            Assert.Equal(4, linked.Channel)
+
+            host.Activate()
+            matrix.CNRx3Bundle.Focus()
+            matrix.CNRx3Bundle.Value = 123
+            Assert.Equal(123, Device().RxBundles.BundleNum(3))
+            matrix.IOTabs.SelectedTab = matrix.TabOutput
+            matrix.CNTx2BR1.Focus()
+            matrix.CNTx2BR1.SelectedItem = "20"
+            Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 1))
+
+            matrix.SizeButton.PerformClick()
+            Assert.True(tile.RoutingPanel.Visible)
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+End Class
