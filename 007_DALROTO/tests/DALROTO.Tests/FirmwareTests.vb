@@ -1,9 +1,8 @@
 Imports Xunit
 
 ''' <summary>
-''' Update DSP Firmware, opened on a simulated amplifier as the tree's menu opens it: the device's
-''' image is read, the compatible files of the firmware folder are listed, the chosen one is sent
-''' to the device and the device is restarted.
+''' Update DSP Firmware and Update Microcontroller Firmware, opened on a simulated amplifier as the
+''' tree's menus open them.
 ''' </summary>
 <Collection("Device simulator")>
 Public Class FirmwareTests
@@ -14,6 +13,10 @@ Public Class FirmwareTests
         F = Fixture
     End Sub
 
+    ''' <summary>
+    ''' The device's image is read, the compatible files of the firmware folder are listed, the
+    ''' chosen one is sent to the device and the device is restarted.
+    ''' </summary>
     <Fact>
     Public Sub TheChosenDSPImageIsSentAndTheDeviceRestarted()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "daldialogs_DSP_Firmware")
@@ -42,5 +45,44 @@ Public Class FirmwareTests
         End Using
         Assert.NotEqual(before, F.Sim.Device(AmpMAC).Tftp("s01"))
         Assert.Equal(image.Take(16), F.Sim.Device(AmpMAC).Tftp("s01").Take(16))
+    End Sub
+
+    ''' <summary>
+    ''' The model's files in the MicroC_Firmware folder beside the program are listed, and the
+    ''' chosen one goes through the device's bootloader into its flash.
+    ''' </summary>
+    <Fact>
+    Public Sub TheChosenMicroImageIsFlashed()
+        Dim folder As String = IO.Path.Combine(Application.StartupPath, "MicroC_Firmware")
+        Dim made As Boolean = Not IO.Directory.Exists(folder)
+        IO.Directory.CreateDirectory(folder)
+        Dim hexFile As String = IO.Path.Combine(folder, "PF1200Rv1.42.hex")
+        Dim records As New List(Of String)
+        For n As Integer = 0 To 3
+            Dim record As Byte() = New Byte() {16, &H20, CByte(16 * n), 0}.Concat(Enumerable.Range(16 * n, 16).Select(Function(b) CByte(b))).ToArray()
+            records.Add(":" & BitConverter.ToString(record).Replace("-", "") & (((256 - record.Sum(Function(b) CInt(b)) Mod 256) Mod 256)).ToString("X2"))
+        Next
+        records.Add(":00000001FF")
+        IO.File.WriteAllLines(hexFile, records)
+        Dim micro = F.Sim.Device(AmpMAC).Amp
+        Try
+            Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
+            Using boxes As New MessageBoxes
+                Dim update As New UpdateMicroFirmware(amp)
+                ShowDriven(update, Sub()
+                                       Assert.Equal({"PF1200R v1.42"}, update.FirmwareBox.Items.Cast(Of String))
+                                       update.FirmwareBox.SelectedIndex = 0
+                                       update.DownloadButton.PerformClick()
+                                       TileFixture.Pump(Function() update.Enabled, 60)
+                                       update.DoneButton.PerformClick()
+                                   End Sub)
+                Assert.Empty(boxes.Texts)
+            End Using
+            Assert.Equal(Enumerable.Range(16, 16).Select(Function(b) CByte(b)), micro.Flash(&H2010))
+            Assert.False(micro.BootLoader)
+        Finally
+            IO.File.Delete(hexFile)
+            If made Then IO.Directory.Delete(folder)
+        End Try
     End Sub
 End Class
