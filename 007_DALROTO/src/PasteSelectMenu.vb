@@ -358,9 +358,10 @@ Public Class PasteSelectMenu
             dstGroup.myGroup.SetThreshold(srcAmp.myAmp.UserCompressor.Threshold)
         End If
         If CheckGain.Checked = True Then
-            dstGroup.myGroup.Gain = srcAmp.myAmp.UserGain.Value
-            ' The gain is stored on the group first. BigPanel_GainChanged is then called with
-            ' Nothing for sender and e, so that handler must not depend on either.
+            ' The new gain goes in the group's gain box, as a user's entry does; BigPanel_GainChanged,
+            ' called with Nothing for sender and e, then moves the group and its members by the
+            ' difference to the group's gain.
+            dstGroup.BigPanel.GainUpDown.Value = srcAmp.myAmp.UserGain.Value
             dstGroup.BigPanel_GainChanged(Nothing, Nothing)
         End If
         If CheckDelay.Checked = True Then dstGroup.BigPanel_DelayChanged(srcAmp.myAmp.TotalDelay)
@@ -553,7 +554,7 @@ Public Class PasteSelectMenu
         End If
 
         If CheckGain.Checked = True Then
-            dstGroup.myGroup.Gain = srcGroup.myGroup.Gain
+            dstGroup.BigPanel.GainUpDown.Value = srcGroup.myGroup.Gain
             dstGroup.BigPanel_GainChanged(Nothing, Nothing)
         End If
         If CheckDelay.Checked = True Then dstGroup.BigPanel_DelayChanged(srcGroup.myGroup.Delay)

@@ -33,6 +33,24 @@ Public Module Dialogs
         Return result
     End Function
 
+    ''' <summary>
+    ''' Runs a test's windows on a thread of its own (for one that makes its own main window, whose
+    ''' constructor names its thread); an exception there is thrown again here.
+    ''' </summary>
+    Public Sub OnOwnThread(ByVal Work As Action)
+        Dim failure As Exception = Nothing
+        Dim worker As New Threading.Thread(Sub()
+                                               Try
+                                                   Work()
+                                               Catch ex As Exception
+                                                   failure = ex
+                                               End Try
+                                           End Sub)
+        worker.Start()
+        worker.Join()
+        If failure IsNot Nothing Then Throw New Exception("The test's thread failed: " & failure.ToString(), failure)
+    End Sub
+
     Private _MainWindow As SpeakerNetForm
 
     ''' <summary>
@@ -40,11 +58,7 @@ Public Module Dialogs
     ''' thread it runs on, which can be done once a thread, so it is made on a thread of its own.
     ''' </summary>
     Public Function MainWindow() As SpeakerNetForm
-        If _MainWindow Is Nothing Then
-            Dim maker As New Threading.Thread(Sub() _MainWindow = New SpeakerNetForm)
-            maker.Start()
-            maker.Join()
-        End If
+        If _MainWindow Is Nothing Then OnOwnThread(Sub() _MainWindow = New SpeakerNetForm)
         Return _MainWindow
     End Function
 
@@ -54,6 +68,10 @@ Public Module Dialogs
     Public Sub ClickOn(ByVal Target As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+    End Sub
+
+    Public Sub DoubleClickOn(ByVal Target As Control)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
     End Sub
 
     ''' <summary>

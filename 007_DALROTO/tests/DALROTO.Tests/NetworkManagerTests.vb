@@ -48,7 +48,7 @@ Public Class NetworkManagerTests
                                                                   d.OK_Button.PerformClick()
                                                               End Sub)
             row().Selected = True
-            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(manager.DevicesView, {EventArgs.Empty})
+            DoubleClickOn(manager.DevicesView)
             Assert.True(ipDialog.Ran)
         End Using
         Assert.Equal("127.0.0.44", Stored(StartupOID))

@@ -48,4 +48,43 @@ Public Class PasteTests
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' An amp's gain pasted to a group moves the group, and its members with it, to that gain.
+    ''' </summary>
+    <Fact>
+    Public Sub TheGainGoesFromAmpToGroup()
+        OnOwnThread(AddressOf GainFromAmpToGroup)
+    End Sub
+
+    Private Sub GainFromAmpToGroup()
+        Using main As New SpeakerNetForm, boxes As New MessageBoxes
+            Dim copied As New Amp(RCData.AmpFactory.CreateUnit(FromMAC, F.Logic.CommController))
+            Dim member As New Amp(RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController))
+            member.myAmp.UserGain.Value = -1
+            member.myAmp.UserGain.WriteGain()
+            Dim stage As New RCData.CGroup("Stage")
+            stage.AddToGroup(member.myAmp)
+            Dim target As New Group(stage)
+            For Each tile As SystemGroupItem In {copied, member, target}
+                tile.Name = tile.MyObject.Name
+                main.SystemGrouping.Controls.Add(tile)
+            Next
+            copied.myAmp.UserGain.Value = -6
+            Dim paste As New PasteSelectMenu
+            paste.DisableChecksAmp(copied)
+            paste.DisableChecksGroup(target)
+            ShowDriven(paste, Sub()
+                                  paste.CheckGain.Checked = True
+                                  paste.ButtonOK.PerformClick()
+                              End Sub)
+            paste.PasteChecked(copied, target)
+            TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+            Assert.Equal(-6.0, stage.Gain, 1)
+            Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+            device.UserGain.ReadAllValues()
+            Assert.Equal(-7.0, device.UserGain.Value, 1)
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
 End Class

@@ -74,7 +74,7 @@ Public Class SourceTests
     Public Sub TheRoutingMatrixLinksChannelsAndSetsBundlesAndResolution()
         Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
             Dim tile As Source = SourceOnCanvas(host)
-            GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tile.RoutingPanel, {EventArgs.Empty})
+            DoubleClickOn(tile.RoutingPanel)
             Dim matrix As SourceConnect = tile.BigPanel
             Assert.True(matrix.Visible)
             Assert.Equal(matrix.Size, tile.Size)
