@@ -3,7 +3,6 @@ Imports Xunit
 
 ' The tests of this project start device simulators bound to the same addresses, so their
 ' collections run one after another.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' The device simulator for the tile tests, with the program's BusinessLogic started on it as the
