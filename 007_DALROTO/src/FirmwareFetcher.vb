@@ -11,7 +11,8 @@ Public Class FirmwareFetcher
     Private dspList As New List(Of String)
     Private microList As New List(Of String)
 
-    Private Const rhServer As String = "ftp.contoso-audio.example"
+    ' the FirmwareServer setting of DALROTO.exe.config (127.0.0.1 for the stand-in server)
+    Private ReadOnly rhServer As String = My.Settings.FirmwareServer
 
     Private worker As BackgroundWorker
     Private percent As Integer
@@ -88,7 +89,7 @@ Public Class FirmwareFetcher
         Dim files() As String = Directory.GetFiles(Application.StartupPath & folder)
         For Each myFileName As String In files
             Try
-                localList.Add(myFileName.Replace(Application.StartupPath & folder & "\", ""))
+                localList.Add(Path.GetFileName(myFileName))
             Catch
             End Try
         Next
@@ -223,7 +224,7 @@ Public Class FirmwareFetcher
 
         Dim outputStream As New FileStream(filePath & "\" & shortFileName, FileMode.Create)
 
-        Dim request As FtpWebRequest = FtpWebRequest.Create(New Uri("ftp://" & rhServer & "/" & fileName))
+        Dim request As FtpWebRequest = FtpWebRequest.Create(New Uri("ftp://" & rhServer & fileName))
         request.Method = WebRequestMethods.Ftp.DownloadFile
 
         request.UseBinary = True
