@@ -36,10 +36,22 @@ Public Class PanelFixture
     ''' <summary>
     ''' A tile for one simulated amp or column on the canvas, shown big with the given tab open.
     ''' </summary>
-    Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage)) As Amp
+    Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage), Optional ByVal EngineeringMode As Boolean = False) As Amp
+        ' The crossover and engineering tabs are there in engineering mode only.
+        Engineering = EngineeringMode
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
         Logic.SpeakerSystem.AddToGroup(Unit)
+        ' A device set up in the field has its pass filters at the ends of the band; the
+        ' simulator's registers start at 0 Hz.
+        Dim Passes As New List(Of RCData.CPass) From {Unit.UserHighPass, Unit.UserLowPass, Unit.LFHighPass, Unit.LFLowPass, Unit.MFHighPass, Unit.MFLowPass, Unit.HFHighPass}
+        If TypeOf Unit Is RCData.CPx1v200 Then Passes.AddRange({CType(Unit, RCData.CPx1v200).LFLimitLowPass, CType(Unit, RCData.CPx1v200).MFLimitHighPass})
+        For Each Pass As RCData.CPass In Passes
+            If Pass IsNot Nothing AndAlso Pass.Frequency = 0 Then
+                Pass.Frequency = If(Pass.IsHighPass, 20, 20000)
+                Pass.WriteFilter()
+            End If
+        Next
         ' The tile shows the unit's state once its microcontroller has reported it.
         Unit.SendStateReq()
         WaitFor(Function() Unit.PowerOn)
@@ -62,6 +74,17 @@ Public Class PanelFixture
     Public Shared Sub UserClicks(ByVal Button As Button)
         Button.Focus()
         Button.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' A click gives the button the focus, then checks it (Mono checks a radio button that gets
+    ''' the focus from code at once, before it counts as focused).
+    ''' </summary>
+    Public Shared Sub UserClicks(ByVal Radio As RadioButton)
+        Radio.AutoCheck = False
+        Radio.Focus()
+        Radio.AutoCheck = True
+        Radio.PerformClick()
     End Sub
 
     ''' <summary>

@@ -8,6 +8,8 @@ Imports Xunit
 <Collection("DALROTO devices")>
 Public Class PanelTests
     Private Const AmpMAC As String = "001BDE0A1001"
+    ' A PN1R at 96 kHz: the firmware with the limit-band filters.
+    Private Const LimitAmpMAC As String = "001BDE0A1003"
     Private ReadOnly F As PanelFixture
 
     Public Sub New(ByVal Fixture As PanelFixture)
@@ -68,6 +70,44 @@ Public Class PanelTests
         Assert.Equal(-12.0, Unit.UserCompressor.Threshold)
         Unit.UserDelay.Value = 0 : Unit.UserDelay.ReadDelay()
         Assert.Equal(10.0, Unit.UserDelay.Value)
+    End Sub
+
+    <Fact>
+    Public Sub XoverAllPassGainAndPolarityReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(LimitAmpMAC, Function(p) p.TabXover, True)
+        Dim Panel As CrossoverPanel = Tile.BigPanel._CrossoverPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        Panel.TabControlCrossover.SelectedTab = Panel.TabAllPass
+        PanelFixture.UserClicks(Panel.APNum2)
+        Panel.TabControlCrossover.SelectedTab = Panel.TabChannels
+        PanelFixture.UserSets(Panel.LFGain, -3)
+        PanelFixture.UserClicks(Panel.LFGainInvertButton)
+        Unit.AllPassSelect.OutSelect(1) = 0 : Unit.AllPassSelect.ReadAllValues()
+        Assert.Equal(3, Unit.AllPassSelect.OutSelect(1))
+        Unit.LFGain.Value = 0 : Unit.LFGain.PolarityInverted = False : Unit.LFGain.ReadGain()
+        Assert.Equal(-3.0, Unit.LFGain.Value)
+        Assert.True(Unit.LFGain.PolarityInverted)
+    End Sub
+
+    <Fact>
+    Public Sub EngineeringLimitersAndLimitBandFilterReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(LimitAmpMAC, Function(p) p.TabEngineering, True)
+        Dim Panel As EngineeringPanel = Tile.BigPanel._EngineeringPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        Assert.True(Panel.LFLowPassBox.Visible)
+        PanelFixture.UserSets(Panel.LFThermalLimit, -6)
+        PanelFixture.UserSets(Panel.LFExcursionFrequency, 80)
+        Panel.LFLowPassSlope.Focus()
+        Panel.LFLowPassSlope.SelectedIndex = 1
+        Assert.Equal("-6", Panel.LFThermalCurrentThreshold.Text)
+        Unit.LFThermal.Threshold = 0 : Unit.LFThermal.ReadThresh()
+        Assert.Equal(-6.0, Unit.LFThermal.Threshold)
+        Unit.LFExcursion.Frequency = 0 : Unit.LFExcursion.ReadAllValues()
+        Assert.Equal(80, Unit.LFExcursion.Frequency)
+        With CType(Unit, RCData.CPx1v200).LFLimitLowPass
+            .Slope = 0 : .ReadAllValues()
+            Assert.Equal(2, .Slope)
+        End With
     End Sub
 
     <Fact>
