@@ -71,9 +71,9 @@ Public Class PanelFixture
         Box.Value = Value
     End Sub
 
-    Public Shared Sub UserClicks(ByVal Button As Button)
+    Public Shared Sub UserClicks(ByVal Button As Control)
         Button.Focus()
-        Button.PerformClick()
+        Button.GetType.GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Button, New Object() {EventArgs.Empty})
     End Sub
 
     ''' <summary>

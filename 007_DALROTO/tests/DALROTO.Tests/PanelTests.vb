@@ -111,6 +111,29 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub IOInputsPadAndCalriLixRoutingReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabIO)
+        Dim Panel As ConnectPanel = Tile.BigPanel._ConnectPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        PanelFixture.UserClicks(Panel.RadioMainAnalog2)
+        PanelFixture.UserClicks(Panel.PadButton)
+        PanelFixture.UserSets(Panel.CNRx1Bundle, 7)
+        PanelFixture.UserClicks(Panel.CNIn1)
+        PanelFixture.UserClicks(Panel.CNRx1Ch3)
+        Panel.CNTx1BR1.Focus()
+        Panel.CNTx1BR1.SelectedItem = "20"
+        Unit.MainInputSelect.OutSelect(1) = 0 : Unit.MainInputSelect.ReadAllValues()
+        Assert.Equal(5, Unit.MainInputSelect.OutSelect(1))
+        PanelFixture.WaitFor(Function() F.Sim.Device(AmpMAC).Amp.Pad)
+        Assert.True(F.Sim.Device(AmpMAC).Amp.Pad)
+        Assert.Equal(7, Unit.RxBundles.GetBundle(1))
+        Unit.RxBundles.ClearIOAssignment(1, 3)
+        Unit.RxBundles.GetIOAssignment(1)
+        Assert.Equal(3, Unit.RxBundles.IOAssignments(1).Item(0).Channel)
+        Assert.Equal(RCData.IBundles.BitResolution.Twty, Unit.TxBundles.GetResolution(1, 1))
+    End Sub
+
+    <Fact>
     Public Sub FiltersValueSetByCodeAfterATypedEditIsNotSent()
         Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
