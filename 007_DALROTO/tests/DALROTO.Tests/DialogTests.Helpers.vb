@@ -100,7 +100,7 @@ Public Class WhenShown(Of T As Form)
     End Sub
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
-        Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible)
+        Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible And Not d.InvokeRequired)
         If dialog Is Nothing Then Return
         Ticker.Stop()
         Ran = True
@@ -134,32 +134,26 @@ Public Class PreferencesFileKept
 End Class
 
 ''' <summary>
-''' Answers the message boxes that a dialog shows while a test drives it: each box is answered
-''' with the next of the given buttons ("Yes", "No", ...; its first button when none is left) and
-''' its text is kept in Texts. Create it on the test's thread, before the dialog is driven.
+''' Answers the message boxes that a dialog shows while a test drives it with their first button
+''' (OK, or Yes) and keeps their texts. Create it on the test's thread, before the dialog is driven;
+''' boxes of other threads are left alone.
 ''' </summary>
 Public Class MessageBoxes
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
-    Private ReadOnly Answers As Queue(Of String)
     Private WithEvents Ticker As New Timer With {.Interval = 50}
 
-    Public Sub New(ByVal ParamArray Answers As String())
-        Me.Answers = New Queue(Of String)(Answers)
+    Public Sub New()
         Ticker.Start()
     End Sub
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not box.GetType().Name.StartsWith("MessageBox") Then Continue For
+            If Not box.GetType().Name.StartsWith("MessageBox") Or box.InvokeRequired Then Continue For
             Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
-            Dim buttons As List(Of Button) = box.Controls.OfType(Of Button)().ToList()
-            Dim answer As String = If(Answers.Count > 0, Answers.Dequeue(), "")
-            Dim chosen As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = answer)
-            If chosen Is Nothing Then chosen = buttons.OrderBy(Function(b) b.TabIndex).First()
-            chosen.PerformClick()
+            box.Controls.OfType(Of Button)().OrderBy(Function(b) b.TabIndex).First().PerformClick()
         Next
     End Sub
 
