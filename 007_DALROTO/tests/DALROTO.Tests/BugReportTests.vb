@@ -40,6 +40,7 @@ Public Class BugReportTests
             Assert.Equal({"Error Report sent successfully."}, boxes.Texts)
         End Using
         tracker.Stop()
+        Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
         Dim bug = tracker.Bugs.Single()
         Assert.Equal("DALROTO GUI", bug("product"))
         Assert.Equal("1.6.1", bug("version"))
@@ -79,6 +80,7 @@ Public Class BugReportTests
             Assert.Equal({"1 Error Report(s) successfully sent."}, boxes.Texts)
         End Using
         tracker.Stop()
+        Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
         Assert.Equal("Crash Report (System.InvalidOperationException)", tracker.Bugs.Single()("summary"))
         saved.Load(SavedReports)
         Assert.Equal(0, saved.DocumentElement.ChildNodes.Count)
