@@ -9,7 +9,7 @@ Partial Public Class CIconyx
     ''' <summary>
     ''' Set free while no hardware-status poll runs; FetchHardwareStatus waits on it.
     ''' </summary>
-    Private AutoResetEvent As AutoResetEvent
+    Public AutoResetEvent As AutoResetEvent
     ''' <summary>
     ''' The signal-present bit of column 0's last status; the supply-voltage flags are only taken
     ''' while it is set.
@@ -195,6 +195,18 @@ Partial Public Class CIconyx
 
     Public Function DIPOrderOK() As Boolean Implements IIconyx.DIPOrderOK
         Return _dipOrderOK
+    End Function
+
+    ''' <summary>
+    ''' The column's reset counters, as its status block lists them.
+    ''' </summary>
+    Public Function FetchResetCounters(ByVal column As Integer) As Byte()
+        WaitOne()
+        Try
+            Return _CommController.IconyxComm.FetchResetCounters(MACAddress(0), CByte(column))
+        Finally
+            Release()
+        End Try
     End Function
 
     ''' <summary>

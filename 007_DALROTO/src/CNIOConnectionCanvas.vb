@@ -3,8 +3,8 @@ Option Strict On
 Imports System.Drawing
 Imports System.Drawing.Drawing2D
 ''' <summary>
-''' Overlay panel for CNIOConnection lines between any two controls. Mouse input passes through to
-''' the controls beneath.
+''' Panel for CNIOConnection lines between any two controls; it lies behind them, so mouse input
+''' reaches the controls.
 ''' </summary>
 Public Class CNIOConnectionCanvas
     Inherits System.Windows.Forms.Panel
@@ -165,13 +165,6 @@ Public Class CNIOConnectionCanvas
     End Property
 
     ''' <summary>
-    ''' Left empty so the controls beneath stay visible.
-    ''' </summary>
-    Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
-
-    End Sub
-
-    ''' <summary>
     ''' MyBase.OnPaint is not called here, so handlers of this panel's Paint event are never raised.
     ''' </summary>
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
@@ -188,6 +181,17 @@ Public Class CNIOConnectionCanvas
             cnnX = rcnnX.Current
             cnnX.Draw(e.Graphics, scrollOff)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Mono does not ask WM_NCHITTEST before a click, and paints a panel without background black,
+    ''' so an overlay above the routing controls would hide them and take their clicks. Once its
+    ''' parent is filled the canvas goes behind its siblings, paints its own background and draws
+    ''' its lines between them.
+    ''' </summary>
+    Protected Overrides Sub OnCreateControl()
+        MyBase.OnCreateControl()
+        SendToBack()
     End Sub
 
     Protected Overrides ReadOnly Property CreateParams() As CreateParams

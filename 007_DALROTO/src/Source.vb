@@ -118,7 +118,7 @@ Public Class Source
     Private Sub infopanel_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles RoutingPanel.MouseMove, BigPanel.MouseMove
 
         'if button is pressed down and mouse is moving...
-        If e.Button = Windows.Forms.MouseButtons.Left And Me.myAmp.Groups.Item(1) = "" Then
+        If e.Button = Windows.Forms.MouseButtons.Left And Me.myAmp.Groups(1) = "" Then
             SetDirty()
 
             Me.dragging = True
@@ -165,7 +165,15 @@ Public Class Source
         End If
     End Sub
 
+    ''' <summary>
+    ''' Opens the routing matrix in place, as an Amp opens its big panel; its size button puts the
+    ''' small panel back where it was.
+    ''' </summary>
     Private Sub smallInfoPanel_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles RoutingPanel.DoubleClick
+        SmallTinyLoc = Me.Location - CType(CType(Me.Parent, ScrollableControl).AutoScrollPosition, Size)
+        Me.SetForBig()
+        CType(Me.Parent, ScrollableControl).AutoScroll = True
+        CType(Me.Parent, ScrollableControl).ScrollControlIntoView(Me)
     End Sub
 
 
@@ -182,7 +190,7 @@ Public Class Source
         multiSelectContextMenuStrip.GroupItems.Enabled = False
     End Sub
 
-    Private Sub NewRxBundle(ByVal RxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewRxBundleChosen
+    Private Sub NewRxBundle(ByVal RxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewRxBundleChosen, BigPanel.CNRxBundleChanged
         If Not myAmp.RxBundles.SetBundle(RxNum, NewBundle) Then
             MsgBox("Error setting Receiver " & RxNum & " to Bundle " & NewBundle & ".")
         End If
@@ -192,21 +200,28 @@ Public Class Source
         If Not myAmp.RxBundles.SetBundle(RxNum, 0) Then
             MsgBox("Error disabling Receiver " & RxNum & ".")
         Else
-            Me.Controls.Item("Rx" & RxNum).BackgroundImage = My.Resources.in_off
-            ' The menu is found by name, e.g. RxNum 2 looks up "RxContextMenuStrip2".
-            Dim rxMenu As RxContextMenuStrip = CType(RoutingPanel.Controls.Item("RxContextMenuStrip" & RxNum.ToString), RxContextMenuStrip)
+            ' The receiver buttons live on the routing panel and carry their menus, e.g. RxNum 2 is
+            ' "Rx2" with RxContextMenuStrip2.
+            Dim rxButton As Button = CType(RoutingPanel.Controls("Rx" & RxNum), Button)
+            rxButton.BackgroundImage = My.Resources.in_off
+            Dim rxMenu As RxContextMenuStrip = CType(rxButton.ContextMenuStrip, RxContextMenuStrip)
             rxMenu.NewBundleItem.Text = "0"
             rxMenu.NewBundleItem.ForeColor = Color.Black
 
             ' Parent must be a SystemGroupCustomContainerControl, or this cast throws.
-            CType(Parent, SystemGroupCustomContainerControl).CNCanvas.RemoveByRx(CType(Me.Controls.Item("Rx" & RxNum), Button))
+            CType(Parent, SystemGroupCustomContainerControl).CNCanvas.RemoveByRx(rxButton)
             CType(Parent, SystemGroupCustomContainerControl).Refresh()
 
         End If
     End Sub
-    Private Sub NewTxBundle(ByVal TxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewTxBundleChosen
+    Private Sub NewTxBundle(ByVal TxNum As Integer, ByVal NewBundle As Integer) Handles RoutingPanel.NewTxBundleChosen, BigPanel.CNTxBundleChanged
         If Not myAmp.TxBundles.SetBundle(TxNum, NewBundle) Then
             MsgBox("Error setting Transmitter " & TxNum & " to Bundle " & NewBundle & ".")
+        End If
+    End Sub
+    Private Sub NewTxResolution(ByVal TxNum As Integer, ByVal ChannelNum As Integer, ByVal NewResolution As RCData.IBundles.BitResolution) Handles BigPanel.CNTxBRChanged
+        If Not myAmp.TxBundles.SetResolution(TxNum, ChannelNum, NewResolution) Then
+            MsgBox("Error setting new bit resolution on Transmitter " & TxNum & ", Channel " & ChannelNum & ".")
         End If
     End Sub
     Private Sub NewTxMaxUnicast(ByVal TxNum As Integer, ByVal NewMaxUnicast As Integer) Handles RoutingPanel.NewTxMaxUnicastChosen
@@ -218,7 +233,7 @@ Public Class Source
         If Not myAmp.TxBundles.SetBundle(TxNum, 0) Then
             MsgBox("Error disabling Transmitter " & TxNum & ".")
         Else
-            Dim txMenu As TxContextMenuStrip = CType(RoutingPanel.Controls.Item("TxContextMenuStrip" & TxNum.ToString), TxContextMenuStrip)
+            Dim txMenu As TxContextMenuStrip = CType(RoutingPanel.Controls("Tx" & TxNum).ContextMenuStrip, TxContextMenuStrip)
             RoutingPanel.Controls.Item("Tx" & TxNum).BackgroundImage = My.Resources.out_off
             txMenu.NewBundleItem.Text = "0"
             txMenu.NewBundleItem.ForeColor = Color.Black
@@ -244,7 +259,7 @@ Public Class Source
         End If
     End Sub
 
-    Private Sub NewSRSelect(ByVal NewRate As Integer)
+    Private Sub NewSRSelect(ByVal NewRate As Integer) Handles RoutingPanel.NewSampleRateSelect
         myAmp.SampleRate = NewRate
         If Not myAmp.SetModeRate(False) Then
             MsgBox("Error setting the new sample rate.")

@@ -107,6 +107,15 @@ Public Class CoreTests
         Assert.Equal("Front", readAmp.Name)
         Assert.Equal(-12.0, readAmp.UserCompressor.Threshold)
         Assert.Equal(SourceMAC, sources.Single.MACAddress(0))
+
+        ' As OpenProject goes on: connect the amps, then download the project to the devices.
+        speakers.checkAssignedIPs(F.Logic.CommController)
+        Assert.True(readAmp.Alive)
+        speakers.pushAmpValues(False)
+        SimulatorFixture.WaitFor(Function() F.Logic.CommController.SetSNMPQueueEmpty)
+        readAmp.UserCompressor.Threshold = 0
+        readAmp.UserCompressor.ReadThresh()
+        Assert.Equal(-12.0, readAmp.UserCompressor.Threshold)
     End Sub
 
     <Fact>
@@ -214,6 +223,22 @@ Public Class CoreTests
         Assert.Contains(frames, Function(f) f(1) = &HA)
         Assert.Contains(frames, Function(f) f(1) = 1 And f.Length = 5)
         Assert.Equal(0, cc.SendSerial("001BDE0AFFFF", New Byte() {&HAA, &H9, &HE0, &HCC}))
+    End Sub
+
+    <Fact>
+    Public Sub ADeviceWithoutAnAddressGetsOneFromTheRange()
+        Dim cc As CommController = F.Logic.CommController
+        Dim mac As String = "001BDE0A1002", ip As String = cc.GetDeviceIP(mac)
+        cc.SetDeviceIP(mac, "0.0.0.0")
+        SimulatorFixture.WaitFor(Function() cc.GetDeviceIP(mac) = "0.0.0.0")
+        Dim handing As New CommController
+        Assert.True(handing.InitDisco(0, True, "127.0.0.30", "127.0.0.31"))
+        Assert.Equal("127.0.0.30", handing.GetDevices.Find(Function(d) d.MAC = mac).IP)
+        SimulatorFixture.WaitFor(Function() cc.GetDeviceIP(mac) = "127.0.0.30")
+        Assert.Equal("127.0.0.30", cc.GetDeviceIP(mac))
+        handing.Dispose()
+        cc.SetDeviceIP(mac, ip)
+        SimulatorFixture.WaitFor(Function() cc.GetDeviceIP(mac) = ip)
     End Sub
 
     <Fact>

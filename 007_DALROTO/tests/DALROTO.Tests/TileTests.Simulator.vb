@@ -1,0 +1,188 @@
+Imports RCData
+Imports Xunit
+
+' The tests of this project start device simulators bound to the same addresses, so their
+' collections run one after another.
+
+''' <summary>
+''' The device simulator for the tile tests, with the program's BusinessLogic started on it as the
+''' main window starts it, and one main window whose canvas holds the tiles. The window lives on a
+''' thread of its own that runs a message loop; tests run their bodies there through OnUI. Test
+''' classes that talk to devices join the "Device simulator" collection, so they run one after
+''' another.
+''' </summary>
+Public Class TileFixture
+    Implements IDisposable
+
+    Public ReadOnly Sim As DeviceSimulator.Simulator
+    Public ReadOnly Logic As BusinessLogic
+    Public Window As SpeakerNetForm
+    Private ReadOnly UIThread As Threading.Thread
+
+    Public Sub New()
+        Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
+        Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
+        Sim.Start()
+        MainPreferences.SNMPtimeout = 500
+        MainPreferences.SNMPretries = 1
+        Logic = New BusinessLogic
+        Logic.InitializeComm(MainPreferences)
+        Logic.CommController.StartComm()
+        GlobalFunctions.SetDirty = Sub()
+                                   End Sub
+        Dim ready As New Threading.ManualResetEvent(False)
+        UIThread = New Threading.Thread(Sub()
+                                            Window = New SpeakerNetForm
+                                            ' Reading the handle creates it, so the window takes Invoke calls unshown.
+                                            Dim handle As IntPtr = Window.Handle
+                                            ready.Set()
+                                            Windows.Forms.Application.Run(New Windows.Forms.ApplicationContext)
+                                        End Sub)
+        UIThread.IsBackground = True
+        UIThread.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>
+    ''' Runs a test's body on the window's thread. A message box the program shows meanwhile is
+    ''' answered with Yes and fails the test, unless the body expects dialogs and answers them
+    ''' itself.
+    ''' </summary>
+    Public Sub OnUI(ByVal Body As Action)
+        Window.Invoke(Sub()
+                          Using answers As New DialogAnswerer
+                              Body()
+                              Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
+                          End Using
+                      End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A unit of the simulator, connected as the network scan connects it. The simulator's DSP
+    ''' registers start at 0, so the test tone and the user filters first get the values a unit
+    ''' leaves the factory with.
+    ''' </summary>
+    Public Function Unit(ByVal MAC As String) As IAmp
+        Dim device As IAmp = AmpFactory.CreateUnit(MAC, Logic.CommController)
+        device.SineTone.Frequency = 1000
+        device.SineTone.WriteFrequency()
+        device.SineTone.Gain = -20
+        device.SineTone.WriteGain()
+        device.PinkTone.Gain = -20
+        device.PinkTone.WriteGain()
+        If device.UserLowShelf IsNot Nothing Then
+            device.UserLowShelf.Frequency = 100
+            device.UserLowShelf.WriteFrequency()
+            device.UserHighShelf.Frequency = 10000
+            device.UserHighShelf.WriteFrequency()
+            For Each band As CEqualizer In device.UserEqualizer
+                band.Frequency = 1000
+                band.WriteFrequency()
+                band.Bandwidth = 1
+                band.WriteBandwidth()
+            Next
+            device.UserHighPass.Slope = 1
+            device.UserHighPass.Frequency = 20
+            device.UserHighPass.WriteFilter()
+            device.UserLowPass.Slope = 1
+            device.UserLowPass.Frequency = 20000
+            device.UserLowPass.WriteFilter()
+        End If
+        Return device
+    End Function
+
+    ''' <summary>
+    ''' A tile on the canvas of the main window for a device of the simulator, set up as a device
+    ''' dropped from the Network branch is: alive, in the speaker system, registered and pulled.
+    ''' </summary>
+    Public Function AmpTile(ByVal MAC As String, Optional ByVal System As IGroup = Nothing) As Amp
+        Dim answers As New DialogAnswerer
+        Dim tile As New Amp(Unit(MAC))
+        tile.myAmp.Alive = True
+        tile.myAmp.Killed = False
+        If System Is Nothing Then System = New CGroup
+        System.AddToGroup(tile.myAmp)
+        Window.SystemGrouping.Controls.Add(tile)
+        Dim tileHandle As IntPtr = tile.Handle
+        tile.myAmp.RegisterVariables()
+        Logic.CommController.CreateSerialObject(MAC)
+        Dim synced As Boolean = False
+        AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
+        tile.myAmp.StartPullThread()
+        Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, 60)
+        answers.Dispose()
+        Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
+        Return tile
+    End Function
+
+    ''' <summary>
+    ''' Takes every tile off the canvas and disposes it, as deleting them does.
+    ''' </summary>
+    Public Sub ClearCanvas()
+        OnUI(Sub()
+                 For Each tile As SystemGroupItem In Window.SystemGrouping.Controls.OfType(Of SystemGroupItem).ToList
+                     Window.SystemGrouping.Controls.Remove(tile)
+                     tile.Dispose()
+                 Next
+             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the window's messages (device events come back through Invoke) until the condition
+    ''' holds.
+    ''' </summary>
+    Public Shared Sub Pump(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 15)
+        Dim until As DateTime = DateTime.Now.AddSeconds(Seconds)
+        Do
+            Windows.Forms.Application.DoEvents()
+            If Condition() Then Exit Do
+            Threading.Thread.Sleep(20)
+        Loop While DateTime.Now < until
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Window.Invoke(Sub() Windows.Forms.Application.ExitThread())
+        Logic.Close()
+        Sim.Stop()
+    End Sub
+End Class
+
+''' <summary>
+''' Answers the message boxes and other modal dialogs the program opens while it lives, and keeps
+''' their texts. It works through a timer, so the dialogs are answered while a message loop runs.
+''' </summary>
+Public Class DialogAnswerer
+    Implements IDisposable
+
+    Public ReadOnly Texts As New List(Of String)
+    Public Answer As Windows.Forms.DialogResult
+    Private WithEvents Ticker As New Windows.Forms.Timer With {.Interval = 100}
+
+    Public Sub New(Optional ByVal Answer As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Yes)
+        Me.Answer = Answer
+        Ticker.Start()
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+            If dialog.Modal Then
+                Dim words As New List(Of String) From {dialog.Text}
+                For Each field As Reflection.FieldInfo In dialog.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                    If field.FieldType Is GetType(String) AndAlso field.GetValue(dialog) IsNot Nothing Then words.Add(CStr(field.GetValue(dialog)))
+                Next
+                Texts.Add(String.Join(" | ", words))
+                dialog.DialogResult = Answer
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ticker.Stop()
+        Ticker.Dispose()
+    End Sub
+End Class
+
+<CollectionDefinition("Device simulator")>
+Public Class TileSimulatorCollection
+    Implements ICollectionFixture(Of TileFixture)
+End Class
