@@ -1,7 +1,11 @@
 // Stand-in for AMS.Profile.Ini: an INI file read and written through the ini-parser package.
-// Section and entry names are compared without regard to case; every SetValue is saved at once.
+// Section and entry names are compared without regard to case. Every Ini on a file shares one copy
+// of it in memory, read again when the file changes on disk; changes are saved once a burst of them
+// has ended (0.1 s without a change) and when the program ends.
 using System;
+using System.Collections.Generic;
 using System.IO;
+using System.Threading;
 using IniParser;
 using IniParser.Model;
 
@@ -10,19 +14,72 @@ namespace AMS.Profile
     public class Ini
     {
         private readonly string name;
-        private readonly FileIniDataParser parser = new FileIniDataParser();
+        private static readonly FileIniDataParser parser = new FileIniDataParser();
+        private static readonly Dictionary<string, Copy> copies = new Dictionary<string, Copy>();
+        private static readonly Timer saver = new Timer(delegate { Save(); });
+
+        /// <summary>A file's contents, and the time and length it had on disk when they were read or saved.</summary>
+        private sealed class Copy
+        {
+            public IniData Data;
+            public string Stamp;
+            public bool Changed;
+        }
+
+        static Ini()
+        {
+            parser.Parser.Configuration.CaseInsensitive = true;
+            AppDomain.CurrentDomain.ProcessExit += delegate { Save(); };
+        }
 
         public Ini(string fileName)
         {
             name = fileName;
-            parser.Parser.Configuration.CaseInsensitive = true;
         }
 
         public string Name { get { return name; } }
 
+        /// <summary>The file's copy in memory; a file written on disk by others since it was read or saved is read again.</summary>
         private IniData Read()
         {
-            return File.Exists(name) ? parser.ReadFile(name) : new IniDataCaseInsensitive();
+            string path = Path.GetFullPath(name);
+            FileInfo file = new FileInfo(path);
+            Copy copy;
+            if (!copies.TryGetValue(path, out copy) || copy.Stamp != Stamp(file))
+            {
+                copy = new Copy { Data = file.Exists ? parser.ReadFile(path) : new IniDataCaseInsensitive(), Stamp = Stamp(file) };
+                copies[path] = copy;
+            }
+            return copy.Data;
+        }
+
+        private static string Stamp(FileInfo file)
+        {
+            return file.Exists ? file.LastWriteTimeUtc.Ticks + " " + file.Length : "";
+        }
+
+        private void Write()
+        {
+            copies[Path.GetFullPath(name)].Changed = true;
+            saver.Change(100, Timeout.Infinite);
+        }
+
+        /// <summary>Saves the changed files, unless one was written on disk by others since: that one is taken as it is.</summary>
+        private static void Save()
+        {
+            lock (copies)
+            {
+                foreach (KeyValuePair<string, Copy> c in copies)
+                {
+                    FileInfo file = new FileInfo(c.Key);
+                    if (!c.Value.Changed || c.Value.Stamp != Stamp(file))
+                        continue;
+                    parser.WriteFile(c.Key, c.Value.Data);
+                    file.Refresh();
+                    c.Value.Stamp = Stamp(file);
+                    c.Value.Changed = false;
+                }
+            }
         }
 
         /// <summary>
@@ -38,10 +95,13 @@ namespace AMS.Profile
 
         public string GetValue(string section, string entry, string defaultValue)
         {
-            IniData data = Read();
-            if (!data.Sections.ContainsSection(section) || !data[section].ContainsKey(entry))
-                return defaultValue;
-            return data[section][entry];
+            lock (copies)
+            {
+                IniData data = Read();
+                if (!data.Sections.ContainsSection(section) || !data[section].ContainsKey(entry))
+                    return defaultValue;
+                return data[section][entry];
+            }
         }
 
         public double GetValue(string section, string entry, double defaultValue)
@@ -52,30 +112,37 @@ namespace AMS.Profile
 
         public void SetValue(string section, string entry, object value)
         {
-            IniData data = Read();
-            if (!data.Sections.ContainsSection(section)) data.Sections.AddSection(section);
-            data[section][entry] = value == null ? "" : value.ToString();
-            parser.WriteFile(name, data);
+            lock (copies)
+            {
+                IniData data = Read();
+                if (!data.Sections.ContainsSection(section)) data.Sections.AddSection(section);
+                data[section][entry] = value == null ? "" : value.ToString();
+                Write();
+            }
         }
 
         public string[] GetSectionNames()
         {
-            IniData data = Read();
-            string[] names = new string[data.Sections.Count];
-            int i = 0;
-            foreach (SectionData s in data.Sections) names[i++] = s.SectionName;
-            return names;
+            lock (copies)
+            {
+                IniData data = Read();
+                string[] names = new string[data.Sections.Count];
+                int i = 0;
+                foreach (SectionData s in data.Sections) names[i++] = s.SectionName;
+                return names;
+            }
         }
 
         public bool HasSection(string section)
         {
-            return Read().Sections.ContainsSection(section);
+            lock (copies)
+                return Read().Sections.ContainsSection(section);
         }
 
         public void RemoveSection(string section)
         {
-            IniData data = Read();
-            if (data.Sections.RemoveSection(section)) parser.WriteFile(name, data);
+            lock (copies)
+                if (Read().Sections.RemoveSection(section)) Write();
         }
     }
 }
