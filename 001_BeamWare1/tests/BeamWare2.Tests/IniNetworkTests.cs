@@ -128,6 +128,29 @@ namespace BeamWare2.Tests
             });
         }
 
+        [Fact]
+        public void TheListOfColumnsShowsEachValueUnderItsHeaderAndTheStateAsItsIcon()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                ui.Scan(window, "radioButtonNewProject");
+                ListView list = Columns(window);
+                Func<RHColumn, string, string> cell = (c, header) => c.ListOfColumnsItem.SubItems[list.Columns.Cast<ColumnHeader>().First(h => h.Text == header).Index].Text;
+                Func<RHColumn, int> icon = c => ((System.Drawing.Bitmap)list.SmallImageList.Images[c.ListOfColumnsItem.ImageIndex]).GetPixel(8, 8).ToArgb();
+                // The shipped column of the array holds its steering but not yet its FIR filters.
+                RHColumn inArray = project.getColumn((uint)100001);
+                Assert.Equal(new[] { "00:01:86:A1", "1", "not synchronized", "IC8", "1", "COM1" },
+                    new[] { "Column-ID", "Pos.", "Status", "Type", "HW-ID", "Port" }.Select(h => cell(inArray, h)));
+                Assert.Equal(RHProject.ColorOutdated.ToArgb(), icon(inArray));
+                Assert.Equal("-", cell(project.getColumn((uint)100002), "Pos."));
+                RHColumn uninitialized = project.getColumn((uint)0);
+                Assert.Equal("not initialized", cell(uninitialized, "Status"));
+                Assert.Equal(RHProject.ColorNotInitialized.ToArgb(), icon(uninitialized));
+            });
+        }
+
         private static ColumnListView Columns(FormBeamWare2 window)
         {
             return Window.Find<ColumnListView>(window);

@@ -47,9 +47,12 @@ namespace BeamWare2.Tests
                     Window.Click(window, "File", "Save Project");
                     Assert.True(File.Exists(file));
                     Assert.Equal(file, project.Filename);
+                    // The title names the project's file.
+                    Assert.StartsWith("[" + Path.GetFileNameWithoutExtension(file) + "]", window.Text);
 
                     Window.Click(window, "File", "New Project");
                     Assert.Equal(0, project.ArrayCount);
+                    Assert.StartsWith("[New Project]", window.Text);
 
                     Window.Click(window, "File", "1 " + Path.GetFileName(file));
                     Assert.Equal(RHArrayType.IC24, project.getArray(0).ArrayType);
@@ -59,6 +62,7 @@ namespace BeamWare2.Tests
                     Window.Click(window, "File", "Open Project ...");
                     Assert.Equal(1, project.ArrayCount);
                     Assert.Equal(file, project.Filename);
+                    Assert.StartsWith("[" + Path.GetFileNameWithoutExtension(file) + "]", window.Text);
                 }
             });
         }

@@ -105,7 +105,10 @@ namespace BeamWare2.Objects
             }
         }
 
-        /// <summary>The column's row in the list of columns: id, hardware id, port, type, array, slot, state.</summary>
+        /// <summary>
+        /// The column's row in the list of columns, in the order of its headers: id, slot, state,
+        /// type, hardware id, port; its icon has the colour of the state (NetworkControl's image list).
+        /// </summary>
         public ListViewItem ListOfColumnsItem
         {
             get
@@ -114,15 +117,17 @@ namespace BeamWare2.Objects
                 {
                     listOfColumnsItem = new ListViewItem(IdentifierStr);
                     listOfColumnsItem.Tag = this;
-                    for (int i = 0; i < 6; i++) listOfColumnsItem.SubItems.Add("");
+                    for (int i = 0; i < 5; i++) listOfColumnsItem.SubItems.Add("");
                 }
                 ListViewItem it = listOfColumnsItem;
-                it.SubItems[1].Text = HardwareID.ToString();
-                it.SubItems[2].Text = COMPort;
+                bool initialized = IsOnline && onlineData.IsCompatible && onlineData.IsInitialized;
+                it.Text = IdentifierStr;
+                it.SubItems[1].Text = array == null ? "-" : PosInArray.ToString();
+                it.SubItems[2].Text = !IsOnline ? "offline" : !initialized ? "not initialized" : (array == null ? "online" : (IsUpToDate ? "synchronized" : "not synchronized"));
                 it.SubItems[3].Text = ColumnType.ToString();
-                it.SubItems[4].Text = array == null ? "" : array.Description;
-                it.SubItems[5].Text = array == null ? "" : PosInArray.ToString();
-                it.SubItems[6].Text = !IsOnline ? "offline" : (array == null ? "online" : (IsUpToDate ? "synchronized" : "not synchronized"));
+                it.SubItems[4].Text = HardwareID.ToString();
+                it.SubItems[5].Text = COMPort;
+                it.ImageIndex = !IsOnline ? 0 : !initialized ? 3 : (IsUpToDate ? 2 : 1);
                 if (array != null) it.Group = array.ColumnGroup;
                 return it;
             }

@@ -26,7 +26,7 @@ namespace BeamWare2.Objects
 
         /// <summary>While not 0, the project raises no events.</summary>
         public int SuspendEvents = 0;
-        public string Filename = "New Project.rhb";
+        private string filename = "New Project.rhb";
         public string Title = "";
         public string Author = "";
         public string Notes = "";
@@ -37,6 +37,17 @@ namespace BeamWare2.Objects
 
         public event SBPropertyChangedEventHandler SBPropertyChangedEvent;
         public event SBSinglePropertyChangedEventHandler ProjectNetworkViewChanged;
+
+        /// <summary>The project's file; setting it raises "Filename" (the window shows it in its title).</summary>
+        public string Filename
+        {
+            get { return filename; }
+            set
+            {
+                filename = value;
+                RaiseSBPropertyChangedEvent("Filename", this);
+            }
+        }
 
         public string FilenameBase
         {
