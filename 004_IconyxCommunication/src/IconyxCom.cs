@@ -784,7 +784,8 @@ namespace IconyxCommunication {
             return new byte[] { hardwareID[1], hardwareID[0] };
         }
 
-        private string GetMacAddress(int ID) {
+        /// <summary>The MAC of the device that discovery found with this hardware ID; empty for none.</summary>
+        public string GetMacAddress(int ID) {
             return devices.ContainsKey(ID) ? devices[ID] : String.Empty;
         }
 
@@ -938,14 +939,15 @@ namespace IconyxCommunication {
                 message.AddRange(command);
 
                 // On the serial link the single column byte at index 1 is replaced by three
-                // device-id bytes. These are parsed as hex from characters 6 to 11 of the address,
-                // so the address needs at least 12 hex characters. For example, "0060F3A1B2C3"
-                // becomes A1 B2 C3. "00000000" is sent with its column byte kept.
+                // device-id bytes of that column: characters 6 to 11 of the address parsed as hex,
+                // the column added to the last, so the address needs at least 12 hex characters.
+                // For example, "0060F3A1B2C3" becomes A1 B2 C3 for column 0 and A1 B2 C4 for column 1.
+                // "00000000" is sent with its column byte kept.
                 if (command.Length > 2 && macAddress != "00000000") {
                     byte[] deviceId = new byte[] {
                         Convert.ToByte( macAddress.Substring( 6, 2 ), 16 ),
                         Convert.ToByte( macAddress.Substring( 8, 2 ), 16 ),
-                        Convert.ToByte( macAddress.Substring( 10, 2 ), 16 )
+                        (byte)(Convert.ToByte( macAddress.Substring( 10, 2 ), 16 ) + command[1])
                     };
 
                     message.RemoveAt(1);
@@ -1013,12 +1015,12 @@ namespace IconyxCommunication {
                 return n;
             }
 
-            // ethernet
+            // ethernet: the column's device-id bytes, as in SendCommand
             if (macAddress != "00000000") {
                 byte[] deviceId = new byte[] {
                     Convert.ToByte( macAddress.Substring( 6, 2 ), 16 ),
                     Convert.ToByte( macAddress.Substring( 8, 2 ), 16 ),
-                    Convert.ToByte( macAddress.Substring( 10, 2 ), 16 )
+                    (byte)(Convert.ToByte( macAddress.Substring( 10, 2 ), 16 ) + column)
                 };
 
                 sendData.RemoveAt( 1 );
@@ -1176,22 +1178,24 @@ namespace IconyxCommunication {
         }
 
         /// <summary>
-        /// The payload starts at offset 4 and the last byte of the packet is left out. A short but
-        /// non-empty reply still returns true, with the rest of the 256 bytes zero.
+        /// The payload starts at offset 4 (6 on the serial link, whose reply carries three device-id
+        /// bytes) and the last byte of the packet is left out. A short but non-empty reply still
+        /// returns true, with the rest of the 256 bytes zero.
         /// </summary>
         public bool ReadHardwareFPData(string macAddress, byte column, out byte[] hardwareData) {
+            int skip = cobraBus || macAddress == "00000000" ? 4 : 6;
             DisableADC(macAddress, column);
             Wait(100);
             Send(macAddress, column, Command.ReadHardwareExtraDataFP);
 
             WaitForData(macAddress, 350);
-            byte[] rawData = ReadPacket(macAddress, 261, true);
+            byte[] rawData = ReadPacket(macAddress, 257 + skip, true);
             EnableADC(macAddress, column);
             hardwareData = new byte[256];
             if (rawData.Length == 0) return false;
 
-            for (int i = 4; i < rawData.Length - 1; i++) {
-                hardwareData[i - 4] = rawData[i];
+            for (int i = skip; i < rawData.Length - 1; i++) {
+                hardwareData[i - skip] = rawData[i];
             }
             return true;
         }
@@ -1353,14 +1357,15 @@ namespace IconyxCommunication {
             Send(macAddress, column, command);
 
             WaitForData(macAddress, 500);
-            byte[] rawData = ReadPacket(macAddress, 261, true);
+            int skip = cobraBus || macAddress == "00000000" ? 4 : 6;
+            byte[] rawData = ReadPacket(macAddress, 257 + skip, true);
             if (adcToggle)
                 EnableADC(macAddress, column);
             hardwareData = new byte[256];
             if (rawData.Length == 0) return false;
 
-            for (int i = 4; i < rawData.Length - 1; i++) {
-                hardwareData[i - 4] = rawData[i];
+            for (int i = skip; i < rawData.Length - 1; i++) {
+                hardwareData[i - skip] = rawData[i];
             }
 
             return true;

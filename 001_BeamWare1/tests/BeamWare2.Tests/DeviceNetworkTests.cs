@@ -1,36 +1,46 @@
 using System;
 using System.Collections.Generic;
+using System.Diagnostics;
+using System.IO;
 using System.Linq;
+using System.Threading;
 using System.Windows.Forms;
 using BeamWare2.Communication;
 using BeamWare2.Objects;
 using BwBase;
-using IconyxCommunication;
 using Xunit;
 
 namespace BeamWare2.Tests
 {
     /// <summary>
-    /// One Iconyx column on the device stand-in, reached through IconyxCom over the CalriLix bridge,
-    /// built as DALROTO builds it, as BeamWare II's port COM1. Its hardware ID (the device's unique
-    /// ID) is 0, its column byte as well.
+    /// One Iconyx column on the device stand-in, on an RS-485 line (a socat pty pair; Mono opens a pty
+    /// with the pty shim of stubs/ preloaded). The program's end of the line is its port, as the
+    /// settings name it. The column's hardware ID (the device's unique ID) is 0x0A21.
     /// </summary>
     public sealed class SimulatedNetwork : IDisposable
     {
-        public const string Mac = "001BDE000000";
+        public const string Mac = "001BDE0A0A21";
+        public const int HardwareID = 0x0A21;
         public readonly DeviceSimulator.Simulator Simulator;
-        public readonly RHCommunicationCOM Port;
+        public readonly string Line;
+        private readonly Process socat;
+        private readonly string folder;
 
         public SimulatedNetwork()
         {
             Simulator = new DeviceSimulator.Simulator(new[] { Mac + " 127.0.0.47 RH DALROTO 48kHz Iconyx IC8-R v4.10 1 2 3" });
+            if (File.Exists("/usr/bin/socat") && (Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "").Contains("pty"))
+            {
+                folder = Path.Combine(Path.GetTempPath(), "bw2-rs485-" + Guid.NewGuid().ToString("N"));
+                Directory.CreateDirectory(folder);
+                string bus = Path.Combine(folder, "bus");
+                Line = Path.Combine(folder, "host");
+                socat = Process.Start(new ProcessStartInfo("socat", "pty,raw,echo=0,link=" + bus + " pty,raw,echo=0,link=" + Line) { UseShellExecute = false });
+                for (int i = 0; i < 50 && !(File.Exists(bus) && File.Exists(Line)); i++)
+                    Thread.Sleep(100);
+                Simulator.SerialPath = bus;
+            }
             Simulator.Start();
-            Port = new RHCommunicationCOM(new IconyxCom(new CalriLix.PASSBridge.Manager(), new CalriLix.PACNDisco.Manager(), new CalriLix.PAPoller2.Manager(), 0, false));
-            Port.icMAC = Mac;
-            Port.Port = "COM1";
-            // The column was initialized at the factory: its ICID and cabinet, in no array.
-            RHColumnData factory = new RHColumnData { Identifier = 777, ColumnType = RHColumnType.IC8, HardwareID = 0 };
-            Port.icCom.WriteHardwareData(Mac, 0, factory.Encode(false));
         }
 
         public DeviceSimulator.IconyxColumn Column
@@ -38,13 +48,25 @@ namespace BeamWare2.Tests
             get { return Simulator.Device(Mac).Columns[0]; }
         }
 
+        /// <summary>The column's record, as if it had been written to it.</summary>
+        public void Holds(RHColumnData record)
+        {
+            record.HardwareID = HardwareID;
+            Column.HardwareData[0x20] = record.Encode(false);
+        }
+
         public void Dispose()
         {
             Simulator.Stop();
+            if (socat != null)
+            {
+                socat.Kill();
+                Directory.Delete(folder, true);
+            }
         }
     }
 
-    /// <summary>The network jobs on the device stand-in.</summary>
+    /// <summary>The network jobs on the device stand-in, through the port BeamWare II opens from its settings.</summary>
     [Collection("BeamWare II window")]
     public class DeviceNetworkTests : IClassFixture<SimulatedNetwork>
     {
@@ -60,14 +82,25 @@ namespace BeamWare2.Tests
         private FormBeamWare2 Open()
         {
             Program.Settings.setValue("Communication", "COM");
-            RHPorts.RHComm.Clear();
-            RHPorts.RHComm.Add(network.Port.Port, network.Port);
+            Program.Settings.setValue("PortCount", 1);
+            Program.Settings.setValue("COM-Port[0]", network.Line);
+            RHPorts.InitializePortsFromSettings(Program.Settings);
             return Window.Open();
+        }
+
+        private bool NoLine()
+        {
+            if (network.Line == null)
+                Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): RS-485 test not run");
+            return network.Line == null;
         }
 
         [Fact]
         public void AnArrayIsWrittenToTheColumnAndRestoredFromIt()
         {
+            if (NoLine()) return;
+            // The column was initialized at the factory: its ICID and cabinet, in no array.
+            network.Holds(new RHColumnData { Identifier = 777, ColumnType = RHColumnType.IC8 });
             ui.Run(() =>
             {
                 FormBeamWare2 window = Open();
@@ -89,10 +122,11 @@ namespace BeamWare2.Tests
                 ui.Expect<FormProgressDetectColumns>(f => { });
                 ui.ExpectMessage(DialogResult.OK, summary);
                 Window.Click(window, "Network", "Write To Network");
-                Assert.Contains("Column 0 successfully written", summary[0]);
+                Assert.Contains("Column " + SimulatedNetwork.HardwareID + " successfully written", summary[0]);
                 RHColumnData stored = new RHColumnData(network.Column.HardwareData[0x20].Take(256).ToArray());
                 Assert.Equal(array.ID, stored.ArrayID);
                 Assert.Equal(7.5f, stored.lobes[0].Degrees, 1);
+                Assert.Contains(network.Column.Fir, b => b != 0);
 
                 ui.ExpectMessage(DialogResult.No);
                 Window.Click(window, "File", "New Project");
@@ -103,6 +137,56 @@ namespace BeamWare2.Tests
                 Assert.Equal(RHArrayType.IC8, restored.ArrayType);
                 Assert.Equal(7.5f, restored.Lobes[0].Degrees, 1);
                 Assert.Same(restored, project.getColumn((uint)777).Array);
+            });
+        }
+
+        [Fact]
+        public void PrepareForCanvasNumbersTheArraysColumn()
+        {
+            if (NoLine()) return;
+            network.Holds(new RHColumnData { Identifier = 778, ColumnType = RHColumnType.IC8, ArrayType = RHArrayType.IC8, ArrayID = 4242, PosInArray = 1, ArrayLabel = "Stage" });
+            network.Column.Tone.Clear();
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Open();
+                ui.Scan(window, "radioButtonNewProject");
+                List<string> result = new List<string>();
+                ui.Expect<FormPrepareForCanvas>(f => f.DialogResult = DialogResult.OK);
+                // One column is soon done: its progress may close before it is seen.
+                ui.Expect(f => f is FormProgressDetectColumns, f => { }, true);
+                ui.ExpectMessage(DialogResult.OK, result);
+                Window.Click(window, "Network", "Prepare For Canvas");
+                Assert.Contains("\"array 1\": Stage (IC8)", result[0]);
+                Assert.Equal(0, Window.Project(window).getArray(0).CanvasID);
+                // Array 0, column 0.
+                Assert.Equal(new byte[3], network.Column.Tone["B2-00-00-60"]);
+                Assert.Equal(new byte[3], network.Column.Tone["B2-00-00-61"]);
+            });
+        }
+
+        [Fact]
+        public void AColumnIsInitialized()
+        {
+            if (NoLine()) return;
+            // A column never initialized (ICID 0), in no array.
+            network.Holds(new RHColumnData { ColumnType = RHColumnType.IC8 });
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Open();
+                RHProject project = Window.Project(window);
+                ui.Scan(window, "radioButtonScanColumns");
+                RHColumn column = project.getColumn((uint)0);
+                ui.Expect<FormInitializer>(f =>
+                {
+                    Window.All<RadioButton>(f).First(r => r.Text.Contains("IC16/8")).Checked = true;
+                    Window.All<Button>(f).First(b => b.Text == "&Initialize").PerformClick();
+                });
+                Window.Find<TabControl>(window).SelectedIndex = 2;
+                Window.Click(IniNetworkTests.ColumnMenu(window, column), "Re-Initialize Column");
+                Assert.NotEqual(0u, column.Identifier);
+                RHColumnData stored = new RHColumnData(network.Column.HardwareData[0x20].Take(128).ToArray());
+                Assert.Equal(column.Identifier, stored.Identifier);
+                Assert.Equal(RHColumnType.IC168, stored.ColumnType);
             });
         }
     }

@@ -157,7 +157,7 @@ namespace BeamWare2.Tests
         }
 
         /// <summary>The context menu of a column in the Network tab's list.</summary>
-        private static ContextMenuStrip ColumnMenu(FormBeamWare2 window, RHColumn column)
+        internal static ContextMenuStrip ColumnMenu(FormBeamWare2 window, RHColumn column)
         {
             ColumnListView list = Columns(window);
             list.SelectedItems.Clear();

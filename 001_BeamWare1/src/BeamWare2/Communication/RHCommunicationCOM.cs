@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
+using System.Linq;
 using System.Windows.Forms;
 using IconyxCommunication;
 
@@ -26,17 +27,22 @@ namespace BeamWare2.Communication
         }
 
         /// <summary>
-        /// This constructor sets values on the shared static port. When no IconyxCom has been
-        /// assigned yet (through the other constructor or icCom), it opens one on the RS-485 port.
+        /// True for a port that BeamWare II builds from its settings: its columns are the devices that
+        /// discovery found, each reached through its own MAC as that device's column 0.
+        /// </summary>
+        private readonly bool byDiscovery;
+
+        /// <summary>
+        /// This constructor sets values on the shared static port, the RS-485 line of that name. When
+        /// no IconyxCom has been assigned yet (through the other constructor or icCom), it opens one.
         /// </summary>
         public RHCommunicationCOM(string port, int readTimeout, int writeTimeout)
         {
             if (com == null)
-            {
                 com = new IconyxCom(new CalriLix.PASSBridge.Manager(), new CalriLix.PACNDisco.Manager(), new CalriLix.PAPoller2.Manager(), 0, false);
-                com.CobraBus = false;
-                com.ComPort = port;
-            }
+            com.CobraBus = false;
+            com.ComPort = port;
+            byDiscovery = true;
             com.PortName = port;
             com.ReadTimeout = readTimeout;
             com.WriteTimeout = writeTimeout;
@@ -130,7 +136,7 @@ namespace BeamWare2.Communication
             if (bw != null) bw.ReportProgress(-1, "Storing to EEPROM" + Environment.NewLine + "[" + selectedMAC + "]");
             object[] data = (object[])e.Argument;
             BeamWare2.Objects.RHColumn col = (BeamWare2.Objects.RHColumn)data[0];
-            byte colByte = Convert.ToByte(col.HardwareID);
+            byte colByte = ColumnByte(col.HardwareID);
             com.StoreToEEPROM(selectedMAC, colByte);
             // Progress goes 0, 20, 40, 60, 80 at half-second steps and then 100, so this takes
             // about 2.75 s in all. The unit gets that time to finish storing.
@@ -165,6 +171,7 @@ namespace BeamWare2.Communication
                             if (result)
                             {
                                 selectedIC = value;
+                                if (byDiscovery) selectedMAC = com.GetMacAddress(value);
                                 return;
                             }
                         }
@@ -184,6 +191,15 @@ namespace BeamWare2.Communication
             {
                 return selectedIC;
             }
+        }
+
+        /// <summary>
+        /// The column byte of a column: its hardware ID on a port of one device (as DALROTO builds it),
+        /// 0 on a port of discovered devices.
+        /// </summary>
+        private byte ColumnByte(int hardwareID)
+        {
+            return byDiscovery ? (byte)0 : Convert.ToByte(hardwareID);
         }
 
         private tribyte GetCodedLoudness(float loudness)
@@ -217,13 +233,13 @@ namespace BeamWare2.Communication
             SelectedIC = hardwareID;
             string freqString = GetCodedFrequency(frequency).ToString();
             string loudnessString = GetCodedLoudness(loudness).ToString();
-            com.StartTestTone(selectedMAC, Convert.ToByte(hardwareID), (int)Math.Round(frequency), loudness);
+            com.StartTestTone(selectedMAC, ColumnByte(hardwareID), (int)Math.Round(frequency), loudness);
         }
         private void StopTestToneForIC(int hardwareID)
         {
 
             SelectedIC = hardwareID;
-            com.StopTestTone(selectedMAC, Convert.ToByte(hardwareID));
+            com.StopTestTone(selectedMAC, ColumnByte(hardwareID));
         }
         private static bool writeToModule(byte a1, byte a2, byte a3, byte a4,
             byte v1, byte v2, byte v3)
@@ -348,9 +364,52 @@ namespace BeamWare2.Communication
                 return;
             }
         }
+        /// <summary>
+        /// The column registers that take its Canvas array and column number (the INI simulator's
+        /// Canvas-Array-ID and Canvas-Column-ID; 9 for a column in no array). The code names no
+        /// addresses for them: these two are this program's.
+        /// </summary>
+        private const string CanvasArrayRegister = "B2000060", CanvasColumnRegister = "B2000061";
+
+        /// <summary>
+        /// Gives each column found on the port its array's index among the arrays passed (a List of
+        /// RHArray) and its zero-based position, as the INI simulator does.
+        /// </summary>
         public override void PrepareForCanvas(object sender, DoWorkEventArgs e)
         {
-            e.Result = "";
+            if (!Connect())
+            {
+                e.Result = "Could not connect to network!";
+                return;
+            }
+            BackgroundWorker bw = sender as BackgroundWorker;
+            List<BeamWare2.Objects.RHArray> arrays = (List<BeamWare2.Objects.RHArray>)e.Argument;
+            Dictionary<int, int[]> canvas = new Dictionary<int, int[]>();
+            e.Result = "The following Arrays are now prepared for Canvas on " + Port + ":" + Environment.NewLine;
+            for (int aid = 0; aid < arrays.Count; aid++)
+            {
+                foreach (BeamWare2.Objects.RHColumn column in arrays[aid].getColumns())
+                    canvas[column.HardwareID] = new int[] { aid, column.PosInArray - 1 };
+                arrays[aid].CanvasID = aid;
+                e.Result += "\"array " + (aid + 1) + "\": " + arrays[aid].DescriptionWithType + Environment.NewLine;
+            }
+            int[] ids = com.FoundHardware();
+            for (int i = 0; i < ids.Length; i++)
+            {
+                if (bw != null) bw.ReportProgress(100 * i / ids.Length, "Searching/Assigning HW-ID " + ids[i] + " on " + Port);
+                SelectedIC = ids[i];
+                int[] position;
+                if (!canvas.TryGetValue(ids[i], out position)) position = new int[] { 9, 9 };
+                canvas.Remove(ids[i]);
+                if (columnExists())
+                {
+                    com.SineToneCommand(selectedMAC, ColumnByte(ids[i]), createFIRBuffer(CanvasArrayRegister, new tribyte(position[0]).ToString()));
+                    com.SineToneCommand(selectedMAC, ColumnByte(ids[i]), createFIRBuffer(CanvasColumnRegister, new tribyte(position[1]).ToString()));
+                }
+            }
+            // Columns of the arrays that the port does not find.
+            foreach (int id in canvas.Keys)
+                e.Result += "HW-ID " + id + " not reachable!";
             Close();
         }
 
@@ -367,6 +426,7 @@ namespace BeamWare2.Communication
                 BeamWare2.Objects.RHColumn col = (BeamWare2.Objects.RHColumn)data[0];
                 bool forAllLobes = (bool)data[1];
                 bool useBW3 = false;
+                SelectedIC = col.HardwareID;
                 string destinationMAC = selectedMAC;
                 // The optional third argument is either a destination MAC string or the useBW3
                 // flag. If a fourth argument is given, it always sets useBW3.
@@ -385,9 +445,8 @@ namespace BeamWare2.Communication
                         useBW3 = (bool)data[3];
                     }
                 }
-                SelectedIC = col.HardwareID;
-                byte colByte = Convert.ToByte(col.HardwareID);
-                if (bw != null) bw.ReportProgress(-1, "  Writing to \"" + col.Array.Description + "\" (" + selectedMAC + ")");
+                byte colByte = ColumnByte(col.HardwareID);
+                if (bw != null) bw.ReportProgress(-1, "  Writing to \"" + (col.Array == null ? col.IdentifierStr : col.Array.Description) + "\" (" + selectedMAC + ")");
                 if (bw != null) bw.ReportProgress(5, "Writing to Column " + colByte + Environment.NewLine + "[" + destinationMAC + "]");
                 if (columnExists())
                 {
@@ -401,10 +460,11 @@ namespace BeamWare2.Communication
                         lock (col)
                         {
                             wholeData = col.OfflineData.Encode(useBW3);
-                            extraData = col.Array.EncodeExtra(useBW3);
+                            // A column in no array gets blank extra data (as a column never written holds).
+                            extraData = col.Array != null ? col.Array.EncodeExtra(useBW3) : Enumerable.Repeat((byte)0xFF, 128).ToArray();
                             FPData = col.OfflineData.EncodeFP();
                         }
-                        if (col.Array.PreEQ != null)
+                        if (col.Array != null && col.Array.PreEQ != null)
                         {
                             // A Pre-EQ made only of NaN or infinite values stops the whole write
                             // before anything reaches the unit.
@@ -465,10 +525,11 @@ namespace BeamWare2.Communication
                                     }
                                 }
                                 // FIR data is only written after the weights verify. OnlineData is
-                                // updated even when the FIR write returns false.
+                                // updated even when the FIR write returns false. A column in no
+                                // array has no FIR data to write.
                                 if (bad == 0)
                                 {
-                                    bool result = false;
+                                    bool result = col.Array == null;
                                     if (col.Array != null)
                                     {
                                         // The FIR rows for this column start at (PosInArray - 1) *
@@ -556,7 +617,7 @@ namespace BeamWare2.Communication
                 bw = (BackgroundWorker)sender;
             }
             List<byte> orderedData = new List<byte>();
-            byte colByte = Convert.ToByte(col.HardwareID);
+            byte colByte = ColumnByte(col.HardwareID);
             // The eight lobes of 501 taps are written at 3 bytes per tap, so 8 × 501 × 3 = 12,024
             // bytes are sent in lobe order.
             for (int lobe = 0; lobe < 8; lobe++)
@@ -606,7 +667,7 @@ namespace BeamWare2.Communication
                     testPreset = presetNo + 10;
 
                 SelectedIC = col.HardwareID;
-                byte colByte = Convert.ToByte(col.HardwareID);
+                byte colByte = ColumnByte(col.HardwareID);
                 if (columnExists())
                 {
                     try
@@ -753,7 +814,7 @@ namespace BeamWare2.Communication
             BeamWare2.Objects.RHColumn col = (BeamWare2.Objects.RHColumn)response[1];
             byte presetNo = (byte)response[2];
 
-            byte colByte = Convert.ToByte(col.HardwareID);
+            byte colByte = ColumnByte(col.HardwareID);
             BackgroundWorker bw = null;
             if (sender != null)
             {
@@ -803,7 +864,7 @@ namespace BeamWare2.Communication
             }
             Queue<byte[]> firstHalf = new Queue<byte[]>();
             Queue<byte[]> secondHalf = new Queue<byte[]>();
-            byte colByte = Convert.ToByte(col.HardwareID);
+            byte colByte = ColumnByte(col.HardwareID);
             for (int lobe = 0; lobe < 8; lobe++)
             {
                 if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
