@@ -1,7 +1,8 @@
 // Stand-in for AMS.Profile.Ini: an INI file read and written through the ini-parser package.
 // Section and entry names are compared without regard to case. Every Ini on a file shares one copy
-// of it in memory, read again when the file changes on disk; changes are saved once a burst of them
-// has ended (0.1 s without a change) and when the program ends.
+// of it in memory, read again when the file changes on disk. A change is saved at once, unless it
+// follows the last save closely: such changes are saved together 0.1 s after the last of them, and
+// when the program ends.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -16,7 +17,9 @@ namespace AMS.Profile
         private readonly string name;
         private static readonly FileIniDataParser parser = new FileIniDataParser();
         private static readonly Dictionary<string, Copy> copies = new Dictionary<string, Copy>();
-        private static readonly Timer saver = new Timer(delegate { Save(); });
+        // A file that cannot be saved later (no caller is there to be told) keeps its changes in memory.
+        private static readonly Timer saver = new Timer(delegate { try { Save(); } catch (IOException) { } catch (UnauthorizedAccessException) { } });
+        private static DateTime saved;
 
         /// <summary>A file's contents, and the time and length it had on disk when they were read or saved.</summary>
         private sealed class Copy
@@ -58,10 +61,17 @@ namespace AMS.Profile
             return file.Exists ? file.LastWriteTimeUtc.Ticks + " " + file.Length : "";
         }
 
+        /// <summary>
+        /// The first change after a pause is saved at once, so the file on disk has left the state it
+        /// was read in; the changes that follow it closely are saved together.
+        /// </summary>
         private void Write()
         {
             copies[Path.GetFullPath(name)].Changed = true;
-            saver.Change(100, Timeout.Infinite);
+            if ((DateTime.UtcNow - saved).TotalMilliseconds > 100)
+                Save();
+            else
+                saver.Change(100, Timeout.Infinite);
         }
 
         /// <summary>Saves the changed files, unless one was written on disk by others since: that one is taken as it is.</summary>
@@ -79,6 +89,7 @@ namespace AMS.Profile
                     c.Value.Stamp = Stamp(file);
                     c.Value.Changed = false;
                 }
+                saved = DateTime.UtcNow;
             }
         }
 
