@@ -4865,10 +4865,11 @@ Partial Public Class Amp
     Private Sub StartedUp() Handles myAmp.StartedUp
         GlobalFunctions.Log(Me.Name & " (" & myAmp.MACAddress(0) & ") started up.")
         ' The restart is acted on only when the device is online, the bootloader is idle and
-        ' restarts are not ignored. Otherwise the StartedUp event only gets logged.
+        ' restarts are not ignored. Otherwise the StartedUp event only gets logged. The unit is
+        ' brought back online, which raises AmpOnline and so runs ampOnline with the unit alive.
         If myAmp.CommController.DeviceOnline(myAmp.MACAddress(0)) And myAmp.BootLoaderCurMode = (IAmp.BootLoaderMode.Idle) And Not myAmp.IgnoreRestarts Then
             Wait(1000)
-            ampOnline()
+            myAmp.Online()
         End If
 
     End Sub

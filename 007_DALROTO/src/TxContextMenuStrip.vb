@@ -27,7 +27,9 @@ Public Class TxContextMenuStrip
         DisableItem = New ToolStripMenuItem("Disable") With {.Name = "DisableItem"}
         Items.AddRange(New ToolStripItem() {BundleTitle, NewBundleItem, MaxUnicastTitle, MaxUnicastComboBox, DisableItem})
         For Receivers As Integer = 1 To 4
-            Items.Add(New ToolStripMenuItem("Unicast to " & Receivers) With {.Name = "MaxUnicastItem" & Receivers, .Tag = Receivers})
+            Dim item As New ToolStripMenuItem("Unicast to " & Receivers) With {.Name = "MaxUnicastItem" & Receivers, .Tag = Receivers}
+            AddHandler item.Click, AddressOf MaxUnicastItem_Click
+            Items.Add(item)
         Next
     End Sub
 
@@ -55,12 +57,12 @@ Public Class TxContextMenuStrip
         RaiseEvent NewTxMaxUnicastChosen(Me, MaxUnicastComboBox.SelectedIndex + 1)
     End Sub
 
-    Private Sub MenuItem_Clicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles Me.ItemClicked
-        If e.ClickedItem Is DisableItem Then
-            RaiseEvent DisableTx(Me)
-        ElseIf e.ClickedItem.Name.StartsWith("MaxUnicastItem") Then
-            RaiseEvent NewTxMaxUnicastChosen(Me, CInt(e.ClickedItem.Tag))
-        End If
+    Private Sub MaxUnicastItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        RaiseEvent NewTxMaxUnicastChosen(Me, CInt(CType(sender, ToolStripItem).Tag))
+    End Sub
+
+    Private Sub DisableItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DisableItem.Click
+        RaiseEvent DisableTx(Me)
     End Sub
 End Class
 

@@ -49,14 +49,71 @@ Public Class TileFixture
     ''' answered with Yes and fails the test, unless the body expects dialogs and answers them
     ''' itself.
     ''' </summary>
-    Public Sub OnUI(ByVal Body As Action)
+    Public Sub OnUI(ByVal Body As Action, Optional ByVal ExpectDialogs As Boolean = False)
         Window.Invoke(Sub()
+                          If ExpectDialogs Then
+                              Body()
+                              Exit Sub
+                          End If
                           Using answers As New DialogAnswerer
                               Body()
                               Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
                           End Using
                       End Sub)
     End Sub
+
+    ''' <summary>
+    ''' Raises an event of a panel as the panel does when the user acts on a control that only
+    ''' reports changes made with the focus on it.
+    ''' </summary>
+    Public Shared Sub Raise(ByVal Source As Object, ByVal EventName As String, ParamArray Args() As Object)
+        Dim type As Type = Source.GetType
+        Dim field As Reflection.FieldInfo = Nothing
+        While field Is Nothing
+            field = type.GetField(EventName & "Event", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            type = type.BaseType
+        End While
+        Dim handlers As [Delegate] = CType(field.GetValue(Source), [Delegate])
+        If handlers IsNot Nothing Then handlers.DynamicInvoke(Args)
+    End Sub
+
+    ''' <summary>
+    ''' Selects a tab of the big view; the tab builds its panel as on a click.
+    ''' </summary>
+    Public Shared Sub OpenTab(ByVal Tile As Amp, ByVal Tab As Windows.Forms.TabPage)
+        Tile.BigPanel.MainTabs.SelectedTab = Tab
+        Tile.BigPanel.TriggerTabSelect()
+    End Sub
+
+    ''' <summary>
+    ''' A group tile over the given amp tiles, on the canvas as the main window adds a new group.
+    ''' </summary>
+    Public Function GroupTile(ByVal Name As String, ParamArray Members() As Amp) As Group
+        Dim model As New CGroup(Name)
+        For Each member As Amp In Members
+            If member.myAmp.Parent IsNot Nothing Then member.myAmp.Parent.DelFromGroup(member.myAmp)
+            model.AddToGroup(member.myAmp)
+        Next
+        Dim system As New CGroup("Speaker System")
+        system.AddToGroup(model)
+        Dim tile As New Group(model)
+        Window.SystemGrouping.Controls.Add(tile)
+        Dim tileHandle As IntPtr = tile.Handle
+        ' The main window shows a new group's state as it finds it in the members.
+        model.CheckPowerStatus()
+        tile.UpdatePowerLEDs()
+        Return tile
+    End Function
+
+    ''' <summary>
+    ''' A source tile for a CalriLix source of the simulator, as the main window adds one.
+    ''' </summary>
+    Public Function SourceTile(ByVal MAC As String) As Source
+        Dim tile As New Source(New CSource(MAC, Logic.CommController))
+        Window.SystemGrouping.Controls.Add(tile)
+        Dim tileHandle As IntPtr = tile.Handle
+        Return tile
+    End Function
 
     ''' <summary>
     ''' A unit of the simulator, connected as the network scan connects it. The simulator's DSP

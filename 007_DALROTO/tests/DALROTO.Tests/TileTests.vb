@@ -206,6 +206,209 @@ Public Class TileTests
                    Assert.Equal(1, ReadBack(AmpMAC).AudioTestSelect.OutSelect(1))
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub TheLFDriverTestShowsTheDriversState()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(AmpMAC)
+                   tile.SetForBig()
+                   TileFixture.OpenTab(tile, tile.BigPanel.TabAbout)
+                   Click(tile.BigPanel._SupervisePanel.TestLFButton)
+                   Dim supervise As SupervisePanel = tile.BigPanel._SupervisePanel
+                   ' Either light goes on, and the tile's status agrees with it.
+                   If GlobalFunctions.BitMapEquals(supervise.LFGreenLight.Image, Res.supervise_green) Then
+                       Assert.Equal("OK", tile.TinyPanel.StatLabel.Text)
+                   Else
+                       Assert.True(GlobalFunctions.BitMapEquals(supervise.LFRedLight.Image, Res.supervise_red))
+                       Assert.Equal("DRIVER OPEN", tile.TinyPanel.StatLabel.Text)
+                   End If
+                   Assert.True(tile.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ABundleChosenInTheRoutingMenuReachesTheDevice()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(AmpMAC)
+                   tile.ViewModeChanged("Connect")
+                   Dim menu As RxContextMenuStrip = tile.RoutingPanel.RxContextMenuStrip1
+                   menu.NewBundleItem.Text = "300"
+                   TypeEnter(menu, "NewBundleItem_KeyDown")
+                   Assert.Equal(300, ReadBack(AmpMAC).RxBundles.BundleNum(1))
+                   tile.RoutingPanel.TxContextMenuStrip2.NewBundleItem.Text = "301"
+                   TypeEnter(tile.RoutingPanel.TxContextMenuStrip2, "NewBundleItem_KeyDown")
+                   Assert.Equal(301, ReadBack(AmpMAC).TxBundles.BundleNum(2))
+                   ' Disabling the transmitter sets bundle 0 and shows the output off.
+                   tile.RoutingPanel.TxContextMenuStrip2.DisableItem.PerformClick()
+                   Assert.Equal(0, ReadBack(AmpMAC).TxBundles.BundleNum(2))
+                   Assert.True(Shows(tile.RoutingPanel.Tx2, Res.out_off))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ListenToMeRoutesThisUnitToTheListener()
+        F.OnUI(Sub()
+                   Dim listener As Amp = F.AmpTile(ThreeWayMAC)
+                   Dim speaker As Amp = F.AmpTile(AmpMAC)
+                   TileFixture.Raise(listener.BigPanel, "ListenerCheck_Changed", True)
+                   Assert.Same(listener, F.Window.SystemGrouping.ListenerItem)
+                   speaker.SetForBig()
+                   TileFixture.OpenTab(speaker, speaker.BigPanel.TabAbout)
+                   Click(speaker.BigPanel._SupervisePanel.ListenToMeButton)
+                   Assert.Same(speaker, F.Window.SystemGrouping.ListeneeItem)
+                   ' The listener takes the speaker's signal on its second CalriLix input.
+                   Assert.Equal(2, ReadBack(ThreeWayMAC).MainInputSelect.OutSelect(1))
+                   TileFixture.Raise(speaker.BigPanel, "ListenerGain_Changed", -20.0)
+                   Assert.Equal(-20.0, ReadBack(ThreeWayMAC).UserGain.Value)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheTileMenusAndDeleteKeyRaiseTheirJobs()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(AmpMAC)
+                   Dim jobs As New List(Of String)
+                   AddHandler tile.CopyItem, Sub() jobs.Add("copy")
+                   AddHandler tile.PasteItem, Sub() jobs.Add("paste")
+                   AddHandler tile.DeleteItem, Sub() jobs.Add("delete")
+                   AddHandler tile.ControlInSysTune, Sub() jobs.Add("systune")
+                   tile.TinyPanelContextMenuStrip.CopyItem.PerformClick()
+                   tile.TinyPanelContextMenuStrip.PasteSelectItem.PerformClick()
+                   tile.TinyPanelContextMenuStrip.ControlInSysTuneItem.PerformClick()
+                   TileFixture.Raise(tile.TinyPanel, "DeletePressed")
+                   Assert.Equal(New String() {"copy", "paste", "systune", "delete"}, jobs.ToArray)
+                   tile.TinyPanelContextMenuStrip.WinkItem.Visible = True
+                   Dim winks As Boolean = Micro(AmpMAC).Wink
+                   tile.TinyPanelContextMenuStrip.WinkItem.PerformClick()
+                   TileFixture.Pump(Function() Micro(AmpMAC).Wink <> winks)
+                   Assert.NotEqual(winks, Micro(AmpMAC).Wink)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RestartTakesTheUnitOfflineUntilItStartsUpAgain()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(AmpMAC)
+                   tile.SetForBig()
+                   Click(tile.BigPanel.RestartButton)
+                   Assert.Equal("Offline", tile.TinyPanel.StatLabel.Text)
+                   TileFixture.Pump(Function() tile.TinyPanel.StatLabel.Text = "OK", 30)
+                   Assert.Equal("OK", tile.TinyPanel.StatLabel.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub OperatorModeOffersOnlyTheGrantedControls()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(AmpMAC)
+                   Dim granted As AccessDetails = GlobalFunctions.OperatorDetails
+                   GlobalFunctions.OperatorDetails = New AccessDetails With {.Mutes = True}
+                   Try
+                       tile.SetOperatorMode()
+                       Assert.False(tile.TinyPanel.PowerButton.Enabled)
+                       Assert.True(tile.TinyPanel.MuteButton.Enabled)
+                       Assert.Null(tile.TinyPanel.ContextMenuStrip)
+                       Assert.Null(tile.RoutingPanel.Rx1.ContextMenuStrip)
+                       tile.SetDesignerMode()
+                       Assert.True(tile.TinyPanel.PowerButton.Enabled)
+                       Assert.Same(tile.RoutingPanel.RxContextMenuStrip1, tile.RoutingPanel.Rx1.ContextMenuStrip)
+                   Finally
+                       GlobalFunctions.OperatorDetails = granted
+                   End Try
+               End Sub)
+    End Sub
 #End Region
+
+#Region "Group"
+    <Fact>
+    Public Sub AGroupExpandsAndCollapsesItsMembers()
+        F.OnUI(Sub()
+                   Dim front As Amp = F.AmpTile(AmpMAC)
+                   Dim side As Amp = F.AmpTile(ThreeWayMAC)
+                   Dim group As Group = F.GroupTile("Stage", front, side)
+                   group.Location = New Drawing.Point(10, 10)
+                   Click(group.TinyPanel.SignalPresentButton)
+                   Assert.True(group.GroupOpen)
+                   ' The members are stacked below the group, indented.
+                   Assert.Equal(New Drawing.Point(32, group.Bottom), front.Location)
+                   Assert.Equal(front.Bottom, side.Top)
+                   Click(group.TinyPanel.SignalPresentButton)
+                   Assert.False(group.GroupOpen)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GroupPowerMuteAndGainReachEveryMember()
+        F.OnUI(Sub()
+                   Dim front As Amp = F.AmpTile(AmpMAC)
+                   Dim side As Amp = F.AmpTile(ThreeWayMAC)
+                   Dim group As Group = F.GroupTile("Stage", front, side)
+                   Click(group.TinyPanel.MuteButton)
+                   TileFixture.Pump(Function() Micro(AmpMAC).Mutes(0) And Micro(ThreeWayMAC).Mutes(0))
+                   Assert.True(Micro(AmpMAC).Mutes(0) And Micro(ThreeWayMAC).Mutes(2))
+                   Click(group.TinyPanel.PowerButton)
+                   TileFixture.Pump(Function() Not Micro(AmpMAC).Power And Not Micro(ThreeWayMAC).Power)
+                   Assert.False(Micro(AmpMAC).Power Or Micro(ThreeWayMAC).Power)
+                   Assert.True(Shows(front.TinyPanel.PowerButton, Res.small_power_off))
+                   group.SetForBig()
+                   group.BigPanel.FocusLost = True
+                   group.BigPanel.GainUpDown.Value = -6
+                   ' Each member moves by the group's step.
+                   Assert.Equal(-6.0, ReadBack(AmpMAC).UserGain.Value)
+                   Assert.Equal(-6.0, ReadBack(ThreeWayMAC).UserGain.Value)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AGroupsWinkWithAudioEndsByItself()
+        F.OnUI(Sub()
+                   Dim front As Amp = F.AmpTile(AmpMAC)
+                   Dim group As Group = F.GroupTile("Stage", front)
+                   group.SetForBig()
+                   Click(group.BigPanel.SineButton)
+                   Click(group.BigPanel.TestTone)
+                   Assert.Equal(2, ReadBack(AmpMAC).AudioTestSelect.OutSelect(1))
+                   TileFixture.Pump(Function() Shows(group.BigPanel.TestTone, Res.wink_audio_off), 10)
+                   Assert.Equal(1, ReadBack(AmpMAC).AudioTestSelect.OutSelect(1))
+               End Sub)
+    End Sub
+#End Region
+
+#Region "Source"
+    <Fact>
+    Public Sub ASourcesReceiverIsSetAndDisabledFromItsMenu()
+        F.OnUI(Sub()
+                   Dim tile As Source = F.SourceTile(SourceMAC)
+                   tile.RoutingPanel.RxContextMenuStrip2.NewBundleItem.Text = "512"
+                   TypeEnter(tile.RoutingPanel.RxContextMenuStrip2, "NewBundleItem_KeyDown")
+                   Assert.Equal(512, ReadBack(SourceMAC).RxBundles.BundleNum(2))
+                   tile.RoutingPanel.RxContextMenuStrip2.DisableItem.PerformClick()
+                   Assert.Equal(0, ReadBack(SourceMAC).RxBundles.BundleNum(2))
+                   Assert.True(Shows(tile.RoutingPanel.Rx2, Res.in_off))
+                   Assert.Equal("0", tile.RoutingPanel.RxContextMenuStrip2.NewBundleItem.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ASourcesSampleRateAndLatencyAreSetOnTheDevice()
+        F.OnUI(Sub()
+                   Dim tile As Source = F.SourceTile(SourceMAC)
+                   Using answers As New DialogAnswerer(Windows.Forms.DialogResult.No)
+                       TileFixture.Raise(tile.RoutingPanel.RoutingContextMenuStrip, "NewSampleRateSelect", 96000)
+                       Assert.Equal(96000, ReadBack(SourceMAC).SampleRate)
+                       tile.RoutingPanel.RoutingContextMenuStrip.LowLatencyMenuItem.PerformClick()
+                       Assert.Equal(IAmp.LatencyType.LowLatency, ReadBack(SourceMAC).Latency)
+                       Assert.Equal(2, answers.Texts.Count)
+                   End Using
+               End Sub, ExpectDialogs:=True)
+    End Sub
+#End Region
+
+    ''' <summary>
+    ''' Presses Enter in a menu's bundle box.
+    ''' </summary>
+    Private Shared Sub TypeEnter(ByVal Menu As Windows.Forms.ContextMenuStrip, ByVal Handler As String)
+        Menu.GetType.GetMethod(Handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Menu, New Object() {Nothing, New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Enter)})
+    End Sub
 
 End Class
