@@ -29,8 +29,7 @@ namespace BeamWare2
 		#region static
 
 		/// <summary>
-		/// This reference stays null inside this file. Other code that reads it gets nothing unless
-		/// it is set elsewhere.
+		/// The main window, set when it is created; the layout view opens arrays through it.
 		/// </summary>
 		public static FormBeamWare2 MAIN = null;
 		public static Bitmap DefaultBitmap = null;
@@ -78,6 +77,7 @@ namespace BeamWare2
 		private Dictionary<RHCommunicationBase, ToolStripStatusLabel> statusLabels;
 		private RHProject project = null;
 		private bool isDesigningArray = false;
+		private List<ToolStrip> mergedMenuStrips = new List<ToolStrip>();
 
 		#endregion
 
@@ -213,6 +213,7 @@ namespace BeamWare2
 			//
 			// Erforderlich für die Unterstützung des Windows Form-Designers
 			//
+            MAIN = this;
             FormState formState = new FormState(this, "Software\\ObveVan\\RH BeamWare II");
 
 			splash = new FormSplash();
@@ -585,7 +586,7 @@ namespace BeamWare2
 		/// </summary>
 		private void OnSBPropertyChanged(string property, Object sender)
 		{
-			if (sender.Equals(project))
+			if (project.Equals(sender))
 			{
 				if (property == "Filename")
 				{
@@ -939,7 +940,13 @@ namespace BeamWare2
 		/// </summary>
 		private void updateViewMenuMerging()
 		{
-			ToolStripManager.RevertMerge(this.menuStripMain);
+			// Mono's RevertMerge(target) takes back only the last merge and throws when there is none,
+			// so each merged strip is taken back by name, the last one first.
+			for (int i = mergedMenuStrips.Count - 1; i >= 0; i--)
+			{
+				ToolStripManager.RevertMerge(this.menuStripMain, mergedMenuStrips[i]);
+			}
+			mergedMenuStrips.Clear();
             if (lineArrayApplication1 != null && lineArrayApplication1.hiddenShowPreEQlevelToolStripMenuItem != null)
             {
                 // This hidden item is disabled on every tab and enabled again only for the
@@ -959,13 +966,18 @@ namespace BeamWare2
 			{
                 ms = lineArrayApplication1.menuStripView;
 				ToolStripManager.Merge(this.lineArrayApplication1.menuStripArray, this.menuStripMain);
+				mergedMenuStrips.Add(this.lineArrayApplication1.menuStripArray);
                 if (lineArrayApplication1 != null && lineArrayApplication1.hiddenShowPreEQlevelToolStripMenuItem != null)
                 {
                     lineArrayApplication1.hiddenShowPreEQlevelToolStripMenuItem.Enabled = true;
                 }
 			}
 
-            if (ms != null) ToolStripManager.Merge(ms, menuStripMain);
+            if (ms != null)
+            {
+                ToolStripManager.Merge(ms, menuStripMain);
+                mergedMenuStrips.Add(ms);
+            }
 		}
 
 		#region File Menu Methods

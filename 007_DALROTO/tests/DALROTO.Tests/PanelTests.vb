@@ -8,6 +8,8 @@ Imports Xunit
 <Collection("DALROTO devices")>
 Public Class PanelTests
     Private Const AmpMAC As String = "001BDE0A1001"
+    ' A PN1R at 96 kHz: the firmware with the limit-band filters.
+    Private Const LimitAmpMAC As String = "001BDE0A1003"
     Private ReadOnly F As PanelFixture
 
     Public Sub New(ByVal Fixture As PanelFixture)
@@ -21,6 +23,130 @@ Public Class PanelTests
         PanelFixture.UserSets(Panel.GainPEQ3, 6)
         Assert.Equal(6.0, Panel.FilterGraph.Chart.EQ(3).Gain)
         Assert.Equal(CInt(6 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
+    End Sub
+
+    <Fact>
+    Public Sub FiltersLinkwitzRileySendsAnEvenSlope()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        Panel.HightypeListBox.Focus()
+        Panel.HightypeListBox.SelectedItem = "Butterworth"
+        Panel.HighSlopeListBox.Focus()
+        Panel.HighSlopeListBox.SelectedIndex = 2
+        Panel.HightypeListBox.Focus()
+        Panel.HightypeListBox.SelectedItem = "Linkwitz-Riley"
+        Assert.Equal(3, Panel.HighSlopeListBox.SelectedIndex)
+        Assert.Equal("4", Panel.FilterGraph.Chart.HighPass.Order)
+        With Tile.myAmp.UserHighPass
+            .Slope = 1 : .Type = ""
+            .ReadAllValues()
+            Assert.Equal(4, .Slope)
+            Assert.Equal("Linkwitz-Riley", .Type)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub FiltersBypassAllBypassesEveryBandOnTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        PanelFixture.UserSets(Panel.GainPEQ1, 4)
+        If Not BitMapEquals(Panel.EQBypass1.BackgroundImage, DALROTO.My.Resources.eq_on) Then PanelFixture.UserClicks(Panel.EQBypass1)
+        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
+        Assert.True(Tile.myAmp.UserEqualizer(0).Bypass)
+        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
+        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+    End Sub
+
+    <Fact>
+    Public Sub FiltersDynamicsAndDelayReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        PanelFixture.UserSets(Panel.ThresholdUpDown, -12)
+        PanelFixture.UserSets(Panel.DelayUpDown, 10)
+        Unit.UserCompressor.Threshold = 0 : Unit.UserCompressor.ReadThresh()
+        Assert.Equal(-12.0, Unit.UserCompressor.Threshold)
+        Unit.UserDelay.Value = 0 : Unit.UserDelay.ReadDelay()
+        Assert.Equal(10.0, Unit.UserDelay.Value)
+    End Sub
+
+    <Fact>
+    Public Sub XoverAllPassGainAndPolarityReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(LimitAmpMAC, Function(p) p.TabXover, True)
+        Dim Panel As CrossoverPanel = Tile.BigPanel._CrossoverPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        Panel.TabControlCrossover.SelectedTab = Panel.TabAllPass
+        PanelFixture.UserClicks(Panel.APNum2)
+        Panel.TabControlCrossover.SelectedTab = Panel.TabChannels
+        PanelFixture.UserSets(Panel.LFGain, -3)
+        PanelFixture.UserClicks(Panel.LFGainInvertButton)
+        Unit.AllPassSelect.OutSelect(1) = 0 : Unit.AllPassSelect.ReadAllValues()
+        Assert.Equal(3, Unit.AllPassSelect.OutSelect(1))
+        Unit.LFGain.Value = 0 : Unit.LFGain.PolarityInverted = False : Unit.LFGain.ReadGain()
+        Assert.Equal(-3.0, Unit.LFGain.Value)
+        Assert.True(Unit.LFGain.PolarityInverted)
+    End Sub
+
+    <Fact>
+    Public Sub EngineeringLimitersAndLimitBandFilterReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(LimitAmpMAC, Function(p) p.TabEngineering, True)
+        Dim Panel As EngineeringPanel = Tile.BigPanel._EngineeringPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        Assert.True(Panel.LFLowPassBox.Visible)
+        PanelFixture.UserSets(Panel.LFThermalLimit, -6)
+        PanelFixture.UserSets(Panel.LFExcursionFrequency, 80)
+        Panel.LFLowPassSlope.Focus()
+        Panel.LFLowPassSlope.SelectedIndex = 1
+        Assert.Equal("-6", Panel.LFThermalCurrentThreshold.Text)
+        Unit.LFThermal.Threshold = 0 : Unit.LFThermal.ReadThresh()
+        Assert.Equal(-6.0, Unit.LFThermal.Threshold)
+        Unit.LFExcursion.Frequency = 0 : Unit.LFExcursion.ReadAllValues()
+        Assert.Equal(80, Unit.LFExcursion.Frequency)
+        With CType(Unit, RCData.CPx1v200).LFLimitLowPass
+            .Slope = 0 : .ReadAllValues()
+            Assert.Equal(2, .Slope)
+        End With
+    End Sub
+
+    <Fact>
+    Public Sub IOInputsPadAndCalriLixRoutingReachTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabIO)
+        Dim Panel As ConnectPanel = Tile.BigPanel._ConnectPanel
+        Dim Unit As RCData.IAmp = Tile.myAmp
+        PanelFixture.UserClicks(Panel.RadioMainAnalog2)
+        PanelFixture.UserClicks(Panel.PadButton)
+        PanelFixture.UserSets(Panel.CNRx1Bundle, 7)
+        PanelFixture.UserClicks(Panel.CNIn1)
+        PanelFixture.UserClicks(Panel.CNRx1Ch3)
+        Panel.CNTx1BR1.Focus()
+        Panel.CNTx1BR1.SelectedItem = "20"
+        Unit.MainInputSelect.OutSelect(1) = 0 : Unit.MainInputSelect.ReadAllValues()
+        Assert.Equal(5, Unit.MainInputSelect.OutSelect(1))
+        PanelFixture.WaitFor(Function() F.Sim.Device(AmpMAC).Amp.Pad)
+        Assert.True(F.Sim.Device(AmpMAC).Amp.Pad)
+        Assert.Equal(7, Unit.RxBundles.GetBundle(1))
+        Unit.RxBundles.ClearIOAssignment(1, 3)
+        Unit.RxBundles.GetIOAssignment(1)
+        Assert.Equal(3, Unit.RxBundles.IOAssignments(1).Item(0).Channel)
+        Assert.Equal(RCData.IBundles.BitResolution.Twty, Unit.TxBundles.GetResolution(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub FiltersValueSetByCodeAfterATypedEditIsNotSent()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        ' The user types 5 and moves on: the typed value is committed and sent.
+        Panel.GainPEQ5.Focus()
+        Panel.GainPEQ5.ForeColor = Drawing.Color.Red
+        Panel.GainPEQ5.Text = "5"
+        Panel.GainPEQ6.Focus()
+        Application.DoEvents()
+        Assert.Equal(CInt(5 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(4).OffsetGain))
+        ' A value the program puts in another box afterwards stays on the screen.
+        Panel.GainPEQ7.Value = 3
+        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(6).OffsetGain))
     End Sub
 
 End Class
