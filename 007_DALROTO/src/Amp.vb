@@ -6322,7 +6322,13 @@ Partial Public Class Amp
         End If
         If Listen Then
             _listenerInput = listener.myAmp.MainInputSelect.OutSelect(1)
-            listener.myAmp.ListenToAmp(myAmp)
+            Try
+                listener.myAmp.ListenToAmp(myAmp)
+            Catch ex As ArgumentOutOfRangeException
+                MsgBox("No CalriLix channel carries this speaker to the listener.", MsgBoxStyle.MsgBoxSetForeground)
+                BigPanel._SupervisePanel.ListenToMeButton.BackgroundImage = My.Resources.listen_off
+                Exit Sub
+            End Try
             canvas.ListeneeItem = Me
             EnterAboutMePage()
         Else

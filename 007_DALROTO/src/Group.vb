@@ -1341,6 +1341,9 @@ Partial Public Class Group
         ' The step is always taken from GainUpDown, whichever control fired. A gain of -10
         ' with the box at -6 gives a step of 4, which SetRelativeGain adds to every member.
         myDiff = CType(BigPanel.GainUpDown.Value, Double) - myGroup.Gain
+        ' The step stops where the lowest member reaches -100 dB or the highest 0 dB, the range
+        ' of every member's gain box.
+        myDiff = Math.Min(Math.Max(myDiff, -100 - myCurrentLowestGain), 0 - myCurrentHighestGain)
         Dim currentKeys As Keys = System.Windows.Forms.Control.ModifierKeys
         ' This tests for Shift alone, so Shift with Ctrl counts as not held. With Shift held,
         ' the group's own gain moves but members keep theirs and their widgets are not

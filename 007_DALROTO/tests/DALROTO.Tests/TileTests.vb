@@ -20,6 +20,13 @@ Public Class TileTests
 
     Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
+        ' Each test starts with the amps powered and unmuted, whatever the last one left.
+        For Each MAC As String In {AmpMAC, ThreeWayMAC}
+            Micro(MAC).Power = True
+            For i As Integer = 0 To Micro(MAC).Mutes.Length - 1
+                Micro(MAC).Mutes(i) = False
+            Next
+        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -211,6 +218,12 @@ Public Class TileTests
     Public Sub TheLFDriverTestShowsTheDriversState()
         F.OnUI(Sub()
                    Dim tile As Amp = F.AmpTile(AmpMAC)
+                   ' A muted driver is not tested; earlier tests may have left the unit muted.
+                   If tile.myAmp.MutesOn(0) Then
+                       tile.SetForBig()
+                       Click(tile.BigPanel.MuteallButton)
+                       TileFixture.Pump(Function() Not Micro(AmpMAC).Mutes(0))
+                   End If
                    tile.SetForBig()
                    TileFixture.OpenTab(tile, tile.BigPanel.TabAbout)
                    Click(tile.BigPanel._SupervisePanel.TestLFButton)
@@ -250,6 +263,9 @@ Public Class TileTests
         F.OnUI(Sub()
                    Dim listener As Amp = F.AmpTile(ThreeWayMAC)
                    Dim speaker As Amp = F.AmpTile(AmpMAC)
+                   ' Both units transmit on I/O 2, the bundle ListenToAmp carries.
+                   listener.myAmp.TxBundles.SetIOAssignment(2, 1, 2)
+                   speaker.myAmp.TxBundles.SetIOAssignment(2, 1, 2)
                    TileFixture.Raise(listener.BigPanel, "ListenerCheck_Changed", True)
                    Assert.Same(listener, F.Window.SystemGrouping.ListenerItem)
                    speaker.SetForBig()
@@ -352,10 +368,20 @@ Public Class TileTests
                    Assert.True(Shows(front.TinyPanel.PowerButton, Res.small_power_off))
                    group.SetForBig()
                    group.BigPanel.FocusLost = True
+                   For Each member As Amp In {front, side}
+                       member.myAmp.UserGain.Value = -20
+                       member.myAmp.UserGain.WriteGain()
+                   Next
                    group.BigPanel.GainUpDown.Value = -6
                    ' Each member moves by the group's step.
-                   Assert.Equal(-6.0, ReadBack(AmpMAC).UserGain.Value)
-                   Assert.Equal(-6.0, ReadBack(ThreeWayMAC).UserGain.Value)
+                   Assert.Equal(-26.0, ReadBack(AmpMAC).UserGain.Value)
+                   Assert.Equal(-26.0, ReadBack(ThreeWayMAC).UserGain.Value)
+                   Assert.Equal(-26D, front.BigPanel.GainUpDown.Value)
+                   ' The step stops where the members reach -100 dB.
+                   group.BigPanel.FocusLost = True
+                   group.BigPanel.GainUpDown.Value = -100
+                   Assert.Equal(-100.0, ReadBack(AmpMAC).UserGain.Value)
+                   Assert.Equal(-80.0, group.myGroup.Gain)
                End Sub)
     End Sub
 
