@@ -39,6 +39,13 @@ Public Class PanelFixture
     Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage), Optional ByVal EngineeringMode As Boolean = False) As Amp
         ' The crossover and engineering tabs are there in engineering mode only.
         Engineering = EngineeringMode
+        ' Each test starts on an empty canvas, as after deleting the tiles of the one before.
+        For Each Old As Amp In Canvas.Controls.OfType(Of Amp).ToList
+            Canvas.Controls.Remove(Old)
+            Logic.SpeakerSystem.DelFromGroup(Old.myAmp)
+            Old.myAmp.Dispose()
+            Old.Dispose()
+        Next
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
         Logic.SpeakerSystem.AddToGroup(Unit)
@@ -59,6 +66,7 @@ Public Class PanelFixture
         Canvas.Controls.Add(Tile)
         Tile.SetForBig()
         Tile.BigPanel.MainTabs.SelectedTab = Tab(Tile.BigPanel)
+        Window.Activate()
         Application.DoEvents()
         Return Tile
     End Function
@@ -90,11 +98,19 @@ Public Class PanelFixture
     ''' <summary>
     ''' The value the simulated device holds at the DSP register of an offset.
     ''' </summary>
-    Public Shared Function DeviceValue(ByVal Unit As RCData.IAmp, ByVal Offset As String) As String
+    Public Function DeviceValue(ByVal Unit As RCData.IAmp, ByVal Offset As String) As String
+        Sent()
         Dim Value As String = Nothing
         Unit.getVar(Value, Offset)
         Return Value
     End Function
+
+    ''' <summary>
+    ''' The program queues its SNMP writes: this waits until they have gone to the devices.
+    ''' </summary>
+    Public Sub Sent()
+        WaitFor(Function() Logic.CommController.SetSNMPQueueEmpty())
+    End Sub
 
     Public Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 15)
         Dim Until As DateTime = DateTime.Now.AddSeconds(Seconds)

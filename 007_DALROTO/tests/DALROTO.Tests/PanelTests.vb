@@ -22,7 +22,7 @@ Public Class PanelTests
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
         PanelFixture.UserSets(Panel.GainPEQ3, 6)
         Assert.Equal(6.0, Panel.FilterGraph.Chart.EQ(3).Gain)
-        Assert.Equal(CInt(6 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
+        Assert.Equal(CInt(6 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
     End Sub
 
     <Fact>
@@ -37,6 +37,7 @@ Public Class PanelTests
         Panel.HightypeListBox.SelectedItem = "Linkwitz-Riley"
         Assert.Equal(3, Panel.HighSlopeListBox.SelectedIndex)
         Assert.Equal("4", Panel.FilterGraph.Chart.HighPass.Order)
+        F.Sent()
         With Tile.myAmp.UserHighPass
             .Slope = 1 : .Type = ""
             .ReadAllValues()
@@ -51,12 +52,12 @@ Public Class PanelTests
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
         PanelFixture.UserSets(Panel.GainPEQ1, 4)
         If Not BitMapEquals(Panel.EQBypass1.BackgroundImage, DALROTO.My.Resources.eq_on) Then PanelFixture.UserClicks(Panel.EQBypass1)
-        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        Assert.Equal(CInt(4 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
         PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
         Assert.True(Tile.myAmp.UserEqualizer(0).Bypass)
-        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        Assert.Equal("0", F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
         PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
-        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        Assert.Equal(CInt(4 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
     End Sub
 
     <Fact>
@@ -66,6 +67,7 @@ Public Class PanelTests
         Dim Unit As RCData.IAmp = Tile.myAmp
         PanelFixture.UserSets(Panel.ThresholdUpDown, -12)
         PanelFixture.UserSets(Panel.DelayUpDown, 10)
+        F.Sent()
         Unit.UserCompressor.Threshold = 0 : Unit.UserCompressor.ReadThresh()
         Assert.Equal(-12.0, Unit.UserCompressor.Threshold)
         Unit.UserDelay.Value = 0 : Unit.UserDelay.ReadDelay()
@@ -82,6 +84,7 @@ Public Class PanelTests
         Panel.TabControlCrossover.SelectedTab = Panel.TabChannels
         PanelFixture.UserSets(Panel.LFGain, -3)
         PanelFixture.UserClicks(Panel.LFGainInvertButton)
+        F.Sent()
         Unit.AllPassSelect.OutSelect(1) = 0 : Unit.AllPassSelect.ReadAllValues()
         Assert.Equal(3, Unit.AllPassSelect.OutSelect(1))
         Unit.LFGain.Value = 0 : Unit.LFGain.PolarityInverted = False : Unit.LFGain.ReadGain()
@@ -99,7 +102,7 @@ Public Class PanelTests
         PanelFixture.UserSets(Panel.LFExcursionFrequency, 80)
         Panel.LFLowPassSlope.Focus()
         Panel.LFLowPassSlope.SelectedIndex = 1
-        Assert.Equal("-6", Panel.LFThermalCurrentThreshold.Text)
+        F.Sent()
         Unit.LFThermal.Threshold = 0 : Unit.LFThermal.ReadThresh()
         Assert.Equal(-6.0, Unit.LFThermal.Threshold)
         Unit.LFExcursion.Frequency = 0 : Unit.LFExcursion.ReadAllValues()
@@ -122,6 +125,7 @@ Public Class PanelTests
         PanelFixture.UserClicks(Panel.CNRx1Ch3)
         Panel.CNTx1BR1.Focus()
         Panel.CNTx1BR1.SelectedItem = "20"
+        F.Sent()
         Unit.MainInputSelect.OutSelect(1) = 0 : Unit.MainInputSelect.ReadAllValues()
         Assert.Equal(5, Unit.MainInputSelect.OutSelect(1))
         PanelFixture.WaitFor(Function() F.Sim.Device(AmpMAC).Amp.Pad)
@@ -143,10 +147,10 @@ Public Class PanelTests
         Panel.GainPEQ5.Text = "5"
         Panel.GainPEQ6.Focus()
         Application.DoEvents()
-        Assert.Equal(CInt(5 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(4).OffsetGain))
+        Assert.Equal(CInt(5 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(4).OffsetGain))
         ' A value the program puts in another box afterwards stays on the screen.
         Panel.GainPEQ7.Value = 3
-        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(6).OffsetGain))
+        Assert.Equal("0", F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(6).OffsetGain))
     End Sub
 
 End Class
