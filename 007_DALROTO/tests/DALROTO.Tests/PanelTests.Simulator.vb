@@ -34,18 +34,23 @@ Public Class PanelFixture
     End Sub
 
     ''' <summary>
-    ''' A tile for one simulated amp or column on the canvas, shown big with the given tab open.
+    ''' Each test starts on an empty canvas, as after deleting the tiles of the one before.
     ''' </summary>
-    Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage), Optional ByVal EngineeringMode As Boolean = False) As Amp
-        ' The crossover and engineering tabs are there in engineering mode only.
-        Engineering = EngineeringMode
-        ' Each test starts on an empty canvas, as after deleting the tiles of the one before.
+    Public Sub ClearCanvas()
         For Each Old As Amp In Canvas.Controls.OfType(Of Amp).ToList
             Canvas.Controls.Remove(Old)
             Logic.SpeakerSystem.DelFromGroup(Old.myAmp)
             Old.myAmp.Dispose()
             Old.Dispose()
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A tile for one simulated amp or column on the canvas, shown big with the given tab open.
+    ''' </summary>
+    Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage), Optional ByVal EngineeringMode As Boolean = False) As Amp
+        ' The crossover and engineering tabs are there in engineering mode only.
+        Engineering = EngineeringMode
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
         Logic.SpeakerSystem.AddToGroup(Unit)

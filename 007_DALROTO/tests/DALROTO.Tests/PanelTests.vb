@@ -8,12 +8,14 @@ Imports Xunit
 <Collection("DALROTO devices")>
 Public Class PanelTests
     Private Const AmpMAC As String = "001BDE0A1001"
+    Private Const TwoWayAmpMAC As String = "001BDE0A1002"
     ' A PN1R at 96 kHz: the firmware with the limit-band filters.
     Private Const LimitAmpMAC As String = "001BDE0A1003"
     Private ReadOnly F As PanelFixture
 
     Public Sub New(ByVal Fixture As PanelFixture)
         F = Fixture
+        F.ClearCanvas()
     End Sub
 
     <Fact>
@@ -135,6 +137,21 @@ Public Class PanelTests
         Unit.RxBundles.GetIOAssignment(1)
         Assert.Equal(3, Unit.RxBundles.IOAssignments(1).Item(0).Channel)
         Assert.Equal(RCData.IBundles.BitResolution.Twty, Unit.TxBundles.GetResolution(1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub SuperviseShowsTheStatusAndSetsTheListenersGain()
+        F.Sim.Device(TwoWayAmpMAC).Snmp("1.3.6.1.4.1.2680.1.1.3.3.0") = DeviceSimulator.SnmpValue.Int(&H105)
+        Dim Listener As Amp = F.OpenTab(AmpMAC, Function(p) p.TabAbout)
+        PanelFixture.UserClicks(Listener.BigPanel._SupervisePanel.ListenerCheck)
+        Dim Tile As Amp = F.OpenTab(TwoWayAmpMAC, Function(p) p.TabAbout)
+        Dim Panel As SupervisePanel = Tile.BigPanel._SupervisePanel
+        Assert.Equal("ECode 5", Panel.ErrorsDetected.Text)
+        Assert.False(Panel.HFStatusPanel.Visible)
+        PanelFixture.UserSets(Panel.ListenerGainUpDown, -20)
+        F.Sent()
+        Listener.myAmp.UserGain.Value = 0 : Listener.myAmp.UserGain.ReadGain()
+        Assert.Equal(-20.0, Listener.myAmp.UserGain.Value)
     End Sub
 
     <Fact>
