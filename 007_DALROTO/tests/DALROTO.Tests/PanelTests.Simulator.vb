@@ -64,8 +64,9 @@ Public Class PanelFixture
                 Pass.WriteFilter()
             End If
         Next
-        ' The tile shows the unit's state once its microcontroller has reported it.
-        Unit.SendStateReq()
+        ' The tile shows the unit's state once its microcontroller has reported it, as after the
+        ' program's first serial poll.
+        Unit.CheckSerial()
         WaitFor(Function() Unit.PowerOn)
         Dim Tile As New Amp(Unit)
         Canvas.Controls.Add(Tile)
@@ -99,6 +100,33 @@ Public Class PanelFixture
         Radio.AutoCheck = True
         Radio.PerformClick()
     End Sub
+
+    ''' <summary>
+    ''' Answers the dialogs the program opens while Act runs, as a user would: Fill fills the
+    ''' dialog in, then the button with this text is pressed.
+    ''' </summary>
+    Public Sub Answering(ByVal ButtonText As String, ByVal Act As Action, Optional ByVal Fill As Action(Of Form) = Nothing)
+        Dim Answerer As New Timer With {.Interval = 200}
+        AddHandler Answerer.Tick, Sub()
+                                      For Each Dialog As Form In Application.OpenForms.Cast(Of Form).ToList
+                                          If Dialog Is Window Or Not Dialog.Visible Then Continue For
+                                          Dim Answer As Button = Descendants(Dialog).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = ButtonText)
+                                          If Answer Is Nothing Then Continue For
+                                          If Fill IsNot Nothing Then Fill(Dialog)
+                                          Answer.PerformClick()
+                                      Next
+                                  End Sub
+        Answerer.Start()
+        Try
+            Act()
+        Finally
+            Answerer.Stop()
+        End Try
+    End Sub
+
+    Private Shared Function Descendants(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
 
     ''' <summary>
     ''' The value the simulated device holds at the DSP register of an offset.

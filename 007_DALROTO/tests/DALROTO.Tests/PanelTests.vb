@@ -9,6 +9,7 @@ Imports Xunit
 Public Class PanelTests
     Private Const AmpMAC As String = "001BDE0A1001"
     Private Const TwoWayAmpMAC As String = "001BDE0A1002"
+    Private Const ColumnMAC As String = "001BDE0A0A21"
     ' A PN1R at 96 kHz: the firmware with the limit-band filters.
     Private Const LimitAmpMAC As String = "001BDE0A1003"
     Private ReadOnly F As PanelFixture
@@ -152,6 +153,33 @@ Public Class PanelTests
         F.Sent()
         Listener.myAmp.UserGain.Value = 0 : Listener.myAmp.UserGain.ReadGain()
         Assert.Equal(-20.0, Listener.myAmp.UserGain.Value)
+    End Sub
+
+    <Fact>
+    Public Sub SuperviseICWinksAndTestsAColumn()
+        Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabSuperviseIC)
+        Dim Panel As SupervisePanelIC = Tile.BigPanel._SupervisePanelIC
+        Dim Column As DeviceSimulator.IconyxColumn = F.Sim.Device(ColumnMAC).Columns(0)
+        PanelFixture.UserClicks(Panel.ToggleLEDButtonIC1)
+        PanelFixture.WaitFor(Function() Column.Led)
+        Assert.True(Column.Led)
+        Panel.TestToneHigh.Checked = True
+        PanelFixture.UserClicks(Panel.TestIC1Button)
+        Assert.True(Column.TestHigh)
+        Assert.NotEmpty(Column.Tone)
+    End Sub
+
+    <Fact>
+    Public Sub IconyxButtonsLockAndDisplayReachTheColumn()
+        Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabControlIC)
+        Dim Panel As IconyxPanel = Tile.BigPanel._IconyxPanel
+        Dim Column As DeviceSimulator.IconyxColumn = F.Sim.Device(ColumnMAC).Columns(0)
+        Dim DisplayWasOn As Boolean = Column.DisplayOn
+        PanelFixture.UserClicks(Panel.LockButtonsButton)
+        PanelFixture.UserClicks(Panel.SevenSegButton)
+        PanelFixture.WaitFor(Function() Column.ButtonLock And Column.DisplayOn <> DisplayWasOn)
+        Assert.True(Column.ButtonLock)
+        Assert.NotEqual(DisplayWasOn, Column.DisplayOn)
     End Sub
 
     <Fact>
