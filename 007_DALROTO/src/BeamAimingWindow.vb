@@ -185,11 +185,7 @@ Public Class BeamAimingWindow
 	''' </summary>
 	Private Sub ExportSetupButton_Click(sender As Object, e As EventArgs) Handles ExportSetupButton.Click
 		Dim SaveDialog As New SaveFileDialog With {.Filter = BeamDataFilter}
-		If SaveDialog.ShowDialog(Me) = DialogResult.OK Then ExportBeamData(SaveDialog.FileName)
-	End Sub
-
-	Friend Sub ExportBeamData(ByVal FileName As String)
-		IO.File.WriteAllText(FileName, LineArrayApplication.getProjectProperties.saveToString())
+		If SaveDialog.ShowDialog(Me) = DialogResult.OK Then IO.File.WriteAllText(SaveDialog.FileName, LineArrayApplication.getProjectProperties.saveToString())
 	End Sub
 
 	''' <summary>
@@ -198,12 +194,9 @@ Public Class BeamAimingWindow
 	''' </summary>
 	Private Sub ImportSetupButton_Click(sender As Object, e As EventArgs) Handles ImportSetupButton.Click
 		Dim OpenDialog As New OpenFileDialog With {.Filter = BeamDataFilter}
-		If OpenDialog.ShowDialog(Me) = DialogResult.OK Then ImportBeamData(OpenDialog.FileName)
-	End Sub
-
-	Friend Sub ImportBeamData(ByVal FileName As String)
+		If OpenDialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
 		Dim Setup As New BwBase.SBProperties
-		Setup.loadFromString(IO.File.ReadAllText(FileName))
+		Setup.loadFromString(IO.File.ReadAllText(OpenDialog.FileName))
 		LineArrayApplication.setProjectProperties(Setup)
 		LineArrayApplication.Project.changeMade = True
 		CheckBeamAmount()

@@ -124,6 +124,13 @@ Public Class PanelFixture
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Types a path into the file name box of a file dialog.
+    ''' </summary>
+    Public Shared Sub TypeFileName(ByVal Dialog As Form, ByVal Path As String)
+        Dialog.Controls.OfType(Of ComboBox).First(Function(Box) Box.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
+    End Sub
+
     Private Shared Function Descendants(ByVal Parent As Control) As IEnumerable(Of Control)
         Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
     End Function

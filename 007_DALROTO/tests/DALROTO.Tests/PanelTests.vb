@@ -183,6 +183,22 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub BeamSteeringExportsAndImportsTheBeamData()
+        Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabControlIC)
+        PanelFixture.UserClicks(Tile.BigPanel._IconyxPanel.BeamButton)
+        Dim Window As BeamAimingWindow = Application.OpenForms.OfType(Of BeamAimingWindow).Single
+        Dim File As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString & ".txt")
+        Dim Comment As String = Window.LineArrayApplication.panelProjectStatus.textBoxComments.Text
+        F.Answering("Save", Sub() PanelFixture.UserClicks(Window.ExportSetupButton), Sub(Dialog) PanelFixture.TypeFileName(Dialog, File))
+        Assert.True(IO.File.Exists(File))
+        Window.LineArrayApplication.panelProjectStatus.textBoxComments.Text = "changed"
+        F.Answering("Open", Sub() PanelFixture.UserClicks(Window.ImportSetupButton), Sub(Dialog) PanelFixture.TypeFileName(Dialog, File))
+        Assert.Equal(Comment, Window.LineArrayApplication.panelProjectStatus.textBoxComments.Text)
+        IO.File.Delete(File)
+        Window.Hide()
+    End Sub
+
+    <Fact>
     Public Sub FiltersValueSetByCodeAfterATypedEditIsNotSent()
         Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
