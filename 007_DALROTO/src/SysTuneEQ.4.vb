@@ -235,7 +235,7 @@ Partial Public Class SysTuneEQ
                 {HighShelfBypass, My.Resources.high_shelf_on}, {LowPassBypass, My.Resources.low_pass_on}, {EQBypass1, My.Resources.eq_on}, {EQBypass2, My.Resources.eq_on},
                 {EQBypass3, My.Resources.eq_on}, {EQBypass4, My.Resources.eq_on}, {EQBypass5, My.Resources.eq_on}, {EQBypass6, My.Resources.eq_on},
                 {EQBypass7, My.Resources.eq_on}, {EQBypass8, My.Resources.eq_on}}
-            BypassAllList = OnImages.Keys.Where(Function(FilterButton) FilterButton.Enabled AndAlso BitMapEquals(CType(FilterButton.BackgroundImage, Bitmap), OnImages(FilterButton))).ToList()
+            BypassAllList = OnImages.Keys.Where(Function(FilterButton) FilterButton.Enabled AndAlso BitMapEquals(CType(FilterButton.BackgroundImage, Bitmap), (OnImages(FilterButton)))).ToList()
             ClickBypassAllList()
             BypassAllFiltersButton.BackgroundImage = My.Resources.bypass_compress_on
             BypassAllFiltersButton.ForeColor = Drawing.Color.Red

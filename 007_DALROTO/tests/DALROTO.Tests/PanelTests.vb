@@ -199,6 +199,21 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub SysTuneEQWritesAndBypassesAllOnTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabIO)
+        Using Window As New SysTuneEQ
+            Window.Show()
+            Window.SetNewControl(Tile)
+            PanelFixture.UserSets(Window.GainPEQ2, 5)
+            Assert.Equal(CInt(5 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(1).OffsetGain))
+            PanelFixture.UserClicks(Window.BypassAllFiltersButton)
+            Assert.Equal("0", F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(1).OffsetGain))
+            PanelFixture.UserClicks(Window.BypassAllFiltersButton)
+            Assert.Equal(CInt(5 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(1).OffsetGain))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FiltersValueSetByCodeAfterATypedEditIsNotSent()
         Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
