@@ -216,6 +216,11 @@ Partial Public MustInherit Class CAmp
     Protected Sub New()
         _MACAddress = New List(Of String)
         _MACAddress.Add("")
+        ' Versions, serial number and password are empty until the device reports them.
+        _MicroCversion = ""
+        _HWversion = ""
+        _SerialNumber = ""
+        _Password = ""
     End Sub
 
 #Region "Events"
@@ -395,10 +400,16 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public ReadOnly Property IPConflictFound() As Boolean Implements IAmp.IPConflict
+    ''' <summary>
+    ''' Set by the network scan while another device answers on the same address.
+    ''' </summary>
+    Public Property IPConflictFound() As Boolean Implements IAmp.IPConflict
         Get
             Return IPConflict
         End Get
+        Set(ByVal value As Boolean)
+            IPConflict = value
+        End Set
     End Property
 
     Public Overridable Property CommController() As CommController Implements IAmp.CommController
@@ -447,11 +458,14 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
+    ''' <summary>
+    ''' The model as the device or the project names it; a unit added offline is given its model.
+    ''' </summary>
     Public Property UnitModel() As String Implements IAmp.UnitModel
         Get
             Return _UnitModel
         End Get
-        Protected Set(ByVal value As String)
+        Set(ByVal value As String)
             _UnitModel = value
         End Set
     End Property
@@ -468,10 +482,13 @@ Partial Public MustInherit Class CAmp
         End Get
     End Property
 
-    Public ReadOnly Property DSPversion() As String Implements IAmp.DSPversion
+    Public Property DSPversion() As String Implements IAmp.DSPversion
         Get
             Return _DSPversion
         End Get
+        Set(ByVal value As String)
+            _DSPversion = value
+        End Set
     End Property
 
     Public Overridable ReadOnly Property MicroCversion() As String Implements IAmp.MicroCversion
@@ -489,22 +506,31 @@ Partial Public MustInherit Class CAmp
         End Set
     End Property
 
-    Public ReadOnly Property Channels() As Integer Implements IAmp.Channels
+    Public Property Channels() As Integer Implements IAmp.Channels
         Get
             Return _Channels
         End Get
+        Set(ByVal value As Integer)
+            _Channels = value
+        End Set
     End Property
 
-    Public ReadOnly Property ChannelNames() As String() Implements IAmp.ChannelNames
+    Public Property ChannelNames() As String() Implements IAmp.ChannelNames
         Get
             Return _ChannelNames
         End Get
+        Set(ByVal value As String())
+            _ChannelNames = value
+        End Set
     End Property
 
-    Public ReadOnly Property SpeakerNames() As String() Implements IAmp.SpeakerNames
+    Public Property SpeakerNames() As String() Implements IAmp.SpeakerNames
         Get
             Return _SpeakerNames
         End Get
+        Set(ByVal value As String())
+            _SpeakerNames = value
+        End Set
     End Property
 
     Public ReadOnly Property NominalResistance() As Double() Implements IAmp.NominalResistance
@@ -1473,12 +1499,12 @@ Partial Public MustInherit Class CAmp
             Case "Power" : answer.InnerText = _Power.ToString
             Case "Temperature" : answer.InnerText = _Temp.ToString
             Case "Mute"
-                Dim channel As Integer = RemoteChannel(Request)
-                If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
+                Dim channel As Integer = CGroup.RemoteChannel(Request, _Mutes.Length)
+                If channel < 0 Then Return CGroup.RemoteError(doc, "ChannelNotFound")
                 answer.SetAttribute("channel", (channel + 1).ToString)
                 answer.InnerText = _Mutes(channel).ToString
             Case Else
-                Return RemoteError(doc, "UnknownDataRequest")
+                Return CGroup.RemoteError(doc, "UnknownDataRequest")
         End Select
         Return answer
     End Function
@@ -1506,8 +1532,8 @@ Partial Public MustInherit Class CAmp
                             _Mutes(i) = muteOn
                         Next
                     Else
-                        Dim channel As Integer = RemoteChannel(Request)
-                        If channel < 0 Then Return RemoteError(doc, "ChannelNotFound")
+                        Dim channel As Integer = CGroup.RemoteChannel(Request, _Mutes.Length)
+                        If channel < 0 Then Return CGroup.RemoteError(doc, "ChannelNotFound")
                         Select Case channel
                             Case 0 : If muteOn Then SendMute1On() Else SendMute1Off()
                             Case 1 : If muteOn Then SendMute2On() Else SendMute2Off()
@@ -1516,29 +1542,12 @@ Partial Public MustInherit Class CAmp
                         _Mutes(channel) = muteOn
                     End If
                 Case Else
-                    Return RemoteError(doc, "UnknownSettingRequest")
+                    Return CGroup.RemoteError(doc, "UnknownSettingRequest")
             End Select
         Catch
-            Return RemoteError(doc, "BadValue")
+            Return CGroup.RemoteError(doc, "BadValue")
         End Try
         Return ProcessRemoteDataRequest(Request)
-    End Function
-
-    ''' <summary>
-    ''' The request's channel attribute (1 to the amp's channels) as an index from 0; -1 when
-    ''' missing or out of range.
-    ''' </summary>
-    Private Function RemoteChannel(ByVal Request As XmlNode) As Integer
-        Dim channel As Integer
-        If Request.Attributes("channel") Is Nothing OrElse Not Integer.TryParse(Request.Attributes("channel").Value, channel) Then Return -1
-        If channel < 1 Or channel > _Mutes.Length Then Return -1
-        Return channel - 1
-    End Function
-
-    Private Shared Function RemoteError(ByVal Doc As XmlDocument, ByVal Message As String) As XmlNode
-        Dim node As XmlElement = Doc.CreateElement("Error")
-        node.InnerText = Message
-        Return node
     End Function
 
     ''' <summary>
