@@ -14,6 +14,7 @@ Public Class PanelFixture
     Public ReadOnly Window As New Form With {.Size = New Drawing.Size(1000, 800)}
     Public ReadOnly Canvas As New SystemGroupCustomContainerControl With {.Dock = DockStyle.Fill}
     Public ProjectChanged As Boolean
+    Private ReadOnly Units As New List(Of RCData.IAmp)
 
     Public Sub New()
         RCData.Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
@@ -37,12 +38,16 @@ Public Class PanelFixture
     ''' Each test starts on an empty canvas, as after deleting the tiles of the one before.
     ''' </summary>
     Public Sub ClearCanvas()
-        For Each Old As Amp In Canvas.Controls.OfType(Of Amp).ToList
+        For Each Old As SystemGroupItem In Canvas.Controls.OfType(Of SystemGroupItem).ToList
             Canvas.Controls.Remove(Old)
-            Logic.SpeakerSystem.DelFromGroup(Old.myAmp)
-            Old.myAmp.Dispose()
             Old.Dispose()
         Next
+        ' The units stop polling their devices.
+        For Each Unit As RCData.IAmp In Units
+            Unit.Dispose()
+        Next
+        Units.Clear()
+        Logic.InitializeDeviceCollections()
     End Sub
 
     ''' <summary>
@@ -51,9 +56,23 @@ Public Class PanelFixture
     Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage), Optional ByVal EngineeringMode As Boolean = False) As Amp
         ' The crossover and engineering tabs are there in engineering mode only.
         Engineering = EngineeringMode
+        Dim Unit As RCData.IAmp = NewUnit(MAC)
+        Logic.SpeakerSystem.AddToGroup(Unit)
+        Dim Tile As New Amp(Unit)
+        Canvas.Controls.Add(Tile)
+        Tile.SetForBig()
+        Tile.BigPanel.MainTabs.SelectedTab = Tab(Tile.BigPanel)
+        Window.Activate()
+        Application.DoEvents()
+        Return Tile
+    End Function
+
+    ''' <summary>
+    ''' A unit of the program's model for a simulated device, as the network scan connects it.
+    ''' </summary>
+    Private Function NewUnit(ByVal MAC As String) As RCData.IAmp
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
-        Logic.SpeakerSystem.AddToGroup(Unit)
         ' A device set up in the field has its pass filters at the ends of the band; the
         ' simulator's registers start at 0 Hz.
         Dim Passes As New List(Of RCData.CPass) From {Unit.UserHighPass, Unit.UserLowPass, Unit.LFHighPass, Unit.LFLowPass, Unit.MFHighPass, Unit.MFLowPass, Unit.HFHighPass}
@@ -68,13 +87,8 @@ Public Class PanelFixture
         ' program's first serial poll.
         Unit.CheckSerial()
         WaitFor(Function() Unit.PowerOn)
-        Dim Tile As New Amp(Unit)
-        Canvas.Controls.Add(Tile)
-        Tile.SetForBig()
-        Tile.BigPanel.MainTabs.SelectedTab = Tab(Tile.BigPanel)
-        Window.Activate()
-        Application.DoEvents()
-        Return Tile
+        Units.Add(Unit)
+        Return Unit
     End Function
 
     ''' <summary>
