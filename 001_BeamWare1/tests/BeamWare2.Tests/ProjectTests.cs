@@ -192,6 +192,7 @@ namespace BeamWare2.Tests
             {
                 File.Delete(second);
                 Program.Settings.setValue("ShowHorizontalOpeningAngle", 1);
+
             }
         }
 
