@@ -67,6 +67,10 @@ Public Class FirmwareTests
         Dim micro = F.Sim.Device(AmpMAC).Amp
         Try
             Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
+            ' An amp on the canvas has told its microcontroller version by the time the menu is used.
+            amp.StartSerial(100)
+            amp.SendStateReq()
+            TileFixture.Pump(Function() amp.MicroCversion <> "", 10)
             Using boxes As New MessageBoxes
                 Dim update As New UpdateMicroFirmware(amp)
                 ShowDriven(update, Sub()
