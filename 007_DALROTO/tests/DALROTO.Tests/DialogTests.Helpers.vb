@@ -20,6 +20,8 @@ Public Module Dialogs
                     RemoveHandler Dialog.VisibleChanged, shown
                     Dialog.BeginInvoke(New Action(Sub()
                                                       Try
+                                                          ' Let the dialog finish showing its controls first.
+                                                          Application.DoEvents()
                                                           Drive()
                                                       Catch ex As Exception
                                                           failure = ex
