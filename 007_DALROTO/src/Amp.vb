@@ -4865,10 +4865,11 @@ Partial Public Class Amp
     Private Sub StartedUp() Handles myAmp.StartedUp
         GlobalFunctions.Log(Me.Name & " (" & myAmp.MACAddress(0) & ") started up.")
         ' The restart is acted on only when the device is online, the bootloader is idle and
-        ' restarts are not ignored. Otherwise the StartedUp event only gets logged.
+        ' restarts are not ignored. Otherwise the StartedUp event only gets logged. The unit is
+        ' brought back online, which raises AmpOnline and so runs ampOnline with the unit alive.
         If myAmp.CommController.DeviceOnline(myAmp.MACAddress(0)) And myAmp.BootLoaderCurMode = (IAmp.BootLoaderMode.Idle) And Not myAmp.IgnoreRestarts Then
             Wait(1000)
-            ampOnline()
+            myAmp.Online()
         End If
 
     End Sub
@@ -6321,7 +6322,13 @@ Partial Public Class Amp
         End If
         If Listen Then
             _listenerInput = listener.myAmp.MainInputSelect.OutSelect(1)
-            listener.myAmp.ListenToAmp(myAmp)
+            Try
+                listener.myAmp.ListenToAmp(myAmp)
+            Catch ex As ArgumentOutOfRangeException
+                MsgBox("No CalriLix channel carries this speaker to the listener.", MsgBoxStyle.MsgBoxSetForeground)
+                BigPanel._SupervisePanel.ListenToMeButton.BackgroundImage = My.Resources.listen_off
+                Exit Sub
+            End Try
             canvas.ListeneeItem = Me
             EnterAboutMePage()
         Else

@@ -14,6 +14,7 @@ Public Class PanelFixture
     Public ReadOnly Window As New Form With {.Size = New Drawing.Size(1000, 800)}
     Public ReadOnly Canvas As New SystemGroupCustomContainerControl With {.Dock = DockStyle.Fill}
     Public ProjectChanged As Boolean
+    Private ReadOnly Units As New List(Of RCData.IAmp)
 
     Public Sub New()
         RCData.Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
@@ -34,14 +35,44 @@ Public Class PanelFixture
     End Sub
 
     ''' <summary>
+    ''' Each test starts on an empty canvas, as after deleting the tiles of the one before.
+    ''' </summary>
+    Public Sub ClearCanvas()
+        For Each Old As SystemGroupItem In Canvas.Controls.OfType(Of SystemGroupItem).ToList
+            Canvas.Controls.Remove(Old)
+            Old.Dispose()
+        Next
+        ' The units stop polling their devices.
+        For Each Unit As RCData.IAmp In Units
+            Unit.Dispose()
+        Next
+        Units.Clear()
+        Logic.InitializeDeviceCollections()
+    End Sub
+
+    ''' <summary>
     ''' A tile for one simulated amp or column on the canvas, shown big with the given tab open.
     ''' </summary>
     Public Function OpenTab(ByVal MAC As String, ByVal Tab As Func(Of BigAmpPanel, TabPage), Optional ByVal EngineeringMode As Boolean = False) As Amp
         ' The crossover and engineering tabs are there in engineering mode only.
         Engineering = EngineeringMode
+        Dim Unit As RCData.IAmp = NewUnit(MAC)
+        Logic.SpeakerSystem.AddToGroup(Unit)
+        Dim Tile As New Amp(Unit)
+        Canvas.Controls.Add(Tile)
+        Tile.SetForBig()
+        Tile.BigPanel.MainTabs.SelectedTab = Tab(Tile.BigPanel)
+        Window.Activate()
+        Application.DoEvents()
+        Return Tile
+    End Function
+
+    ''' <summary>
+    ''' A unit of the program's model for a simulated device, as the network scan connects it.
+    ''' </summary>
+    Private Function NewUnit(ByVal MAC As String) As RCData.IAmp
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
-        Logic.SpeakerSystem.AddToGroup(Unit)
         ' A device set up in the field has its pass filters at the ends of the band; the
         ' simulator's registers start at 0 Hz.
         Dim Passes As New List(Of RCData.CPass) From {Unit.UserHighPass, Unit.UserLowPass, Unit.LFHighPass, Unit.LFLowPass, Unit.MFHighPass, Unit.MFLowPass, Unit.HFHighPass}
@@ -52,15 +83,12 @@ Public Class PanelFixture
                 Pass.WriteFilter()
             End If
         Next
-        ' The tile shows the unit's state once its microcontroller has reported it.
-        Unit.SendStateReq()
+        ' The tile shows the unit's state once its microcontroller has reported it, as after the
+        ' program's first serial poll.
+        Unit.CheckSerial()
         WaitFor(Function() Unit.PowerOn)
-        Dim Tile As New Amp(Unit)
-        Canvas.Controls.Add(Tile)
-        Tile.SetForBig()
-        Tile.BigPanel.MainTabs.SelectedTab = Tab(Tile.BigPanel)
-        Application.DoEvents()
-        Return Tile
+        Units.Add(Unit)
+        Return Unit
     End Function
 
     ''' <summary>
@@ -88,13 +116,55 @@ Public Class PanelFixture
     End Sub
 
     ''' <summary>
+    ''' Answers the dialogs the program opens while Act runs, as a user would: Fill fills the
+    ''' dialog in, then the button with this text is pressed.
+    ''' </summary>
+    Public Sub Answering(ByVal ButtonText As String, ByVal Act As Action, Optional ByVal Fill As Action(Of Form) = Nothing)
+        Dim Answerer As New Timer With {.Interval = 200}
+        AddHandler Answerer.Tick, Sub()
+                                      For Each Dialog As Form In Application.OpenForms.Cast(Of Form).ToList
+                                          If Dialog Is Window Or Not Dialog.Visible Then Continue For
+                                          Dim Answer As Button = Descendants(Dialog).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = ButtonText)
+                                          If Answer Is Nothing Then Continue For
+                                          If Fill IsNot Nothing Then Fill(Dialog)
+                                          Answer.PerformClick()
+                                      Next
+                                  End Sub
+        Answerer.Start()
+        Try
+            Act()
+        Finally
+            Answerer.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Types a path into the file name box of a file dialog.
+    ''' </summary>
+    Public Shared Sub TypeFileName(ByVal Dialog As Form, ByVal Path As String)
+        Dialog.Controls.OfType(Of ComboBox).First(Function(Box) Box.DropDownStyle = ComboBoxStyle.DropDown).Text = Path
+    End Sub
+
+    Private Shared Function Descendants(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
+
+    ''' <summary>
     ''' The value the simulated device holds at the DSP register of an offset.
     ''' </summary>
-    Public Shared Function DeviceValue(ByVal Unit As RCData.IAmp, ByVal Offset As String) As String
+    Public Function DeviceValue(ByVal Unit As RCData.IAmp, ByVal Offset As String) As String
+        Sent()
         Dim Value As String = Nothing
         Unit.getVar(Value, Offset)
         Return Value
     End Function
+
+    ''' <summary>
+    ''' The program queues its SNMP writes: this waits until they have gone to the devices.
+    ''' </summary>
+    Public Sub Sent()
+        WaitFor(Function() Logic.CommController.SetSNMPQueueEmpty())
+    End Sub
 
     Public Shared Sub WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 15)
         Dim Until As DateTime = DateTime.Now.AddSeconds(Seconds)
