@@ -51,7 +51,6 @@ namespace BeamWare2.Tests
         /// <summary>The column's record, as if it had been written to it.</summary>
         public void Holds(RHColumnData record)
         {
-            record.HardwareID = HardwareID;
             Column.HardwareData[0x20] = record.Encode(false);
         }
 

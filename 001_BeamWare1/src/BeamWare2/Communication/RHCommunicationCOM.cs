@@ -364,10 +364,11 @@ namespace BeamWare2.Communication
                 return;
             }
         }
+
         /// <summary>
         /// The column registers that take its Canvas array and column number (the INI simulator's
-        /// Canvas-Array-ID and Canvas-Column-ID; 9 for a column in no array). The code names no
-        /// addresses for them: these two are this program's.
+        /// Canvas-Array-ID and Canvas-Column-ID; 9 for a column in no array), written as the test
+        /// tone's registers are. The code names no addresses for them: these two are this program's.
         /// </summary>
         private const string CanvasArrayRegister = "B2000060", CanvasColumnRegister = "B2000061";
 
@@ -400,14 +401,14 @@ namespace BeamWare2.Communication
                 SelectedIC = ids[i];
                 int[] position;
                 if (!canvas.TryGetValue(ids[i], out position)) position = new int[] { 9, 9 };
-                canvas.Remove(ids[i]);
                 if (columnExists())
                 {
+                    canvas.Remove(ids[i]);
                     com.SineToneCommand(selectedMAC, ColumnByte(ids[i]), createFIRBuffer(CanvasArrayRegister, new tribyte(position[0]).ToString()));
                     com.SineToneCommand(selectedMAC, ColumnByte(ids[i]), createFIRBuffer(CanvasColumnRegister, new tribyte(position[1]).ToString()));
                 }
             }
-            // Columns of the arrays that the port does not find.
+            // Columns of the arrays that the port does not reach.
             foreach (int id in canvas.Keys)
                 e.Result += "HW-ID " + id + " not reachable!";
             Close();
