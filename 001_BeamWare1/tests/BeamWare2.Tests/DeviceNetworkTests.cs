@@ -140,30 +140,6 @@ namespace BeamWare2.Tests
         }
 
         [Fact]
-        public void PrepareForCanvasNumbersTheArraysColumn()
-        {
-            if (NoLine()) return;
-            network.Holds(new RHColumnData { Identifier = 778, ColumnType = RHColumnType.IC8, ArrayType = RHArrayType.IC8, ArrayID = 4242, PosInArray = 1, ArrayLabel = "Stage" });
-            network.Column.Tone.Clear();
-            ui.Run(() =>
-            {
-                FormBeamWare2 window = Open();
-                ui.Scan(window, "radioButtonNewProject");
-                List<string> result = new List<string>();
-                ui.Expect<FormPrepareForCanvas>(f => f.DialogResult = DialogResult.OK);
-                // One column is soon done: its progress may close before it is seen.
-                ui.Expect(f => f is FormProgressDetectColumns, f => { }, true);
-                ui.ExpectMessage(DialogResult.OK, result);
-                Window.Click(window, "Network", "Prepare For Canvas");
-                Assert.Contains("\"array 1\": Stage (IC8)", result[0]);
-                Assert.Equal(0, Window.Project(window).getArray(0).CanvasID);
-                // Array 0, column 0.
-                Assert.Equal(new byte[3], network.Column.Tone["B2-00-00-60"]);
-                Assert.Equal(new byte[3], network.Column.Tone["B2-00-00-61"]);
-            });
-        }
-
-        [Fact]
         public void AColumnIsInitialized()
         {
             if (NoLine()) return;

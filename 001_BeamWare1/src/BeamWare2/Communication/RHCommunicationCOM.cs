@@ -364,53 +364,9 @@ namespace BeamWare2.Communication
                 return;
             }
         }
-
-        /// <summary>
-        /// The column registers that take its Canvas array and column number (the INI simulator's
-        /// Canvas-Array-ID and Canvas-Column-ID; 9 for a column in no array), written as the test
-        /// tone's registers are. The code names no addresses for them: these two are this program's.
-        /// </summary>
-        private const string CanvasArrayRegister = "B2000060", CanvasColumnRegister = "B2000061";
-
-        /// <summary>
-        /// Gives each column found on the port its array's index among the arrays passed (a List of
-        /// RHArray) and its zero-based position, as the INI simulator does.
-        /// </summary>
         public override void PrepareForCanvas(object sender, DoWorkEventArgs e)
         {
-            if (!Connect())
-            {
-                e.Result = "Could not connect to network!";
-                return;
-            }
-            BackgroundWorker bw = sender as BackgroundWorker;
-            List<BeamWare2.Objects.RHArray> arrays = (List<BeamWare2.Objects.RHArray>)e.Argument;
-            Dictionary<int, int[]> canvas = new Dictionary<int, int[]>();
-            e.Result = "The following Arrays are now prepared for Canvas on " + Port + ":" + Environment.NewLine;
-            for (int aid = 0; aid < arrays.Count; aid++)
-            {
-                foreach (BeamWare2.Objects.RHColumn column in arrays[aid].getColumns())
-                    canvas[column.HardwareID] = new int[] { aid, column.PosInArray - 1 };
-                arrays[aid].CanvasID = aid;
-                e.Result += "\"array " + (aid + 1) + "\": " + arrays[aid].DescriptionWithType + Environment.NewLine;
-            }
-            int[] ids = com.FoundHardware();
-            for (int i = 0; i < ids.Length; i++)
-            {
-                if (bw != null) bw.ReportProgress(100 * i / ids.Length, "Searching/Assigning HW-ID " + ids[i] + " on " + Port);
-                SelectedIC = ids[i];
-                int[] position;
-                if (!canvas.TryGetValue(ids[i], out position)) position = new int[] { 9, 9 };
-                if (columnExists())
-                {
-                    canvas.Remove(ids[i]);
-                    com.SineToneCommand(selectedMAC, ColumnByte(ids[i]), createFIRBuffer(CanvasArrayRegister, new tribyte(position[0]).ToString()));
-                    com.SineToneCommand(selectedMAC, ColumnByte(ids[i]), createFIRBuffer(CanvasColumnRegister, new tribyte(position[1]).ToString()));
-                }
-            }
-            // Columns of the arrays that the port does not reach.
-            foreach (int id in canvas.Keys)
-                e.Result += "HW-ID " + id + " not reachable!";
+            e.Result = "";
             Close();
         }
 
