@@ -145,6 +145,27 @@ Public Class TileFixture
             device.UserLowPass.Frequency = 20000
             device.UserLowPass.WriteFilter()
         End If
+        ' The driver protection the engineering page shows.
+        For Each excursion As CEqualizer In {device.LFExcursion, device.MFExcursion, device.HFExcursion}
+            If excursion Is Nothing Then Continue For
+            excursion.Frequency = 50
+            excursion.Bandwidth = 1
+            excursion.WriteAllValues()
+        Next
+        For Each limiter As CCompressor In {device.LFThermal, device.LFPeak, device.MFThermal, device.MFPeak, device.HFThermal, device.HFPeak}
+            If limiter Is Nothing Then Continue For
+            limiter.Ratio = 10
+            limiter.AttackTime = 10
+            limiter.ReleaseTime = 100
+            limiter.WriteAllRWValues()
+        Next
+        If TypeOf device Is CPx1v200 Then
+            For Each band As CPass In {CType(device, CPx1v200).LFLimitLowPass, CType(device, CPx1v200).MFLimitHighPass}
+                band.Slope = 1
+                band.Frequency = 500
+                band.WriteFilter()
+            Next
+        End If
         Return device
     End Function
 
@@ -166,7 +187,9 @@ Public Class TileFixture
         Dim synced As Boolean = False
         AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
         tile.myAmp.StartPullThread()
-        Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, 60)
+        ' An Iconyx unit's first pull reads its presets' descriptions, about 90 s on the simulator.
+        Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, 150)
+        Assert.True(synced, "The unit did not finish syncing.")
         answers.Dispose()
         Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
         Return tile
@@ -220,9 +243,18 @@ Public Class DialogAnswerer
         Ticker.Start()
     End Sub
 
+    ''' <summary>
+    ''' The file a file dialog is given: its name is typed in and the dialog's Open or Save pressed.
+    ''' </summary>
+    Public FileName As String
+
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         For Each dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-            If dialog.Modal Then
+            If dialog.Visible And FileName IsNot Nothing And dialog.GetType.DeclaringType Is GetType(Windows.Forms.CommonDialog) Then
+                Dim boxes As List(Of Windows.Forms.Control) = AllControls(dialog)
+                boxes.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = FileName
+                boxes.OfType(Of Windows.Forms.Button).First(Function(b) b.Text.Replace("&", "") = "Open" Or b.Text.Replace("&", "") = "Save").PerformClick()
+            ElseIf dialog.Modal Then
                 Dim words As New List(Of String) From {dialog.Text}
                 For Each field As Reflection.FieldInfo In dialog.GetType.GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
                     If field.FieldType Is GetType(String) AndAlso field.GetValue(dialog) IsNot Nothing Then words.Add(CStr(field.GetValue(dialog)))
@@ -232,6 +264,15 @@ Public Class DialogAnswerer
             End If
         Next
     End Sub
+
+    Private Shared Function AllControls(ByVal Parent As Windows.Forms.Control) As List(Of Windows.Forms.Control)
+        Dim found As New List(Of Windows.Forms.Control)
+        For Each child As Windows.Forms.Control In Parent.Controls
+            found.Add(child)
+            found.AddRange(AllControls(child))
+        Next
+        Return found
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Ticker.Stop()

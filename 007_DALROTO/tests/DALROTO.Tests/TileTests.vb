@@ -14,6 +14,8 @@ Public Class TileTests
 
     Private Const AmpMAC As String = "001BDE0A1001"
     Private Const ThreeWayMAC As String = "001BDE0A1002"
+    ''' <summary>A PN1R whose firmware has the limiter filters of the engineering page.</summary>
+    Private Const FilterMAC As String = "001BDE0A1003"
     Private Const IconyxMAC As String = "001BDE0A0A21"
     Private Const SourceMAC As String = "00602B0C0001"
     Private ReadOnly F As TileFixture
@@ -21,7 +23,7 @@ Public Class TileTests
     Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
         ' Each test starts with the amps powered and unmuted, whatever the last one left.
-        For Each MAC As String In {AmpMAC, ThreeWayMAC}
+        For Each MAC As String In {AmpMAC, ThreeWayMAC, FilterMAC}
             Micro(MAC).Power = True
             For i As Integer = 0 To Micro(MAC).Mutes.Length - 1
                 Micro(MAC).Mutes(i) = False
@@ -239,6 +241,61 @@ Public Class TileTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A tile made in an engineer's session, the only one that builds the engineering page, with
+    ''' that page open.
+    ''' </summary>
+    Private Function EngineeringTile(ByVal MAC As String) As Amp
+        Dim tile As Amp = Nothing
+        F.OnUI(Sub()
+                   GlobalFunctions.Engineering = True
+                   Try
+                       tile = F.AmpTile(MAC)
+                       tile.SetForBig()
+                   Finally
+                       GlobalFunctions.Engineering = False
+                   End Try
+                   TileFixture.OpenTab(tile, tile.BigPanel.TabEngineering)
+               End Sub)
+        Return tile
+    End Function
+
+    <Fact>
+    Public Sub TheEngineeringPageSetsTheLimiterFiltersOfTheDevice()
+        Dim tile As Amp = EngineeringTile(FilterMAC)
+        F.OnUI(Sub()
+                   Dim page As EngineeringPanel = tile.BigPanel._EngineeringPanel
+                   Assert.True(Showing(page.LFLowPassBox))
+                   TileFixture.Raise(page, "LFLowPassFrequencyChanged", 800)
+                   TileFixture.Raise(page, "MFHighPassFrequencyChanged", 300)
+                   Click(page.LFLowPassBypass)
+                   Dim unit As CPx1v200 = CType(ReadBack(FilterMAC), CPx1v200)
+                   Assert.Equal(800, unit.LFLimitLowPass.Frequency)
+                   Assert.Equal(300, unit.MFLimitHighPass.Frequency)
+                   Assert.True(unit.LFLimitLowPass.Bypass)
+                   Assert.False(unit.MFLimitHighPass.Bypass)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SaveDSPToBinStoresTheSettingsAndWritesTheDevicesImage()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "tile-" & Guid.NewGuid.ToString("N") & ".bin")
+        Dim tile As Amp = EngineeringTile(AmpMAC)
+        F.OnUI(Sub()
+                   Using answers As New DialogAnswerer(Windows.Forms.DialogResult.OK) With {.FileName = file}
+                       Click(tile.BigPanel._EngineeringPanel.PullBinButton)
+                       Assert.Equal(1, answers.Texts.Count)
+                       Assert.Contains("successful", answers.Texts(0))
+                   End Using
+               End Sub, ExpectDialogs:=True)
+        Try
+            ' The image is the megabyte of the unit's flash.
+            Assert.Equal(1 << 20, New IO.FileInfo(file).Length)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ABundleChosenInTheRoutingMenuReachesTheDevice()
         F.OnUI(Sub()
@@ -331,6 +388,34 @@ Public Class TileTests
                    Finally
                        GlobalFunctions.OperatorDetails = granted
                    End Try
+               End Sub)
+    End Sub
+#End Region
+
+#Region "Iconyx"
+    <Fact>
+    Public Sub AnIconyxColumnsDisplayLockAndLEDAreSetFromItsPages()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(IconyxMAC)
+                   Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
+                   tile.SetForBig()
+                   TileFixture.OpenTab(tile, tile.BigPanel.TabControlIC)
+                   Dim panel As IconyxPanel = tile.BigPanel._IconyxPanel
+                   Dim displayOn As Boolean = column.DisplayOn
+                   Click(panel.SevenSegButton)
+                   TileFixture.Pump(Function() column.DisplayOn <> displayOn)
+                   Assert.True(column.DisplayOn <> displayOn And column.DisplayOn = (panel.SevenSegButton.Text = "ON"), "seven-segment display")
+                   Click(panel.LockButtonsButton)
+                   TileFixture.Pump(Function() column.ButtonLock = Shows(panel.LockButtonsButton, Res.lock_icon))
+                   Assert.True(column.ButtonLock = Shows(panel.LockButtonsButton, Res.lock_icon), "button lock")
+                   TileFixture.OpenTab(tile, tile.BigPanel.TabSuperviseIC)
+                   Dim supervise As SupervisePanelIC = tile.BigPanel._SupervisePanelIC
+                   ' The first column's switch addresses the first column of the unit.
+                   Assert.Equal(0D, supervise.Dip1.Value)
+                   Dim ledOn As Boolean = Not Shows(supervise.ToggleLEDButtonIC1, Res.wink_on_IC)
+                   Click(supervise.ToggleLEDButtonIC1)
+                   TileFixture.Pump(Function() column.Led = ledOn)
+                   Assert.True(column.Led = ledOn, "column LED")
                End Sub)
     End Sub
 #End Region
