@@ -297,6 +297,40 @@ Public Class TileTests
     End Sub
 
     <Fact>
+    Public Sub AFilterFileExportedFromATileIsImportedBack()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "tile-" & Guid.NewGuid.ToString("N") & ".xgfb")
+        Try
+            F.OnUI(Sub()
+                       Dim tile As Amp = F.AmpTile(AmpMAC)
+                       tile.myAmp.UserGain.Value = -12
+                       tile.myAmp.UserGain.WriteGain()
+                       tile.myAmp.UserDelay.Value = 5
+                       tile.myAmp.UserDelay.WriteDelay()
+                       Using answers As New DialogAnswerer(Windows.Forms.DialogResult.OK) With {.FileName = file}
+                           tile.TinyPanelContextMenuStrip.ExportToGFBItem.PerformClick()
+                           Assert.Empty(answers.Texts)
+                       End Using
+                       Assert.True(IO.File.Exists(file))
+                       tile.myAmp.UserGain.Value = -30
+                       tile.myAmp.UserGain.WriteGain()
+                       tile.myAmp.UserDelay.Value = 0
+                       tile.myAmp.UserDelay.WriteDelay()
+                       Using answers As New DialogAnswerer(Windows.Forms.DialogResult.OK) With {.FileName = file}
+                           tile.TinyPanelContextMenuStrip.ImportFromGFBItem.PerformClick()
+                           Assert.Empty(answers.Texts)
+                       End Using
+                       Dim unit As IAmp = ReadBack(AmpMAC)
+                       Assert.Equal(-12.0, unit.UserGain.Value)
+                       Assert.Equal(5.0, unit.UserDelay.Value, 1)
+                       tile.SetForBig()
+                       Assert.Equal(-12D, tile.BigPanel.GainUpDown.Value)
+                   End Sub, ExpectDialogs:=True)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ABundleChosenInTheRoutingMenuReachesTheDevice()
         F.OnUI(Sub()
                    Dim tile As Amp = F.AmpTile(AmpMAC)
