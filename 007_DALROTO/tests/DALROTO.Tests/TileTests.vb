@@ -331,6 +331,34 @@ Public Class TileTests
     End Sub
 
     <Fact>
+    Public Sub ADeviceDroppedOnAVirtualTileTakesTheTilesSettings()
+        F.OnUI(Sub()
+                   ' A speaker added to the design, as the New Speaker menu adds one.
+                   Dim design As IAmp = AmpFactory.CreateUnit("PF1-200R", "v1.40")
+                   design.CommController = F.Logic.CommController
+                   design.UnitModel = "PF1-200R"
+                   design.UserGain.Value = -33
+                   Dim tile As New Amp(design)
+                   F.Window.SystemGrouping.Controls.Add(tile)
+                   Dim tileHandle As IntPtr = tile.Handle
+                   Dim assigned As IAmp = Nothing
+                   AddHandler tile.ItemAssigned, Sub(ByRef unit As IAmp) assigned = unit
+                   Dim device As IAmp = F.Unit(AmpMAC)
+                   Dim drop As New Windows.Forms.DataObject(GetType(IAmp).FullName, device)
+                   Using answers As New DialogAnswerer(Windows.Forms.DialogResult.Yes)
+                       tile.TinyPanel.GetType.GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(tile.TinyPanel, New Object() {New Windows.Forms.DragEventArgs(drop, 0, 0, 0, Windows.Forms.DragDropEffects.All, Windows.Forms.DragDropEffects.Move)})
+                       ' The device's settings differ from the design's, and the design's are kept.
+                       Assert.Equal(1, answers.Texts.Count)
+                       Assert.StartsWith("DSP Data Mismatch", answers.Texts(0))
+                   End Using
+                   Assert.Same(design, assigned)
+                   Assert.Equal(AmpMAC, design.MACAddress(0))
+                   TileFixture.Pump(Function() ReadBack(AmpMAC).UserGain.Value = -33, 20)
+                   Assert.Equal(-33.0, ReadBack(AmpMAC).UserGain.Value)
+               End Sub, ExpectDialogs:=True)
+    End Sub
+
+    <Fact>
     Public Sub ABundleChosenInTheRoutingMenuReachesTheDevice()
         F.OnUI(Sub()
                    Dim tile As Amp = F.AmpTile(AmpMAC)
