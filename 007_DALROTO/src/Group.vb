@@ -1717,7 +1717,6 @@ Partial Public Class Group
                     actualDiff = -(maxSubDiff)
                     With CType(Me.TopLevelControl, SpeakerNetForm) : .StatusLabel.Text = "Member amp/subgroup hit lower limit. Delay adjusted accordingly." : End With
                 End If
-                myGroup.SetRelativeDelay(actualDiff)
             ElseIf actualDiff > 0 Then
                 'The maximum incrementability of any subgroup delays is the difference between it and the highest delay'd one
                 maxSubDiff = (18 - maxAllowedToMax)
@@ -1729,12 +1728,12 @@ Partial Public Class Group
                     actualDiff = 18 - (maxAllowedToMax)
                     With CType(Me.TopLevelControl, SpeakerNetForm) : .StatusLabel.Text = "Member amp/subgroup hit upper limit. Delay adjusted accordingly." : End With
                 End If
-                myGroup.SetRelativeDelay(actualDiff)
             End If
-            ' The group's delay moves by the clamped amount, not the requested one. If the new
-            ' value equals the current delay, actualDiff is 0, no relative delay is sent and
-            ' members are pushed 0. Members only get a whole number: CInt rounds half to even, so
-            ' 0.5 pushes 0 and 1.5 pushes 2.
+            ' The group's delay moves by the clamped amount, not the requested one, and PushDelay
+            ' alone moves the members (CGroup.SetRelativeDelay would move them a second time). If
+            ' the new value equals the current delay, actualDiff is 0 and members are pushed 0.
+            ' Members only get a whole number: CInt rounds half to even, so 0.5 pushes 0 and 1.5
+            ' pushes 2.
             myGroup.Delay += actualDiff
 
             'Set delay on Control Panel windows

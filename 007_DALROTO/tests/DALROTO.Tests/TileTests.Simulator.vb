@@ -80,8 +80,12 @@ Public Class TileFixture
     ''' Selects a tab of the big view; the tab builds its panel as on a click.
     ''' </summary>
     Public Shared Sub OpenTab(ByVal Tile As Amp, ByVal Tab As Windows.Forms.TabPage)
-        Tile.BigPanel.MainTabs.SelectedTab = Tab
-        Tile.BigPanel.TriggerTabSelect()
+        OpenTab(Tile.BigPanel, Tab)
+    End Sub
+
+    Public Shared Sub OpenTab(ByVal Panel As BigAmpPanel, ByVal Tab As Windows.Forms.TabPage)
+        Panel.MainTabs.SelectedTab = Tab
+        Panel.TriggerTabSelect()
     End Sub
 
     ''' <summary>

@@ -533,6 +533,35 @@ Public Class TileTests
     End Sub
 
     <Fact>
+    Public Sub GroupInputsAndDelayReachEveryMember()
+        F.OnUI(Sub()
+                   Dim front As Amp = F.AmpTile(AmpMAC)
+                   Dim side As Amp = F.AmpTile(ThreeWayMAC)
+                   For Each member As Amp In {front, side}
+                       member.myAmp.TotalDelay = 2
+                       member.myAmp.SetDelays()
+                   Next
+                   Dim group As Group = F.GroupTile("Stage", front, side)
+                   group.SetForBig()
+                   TileFixture.OpenTab(group.BigPanel, group.BigPanel.TabIO)
+                   Dim page As ConnectPanel = group.BigPanel._ConnectPanel
+                   page.RadioMainAnalog1.Checked = True
+                   TileFixture.Raise(page, "MainInputChanged", 3)
+                   page.RadioPriorityCalrilix2.Checked = True
+                   TileFixture.Raise(page, "PriorityInputChanged", 2)
+                   For Each MAC As String In {AmpMAC, ThreeWayMAC}
+                       Dim unit As IAmp = ReadBack(MAC)
+                       Assert.Equal(3, unit.MainInputSelect.OutSelect(1))
+                       Assert.Equal(2, unit.MainInputSelect.OutSelect(2))
+                   Next
+                   TileFixture.Raise(group.BigPanel, "DelayUpDownValueChanged", 5.0)
+                   ' Each member moves by the group's step.
+                   Assert.Equal(7.0, ReadBack(AmpMAC).UserDelay.Value, 1)
+                   Assert.Equal(7.0, ReadBack(ThreeWayMAC).UserDelay.Value, 1)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AGroupsWinkWithAudioEndsByItself()
         F.OnUI(Sub()
                    Dim front As Amp = F.AmpTile(AmpMAC)
