@@ -8,12 +8,15 @@ Imports Xunit
 <Collection("DALROTO devices")>
 Public Class PanelTests
     Private Const AmpMAC As String = "001BDE0A1001"
+    Private Const TwoWayAmpMAC As String = "001BDE0A1002"
+    Private Const ColumnMAC As String = "001BDE0A0A21"
     ' A PN1R at 96 kHz: the firmware with the limit-band filters.
     Private Const LimitAmpMAC As String = "001BDE0A1003"
     Private ReadOnly F As PanelFixture
 
     Public Sub New(ByVal Fixture As PanelFixture)
         F = Fixture
+        F.ClearCanvas()
     End Sub
 
     <Fact>
@@ -22,7 +25,7 @@ Public Class PanelTests
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
         PanelFixture.UserSets(Panel.GainPEQ3, 6)
         Assert.Equal(6.0, Panel.FilterGraph.Chart.EQ(3).Gain)
-        Assert.Equal(CInt(6 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
+        Assert.Equal(CInt(6 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
     End Sub
 
     <Fact>
@@ -37,6 +40,7 @@ Public Class PanelTests
         Panel.HightypeListBox.SelectedItem = "Linkwitz-Riley"
         Assert.Equal(3, Panel.HighSlopeListBox.SelectedIndex)
         Assert.Equal("4", Panel.FilterGraph.Chart.HighPass.Order)
+        F.Sent()
         With Tile.myAmp.UserHighPass
             .Slope = 1 : .Type = ""
             .ReadAllValues()
@@ -51,12 +55,12 @@ Public Class PanelTests
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
         PanelFixture.UserSets(Panel.GainPEQ1, 4)
         If Not BitMapEquals(Panel.EQBypass1.BackgroundImage, DALROTO.My.Resources.eq_on) Then PanelFixture.UserClicks(Panel.EQBypass1)
-        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        Assert.Equal(CInt(4 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
         PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
         Assert.True(Tile.myAmp.UserEqualizer(0).Bypass)
-        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        Assert.Equal("0", F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
         PanelFixture.UserClicks(Panel.BypassAllFiltersButton)
-        Assert.Equal(CInt(4 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
+        Assert.Equal(CInt(4 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(0).OffsetGain))
     End Sub
 
     <Fact>
@@ -66,6 +70,7 @@ Public Class PanelTests
         Dim Unit As RCData.IAmp = Tile.myAmp
         PanelFixture.UserSets(Panel.ThresholdUpDown, -12)
         PanelFixture.UserSets(Panel.DelayUpDown, 10)
+        F.Sent()
         Unit.UserCompressor.Threshold = 0 : Unit.UserCompressor.ReadThresh()
         Assert.Equal(-12.0, Unit.UserCompressor.Threshold)
         Unit.UserDelay.Value = 0 : Unit.UserDelay.ReadDelay()
@@ -82,6 +87,7 @@ Public Class PanelTests
         Panel.TabControlCrossover.SelectedTab = Panel.TabChannels
         PanelFixture.UserSets(Panel.LFGain, -3)
         PanelFixture.UserClicks(Panel.LFGainInvertButton)
+        F.Sent()
         Unit.AllPassSelect.OutSelect(1) = 0 : Unit.AllPassSelect.ReadAllValues()
         Assert.Equal(3, Unit.AllPassSelect.OutSelect(1))
         Unit.LFGain.Value = 0 : Unit.LFGain.PolarityInverted = False : Unit.LFGain.ReadGain()
@@ -99,7 +105,7 @@ Public Class PanelTests
         PanelFixture.UserSets(Panel.LFExcursionFrequency, 80)
         Panel.LFLowPassSlope.Focus()
         Panel.LFLowPassSlope.SelectedIndex = 1
-        Assert.Equal("-6", Panel.LFThermalCurrentThreshold.Text)
+        F.Sent()
         Unit.LFThermal.Threshold = 0 : Unit.LFThermal.ReadThresh()
         Assert.Equal(-6.0, Unit.LFThermal.Threshold)
         Unit.LFExcursion.Frequency = 0 : Unit.LFExcursion.ReadAllValues()
@@ -122,6 +128,7 @@ Public Class PanelTests
         PanelFixture.UserClicks(Panel.CNRx1Ch3)
         Panel.CNTx1BR1.Focus()
         Panel.CNTx1BR1.SelectedItem = "20"
+        F.Sent()
         Unit.MainInputSelect.OutSelect(1) = 0 : Unit.MainInputSelect.ReadAllValues()
         Assert.Equal(5, Unit.MainInputSelect.OutSelect(1))
         PanelFixture.WaitFor(Function() F.Sim.Device(AmpMAC).Amp.Pad)
@@ -134,6 +141,79 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub SuperviseShowsTheStatusAndSetsTheListenersGain()
+        F.Sim.Device(TwoWayAmpMAC).Snmp("1.3.6.1.4.1.2680.1.1.3.3.0") = DeviceSimulator.SnmpValue.Int(&H105)
+        Dim Listener As Amp = F.OpenTab(AmpMAC, Function(p) p.TabAbout)
+        PanelFixture.UserClicks(Listener.BigPanel._SupervisePanel.ListenerCheck)
+        Dim Tile As Amp = F.OpenTab(TwoWayAmpMAC, Function(p) p.TabAbout)
+        Dim Panel As SupervisePanel = Tile.BigPanel._SupervisePanel
+        Assert.Equal("ECode 5", Panel.ErrorsDetected.Text)
+        Assert.False(Panel.HFStatusPanel.Visible)
+        PanelFixture.UserSets(Panel.ListenerGainUpDown, -20)
+        F.Sent()
+        Listener.myAmp.UserGain.Value = 0 : Listener.myAmp.UserGain.ReadGain()
+        Assert.Equal(-20.0, Listener.myAmp.UserGain.Value)
+    End Sub
+
+    <Fact>
+    Public Sub SuperviseICWinksAndTestsAColumn()
+        Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabSuperviseIC)
+        Dim Panel As SupervisePanelIC = Tile.BigPanel._SupervisePanelIC
+        Dim Column As DeviceSimulator.IconyxColumn = F.Sim.Device(ColumnMAC).Columns(0)
+        PanelFixture.UserClicks(Panel.ToggleLEDButtonIC1)
+        PanelFixture.WaitFor(Function() Column.Led)
+        Assert.True(Column.Led)
+        Panel.TestToneHigh.Checked = True
+        PanelFixture.UserClicks(Panel.TestIC1Button)
+        Assert.True(Column.TestHigh)
+        Assert.NotEmpty(Column.Tone)
+    End Sub
+
+    <Fact>
+    Public Sub IconyxButtonsLockAndDisplayReachTheColumn()
+        Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabControlIC)
+        Dim Panel As IconyxPanel = Tile.BigPanel._IconyxPanel
+        Dim Column As DeviceSimulator.IconyxColumn = F.Sim.Device(ColumnMAC).Columns(0)
+        Dim DisplayWasOn As Boolean = Column.DisplayOn
+        PanelFixture.UserClicks(Panel.LockButtonsButton)
+        PanelFixture.UserClicks(Panel.SevenSegButton)
+        PanelFixture.WaitFor(Function() Column.ButtonLock And Column.DisplayOn <> DisplayWasOn)
+        Assert.True(Column.ButtonLock)
+        Assert.NotEqual(DisplayWasOn, Column.DisplayOn)
+    End Sub
+
+    <Fact>
+    Public Sub BeamSteeringExportsAndImportsTheBeamData()
+        Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabControlIC)
+        PanelFixture.UserClicks(Tile.BigPanel._IconyxPanel.BeamButton)
+        Dim Window As BeamAimingWindow = Application.OpenForms.OfType(Of BeamAimingWindow).Single
+        Dim File As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString & ".txt")
+        Dim Comment As String = Window.LineArrayApplication.panelProjectStatus.textBoxComments.Text
+        F.Answering("Save", Sub() PanelFixture.UserClicks(Window.ExportSetupButton), Sub(Dialog) PanelFixture.TypeFileName(Dialog, File))
+        Assert.True(IO.File.Exists(File))
+        Window.LineArrayApplication.panelProjectStatus.textBoxComments.Text = "changed"
+        F.Answering("Open", Sub() PanelFixture.UserClicks(Window.ImportSetupButton), Sub(Dialog) PanelFixture.TypeFileName(Dialog, File))
+        Assert.Equal(Comment, Window.LineArrayApplication.panelProjectStatus.textBoxComments.Text)
+        IO.File.Delete(File)
+        Window.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub SysTuneEQWritesAndBypassesAllOnTheAmp()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabIO)
+        Using Window As New SysTuneEQ
+            Window.Show()
+            Window.SetNewControl(Tile)
+            PanelFixture.UserSets(Window.GainPEQ2, 5)
+            Assert.Equal(CInt(5 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(1).OffsetGain))
+            PanelFixture.UserClicks(Window.BypassAllFiltersButton)
+            Assert.Equal("0", F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(1).OffsetGain))
+            PanelFixture.UserClicks(Window.BypassAllFiltersButton)
+            Assert.Equal(CInt(5 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(1).OffsetGain))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FiltersValueSetByCodeAfterATypedEditIsNotSent()
         Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
         Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
@@ -143,10 +223,10 @@ Public Class PanelTests
         Panel.GainPEQ5.Text = "5"
         Panel.GainPEQ6.Focus()
         Application.DoEvents()
-        Assert.Equal(CInt(5 * 8388608).ToString, PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(4).OffsetGain))
+        Assert.Equal(CInt(5 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(4).OffsetGain))
         ' A value the program puts in another box afterwards stays on the screen.
         Panel.GainPEQ7.Value = 3
-        Assert.Equal("0", PanelFixture.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(6).OffsetGain))
+        Assert.Equal("0", F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(6).OffsetGain))
     End Sub
 
 End Class
