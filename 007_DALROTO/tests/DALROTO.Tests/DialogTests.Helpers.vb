@@ -10,10 +10,13 @@ Public Module Dialogs
     ''' <summary>
     ''' Runs the dialog modally, as the program shows it (again, for the ones it keeps); Drive runs
     ''' once it is shown and must close it. An exception in Drive closes the dialog and is thrown
-    ''' again here.
+    ''' again here. So that nothing holds the run, a dialog still open 5 s after Drive returned, a
+    ''' message box of this thread that no MessageBoxes answers and another modal window of this
+    ''' thread left open for 10 s are closed, and fail the test.
     ''' </summary>
     Public Function ShowDriven(ByVal Dialog As Form, ByVal Drive As Action, Optional ByVal Owner As IWin32Window = Nothing) As DialogResult
         Dim failure As Exception = Nothing
+        Dim driven As DateTime = DateTime.MaxValue
         Dim shown As EventHandler = Nothing
         shown = Sub()
                     If Not Dialog.Visible Then Return
@@ -26,11 +29,38 @@ Public Module Dialogs
                                                       Catch ex As Exception
                                                           failure = ex
                                                           Dialog.Close()
+                                                      Finally
+                                                          driven = DateTime.Now
                                                       End Try
                                                   End Sub))
                 End Sub
         AddHandler Dialog.VisibleChanged, shown
-        Dim result As DialogResult = Dialog.ShowDialog(Owner)
+        Dim fail As Action(Of String) = Sub(why) failure = If(failure, New Exception(why))
+        Dim seen As New Dictionary(Of Form, DateTime)
+        Dim result As DialogResult
+        Using guard As New Timer With {.Interval = 250}
+            AddHandler guard.Tick, Sub()
+                                       If Not MessageBoxes.Answering Then
+                                           For Each text As String In MessageBoxes.Answer()
+                                               fail("A message box was raised: " & text)
+                                           Next
+                                       End If
+                                       For Each other As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                           If other Is Dialog OrElse Not other.Visible OrElse Not other.Modal OrElse other.InvokeRequired Then Continue For
+                                           If Not seen.ContainsKey(other) Then seen(other) = DateTime.Now
+                                           If DateTime.Now - seen(other) < TimeSpan.FromSeconds(10) Then Continue For
+                                           fail("A window was left open: " & other.Text)
+                                           other.Close()
+                                       Next
+                                       If Dialog.Visible And DateTime.Now - driven > TimeSpan.FromSeconds(5) Then
+                                           fail("The dialog was left open.")
+                                           Dialog.Close()
+                                       End If
+                                   End Sub
+            guard.Start()
+            result = Dialog.ShowDialog(Owner)
+        End Using
+        If driven = DateTime.MaxValue Then fail("The dialog closed (" & result.ToString() & ") before it was driven.")
         If failure IsNot Nothing Then Throw New Exception("The dialog failed: " & failure.ToString(), failure)
         Return result
     End Function
@@ -85,8 +115,9 @@ Public Module Dialogs
 End Module
 
 ''' <summary>
-''' Drives the first dialog of type T that the program itself opens (modally) while this lives;
-''' an exception in Drive closes that dialog and is thrown again at Dispose.
+''' Drives the first dialog of type T that the program itself opens (modally) on this thread while
+''' this lives; an exception in Drive closes that dialog and is thrown again at Dispose, and so is
+''' a dialog that Drive leaves open (closed 5 s after Drive returned, or at Dispose).
 ''' </summary>
 Public Class WhenShown(Of T As Form)
     Implements IDisposable
@@ -94,6 +125,8 @@ Public Class WhenShown(Of T As Form)
     Public Ran As Boolean
     Private Failure As Exception
     Private ReadOnly Drive As Action(Of T)
+    Private Dialog As T
+    Private Driven As DateTime
     Private WithEvents Ticker As New Timer With {.Interval = 50}
 
     Public Sub New(ByVal Drive As Action(Of T))
@@ -102,19 +135,31 @@ Public Class WhenShown(Of T As Form)
     End Sub
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
-        Dim dialog As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible And Not d.InvokeRequired)
-        If dialog Is Nothing Then Return
-        Ticker.Stop()
+        If Ran Then
+            If DateTime.Now - Driven > TimeSpan.FromSeconds(5) Then CloseLeftOpen()
+            Return
+        End If
+        Dialog = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(d) d.Visible And Not d.InvokeRequired)
+        If Dialog Is Nothing Then Return
         Ran = True
         Try
-            Drive(dialog)
+            Drive(Dialog)
         Catch ex As Exception
             Failure = ex
-            dialog.Close()
+            Dialog.Close()
         End Try
+        Driven = DateTime.Now
+    End Sub
+
+    Private Sub CloseLeftOpen()
+        Ticker.Stop()
+        If Dialog Is Nothing OrElse Not Dialog.Visible Then Return
+        Failure = If(Failure, New Exception("The dialog was left open."))
+        Dialog.Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        CloseLeftOpen()
         Ticker.Dispose()
         If Failure IsNot Nothing Then Throw New Exception("The dialog failed: " & Failure.ToString(), Failure)
     End Sub
@@ -138,29 +183,52 @@ End Class
 ''' <summary>
 ''' Answers the message boxes that a dialog shows while a test drives it with their first button
 ''' (OK, or Yes) and keeps their texts. Create it on the test's thread, before the dialog is driven;
-''' boxes of other threads are left alone.
+''' boxes of other threads are left alone. Those of this thread still open at Dispose are answered
+''' then.
 ''' </summary>
 Public Class MessageBoxes
     Implements IDisposable
 
+    <ThreadStatic> Private Shared Alive As Integer
     Public ReadOnly Texts As New List(Of String)
     Private WithEvents Ticker As New Timer With {.Interval = 50}
 
     Public Sub New()
+        Alive += 1
         Ticker.Start()
     End Sub
 
-    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+    ''' <summary>
+    ''' Whether a MessageBoxes of this thread answers its boxes.
+    ''' </summary>
+    Public Shared ReadOnly Property Answering As Boolean
+        Get
+            Return Alive > 0
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Answers the open message boxes of this thread with their first button; their texts.
+    ''' </summary>
+    Public Shared Function Answer() As List(Of String)
+        Dim texts As New List(Of String)
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not box.GetType().Name.StartsWith("MessageBox") Or box.InvokeRequired Then Continue For
+            If Not box.GetType().Name.StartsWith("MessageBox") OrElse box.InvokeRequired OrElse Not box.Visible Then Continue For
             Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-            Texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
+            texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
             box.Controls.OfType(Of Button)().OrderBy(Function(b) b.TabIndex).First().PerformClick()
         Next
+        Return texts
+    End Function
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        Texts.AddRange(Answer())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Ticker.Dispose()
+        Texts.AddRange(Answer())
+        Alive -= 1
     End Sub
 End Class
 

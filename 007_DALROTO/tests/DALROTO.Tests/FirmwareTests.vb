@@ -14,6 +14,19 @@ Public Class FirmwareTests
     End Sub
 
     ''' <summary>
+    ''' An amp of the simulator as the canvas holds it once the program's serial polling has had
+    ''' its status: the microcontroller's version is known. Every amp object of this process sees
+    ''' each serial frame of its device, so the answer can take a while.
+    ''' </summary>
+    Private Function PolledAmp() As RCData.IAmp
+        Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
+        amp.SendStateReq()
+        TileFixture.Pump(Function() amp.MicroCversion <> "", 60)
+        Assert.True(amp.MicroCversion <> "", "The amp did not tell its microcontroller version.")
+        Return amp
+    End Function
+
+    ''' <summary>
     ''' The device's image is read, the compatible files of the firmware folder are listed, the
     ''' chosen one is sent to the device and the device is restarted.
     ''' </summary>
@@ -27,22 +40,29 @@ Public Class FirmwareTests
         Next
         IO.File.WriteAllBytes(IO.Path.Combine(folder, "RH4PF1200Rv1.62 DALROTO.bin"), image)
         IO.File.WriteAllBytes(IO.Path.Combine(folder, "RH4PM2Rv2.20 DALROTO.bin"), image)
+        Dim kept As String = MainPreferences.FirmwareFolder
         MainPreferences.FirmwareFolder = folder
-        Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
+        Dim amp As RCData.IAmp = PolledAmp()
         Dim before As Byte() = F.Sim.Device(AmpMAC).Tftp("s01")
-        Using boxes As New MessageBoxes
-            Dim update As New UpdateDSPFirmware(amp)
-            amp.Updating = True
-            ShowDriven(update, Sub()
-                                   Assert.Equal({"PF1200R 48kHz v1.62"}, update.FirmwareBox.Items.Cast(Of String))
-                                   update.FirmwareBox.SelectedIndex = 0
-                                   update.DownloadButton.PerformClick()
-                                   Assert.False(update.DownloadButton.Enabled)
-                                   update.DoneButton.PerformClick()
-                               End Sub)
-            amp.Updating = False
-            Assert.Equal({"New Firmware uploaded successfully. We will now restart the device to complete the update."}, boxes.Texts)
-        End Using
+        Try
+            Using boxes As New MessageBoxes
+                Dim update As New UpdateDSPFirmware(amp)
+                amp.Updating = True
+                ShowDriven(update, Sub()
+                                       Assert.Equal({"PF1200R 48kHz v1.62"}, update.FirmwareBox.Items.Cast(Of String))
+                                       update.FirmwareBox.SelectedIndex = 0
+                                       update.DownloadButton.PerformClick()
+                                       Assert.False(update.DownloadButton.Enabled)
+                                       update.DoneButton.PerformClick()
+                                   End Sub)
+                amp.Updating = False
+                Assert.Equal({"New Firmware uploaded successfully. We will now restart the device to complete the update."}, boxes.Texts)
+            End Using
+        Finally
+            ' Had the dialog to ask for the version, it left the amp polled.
+            amp.StopSerial()
+            MainPreferences.FirmwareFolder = kept
+        End Try
         Assert.NotEqual(before, F.Sim.Device(AmpMAC).Tftp("s01"))
         Assert.Equal(image.Take(16), F.Sim.Device(AmpMAC).Tftp("s01").Take(16))
     End Sub
@@ -66,11 +86,7 @@ Public Class FirmwareTests
         IO.File.WriteAllLines(hexFile, records)
         Dim micro = F.Sim.Device(AmpMAC).Amp
         Try
-            Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
-            ' An amp on the canvas has told its microcontroller version by the time the menu is used.
-            amp.StartSerial(100)
-            amp.SendStateReq()
-            TileFixture.Pump(Function() amp.MicroCversion <> "", 10)
+            Dim amp As RCData.IAmp = PolledAmp()
             Using boxes As New MessageBoxes
                 Dim update As New UpdateMicroFirmware(amp)
                 ShowDriven(update, Sub()

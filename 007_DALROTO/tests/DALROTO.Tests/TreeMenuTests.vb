@@ -28,22 +28,26 @@ Public Class TreeMenuTests
         scanned.ContextMenuStrip = scanned._ScannedAmpContextMenuStrip
         tree.Nodes("Network").Nodes.Add(scanned)
         Dim writes As Integer = 0
-        AddHandler F.Sim.Device(AmpMAC).Snmp.Written, Sub(oids) Threading.Interlocked.Increment(writes)
-
-        With scanned._ScannedAmpContextMenuStrip
-            .LEDTestItem.PerformClick()
-            TileFixture.Pump(Function() F.Sim.Device(AmpMAC).Amp.Led, 5)
-            Assert.True(F.Sim.Device(AmpMAC).Amp.Led)
-            Assert.Equal("Turn Wink LED OFF", .LEDTestItem.Text)
-            .LEDTestItem.PerformClick()
-            TileFixture.Pump(Function() Not F.Sim.Device(AmpMAC).Amp.Led, 5)
-            Assert.False(F.Sim.Device(AmpMAC).Amp.Led)
-            .PinkTestItem.PerformClick()
-            TileFixture.Pump(Function() writes > 0, 5)
-            Assert.True(writes > 0)
-            .UpdateDSPItem.PerformClick()
-            .UpdateMicroItem.PerformClick()
-        End With
+        Dim written As Action(Of String()) = Sub(oids) Threading.Interlocked.Increment(writes)
+        AddHandler F.Sim.Device(AmpMAC).Snmp.Written, written
+        Try
+            With scanned._ScannedAmpContextMenuStrip
+                .LEDTestItem.PerformClick()
+                TileFixture.Pump(Function() F.Sim.Device(AmpMAC).Amp.Led, 5)
+                Assert.True(F.Sim.Device(AmpMAC).Amp.Led)
+                Assert.Equal("Turn Wink LED OFF", .LEDTestItem.Text)
+                .LEDTestItem.PerformClick()
+                TileFixture.Pump(Function() Not F.Sim.Device(AmpMAC).Amp.Led, 5)
+                Assert.False(F.Sim.Device(AmpMAC).Amp.Led)
+                .PinkTestItem.PerformClick()
+                TileFixture.Pump(Function() writes > 0, 5)
+                Assert.True(writes > 0)
+                .UpdateDSPItem.PerformClick()
+                .UpdateMicroItem.PerformClick()
+            End With
+        Finally
+            RemoveHandler F.Sim.Device(AmpMAC).Snmp.Written, written
+        End Try
 
         Dim group As New RCData.CGroup("Stage")
         Dim groupNode As New CSpeakerTreeNode(CType(group, RCData.IGroup)) With {.Type = CSpeakerTreeNode.NodeType.GroupNode}
