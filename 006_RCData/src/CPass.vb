@@ -2,8 +2,8 @@ Imports System.Xml
 
 ''' <summary>
 ''' A high- or low-pass filter of the DSP. It takes four variables from its base offset on: the
-''' corner frequency in Hz, the type as CAmp.PassTypeToByte codes it, the slope in dB per octave and
-''' the bypass flag (0/1).
+''' corner frequency in Hz, the type as CAmp.PassTypeToByte codes it, the slope as the filter's order
+''' (1 for 6 dB per octave, 2 for 12 ...) and the bypass flag (0/1).
 ''' </summary>
 Public Class CPass
     Private _Parent As IAmp
@@ -14,10 +14,11 @@ Public Class CPass
     Private _Bypass As Boolean
     Private _OffsetFrequency As String, _OffsetType As String, _OffsetSlope As String, _OffsetBypass As String
 
+    ''' <param name="Slope">In dB per octave: 6, 12, 18, 24 ...</param>
     Sub New(ByRef ParentAmp As IAmp, Optional ByVal isHigh As Boolean = True, Optional ByVal Slope As Integer = 24)
         _Parent = ParentAmp
         _isHigh = isHigh
-        _Slope = Slope
+        _Slope = Slope \ 6
     End Sub
 
     Public ReadOnly Property IsHighPass() As Boolean
@@ -45,7 +46,7 @@ Public Class CPass
         End Set
     End Property
     ''' <summary>
-    ''' In dB per octave: 6, 12, 18, 24 ...
+    ''' The order: 1 for 6 dB per octave, 2 for 12, 3 for 18, 4 for 24 ...
     ''' </summary>
     Public Property Slope() As Integer
         Get
@@ -115,7 +116,7 @@ Public Class CPass
             filter.Type = GFBLib.FilterType.Low_Pass_Butterworth_Type_1
         End If
         filter.FrequencyInHz = _Frequency
-        filter.Order = CInt(_Slope / 6)
+        filter.Order = _Slope
         filter.ByPass = _Bypass
         Return filter
     End Function
@@ -127,7 +128,7 @@ Public Class CPass
         If filter.FrequencyInHz < 10 Or filter.FrequencyInHz > 20000 Then Return "Frequency not between 10Hz and 20kHz."
         If filter.Order < 1 Or filter.Order > 8 Then Return "Order not between 1 and 8."
         _Frequency = CInt(filter.FrequencyInHz)
-        _Slope = filter.Order * 6
+        _Slope = filter.Order
         _Bypass = filter.ByPass
         WriteFilter()
         Return ""
