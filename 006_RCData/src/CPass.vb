@@ -2,8 +2,8 @@ Imports System.Xml
 
 ''' <summary>
 ''' A high- or low-pass filter of the DSP. It takes four variables from its base offset on: the
-''' corner frequency in Hz, the type as CAmp.PassTypeToByte codes it, the slope as the filter's order
-''' (1 for 6 dB per octave, 2 for 12 ...) and the bypass flag (0/1).
+''' corner frequency in Hz, the type as CAmp.PassTypeToByte codes it, the slope as the filter's order and
+''' the bypass flag (0/1).
 ''' </summary>
 Public Class CPass
     Private _Parent As IAmp
@@ -14,10 +14,10 @@ Public Class CPass
     Private _Bypass As Boolean
     Private _OffsetFrequency As String, _OffsetType As String, _OffsetSlope As String, _OffsetBypass As String
 
-    ''' <param name="Slope">In dB per octave: 6, 12, 18, 24 ...</param>
     Sub New(ByRef ParentAmp As IAmp, Optional ByVal isHigh As Boolean = True, Optional ByVal Slope As Integer = 24)
         _Parent = ParentAmp
         _isHigh = isHigh
+        ' The starting slope is given in dB per octave.
         _Slope = Slope \ 6
     End Sub
 
@@ -46,7 +46,7 @@ Public Class CPass
         End Set
     End Property
     ''' <summary>
-    ''' The order: 1 for 6 dB per octave, 2 for 12, 3 for 18, 4 for 24 ...
+    ''' The order: 1 is 6 dB per octave, 2 is 12, 3 is 18, 4 is 24 ...
     ''' </summary>
     Public Property Slope() As Integer
         Get
