@@ -17,7 +17,14 @@ Public Class TileFixture
     Public ReadOnly Sim As DeviceSimulator.Simulator
     Public ReadOnly Logic As BusinessLogic
     Public Window As SpeakerNetForm
+    ''' <summary>
+    ''' Closes the message boxes that come up on the window's thread and that no answerer of a test
+    ''' takes, and keeps their texts, so no test hangs on one.
+    ''' </summary>
+    Public Unasked As DialogAnswerer
     Private ReadOnly UIThread As Threading.Thread
+    ''' <summary>The test body last handed to the window's thread.</summary>
+    Private Running As IAsyncResult
 
     Public Sub New()
         Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
@@ -35,30 +42,43 @@ Public Class TileFixture
                                             Window = New SpeakerNetForm
                                             ' Reading the handle creates it, so the window takes Invoke calls unshown.
                                             Dim handle As IntPtr = Window.Handle
+                                            ' A test's own answerer takes a box at once; this one waits first.
+                                            Unasked = New DialogAnswerer(Windows.Forms.DialogResult.Cancel, Patience:=2000)
                                             ready.Set()
                                             Windows.Forms.Application.Run(New Windows.Forms.ApplicationContext)
                                         End Sub)
         UIThread.IsBackground = True
         UIThread.Start()
-        ready.WaitOne()
+        If Not ready.WaitOne(TimeSpan.FromMinutes(1)) Then Throw New TimeoutException("The main window did not start.")
     End Sub
 
     ''' <summary>
     ''' Runs a test's body on the window's thread. A message box the program shows meanwhile is
     ''' answered with Yes and fails the test, unless the body expects dialogs and answers them
-    ''' itself.
+    ''' itself; one that its answerers leave open is closed and fails the test too. A body that
+    ''' does not end within five minutes fails its test, and the tests after it fail at once.
     ''' </summary>
     Public Sub OnUI(ByVal Body As Action, Optional ByVal ExpectDialogs As Boolean = False)
-        Window.Invoke(Sub()
-                          If ExpectDialogs Then
-                              Body()
-                              Exit Sub
-                          End If
-                          Using answers As New DialogAnswerer
-                              Body()
-                              Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
-                          End Using
-                      End Sub)
+        Assert.True(Running Is Nothing OrElse Running.IsCompleted, "The window's thread is still held by an earlier test.")
+        Dim failure As Exception = Nothing
+        Running = Window.BeginInvoke(New Action(Sub()
+                                                    Dim before As Integer = Unasked.Texts.Count
+                                                    Try
+                                                        If ExpectDialogs Then
+                                                            Body()
+                                                        Else
+                                                            Using answers As New DialogAnswerer
+                                                                Body()
+                                                                Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
+                                                            End Using
+                                                        End If
+                                                        Assert.True(Unasked.Texts.Count = before, "Unasked: " & String.Join(Environment.NewLine, Unasked.Texts.Skip(before)))
+                                                    Catch ex As Exception
+                                                        failure = ex
+                                                    End Try
+                                                End Sub))
+        Assert.True(Running.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(5)), "The test's body did not end within five minutes.")
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
     ''' <summary>
@@ -191,7 +211,9 @@ Public Class TileFixture
         Dim synced As Boolean = False
         AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
         tile.myAmp.StartPullThread()
-        ' An Iconyx unit's first pull reads its presets' descriptions, about 90 s on the simulator.
+        ' An Iconyx unit's first pull reads its ten preset slots, about 90 s: each of the 14 reads of
+        ' a slot pauses the column's ADC for about half a second, and the simulator's empty slots
+        ' (all FF) make the program read each of their three descriptions three times.
         Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, 150)
         Assert.True(synced, "The unit did not finish syncing.")
         answers.Dispose()
@@ -225,25 +247,37 @@ Public Class TileFixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Window.Invoke(Sub() Windows.Forms.Application.ExitThread())
+        Window.BeginInvoke(New Action(Sub()
+                                          Unasked.Dispose()
+                                          Window.Dispose()
+                                          Windows.Forms.Application.ExitThread()
+                                      End Sub))
+        UIThread.Join(TimeSpan.FromSeconds(30))
         Logic.Close()
         Sim.Stop()
     End Sub
 End Class
 
 ''' <summary>
-''' Answers the message boxes and other modal dialogs the program opens while it lives, and keeps
-''' their texts. It works through a timer, so the dialogs are answered while a message loop runs.
+''' Answers the message boxes and other modal dialogs the program opens on this thread while it
+''' lives, and keeps their texts; other threads' forms are left alone. It works through a timer, so
+''' the dialogs are answered while a message loop runs.
 ''' </summary>
 Public Class DialogAnswerer
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
     Public Answer As Windows.Forms.DialogResult
+    ''' <summary>
+    ''' When set, only message boxes are answered, once they have been open this many milliseconds.
+    ''' </summary>
+    Private ReadOnly Patience As Integer
+    Private ReadOnly Seen As New Dictionary(Of Windows.Forms.Form, DateTime)
     Private WithEvents Ticker As New Windows.Forms.Timer With {.Interval = 100}
 
-    Public Sub New(Optional ByVal Answer As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Yes)
+    Public Sub New(Optional ByVal Answer As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Yes, Optional ByVal Patience As Integer = 0)
         Me.Answer = Answer
+        Me.Patience = Patience
         Ticker.Start()
     End Sub
 
@@ -254,6 +288,13 @@ Public Class DialogAnswerer
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         For Each dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
+            If dialog.InvokeRequired Then Continue For
+            If Patience > 0 Then
+                If Not dialog.GetType.Name.StartsWith("MessageBox") Then Continue For
+                If Not Seen.ContainsKey(dialog) Then Seen(dialog) = DateTime.Now
+                If DateTime.Now < Seen(dialog).AddMilliseconds(Patience) Then Continue For
+                Seen.Remove(dialog)
+            End If
             If dialog.Visible And FileName IsNot Nothing And dialog.GetType.DeclaringType Is GetType(Windows.Forms.CommonDialog) Then
                 Dim boxes As List(Of Windows.Forms.Control) = AllControls(dialog)
                 boxes.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = FileName

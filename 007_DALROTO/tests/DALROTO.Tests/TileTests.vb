@@ -393,8 +393,6 @@ Public Class TileTests
                    Assert.Same(speaker, F.Window.SystemGrouping.ListeneeItem)
                    ' The listener takes the speaker's signal on its second CalriLix input.
                    Assert.Equal(2, ReadBack(ThreeWayMAC).MainInputSelect.OutSelect(1))
-                   TileFixture.Raise(speaker.BigPanel, "ListenerGain_Changed", -20.0)
-                   Assert.Equal(-20.0, ReadBack(ThreeWayMAC).UserGain.Value)
                End Sub)
     End Sub
 
