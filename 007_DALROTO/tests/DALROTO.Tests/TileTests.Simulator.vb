@@ -23,6 +23,7 @@ Public Class TileFixture
     ''' </summary>
     Public Unasked As DialogAnswerer
     Private ReadOnly UIThread As Threading.Thread
+    Private Closing As Boolean
     ''' <summary>The test body last handed to the window's thread.</summary>
     Private Running As IAsyncResult
 
@@ -45,7 +46,13 @@ Public Class TileFixture
                                             ' A test's own answerer takes a box at once; this one waits first.
                                             Unasked = New DialogAnswerer(Windows.Forms.DialogResult.Cancel, Patience:=2000)
                                             ready.Set()
-                                            Windows.Forms.Application.Run(New Windows.Forms.ApplicationContext)
+                                            ' Mono's ExitThread does not end a message loop that has no main form, so
+                                            ' the thread runs its messages itself until Dispose.
+                                            Do Until Closing
+                                                Windows.Forms.Application.DoEvents()
+                                                Threading.Thread.Sleep(10)
+                                            Loop
+                                            Unasked.Dispose()
                                         End Sub)
         UIThread.IsBackground = True
         UIThread.Start()
@@ -248,9 +255,8 @@ Public Class TileFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Window.BeginInvoke(New Action(Sub()
-                                          Unasked.Dispose()
                                           Window.Dispose()
-                                          Windows.Forms.Application.ExitThread()
+                                          Closing = True
                                       End Sub))
         UIThread.Join(TimeSpan.FromSeconds(30))
         Logic.Close()
