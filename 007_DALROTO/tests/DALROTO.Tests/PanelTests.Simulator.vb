@@ -15,6 +15,15 @@ Public Class PanelFixture
     Public ReadOnly Canvas As New SystemGroupCustomContainerControl With {.Dock = DockStyle.Fill}
     Public ProjectChanged As Boolean
     Private ReadOnly Units As New List(Of RCData.IAmp)
+    ''' <summary>
+    ''' The messages and other modal dialogs the program put up during a test unasked: a watcher
+    ''' on the test's thread closes them, so that a job that fails fails its test instead of
+    ''' leaving the run waiting on a modal box.
+    ''' </summary>
+    Public ReadOnly Messages As New List(Of String)
+    Private Watcher As Timer
+    ' The button Answering presses; the dialogs that have it are Answering's.
+    Private Answered As String
 
     Public Sub New()
         RCData.Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
@@ -48,6 +57,31 @@ Public Class PanelFixture
         Next
         Units.Clear()
         Logic.InitializeDeviceCollections()
+        EndTest()
+        Messages.Clear()
+        Watcher = New Timer With {.Interval = 500}
+        AddHandler Watcher.Tick, AddressOf CloseMessages
+        Watcher.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Ends a test: the watcher stops, Messages holds what it closed, engineering mode is off.
+    ''' </summary>
+    Public Sub EndTest()
+        Engineering = False
+        If Watcher Is Nothing Then Exit Sub
+        Watcher.Dispose()
+        Watcher = Nothing
+    End Sub
+
+    Private Sub CloseMessages(ByVal sender As Object, ByVal e As EventArgs)
+        ' Only the forms of this thread: other threads' forms belong to other tests' windows.
+        For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) Not f.InvokeRequired AndAlso f.Visible AndAlso f.Modal).ToList
+            If Answered IsNot Nothing AndAlso Descendants(Box).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = Answered) Then Continue For
+            Dim Text As Reflection.FieldInfo = Box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Messages.Add(If(Text Is Nothing, Box.Text, CStr(Text.GetValue(Box))))
+            Box.Close()
+        Next
     End Sub
 
     ''' <summary>
@@ -73,15 +107,15 @@ Public Class PanelFixture
     Private Function NewUnit(ByVal MAC As String) As RCData.IAmp
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
-        ' A device set up in the field has its pass filters at the ends of the band; the
-        ' simulator's registers start at 0 Hz.
+        ' A device set up in the field has its pass filters at the first slope, the unused ones
+        ' at the ends of the band; the simulator's registers start at 0 Hz and slope 0, which
+        ' the unit does not read over its starting slope.
         Dim Passes As New List(Of RCData.CPass) From {Unit.UserHighPass, Unit.UserLowPass, Unit.LFHighPass, Unit.LFLowPass, Unit.MFHighPass, Unit.MFLowPass, Unit.HFHighPass}
         If TypeOf Unit Is RCData.CPx1v200 Then Passes.AddRange({CType(Unit, RCData.CPx1v200).LFLimitLowPass, CType(Unit, RCData.CPx1v200).MFLimitHighPass})
-        For Each Pass As RCData.CPass In Passes
-            If Pass IsNot Nothing AndAlso Pass.Frequency = 0 Then
-                Pass.Frequency = If(Pass.IsHighPass, 20, 20000)
-                Pass.WriteFilter()
-            End If
+        For Each Pass As RCData.CPass In Passes.Where(Function(p) p IsNot Nothing)
+            If Pass.Frequency = 0 Then Pass.Frequency = If(Pass.IsHighPass, 20, 20000)
+            Pass.Slope = 1
+            Pass.WriteFilter()
         Next
         ' The tile shows the unit's state once its microcontroller has reported it, as after the
         ' program's first serial poll.
@@ -123,7 +157,7 @@ Public Class PanelFixture
         Dim Answerer As New Timer With {.Interval = 200}
         AddHandler Answerer.Tick, Sub()
                                       For Each Dialog As Form In Application.OpenForms.Cast(Of Form).ToList
-                                          If Dialog Is Window Or Not Dialog.Visible Then Continue For
+                                          If Dialog Is Window Or Dialog.InvokeRequired OrElse Not Dialog.Visible Then Continue For
                                           Dim Answer As Button = Descendants(Dialog).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = ButtonText)
                                           If Answer Is Nothing Then Continue For
                                           If Fill IsNot Nothing Then Fill(Dialog)
@@ -131,10 +165,12 @@ Public Class PanelFixture
                                       Next
                                   End Sub
         Answerer.Start()
+        Answered = ButtonText
         Try
             Act()
         Finally
-            Answerer.Stop()
+            Answerer.Dispose()
+            Answered = Nothing
         End Try
     End Sub
 
@@ -175,6 +211,7 @@ Public Class PanelFixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        EndTest()
         Window.Close()
         Logic.Close()
         Sim.Stop()

@@ -7,6 +7,7 @@ Imports Xunit
 ''' </summary>
 <Collection("DALROTO devices")>
 Public Class PanelTests
+    Implements IDisposable
     Private Const AmpMAC As String = "001BDE0A1001"
     Private Const TwoWayAmpMAC As String = "001BDE0A1002"
     Private Const ColumnMAC As String = "001BDE0A0A21"
@@ -17,6 +18,14 @@ Public Class PanelTests
     Public Sub New(ByVal Fixture As PanelFixture)
         F = Fixture
         F.ClearCanvas()
+    End Sub
+
+    ''' <summary>
+    ''' No job of a test put up an error message.
+    ''' </summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        F.EndTest()
+        Assert.True(F.Messages.Count = 0, String.Join(Environment.NewLine, F.Messages))
     End Sub
 
     <Fact>
