@@ -49,6 +49,7 @@ Public Class CEqualizer
         End Get
         Set(ByVal value As Boolean)
             _Bypass = value
+            WriteGain()
         End Set
     End Property
     Public Property Parent() As IAmp

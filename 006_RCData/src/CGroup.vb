@@ -71,6 +71,8 @@ Public Class CGroup
         For i As Integer = 0 To _UserEqualizer.Length - 1
             _UserEqualizer(i) = New CEqualizer(Nothing)
         Next
+        ' A new group's filters start where a new amp's do.
+        _UserHighPass.Frequency = 100 : _UserLowPass.Frequency = 8000 : _UserHighShelf.Frequency = 8000 : _UserLowShelf.Frequency = 100
     End Sub
 
     ''' <summary>

@@ -2,7 +2,7 @@ Imports System.Xml
 
 ''' <summary>
 ''' A high- or low-pass filter of the DSP. It takes four variables from its base offset on: the
-''' corner frequency in Hz, the type as CAmp.PassTypeToByte codes it, the slope in dB per octave and
+''' corner frequency in Hz, the type as CAmp.PassTypeToByte codes it, the slope as the filter's order and
 ''' the bypass flag (0/1).
 ''' </summary>
 Public Class CPass
@@ -17,7 +17,8 @@ Public Class CPass
     Sub New(ByRef ParentAmp As IAmp, Optional ByVal isHigh As Boolean = True, Optional ByVal Slope As Integer = 24)
         _Parent = ParentAmp
         _isHigh = isHigh
-        _Slope = Slope
+        ' The starting slope is given in dB per octave.
+        _Slope = Slope \ 6
     End Sub
 
     Public ReadOnly Property IsHighPass() As Boolean
@@ -45,7 +46,7 @@ Public Class CPass
         End Set
     End Property
     ''' <summary>
-    ''' In dB per octave: 6, 12, 18, 24 ...
+    ''' The order: 1 is 6 dB per octave, 2 is 12, 3 is 18, 4 is 24 ...
     ''' </summary>
     Public Property Slope() As Integer
         Get
@@ -61,6 +62,7 @@ Public Class CPass
         End Get
         Set(ByVal value As Boolean)
             _Bypass = value
+            WriteFilter()
         End Set
     End Property
     Public Property Parent() As IAmp
@@ -115,7 +117,7 @@ Public Class CPass
             filter.Type = GFBLib.FilterType.Low_Pass_Butterworth_Type_1
         End If
         filter.FrequencyInHz = _Frequency
-        filter.Order = CInt(_Slope / 6)
+        filter.Order = _Slope
         filter.ByPass = _Bypass
         Return filter
     End Function
@@ -127,7 +129,7 @@ Public Class CPass
         If filter.FrequencyInHz < 10 Or filter.FrequencyInHz > 20000 Then Return "Frequency not between 10Hz and 20kHz."
         If filter.Order < 1 Or filter.Order > 8 Then Return "Order not between 1 and 8."
         _Frequency = CInt(filter.FrequencyInHz)
-        _Slope = filter.Order * 6
+        _Slope = filter.Order
         _Bypass = filter.ByPass
         WriteFilter()
         Return ""

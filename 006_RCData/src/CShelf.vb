@@ -46,6 +46,7 @@ Public Class CShelf
         End Get
         Set(ByVal value As Boolean)
             _Bypass = value
+            WriteGain()
         End Set
     End Property
     Public Property Parent() As IAmp
