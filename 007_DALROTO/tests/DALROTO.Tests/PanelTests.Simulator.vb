@@ -24,6 +24,9 @@ Public Class PanelFixture
     Private Watcher As Timer
     ' The button Answering presses; the dialogs that have it are Answering's.
     Private Answered As String
+    ' What the fixture changes of the program's shared state, to be put back.
+    Private ReadOnly OldSetDirty As SetDirtyDelegate = SetDirty
+    Private ReadOnly OldWarnings As Boolean() = {MainPreferences.GroupWarnDisabled, MainPreferences.BeamSteerWarnDisable}
 
     Public Sub New()
         RCData.Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
@@ -215,6 +218,9 @@ Public Class PanelFixture
         Window.Close()
         Logic.Close()
         Sim.Stop()
+        SetDirty = OldSetDirty
+        MainPreferences.GroupWarnDisabled = OldWarnings(0)
+        MainPreferences.BeamSteerWarnDisable = OldWarnings(1)
     End Sub
 End Class
 
