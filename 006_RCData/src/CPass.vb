@@ -62,6 +62,7 @@ Public Class CPass
         End Get
         Set(ByVal value As Boolean)
             _Bypass = value
+            WriteFilter()
         End Set
     End Property
     Public Property Parent() As IAmp
