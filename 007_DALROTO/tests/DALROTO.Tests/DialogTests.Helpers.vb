@@ -9,7 +9,7 @@ Imports Xunit
 Public Module Dialogs
     ''' <summary>
     ''' Runs the dialog modally, as the program shows it (again, for the ones it keeps); Drive runs
-    ''' once it is shown and must close it. An exception in Drive closes the dialog and is thrown
+    ''' once it is shown, and the dialog must close then. An exception in Drive closes the dialog and is thrown
     ''' again here. So that nothing holds the run, a dialog still open 5 s after Drive returned, a
     ''' message box of this thread that no MessageBoxes answers and another modal window of this
     ''' thread left open for 10 s are closed, and fail the test.

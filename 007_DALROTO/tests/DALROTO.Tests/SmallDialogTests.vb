@@ -67,7 +67,8 @@ Public Class SmallDialogTests
                                            End Sub
         AddHandler progress.worker.ProgressChanged, Sub(sender, e) seen.Add(progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
         progress.worker.RunWorkerAsync()
-        progress.ShowDialog()
+        ShowDriven(progress, Sub()
+                             End Sub)
         Assert.Equal("done", progress.Result)
         Assert.Equal("Fetching/Half way/50", seen.Last())
     End Sub
