@@ -20,49 +20,52 @@ Public Class NetworkManagerTests
 
     <Fact>
     Public Sub DevicesListedAndTheirAddressesSet()
-        Dim device = F.Sim.Device(MAC)
-        device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
-        Dim manager As New NetworkDiscovery(F.Logic)
-        manager.Show()
-        Try
-            Dim row As Func(Of ListViewItem) = Function() If(manager.DevicesView.Items.ContainsKey(MAC), manager.DevicesView.Items(MAC), Nothing)
-            TileFixture.Pump(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
-            Assert.Equal(F.Sim.Devices.Count, manager.DevicesView.Items.Count)
-            Assert.Equal(device.IP, row().SubItems(3).Text)
-            Assert.Equal(device.SysDescr, row().SubItems(5).Text)
-            ' Errors counted from the first reading on, also when that was 0.
-            device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(3)
-            TileFixture.Pump(Function() row().SubItems(7).Text = "3")
-            Assert.Equal("3", row().SubItems(7).Text)
+        Using boxes As New MessageBoxes
+            Dim device = F.Sim.Device(MAC)
+            device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
+            Dim manager As New NetworkDiscovery(F.Logic)
+            manager.Show()
+            Try
+                Dim row As Func(Of ListViewItem) = Function() If(manager.DevicesView.Items.ContainsKey(MAC), manager.DevicesView.Items(MAC), Nothing)
+                TileFixture.Pump(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
+                Assert.Equal(F.Sim.Devices.Count, manager.DevicesView.Items.Count)
+                Assert.Equal(device.IP, row().SubItems(3).Text)
+                Assert.Equal(device.SysDescr, row().SubItems(5).Text)
+                ' Errors counted from the first reading on, also when that was 0.
+                device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(3)
+                TileFixture.Pump(Function() row().SubItems(7).Text = "3")
+                Assert.Equal("3", row().SubItems(7).Text)
 
-            Using ipDialog As New WhenShown(Of ManageIPDialog)(Sub(d)
-                                                                      Assert.Equal(device.IP, d.CurrentIP.Text)
-                                                                      d.NewStartupIP.Text = "127.0.0.44"
-                                                                      d.SetStartupIPButton.PerformClick()
-                                                                      Assert.Equal("Startup IP Set.", d.StatusLabel.Text)
-                                                                      d.NewCurrentIP.Text = "127.0.0.14"
-                                                                      d.SetCurrentIPButton.PerformClick()
-                                                                      Assert.Equal("Current IP Set.", d.StatusLabel.Text)
-                                                                      Assert.Equal("127.0.0.14", device.IP)
-                                                                      d.NewCurrentIP.Text = "127.0.0.4"
-                                                                      d.SetCurrentIPButton.PerformClick()
-                                                                      d.OK_Button.PerformClick()
-                                                                  End Sub)
-                row().Selected = True
-                DoubleClickOn(manager.DevicesView)
-                Assert.True(ipDialog.Ran)
-            End Using
-            Assert.Equal("127.0.0.44", Stored(StartupOID))
-            Assert.Equal("127.0.0.4", device.IP)
+                Using ipDialog As New WhenShown(Of ManageIPDialog)(Sub(d)
+                                                                          Assert.Equal(device.IP, d.CurrentIP.Text)
+                                                                          d.NewStartupIP.Text = "127.0.0.44"
+                                                                          d.SetStartupIPButton.PerformClick()
+                                                                          Assert.Equal("Startup IP Set.", d.StatusLabel.Text)
+                                                                          d.NewCurrentIP.Text = "127.0.0.14"
+                                                                          d.SetCurrentIPButton.PerformClick()
+                                                                          Assert.Equal("Current IP Set.", d.StatusLabel.Text)
+                                                                          Assert.Equal("127.0.0.14", device.IP)
+                                                                          d.NewCurrentIP.Text = "127.0.0.4"
+                                                                          d.SetCurrentIPButton.PerformClick()
+                                                                          d.OK_Button.PerformClick()
+                                                                      End Sub)
+                    row().Selected = True
+                    DoubleClickOn(manager.DevicesView)
+                    Assert.True(ipDialog.Ran)
+                End Using
+                Assert.Equal("127.0.0.44", Stored(StartupOID))
+                Assert.Equal("127.0.0.4", device.IP)
 
-            manager.SetAllStaticItem.PerformClick()
-            TileFixture.Pump(Function() Stored(StartupOID) = "127.0.0.4")
-            Assert.Equal("127.0.0.4", Stored(StartupOID))
-            manager.ResetAllStaticItem.PerformClick()
-            TileFixture.Pump(Function() Stored(StartupOID) = "0.0.0.0")
-            Assert.Equal("0.0.0.0", Stored(StartupOID))
-        Finally
-            manager.Close()
-        End Try
+                manager.SetAllStaticItem.PerformClick()
+                TileFixture.Pump(Function() Stored(StartupOID) = "127.0.0.4")
+                Assert.Equal("127.0.0.4", Stored(StartupOID))
+                manager.ResetAllStaticItem.PerformClick()
+                TileFixture.Pump(Function() Stored(StartupOID) = "0.0.0.0")
+                Assert.Equal("0.0.0.0", Stored(StartupOID))
+            Finally
+                manager.Close()
+            End Try
+            Assert.Empty(boxes.Texts)
+        End Using
     End Sub
 End Class
