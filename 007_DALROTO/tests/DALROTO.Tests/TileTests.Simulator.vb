@@ -215,13 +215,20 @@ Public Class TileFixture
         Dim tileHandle As IntPtr = tile.Handle
         tile.myAmp.RegisterVariables()
         Logic.CommController.CreateSerialObject(MAC)
+        ' The tile shows the unit's power and mutes as its microcontroller last reported them, so an
+        ' amp reports them first, as after the program's first serial poll.
+        If Not TypeOf tile.myAmp Is IIconyx Then
+            tile.myAmp.SendStateReq()
+            Pump(Function() tile.myAmp.MicroCversion <> "", 10)
+        End If
         Dim synced As Boolean = False
         AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
         tile.myAmp.StartPullThread()
         ' An Iconyx unit's first pull reads its ten preset slots, about 90 s: each of the 14 reads of
         ' a slot pauses the column's ADC for about half a second, and the simulator's empty slots
-        ' (all FF) make the program read each of their three descriptions three times.
-        Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, 150)
+        ' (all FF) make the program read each of their three descriptions three times. An amp's
+        ' takes about a second.
+        Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, If(TypeOf tile.myAmp Is IIconyx, 150, 30))
         Assert.True(synced, "The unit did not finish syncing.")
         answers.Dispose()
         Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))

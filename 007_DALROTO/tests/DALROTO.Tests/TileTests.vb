@@ -99,12 +99,13 @@ Public Class TileTests
         F.OnUI(Sub()
                    Dim tile As Amp = F.AmpTile(AmpMAC)
                    Click(tile.TinyPanel.PowerButton)
-                   ' The unit's own report of its power state comes back after the command.
-                   TileFixture.Pump(Function() Not Micro(AmpMAC).Power And Shows(tile.BigPanel.PowerButton, Res.power_off))
+                   ' The unit's own report of its power state comes back after the command (a report
+                   ' asked for before it may still show the power on).
+                   TileFixture.Pump(Function() Not Micro(AmpMAC).Power And Not tile.myAmp.PowerOn And Shows(tile.BigPanel.PowerButton, Res.power_off))
                    Assert.False(Micro(AmpMAC).Power)
                    Assert.True(Shows(tile.BigPanel.PowerButton, Res.power_off))
                    Click(tile.BigPanel.PowerButton)
-                   TileFixture.Pump(Function() Micro(AmpMAC).Power And Shows(tile.TinyPanel.PowerButton, Res.small_power_on))
+                   TileFixture.Pump(Function() Micro(AmpMAC).Power And tile.myAmp.PowerOn And Shows(tile.TinyPanel.PowerButton, Res.small_power_on))
                    Assert.True(Micro(AmpMAC).Power)
                    Assert.True(Shows(tile.TinyPanel.PowerButton, Res.small_power_on))
                End Sub)
