@@ -325,14 +325,18 @@ Partial Public Class SpeakerNetForm
         End If
         If Not _PullWorker Is Nothing Then
             _PullWorker.CancelAsync()
-            ' Both push and pull handles start unsignalled, so this blocks until the worker sets
-            ' its handle after seeing the cancel.
-            _PullWaitHandle.WaitOne()
+            ' Both push and pull handles start unsignalled, so this waits until the worker sets
+            ' its handle after seeing the cancel; the worker's calls onto this thread are served meanwhile.
+            While Not _PullWaitHandle.WaitOne(100)
+                Application.DoEvents()
+            End While
             _PullWorker.Dispose()
         End If
         If Not _PushWorker Is Nothing Then
             _PushWorker.CancelAsync()
-            _PushWaitHandle.WaitOne()
+            While Not _PushWaitHandle.WaitOne(100)
+                Application.DoEvents()
+            End While
             _PushWorker.Dispose()
         End If
     End Sub

@@ -14,6 +14,9 @@ Public Class MainWindowFixture
     Public ReadOnly Sim As DeviceSimulator.Simulator
     Public Form As SpeakerNetForm
     Private ReadOnly UiThread As Thread
+    ''' <summary>Modal boxes of the window's thread that no test answered, closed by the fixture.</summary>
+    Private ReadOnly Unasked As New List(Of String)
+    Private ReadOnly Seen As New Dictionary(Of Form, DateTime)
 
     Public Sub New()
         Sim = New DeviceSimulator.Simulator(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
@@ -24,20 +27,52 @@ Public Class MainWindowFixture
         UiThread = New Thread(Sub()
                                   Form = New SpeakerNetForm
                                   AddHandler Form.Shown, Sub() shown.Set()
-                                  Application.Run(Form)
+                                  ' A box left open 10 s is closed, so a test that did not expect it fails instead of hanging.
+                                  Using watch As New System.Windows.Forms.Timer With {.Interval = 250}
+                                      AddHandler watch.Tick, Sub() CloseBoxes(TimeSpan.FromSeconds(10))
+                                      watch.Start()
+                                      Application.Run(Form)
+                                  End Using
                               End Sub)
         UiThread.SetApartmentState(ApartmentState.STA)
         UiThread.IsBackground = True
         UiThread.Start()
         If Not shown.WaitOne(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("the main window was not shown")
+        ' The simulator's DSP registers read 0 until written: the units get the test tone a unit leaves the factory with.
+        WaitFor(Function() Ui(Function() If(Form.SystemView.Nodes("Network")?.Nodes.Count, 0)) >= Sim.Devices.Count)
+        For Each node As CSpeakerTreeNode In Ui(Function() Form.SystemView.Nodes("Network").Nodes.Cast(Of CSpeakerTreeNode)().ToList())
+            Dim unit As RCData.IAmp = TryCast(node.MyObject, RCData.IAmp)
+            If unit Is Nothing OrElse unit.SineTone Is Nothing OrElse unit.PinkTone Is Nothing Then Continue For
+            unit.RegisterVariables()
+            unit.SineTone.Frequency = 1000
+            unit.SineTone.WriteFrequency()
+            unit.SineTone.Gain = -20
+            unit.SineTone.WriteGain()
+            unit.PinkTone.Gain = -20
+            unit.PinkTone.WriteGain()
+        Next
     End Sub
 
+    ''' <summary>Runs f on the window's thread, for at most a minute; an exception there is thrown here.</summary>
     Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
-        Return CType(Form.Invoke(f), T)
+        Dim result As T, failure As Exception = Nothing
+        Dim done As IAsyncResult = Form.BeginInvoke(New Action(Sub()
+                                                                   Try
+                                                                       result = f()
+                                                                   Catch ex As Exception
+                                                                       failure = ex
+                                                                   End Try
+                                                               End Sub))
+        If Not done.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("the window's thread is busy")
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
+        Return result
     End Function
 
     Public Sub Ui(ByVal a As Action)
-        Form.Invoke(a)
+        Ui(Function()
+               a()
+               Return True
+           End Function)
     End Sub
 
     ''' <summary>Starts an action that opens a modal box, without waiting for it.</summary>
@@ -54,23 +89,32 @@ Public Class MainWindowFixture
         Return Condition()
     End Function
 
-    ''' <summary>An open window other than the main one, of type T (any type when T is Form).</summary>
+    ''' <summary>An open window of the window's thread other than the main one, of type T (any type when T is Form).</summary>
     Public Function Dialog(Of T As Form)(Optional ByVal Seconds As Integer = 30) As T
         Dim found As T = Nothing
         WaitFor(Function()
-                    found = Ui(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f IsNot Form AndAlso f.Visible))
+                    found = Ui(Function() Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) Not f.InvokeRequired AndAlso f IsNot Form AndAlso f.Visible))
                     Return found IsNot Nothing
                 End Function, Seconds)
         Return found
     End Function
 
-    ''' <summary>Clicks the button with this text on the open box; False when no box shows one.</summary>
-    Public Function Answer(ByVal ButtonText As String, Optional ByVal Seconds As Integer = 30) As Boolean
+    ''' <summary>The modal boxes of the window's thread (never another thread's), the newest first.</summary>
+    Private Function Boxes() As List(Of Form)
+        Return Application.OpenForms.Cast(Of Form)().Where(Function(f) Not f.InvokeRequired AndAlso f IsNot Form AndAlso f.Visible AndAlso f.Modal).Reverse().ToList()
+    End Function
+
+    Private Shared Function BoxText(ByVal Box As Form) As String
+        Dim text As FieldInfo = Box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Return If(text Is Nothing, Box.Text, CStr(text.GetValue(Box)))
+    End Function
+
+    ''' <summary>Clicks the button with this text on the newest open box showing Containing; False when none shows one.</summary>
+    Public Function Answer(ByVal ButtonText As String, Optional ByVal Seconds As Integer = 30, Optional ByVal Containing As String = "") As Boolean
         Return WaitFor(Function() Ui(Function()
-                                         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                             If f Is Form OrElse Not f.Visible Then Continue For
+                                         For Each f As Form In Boxes()
                                              Dim b As Button = FindButton(f, ButtonText)
-                                             If b IsNot Nothing Then
+                                             If b IsNot Nothing AndAlso BoxText(f).Contains(Containing) Then
                                                  b.PerformClick()
                                                  Return True
                                              End If
@@ -79,11 +123,37 @@ Public Class MainWindowFixture
                                      End Function), Seconds)
     End Function
 
+    ''' <summary>Closes the boxes open longer than After and keeps their texts (on the window's thread).</summary>
+    Private Sub CloseBoxes(ByVal After As TimeSpan)
+        Dim open As List(Of Form) = Boxes()
+        For Each gone As Form In Seen.Keys.Except(open).ToList()
+            Seen.Remove(gone)
+        Next
+        For Each f As Form In open
+            If Not Seen.ContainsKey(f) Then Seen(f) = DateTime.Now
+            If DateTime.Now - Seen(f) < After Then Continue For
+            SyncLock Unasked
+                Unasked.Add(f.GetType().Name & ": " & BoxText(f))
+            End SyncLock
+            f.DialogResult = DialogResult.Cancel
+        Next
+    End Sub
+
+    ''' <summary>The boxes that no test answered since the last call; one still open is closed now.</summary>
+    Public Function Unanswered() As List(Of String)
+        Ui(Sub() CloseBoxes(TimeSpan.Zero))
+        SyncLock Unasked
+            Dim texts As New List(Of String)(Unasked)
+            Unasked.Clear()
+            Return texts
+        End SyncLock
+    End Function
+
     '''<summary>Types the file name into the open file dialog and confirms it.</summary>
     Public Sub ChooseFile(ByVal FileName As String, Optional ByVal ButtonText As String = "Open")
         Dim dlg As Form = Nothing
         WaitFor(Function()
-                    dlg = Ui(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().DeclaringType Is GetType(CommonDialog)))
+                    dlg = Ui(Function() Boxes().FirstOrDefault(Function(f) f.GetType().DeclaringType Is GetType(CommonDialog)))
                     Return dlg IsNot Nothing
                 End Function)
         ' Mono's file dialog: the editable combo box takes the file name
@@ -134,12 +204,30 @@ Public Class MainWindowFixture
         Return data
     End Function
 
+    ''' <summary>Closes the window, answering its save prompts No, and ends its thread within three minutes
+    ''' (closing waits for a running pull, which for an Iconyx unit reads its presets for about 90 s).</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        BeginUi(Sub() Form.Close())
-        While UiThread.IsAlive AndAlso Answer("No", 5)
-        End While
-        UiThread.Join(TimeSpan.FromSeconds(60))
-        Sim.Stop()
+        Try
+            BeginUi(Sub() Form.Close())
+            Dim until As DateTime = DateTime.Now.AddSeconds(180)
+            While Not UiThread.Join(250) AndAlso DateTime.Now < until
+                Try
+                    Form.BeginInvoke(New Action(Sub()
+                                                    For Each f As Form In Boxes()
+                                                        f.DialogResult = DialogResult.No
+                                                    Next
+                                                End Sub))
+                Catch ex As Exception
+                    ' the window is gone
+                End Try
+            End While
+            If UiThread.IsAlive Then
+                UiThread.Abort()
+                UiThread.Join(TimeSpan.FromSeconds(5))
+            End If
+        Finally
+            Sim.Stop()
+        End Try
     End Sub
 End Class
 
@@ -150,12 +238,20 @@ End Class
 
 <Collection("Main window")>
 Public Class MainWindowTests
+    Implements IDisposable
+
     Private ReadOnly App As MainWindowFixture
     Private ReadOnly Form As SpeakerNetForm
 
     Public Sub New(ByVal Fixture As MainWindowFixture)
         App = Fixture
         Form = Fixture.Form
+    End Sub
+
+    ''' <summary>A box the program put up that the test did not answer fails the test.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim boxes As List(Of String) = App.Unanswered()
+        Assert.True(boxes.Count = 0, "Unanswered: " & String.Join(" | ", boxes))
     End Sub
 
     Private Function NetworkNode(ByVal Model As String) As CSpeakerTreeNode
@@ -174,6 +270,29 @@ Public Class MainWindowTests
                    MainWindowFixture.Member(Form.SystemGrouping, "OnDragDrop", New DragEventArgs(MainWindowFixture.NodeDrag(Node), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move))
                End Sub)
         Return App.Ui(Function() TryCast(Form.SystemGrouping.Controls(Node.Name), Amp))
+    End Function
+
+    ''' <summary>Adds virtual units through Add Virtual Device(s). The inventory lacks the loudspeaker models,
+    ''' so each unit says which amplifier it is taken for.</summary>
+    Private Function AddVirtualUnits(ByVal Model As String, ByVal Count As Integer) As List(Of Amp)
+        App.BeginUi(Sub() Form.AddAmpButton.PerformClick())
+        Dim menu As AddNewSpeakerMenu = App.Dialog(Of AddNewSpeakerMenu)()
+        Dim before As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().ToList())
+        App.BeginUi(Sub()
+                        menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find(Model, True)(0)
+                        menu.AddAmount.Value = Count
+                        menu.AddButton.PerformClick()
+                    End Sub)
+        For i As Integer = 1 To Count
+            Assert.True(App.Answer("OK", Containing:="not found in inventory"))
+        Next
+        Dim added As List(Of Amp) = Nothing
+        MainWindowFixture.WaitFor(Function()
+                                      added = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().Except(before).ToList())
+                                      Return added.Count = Count
+                                  End Function)
+        App.Ui(Sub() menu.CloseButton.PerformClick())
+        Return added
     End Function
 
     <Fact>
@@ -237,17 +356,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub AddVirtualDevices_AddsOfflineUnitsOfTheChosenType()
-        App.BeginUi(Sub() Form.AddAmpButton.PerformClick())
-        Dim menu As AddNewSpeakerMenu = App.Dialog(Of AddNewSpeakerMenu)()
-        Assert.NotNull(menu)
-        Dim before As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().ToList())
-        App.Ui(Sub()
-                   menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find("CF61-2R", True)(0)
-                   menu.AddAmount.Value = 2
-                   menu.AddButton.PerformClick()
-               End Sub)
-        App.Ui(Sub() menu.CloseButton.PerformClick())
-        Dim added As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().Except(before).ToList())
+        Dim added As List(Of Amp) = AddVirtualUnits("CF61-2R", 2)
         Assert.Equal(2, added.Count)
         Assert.All(added, Sub(a) Assert.Equal("", a.myAmp.MACAddress(0)))
     End Sub
@@ -352,6 +461,8 @@ Public Class MainWindowTests
         Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() TypeOf Form.SystemGrouping.Controls(name) Is Amp), 60))
         Assert.True(App.Ui(Function() Form.MonitorModeButton.Checked))
         Assert.Contains("dalroto-test.rhx", App.Ui(Function() Form.Text))
+        ' the opening ends once the devices are synced
+        Assert.True(MainWindowFixture.WaitFor(Function() Not App.Ui(Function() Application.OpenForms.OfType(Of OpenWidgetProgress)().Any(Function(f) f.Visible)), 150))
     End Sub
 
     <Fact>
@@ -373,16 +484,7 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub CopyAndPasteSettings_CopyTheGainToTheSelectedTile()
-        App.BeginUi(Sub() Form.AddAmpButton.PerformClick())
-        Dim menu As AddNewSpeakerMenu = App.Dialog(Of AddNewSpeakerMenu)()
-        Dim before As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().ToList())
-        App.Ui(Sub()
-                   menu.InventoryTree.SelectedNode = menu.InventoryTree.Nodes.Find("CF61-2R", True)(0)
-                   menu.AddAmount.Value = 2
-                   menu.AddButton.PerformClick()
-                   menu.CloseButton.PerformClick()
-               End Sub)
-        Dim pair As List(Of Amp) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().Except(before).ToList())
+        Dim pair As List(Of Amp) = AddVirtualUnits("CF61-2R", 2)
         Dim source As Amp = pair(0), target As Amp = pair(1)
         App.Ui(Sub()
                    source.myAmp.UserGain.Value = -7
@@ -403,19 +505,32 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub PreferencesOK_RestartsTheRemoteControlServer()
-        MainPreferences.SocketOn = True
-        App.BeginUi(Sub() Form.PreferencesToolStripMenuItem.PerformClick())
-        Dim preferences As PreferencesMenu = App.Dialog(Of PreferencesMenu)()
-        App.Ui(Sub() preferences.OKButton.PerformClick())
-        Assert.True(MainWindowFixture.WaitFor(Function()
-                                                  Try
-                                                      Using client As New Net.Sockets.TcpClient("127.0.0.1", MainPreferences.SocketPort)
-                                                          Return True
-                                                      End Using
-                                                  Catch ex As Net.Sockets.SocketException
-                                                      Return False
-                                                  End Try
-                                              End Function))
+        Using New PreferencesFileKept
+            MainPreferences.SocketOn = True
+            Try
+                App.BeginUi(Sub() Form.PreferencesToolStripMenuItem.PerformClick())
+                Dim preferences As PreferencesMenu = App.Dialog(Of PreferencesMenu)()
+                App.Ui(Sub() preferences.OKButton.PerformClick())
+                Dim reply As String = Nothing
+                Assert.True(MainWindowFixture.WaitFor(Function()
+                                                          Try
+                                                              Using client As New Net.Sockets.TcpClient("127.0.0.1", MainPreferences.SocketPort)
+                                                                  Dim request As Byte() = Text.Encoding.ASCII.GetBytes("<DALROTORemoteRequest/>")
+                                                                  client.GetStream().Write(request, 0, request.Length)
+                                                                  client.ReceiveTimeout = 5000
+                                                                  reply = New StreamReader(client.GetStream()).ReadToEnd()
+                                                                  Return True
+                                                              End Using
+                                                          Catch ex As Exception
+                                                              Return False
+                                                          End Try
+                                                      End Function))
+                Assert.Equal("<DALROTORemoteResponse />", reply)
+            Finally
+                MainPreferences.SocketOn = False
+                App.Ui(Sub() GetType(SpeakerNetForm).GetField("Logic", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form).ExternalCommController.StopComm())
+            End Try
+        End Using
     End Sub
 
     <Fact>
@@ -424,7 +539,9 @@ Public Class MainWindowTests
             pipe.Connect(10000)
             Dim writer As New StreamWriter(pipe) With {.AutoFlush = True}
             writer.WriteLine("-attach=4242")
-            Dim reply As String = New StreamReader(pipe).ReadLine()
+            Dim reading As Tasks.Task(Of String) = Tasks.Task.Run(Function() New StreamReader(pipe).ReadLine())
+            Assert.True(reading.Wait(TimeSpan.FromSeconds(30)), "no reply on the pipe")
+            Dim reply As String = reading.Result
             Assert.StartsWith("handle=", reply)
             Assert.Contains("minwidth=", reply)
         End Using
@@ -455,5 +572,35 @@ Public Class MainWindowTests
         Dim about As AboutDALROTO = App.Dialog(Of AboutDALROTO)()
         Assert.StartsWith("DALROTO v1.6.1", App.Ui(Function() about.VersionLabel.Text))
         App.Ui(Sub() about.Close())
+    End Sub
+    <Fact>
+    Public Sub NetworkManager_ListsTheDevices()
+        App.Ui(Sub() Form.NetworkDiscoveryItem.PerformClick())
+        Dim manager As NetworkDiscovery = App.Dialog(Of NetworkDiscovery)()
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() manager.DevicesView.Items.Count) >= App.Sim.Devices.Count))
+        App.Ui(Sub() manager.Close())
+    End Sub
+
+    <Fact>
+    Public Sub RS485Manager_Opens()
+        App.BeginUi(Sub() Form.RS485MenuItem.PerformClick())
+        Dim manager As ManageRS485 = App.Dialog(Of ManageRS485)()
+        Assert.NotNull(manager)
+        App.Ui(Sub() manager.Close())
+    End Sub
+
+    <Fact>
+    Public Sub SendErrorReports_Opens()
+        App.BeginUi(Sub() Form.SendErrorReportsMenuItem.PerformClick())
+        Dim reports As SendBugReports = App.Dialog(Of SendBugReports)()
+        Assert.NotNull(reports)
+        App.Ui(Sub() reports.Close())
+    End Sub
+
+    <Fact>
+    Public Sub Manual_OpensItsPdfOrSaysItIsMissing()
+        File.Delete(Path.Combine(Application.StartupPath, "UM_All.pdf"))
+        App.BeginUi(Sub() Form.DALROTOManualItem.PerformClick())
+        Assert.True(App.Answer("OK", Containing:="Unable to open manual."))
     End Sub
 End Class
