@@ -31,16 +31,19 @@ Public Class BugReportTests
         Dim tracker As New BugTracker.Tracker(port)
         tracker.Start()
         Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", "127.0.0.1:" & port)
-        Using boxes As New MessageBoxes
-            Dim report As New ReportBug(Crash())
-            ShowDriven(report, Sub()
-                                   Child(Of TextBox)(report, "nameBox").Text = "Tester"
-                                   Child(Of Button)(report, "submitButton").PerformClick()
-                               End Sub)
-            Assert.Equal({"Error Report sent successfully."}, boxes.Texts)
-        End Using
-        tracker.Stop()
-        Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
+        Try
+            Using boxes As New MessageBoxes
+                Dim report As New ReportBug(Crash())
+                ShowDriven(report, Sub()
+                                       Child(Of TextBox)(report, "nameBox").Text = "Tester"
+                                       Child(Of Button)(report, "submitButton").PerformClick()
+                                   End Sub)
+                Assert.Equal({"Error Report sent successfully."}, boxes.Texts)
+            End Using
+        Finally
+            tracker.Stop()
+            Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
+        End Try
         Dim bug = tracker.Bugs.Single()
         Assert.Equal("DALROTO GUI", bug("product"))
         Assert.Equal("1.6.1", bug("version"))
@@ -54,33 +57,36 @@ Public Class BugReportTests
         IO.File.Delete(SavedReports)
         Dim port As Integer = FreePort()
         Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", "127.0.0.1:" & port)
-        Using boxes As New MessageBoxes
-            Dim report As New ReportBug(Crash())
-            ShowDriven(report, Sub()
-                                   Child(Of Button)(report, "submitButton").PerformClick()
-                                   Assert.True(report.Visible)
-                                   Child(Of Button)(report, "saveButton").PerformClick()
-                               End Sub)
-            Assert.StartsWith("Error occurred sending Report:", boxes.Texts(0))
-            Assert.StartsWith("Error Report saved successfully.", boxes.Texts(1))
-        End Using
-        Dim saved As New XmlDocument
-        saved.Load(SavedReports)
-        Assert.Equal("Crash Report (System.InvalidOperationException)", saved.SelectSingleNode("/bugzilla/bug/summary").InnerText)
-
         Dim tracker As New BugTracker.Tracker(port)
-        tracker.Start()
-        Using boxes As New MessageBoxes
-            Dim sender As New SendBugReports
-            ShowDriven(sender, Sub()
-                                   Assert.True(Child(Of Button)(sender, "sendButton").Enabled)
-                                   Child(Of Button)(sender, "sendButton").PerformClick()
-                                   sender.Close()
-                               End Sub)
-            Assert.Equal({"1 Error Report(s) successfully sent."}, boxes.Texts)
-        End Using
-        tracker.Stop()
-        Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
+        Dim saved As New XmlDocument
+        Try
+            Using boxes As New MessageBoxes
+                Dim report As New ReportBug(Crash())
+                ShowDriven(report, Sub()
+                                       Child(Of Button)(report, "submitButton").PerformClick()
+                                       Assert.True(report.Visible)
+                                       Child(Of Button)(report, "saveButton").PerformClick()
+                                   End Sub)
+                Assert.StartsWith("Error occurred sending Report:", boxes.Texts(0))
+                Assert.StartsWith("Error Report saved successfully.", boxes.Texts(1))
+            End Using
+            saved.Load(SavedReports)
+            Assert.Equal("Crash Report (System.InvalidOperationException)", saved.SelectSingleNode("/bugzilla/bug/summary").InnerText)
+
+            tracker.Start()
+            Using boxes As New MessageBoxes
+                Dim sender As New SendBugReports
+                ShowDriven(sender, Sub()
+                                       Assert.True(Child(Of Button)(sender, "sendButton").Enabled)
+                                       Child(Of Button)(sender, "sendButton").PerformClick()
+                                       sender.Close()
+                                   End Sub)
+                Assert.Equal({"1 Error Report(s) successfully sent."}, boxes.Texts)
+            End Using
+        Finally
+            tracker.Stop()
+            Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
+        End Try
         Assert.Equal("Crash Report (System.InvalidOperationException)", tracker.Bugs.Single()("summary"))
         saved.Load(SavedReports)
         Assert.Equal(0, saved.DocumentElement.ChildNodes.Count)
