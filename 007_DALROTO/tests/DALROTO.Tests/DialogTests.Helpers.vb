@@ -207,13 +207,23 @@ Public Class MessageBoxes
         End Get
     End Property
 
+    <ThreadStatic> Private Shared Answered As List(Of Form)
+
     ''' <summary>
-    ''' Answers the open message boxes of this thread with their first button; their texts.
+    ''' Answers the open message boxes of this thread with their first button; their texts. A box
+    ''' that its button left open is closed.
     ''' </summary>
     Public Shared Function Answer() As List(Of String)
         Dim texts As New List(Of String)
+        If Answered Is Nothing Then Answered = New List(Of Form)
+        Answered.RemoveAll(Function(b) Not b.Visible)
         For Each box As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If Not box.GetType().Name.StartsWith("MessageBox") OrElse box.InvokeRequired OrElse Not box.Visible Then Continue For
+            If Answered.Contains(box) Then
+                box.Close()
+                Continue For
+            End If
+            Answered.Add(box)
             Dim textField = box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
             texts.Add(If(textField Is Nothing, box.Text, CStr(textField.GetValue(box))))
             box.Controls.OfType(Of Button)().OrderBy(Function(b) b.TabIndex).First().PerformClick()
