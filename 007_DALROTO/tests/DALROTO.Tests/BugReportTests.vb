@@ -10,12 +10,29 @@ Imports Xunit
 Public Class BugReportTests
     Private ReadOnly SavedReports As String = IO.Path.Combine(Application.StartupPath, "RHAONerrors.bug")
 
-    Private Shared Function FreePort() As Integer
-        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        probe.Start()
-        FreePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-        probe.Stop()
-    End Function
+    ''' <summary>
+    ''' The stand-in tracker on a free port (not yet started) and BUGZPROXY_SERVER pointing at it,
+    ''' until Dispose stops it and clears the setting.
+    ''' </summary>
+    Private NotInheritable Class TrackerSetting
+        Implements IDisposable
+
+        Public ReadOnly Tracker As BugTracker.Tracker
+
+        Public Sub New()
+            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+            probe.Stop()
+            Tracker = New BugTracker.Tracker(port)
+            Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", "127.0.0.1:" & port)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Tracker.Stop()
+            Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
+        End Sub
+    End Class
 
     Private Function Crash() As Exception
         Try
@@ -27,11 +44,9 @@ Public Class BugReportTests
 
     <Fact>
     Public Sub ACrashReportGoesToTheTracker()
-        Dim port As Integer = FreePort()
-        Dim tracker As New BugTracker.Tracker(port)
-        tracker.Start()
-        Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", "127.0.0.1:" & port)
-        Try
+        Dim server As New TrackerSetting
+        Using server
+            server.Tracker.Start()
             Using boxes As New MessageBoxes
                 Dim report As New ReportBug(Crash())
                 ShowDriven(report, Sub()
@@ -40,11 +55,8 @@ Public Class BugReportTests
                                    End Sub)
                 Assert.Equal({"Error Report sent successfully."}, boxes.Texts)
             End Using
-        Finally
-            tracker.Stop()
-            Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
-        End Try
-        Dim bug = tracker.Bugs.Single()
+        End Using
+        Dim bug = server.Tracker.Bugs.Single()
         Assert.Equal("DALROTO GUI", bug("product"))
         Assert.Equal("1.6.1", bug("version"))
         Assert.Equal("Crash Report (System.InvalidOperationException)", bug("summary"))
@@ -55,11 +67,9 @@ Public Class BugReportTests
     <Fact>
     Public Sub AReportIsKeptWhenNoTrackerAnswersAndSentLater()
         IO.File.Delete(SavedReports)
-        Dim port As Integer = FreePort()
-        Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", "127.0.0.1:" & port)
-        Dim tracker As New BugTracker.Tracker(port)
         Dim saved As New XmlDocument
-        Try
+        Dim server As New TrackerSetting
+        Using server
             Using boxes As New MessageBoxes
                 Dim report As New ReportBug(Crash())
                 ShowDriven(report, Sub()
@@ -73,7 +83,7 @@ Public Class BugReportTests
             saved.Load(SavedReports)
             Assert.Equal("Crash Report (System.InvalidOperationException)", saved.SelectSingleNode("/bugzilla/bug/summary").InnerText)
 
-            tracker.Start()
+            server.Tracker.Start()
             Using boxes As New MessageBoxes
                 Dim sender As New SendBugReports
                 ShowDriven(sender, Sub()
@@ -83,11 +93,8 @@ Public Class BugReportTests
                                    End Sub)
                 Assert.Equal({"1 Error Report(s) successfully sent."}, boxes.Texts)
             End Using
-        Finally
-            tracker.Stop()
-            Environment.SetEnvironmentVariable("BUGZPROXY_SERVER", Nothing)
-        End Try
-        Assert.Equal("Crash Report (System.InvalidOperationException)", tracker.Bugs.Single()("summary"))
+        End Using
+        Assert.Equal("Crash Report (System.InvalidOperationException)", server.Tracker.Bugs.Single()("summary"))
         saved.Load(SavedReports)
         Assert.Equal(0, saved.DocumentElement.ChildNodes.Count)
         IO.File.Delete(SavedReports)
