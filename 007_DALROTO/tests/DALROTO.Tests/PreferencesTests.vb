@@ -13,9 +13,17 @@ Public Class PreferencesTests
 
     <Fact>
     Public Sub EveryTabIsKeptInThePreferencesFile()
-        Using New PreferencesFileKept
-            TabsKept()
-        End Using
+        With MainPreferences
+            Dim measurement = .Measurement, delay = .PowerOnDelay, logSize = .ErrorLogSize, installation = .InstallationName, testing = .AllowTesting, ear = .EarHeight
+            Try
+                Using New PreferencesFileKept
+                    TabsKept()
+                End Using
+            Finally
+                .Measurement = measurement : .PowerOnDelay = delay : .ErrorLogSize = logSize
+                .InstallationName = installation : .AllowTesting = testing : .EarHeight = ear
+            End Try
+        End With
     End Sub
 
     Private Sub TabsKept()
@@ -43,23 +51,30 @@ Public Class PreferencesTests
 
     <Fact>
     Public Sub TheTestEmailGoesToTheSmtpServer()
-        Using sink As New SmtpSink, boxes As New MessageBoxes
-            Dim dlg As New PreferencesMenu(F.Logic.CommController)
-            ShowDriven(dlg, Sub()
-                                dlg.PrefsTabs.SelectedTab = dlg.ErrorNotifTab
-                                dlg.NewNotifName.Text = "Desk"
-                                dlg.NewNotifEmail.Text = "desk@example.com"
-                                dlg.AddNotifButton.PerformClick()
-                                dlg.Notifiees.SelectedIndex = dlg.Notifiees.Items.IndexOf("Desk")
-                                dlg.SMTPHost.Text = "127.0.0.1"
-                                dlg.SMTPPort.Text = sink.Port.ToString()
-                                dlg.SMTPAuthCheck.Checked = False
-                                dlg.SendTestEmail.PerformClick()
-                                dlg.Cancel_Button.PerformClick()
-                            End Sub)
-            Assert.Contains("Send successful. Please check your Inbox!", boxes.Texts)
-            Assert.Contains("RCPT TO:<desk@example.com>", sink.Messages.Single())
-            Assert.Contains("Testing, Testing... 1, 2, 3...", sink.Messages.Single())
-        End Using
+        ' Notifiees go into the preferences at once; Cancel keeps them, so the test takes its own away.
+        Dim kept As New List(Of RCData.Prefs.NotifyMe)(MainPreferences.Notifications)
+        Try
+            Using sink As New SmtpSink, boxes As New MessageBoxes
+                Dim dlg As New PreferencesMenu(F.Logic.CommController)
+                ShowDriven(dlg, Sub()
+                                    dlg.PrefsTabs.SelectedTab = dlg.ErrorNotifTab
+                                    dlg.NewNotifName.Text = "Desk"
+                                    dlg.NewNotifEmail.Text = "desk@example.com"
+                                    dlg.AddNotifButton.PerformClick()
+                                    dlg.Notifiees.SelectedIndex = dlg.Notifiees.Items.IndexOf("Desk")
+                                    dlg.SMTPHost.Text = "127.0.0.1"
+                                    dlg.SMTPPort.Text = sink.Port.ToString()
+                                    dlg.SMTPAuthCheck.Checked = False
+                                    dlg.SendTestEmail.PerformClick()
+                                    dlg.Cancel_Button.PerformClick()
+                                End Sub)
+                Assert.Contains("Send successful. Please check your Inbox!", boxes.Texts)
+                Assert.Contains("RCPT TO:<desk@example.com>", sink.Messages.Single())
+                Assert.Contains("Testing, Testing... 1, 2, 3...", sink.Messages.Single())
+            End Using
+        Finally
+            MainPreferences.Notifications.Clear()
+            MainPreferences.Notifications.AddRange(kept)
+        End Try
     End Sub
 End Class
