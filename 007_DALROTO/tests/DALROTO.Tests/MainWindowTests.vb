@@ -582,19 +582,16 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub RS485Manager_Opens()
-        App.BeginUi(Sub() Form.RS485MenuItem.PerformClick())
-        Dim manager As ManageRS485 = App.Dialog(Of ManageRS485)()
-        Assert.NotNull(manager)
-        App.Ui(Sub() manager.Close())
-    End Sub
-
-    <Fact>
-    Public Sub SendErrorReports_Opens()
-        App.BeginUi(Sub() Form.SendErrorReportsMenuItem.PerformClick())
-        Dim reports As SendBugReports = App.Dialog(Of SendBugReports)()
-        Assert.NotNull(reports)
-        App.Ui(Sub() reports.Close())
+    Public Sub HelpMenu_OpensTheRS485ManagerAndTheErrorReports()
+        For Each pair As Tuple(Of ToolStripItem, Type) In {Tuple.Create(Of ToolStripItem, Type)(Form.RS485MenuItem, GetType(ManageRS485)), Tuple.Create(Of ToolStripItem, Type)(Form.SendErrorReportsMenuItem, GetType(SendBugReports))}
+            App.BeginUi(Sub() pair.Item1.PerformClick())
+            Dim opened As Form = Nothing
+            Assert.True(MainWindowFixture.WaitFor(Function()
+                                                      opened = App.Ui(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) Not f.InvokeRequired AndAlso f.Visible AndAlso f.GetType() Is pair.Item2))
+                                                      Return opened IsNot Nothing
+                                                  End Function), pair.Item2.Name)
+            App.Ui(Sub() opened.Close())
+        Next
     End Sub
 
     <Fact>
