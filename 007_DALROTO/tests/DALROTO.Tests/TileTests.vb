@@ -19,9 +19,13 @@ Public Class TileTests
     Private Const IconyxMAC As String = "001BDE0A0A21"
     Private Const SourceMAC As String = "00602B0C0001"
     Private ReadOnly F As TileFixture
+    Private ReadOnly Notified As New List(Of Prefs.NotifyMe)
 
     Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
+        ' No one is sent an email of the units' events, whatever an earlier test set up.
+        Notified.AddRange(MainPreferences.Notifications)
+        MainPreferences.Notifications.Clear()
         ' Each test starts with the amps powered and unmuted, whatever the last one left.
         For Each MAC As String In {AmpMAC, ThreeWayMAC, FilterMAC}
             Micro(MAC).Power = True
@@ -33,6 +37,7 @@ Public Class TileTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         F.ClearCanvas()
+        MainPreferences.Notifications.AddRange(Notified)
     End Sub
 
     Private Function Micro(ByVal MAC As String) As DeviceSimulator.AmpMicro
