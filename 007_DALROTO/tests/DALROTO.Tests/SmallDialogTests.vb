@@ -66,9 +66,17 @@ Public Class SmallDialogTests
                                                e.Result = "done"
                                            End Sub
         AddHandler progress.worker.ProgressChanged, Sub(sender, e) seen.Add(progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
-        progress.worker.RunWorkerAsync()
-        ShowDriven(progress, Sub()
-                             End Sub)
+        ' The program starts the work on its window's thread, whose context brings the worker's
+        ' events back to it; a test thread may hold another context.
+        Dim context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+        Try
+            progress.worker.RunWorkerAsync()
+            ShowDriven(progress, Sub()
+                                 End Sub)
+        Finally
+            Threading.SynchronizationContext.SetSynchronizationContext(context)
+        End Try
         Assert.Equal("done", progress.Result)
         Assert.Equal("Fetching/Half way/50", seen.Last())
     End Sub
