@@ -208,6 +208,11 @@ Public Class MainWindowFixture
     ''' (closing waits for a running pull, which for an Iconyx unit reads its presets for about 90 s).</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
+            ' Closed between pulls, as a user closes it: a close taken in a pull's DoEvents would wait for that pull forever.
+            WaitFor(Function() Ui(Function() {"_PullWorker", "_PushWorker"}.All(Function(n)
+                                                                                     Dim w As ComponentModel.BackgroundWorker = CType(GetType(SpeakerNetForm).GetField(n, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), ComponentModel.BackgroundWorker)
+                                                                                     Return w Is Nothing OrElse Not w.IsBusy
+                                                                                 End Function)), 150)
             BeginUi(Sub() Form.Close())
             Dim until As DateTime = DateTime.Now.AddSeconds(180)
             While Not UiThread.Join(250) AndAlso DateTime.Now < until

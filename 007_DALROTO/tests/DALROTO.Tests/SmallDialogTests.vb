@@ -58,14 +58,12 @@ Public Class SmallDialogTests
     <Fact>
     Public Sub ProgressFollowsItsWorkAndClosesWithTheResult()
         Dim progress As New DownUpProgress
-        Dim seen As New List(Of String)
         AddHandler progress.worker.DoWork, Sub(sender, e)
                                                progress.worker.ReportProgress(-1, "Fetching")
                                                progress.worker.ReportProgress(50, "Half way")
                                                Threading.Thread.Sleep(300)
                                                e.Result = "done"
                                            End Sub
-        AddHandler progress.worker.ProgressChanged, Sub(sender, e) seen.Add(progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
         ' The program starts the work on its window's thread, whose context brings the worker's
         ' events back to it; a test thread may hold another context.
         Dim context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
@@ -78,7 +76,8 @@ Public Class SmallDialogTests
             Threading.SynchronizationContext.SetSynchronizationContext(context)
         End Try
         Assert.Equal("done", progress.Result)
-        Assert.Equal("Fetching/Half way/50", seen.Last())
+        ' The window shows what the work last reported (the context may hand the reports to another thread first).
+        Assert.Equal("Fetching/Half way/50", progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
     End Sub
 
     <Fact>
