@@ -286,6 +286,8 @@ Public Class DialogAnswerer
     ''' </summary>
     Private ReadOnly Patience As Integer
     Private ReadOnly Seen As New Dictionary(Of Windows.Forms.Form, DateTime)
+    ''' <summary>Dialogs answered that have not closed yet: a tick before one closes leaves it be.</summary>
+    Private ReadOnly Answered As New HashSet(Of Windows.Forms.Form)
     Private WithEvents Ticker As New Windows.Forms.Timer With {.Interval = 100}
 
     Public Sub New(Optional ByVal Answer As Windows.Forms.DialogResult = Windows.Forms.DialogResult.Yes, Optional ByVal Patience As Integer = 0)
@@ -300,8 +302,9 @@ Public Class DialogAnswerer
     Public FileName As String
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        Answered.RemoveWhere(Function(f) Not f.Visible)
         For Each dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-            If dialog.InvokeRequired Then Continue For
+            If dialog.InvokeRequired OrElse Answered.Contains(dialog) Then Continue For
             If Patience > 0 Then
                 If Not dialog.GetType.Name.StartsWith("MessageBox") Then Continue For
                 If Not Seen.ContainsKey(dialog) Then Seen(dialog) = DateTime.Now
@@ -311,6 +314,7 @@ Public Class DialogAnswerer
             If dialog.Visible And FileName IsNot Nothing And dialog.GetType.DeclaringType Is GetType(Windows.Forms.CommonDialog) Then
                 Dim boxes As List(Of Windows.Forms.Control) = AllControls(dialog)
                 boxes.OfType(Of Windows.Forms.ComboBox).First(Function(c) c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown).Text = FileName
+                Answered.Add(dialog)
                 boxes.OfType(Of Windows.Forms.Button).First(Function(b) b.Text.Replace("&", "") = "Open" Or b.Text.Replace("&", "") = "Save").PerformClick()
             ElseIf dialog.Modal Then
                 Dim words As New List(Of String) From {dialog.Text}
@@ -318,6 +322,7 @@ Public Class DialogAnswerer
                     If field.FieldType Is GetType(String) AndAlso field.GetValue(dialog) IsNot Nothing Then words.Add(CStr(field.GetValue(dialog)))
                 Next
                 Texts.Add(String.Join(" | ", words))
+                Answered.Add(dialog)
                 dialog.DialogResult = Answer
             End If
         Next
