@@ -210,7 +210,7 @@ Public Class MainWindowFixture
         Try
             ' Closed between pulls, as a user closes it: a close taken in a pull's DoEvents would wait for that pull forever.
             WaitFor(Function() Ui(Function() {"_PullWorker", "_PushWorker"}.All(Function(n)
-                                                                                     Dim w As ComponentModel.BackgroundWorker = CType(GetType(SpeakerNetForm).GetField(n, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), ComponentModel.BackgroundWorker)
+                                                                                     Dim w As ComponentModel.BackgroundWorker = CType(GetType(SpeakerNetForm).GetProperty(n, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), ComponentModel.BackgroundWorker)
                                                                                      Return w Is Nothing OrElse Not w.IsBusy
                                                                                  End Function)), 150)
             BeginUi(Sub() Form.Close())
