@@ -5,6 +5,10 @@ Imports Xunit
 ''' </summary>
 Public Class SmallDialogTests
 
+    Shared Sub New()
+        UiContext.Ensure()
+    End Sub
+
     <Fact>
     Public Sub DataMismatchAnswersWithItsButtons()
         Dim dlg As New DataMismatchDialog
