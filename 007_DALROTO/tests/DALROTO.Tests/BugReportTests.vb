@@ -8,10 +8,6 @@ Imports Xunit
 ''' </summary>
 <Collection("Bug reports")>
 Public Class BugReportTests
-
-    Shared Sub New()
-        UiContext.Ensure()
-    End Sub
     Private ReadOnly SavedReports As String = IO.Path.Combine(Application.StartupPath, "RHAONerrors.bug")
 
     ''' <summary>

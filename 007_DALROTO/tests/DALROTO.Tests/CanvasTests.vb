@@ -5,10 +5,6 @@ Imports Xunit
 ''' </summary>
 Public Class CanvasTests
 
-    Shared Sub New()
-        UiContext.Ensure()
-    End Sub
-
     ''' <summary>
     ''' Pixels of the canvas in the line colour (black), drawn as the canvas paints itself.
     ''' </summary>

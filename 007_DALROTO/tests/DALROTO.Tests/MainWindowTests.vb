@@ -19,7 +19,6 @@ Public Class MainWindowFixture
     Private ReadOnly Seen As New Dictionary(Of Form, DateTime)
 
     Public Sub New()
-        UiContext.Ensure()
         Sim = New DeviceSimulator.Simulator(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
         Sim.Start()
         ' The program reads its files beside the executable, which here is the test host.

@@ -29,7 +29,6 @@ Public Class PanelFixture
     Private ReadOnly OldWarnings As Boolean() = {MainPreferences.GroupWarnDisabled, MainPreferences.BeamSteerWarnDisable}
 
     Public Sub New()
-        UiContext.Ensure()
         RCData.Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
         Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
         Sim.Start()

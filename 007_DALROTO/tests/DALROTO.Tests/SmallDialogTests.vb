@@ -5,10 +5,6 @@ Imports Xunit
 ''' </summary>
 Public Class SmallDialogTests
 
-    Shared Sub New()
-        UiContext.Ensure()
-    End Sub
-
     <Fact>
     Public Sub DataMismatchAnswersWithItsButtons()
         Dim dlg As New DataMismatchDialog

@@ -28,7 +28,6 @@ Public Class TileFixture
     Private Running As IAsyncResult
 
     Public Sub New()
-        UiContext.Ensure()
         Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
         Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
         Sim.Start()
