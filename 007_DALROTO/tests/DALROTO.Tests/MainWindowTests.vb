@@ -44,12 +44,7 @@ Public Class MainWindowFixture
             Dim unit As RCData.IAmp = TryCast(node.MyObject, RCData.IAmp)
             If unit Is Nothing OrElse unit.SineTone Is Nothing OrElse unit.PinkTone Is Nothing Then Continue For
             unit.RegisterVariables()
-            unit.SineTone.Frequency = 1000
-            unit.SineTone.WriteFrequency()
-            unit.SineTone.Gain = -20
-            unit.SineTone.WriteGain()
-            unit.PinkTone.Gain = -20
-            unit.PinkTone.WriteGain()
+            TileFixture.FactoryTone(unit)
         Next
     End Sub
 

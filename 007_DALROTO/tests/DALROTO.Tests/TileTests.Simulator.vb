@@ -145,6 +145,16 @@ Public Class TileFixture
         Return tile
     End Function
 
+    ''' <summary>Writes the test tone a unit leaves the factory with (the simulator's registers read 0).</summary>
+    Public Shared Sub FactoryTone(ByVal device As IAmp)
+        device.SineTone.Frequency = 1000
+        device.SineTone.WriteFrequency()
+        device.SineTone.Gain = -20
+        device.SineTone.WriteGain()
+        device.PinkTone.Gain = -20
+        device.PinkTone.WriteGain()
+    End Sub
+
     ''' <summary>
     ''' A unit of the simulator, connected as the network scan connects it. The simulator's DSP
     ''' registers start at 0, so the test tone and the user filters first get the values a unit
@@ -152,12 +162,7 @@ Public Class TileFixture
     ''' </summary>
     Public Function Unit(ByVal MAC As String) As IAmp
         Dim device As IAmp = AmpFactory.CreateUnit(MAC, Logic.CommController)
-        device.SineTone.Frequency = 1000
-        device.SineTone.WriteFrequency()
-        device.SineTone.Gain = -20
-        device.SineTone.WriteGain()
-        device.PinkTone.Gain = -20
-        device.PinkTone.WriteGain()
+        FactoryTone(device)
         If device.UserLowShelf IsNot Nothing Then
             device.UserLowShelf.Frequency = 100
             device.UserLowShelf.WriteFrequency()
