@@ -183,9 +183,12 @@ namespace BeamWare2.Tests
                 Assert.Same(array, column.Array);
                 Assert.Equal(2, column.PosInArray);
                 Assert.Same(column, array.getColumns()[1]);
+                Assert.Contains(column.ListOfColumnsItem, array.ColumnGroup.Items.Cast<ListViewItem>());
 
                 Window.Click(ColumnMenu(window, column), "Assign to Array", "Unassign");
                 Assert.Null(column.Array);
+                // Its row leaves the array's group in the list of columns.
+                Assert.DoesNotContain(column.ListOfColumnsItem, array.ColumnGroup.Items.Cast<ListViewItem>());
             });
         }
 

@@ -128,7 +128,7 @@ namespace BeamWare2.Objects
                 it.SubItems[4].Text = HardwareID.ToString();
                 it.SubItems[5].Text = COMPort;
                 it.ImageIndex = !IsOnline ? 0 : !initialized ? 3 : (IsUpToDate ? 2 : 1);
-                if (array != null) it.Group = array.ColumnGroup;
+                it.Group = array == null ? null : array.ColumnGroup;
                 return it;
             }
         }
