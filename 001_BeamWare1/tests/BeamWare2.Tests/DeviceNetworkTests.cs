@@ -164,5 +164,43 @@ namespace BeamWare2.Tests
                 Assert.Equal(RHColumnType.IC168, stored.ColumnType);
             });
         }
+
+        [Fact]
+        public void TestToneOnAColumn()
+        {
+            if (NoLine()) return;
+            network.Holds(new RHColumnData { Identifier = 779, ColumnType = RHColumnType.IC8 });
+            network.Column.Tone.Clear();
+            // The tone's mixer register: 80 00 00 plays, 00 00 00 is silent.
+            Func<string> mixer = () =>
+            {
+                byte[] value;
+                return network.Column.Tone.TryGetValue("B2-00-00-40", out value) ? BitConverter.ToString(value) : "";
+            };
+            Func<string, bool> becomes = value =>
+            {
+                for (int i = 0; i < 50 && mixer() != value; i++) Thread.Sleep(100);
+                return mixer() == value;
+            };
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Open();
+                RHProject project = Window.Project(window);
+                ui.Scan(window, "radioButtonScanColumns");
+                Window.Find<TabControl>(window).SelectedIndex = 2;
+                bool played = false, stopped = false;
+                ui.Expect<FormTestTone>(f =>
+                {
+                    Window.All<Button>(f).First(b => b.Text == "&Start").PerformClick();
+                    played = becomes("80-00-00");
+                    Window.All<Button>(f).First(b => b.Text == "S&top").PerformClick();
+                    stopped = becomes("00-00-00");
+                    f.Close();
+                });
+                Window.Click(IniNetworkTests.ColumnMenu(window, project.getColumn((uint)779)), "Test Tone");
+                Assert.True(played);
+                Assert.True(stopped);
+            });
+        }
     }
 }
