@@ -81,6 +81,20 @@ namespace BeamWare2.Tests
                 Window.Click(window, "Project", "Remove Array", second.Description + " (IC8)");
                 Assert.Equal(1, project.ArrayCount);
                 Assert.Equal(RHArrayType.IC32, project.getArray(0).ArrayType);
+
+                // The layout's menu edits and removes the array selected in the list of arrays.
+                RHArray first = project.getArray(0);
+                ContextMenuStrip layoutMenu = Window.Find<BeamWare2.LayoutControl.LayoutControl>(window).ContextMenuStripArrays;
+                first.ListOfArrayItem.Selected = true;
+                layoutMenu.Show(Window.LayoutView(window), 10, 10);
+                Window.Click(layoutMenu, "Edit Array");
+                Assert.Equal("Array Properties", Tabs(window).SelectedTab.Text);
+                Assert.Equal(first.ID, properties.BeamWare2ArrayID);
+                Tabs(window).SelectedIndex = 0;
+                first.ListOfArrayItem.Selected = true;
+                layoutMenu.Show(Window.LayoutView(window), 10, 10);
+                Window.Click(layoutMenu, "Remove Array");
+                Assert.Equal(0, project.ArrayCount);
             });
         }
 
