@@ -167,7 +167,7 @@ namespace BeamWare2.Tests
         }
 
         [Fact]
-        public void ColumnsAreAssignedToAnArrayAndUnassigned()
+        public void ColumnsAreAssignedToAnArrayMovedAndUnassigned()
         {
             ui.Run(() =>
             {
@@ -185,39 +185,22 @@ namespace BeamWare2.Tests
                 Assert.Same(column, array.getColumns()[1]);
                 Assert.Contains(column.ListOfColumnsItem, array.ColumnGroup.Items.Cast<ListViewItem>());
 
-                Window.Click(ColumnMenu(window, column), "Assign to Array", "Unassign");
-                Assert.Null(column.Array);
-                // Its row leaves the array's group in the list of columns.
-                Assert.DoesNotContain(column.ListOfColumnsItem, array.ColumnGroup.Items.Cast<ListViewItem>());
-            });
-        }
-
-        [Fact]
-        public void AColumnIsDraggedToAnotherPositionOfItsArray()
-        {
-            ui.Run(() =>
-            {
-                FormBeamWare2 window = OpenOnIni();
-                RHProject project = Window.Project(window);
-                ui.Scan(window, "radioButtonScanColumns");
-                Window.Click(window, "Project", "Add Array", "IC16");
-                RHArray array = project.getArray(0);
-                RHColumn column = project.getColumn((uint)100002);
-                column.SetArrayAndPosition(array, 1);
-                Window.Find<TabControl>(window).SelectedIndex = 2;
+                // The column's image in the drawing of the arrays is dragged to the free slot.
                 NetworkControl.NetworkControl network = Window.Find<NetworkControl.NetworkControl>(window);
                 Control panel = Window.All<CALDATO.TransparentPanel>(network).First(p => p.Name == "panelNetwork");
                 Func<int, System.Drawing.Point> slot = pos => (System.Drawing.Point)typeof(NetworkControl.NetworkControl)
                     .GetMethod("getColumnCenter", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
                     .Invoke(network, new object[] { 0, pos });
-                // The column's image in the drawing of the arrays is dragged to the free slot.
-                System.Drawing.Point from = slot(1), to = slot(2);
-                Window.Mouse(panel, "MouseDown", MouseButtons.Left, from.X, from.Y);
-                Window.Mouse(panel, "MouseMove", MouseButtons.Left, to.X, to.Y);
-                Window.Mouse(panel, "MouseUp", MouseButtons.Left, to.X, to.Y);
+                Window.Mouse(panel, "MouseDown", MouseButtons.Left, slot(2).X, slot(2).Y);
+                Window.Mouse(panel, "MouseMove", MouseButtons.Left, slot(1).X, slot(1).Y);
+                Window.Mouse(panel, "MouseUp", MouseButtons.Left, slot(1).X, slot(1).Y);
                 Assert.Same(array, column.Array);
-                Assert.Equal(2, column.PosInArray);
-                Assert.Equal(new[] { null, column }, array.getColumns());
+                Assert.Equal(new[] { column, null }, array.getColumns());
+
+                Window.Click(ColumnMenu(window, column), "Assign to Array", "Unassign");
+                Assert.Null(column.Array);
+                // Its row leaves the array's group in the list of columns.
+                Assert.DoesNotContain(column.ListOfColumnsItem, array.ColumnGroup.Items.Cast<ListViewItem>());
             });
         }
 
