@@ -63,7 +63,12 @@ namespace BeamWare2.Tests
                     Assert.Equal(1, project.ArrayCount);
                     Assert.Equal(file, project.Filename);
                     Assert.StartsWith("[" + Path.GetFileNameWithoutExtension(file) + "]", window.Text);
+                    window.Close();
                 }
+                // The next start lists the recent projects again.
+                FormBeamWare2 next = Window.Open();
+                Window.Click(next, "File", "1 " + Path.GetFileName(file));
+                Assert.Equal(file, Window.Project(next).Filename);
             });
         }
 
