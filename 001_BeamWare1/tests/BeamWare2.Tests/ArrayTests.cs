@@ -71,19 +71,22 @@ namespace BeamWare2.Tests
                 Assert.Equal("Array Properties", Tabs(window).SelectedTab.Text);
                 Assert.Equal(second.ID, properties.BeamWare2ArrayID);
 
-                // Edits on the tab go into the array when the tab is left.
+                // Edits on the tab go into the array when another array is edited (or the tab is left).
                 SBProperties scene = properties.getProjectProperties();
                 scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", -8f);
                 properties.setProjectProperties(scene);
-                Tabs(window).SelectedIndex = 0;
+                RHArray first = project.getArray(0);
+                Window.Click(window, "Project", "Edit Array", first.Description + " (IC32)");
                 Assert.Equal(-8f, second.Lobes[0].Degrees, 1);
+                Assert.Equal(first.ID, properties.BeamWare2ArrayID);
+                Assert.Equal(RHArrayType.IC32, RHArray.getIndexFromBW1FixingObject(properties.getProjectProperties().getValue("Szene.LineArrays[0].FixingObject.Identifier", "")));
+                Tabs(window).SelectedIndex = 0;
 
                 Window.Click(window, "Project", "Remove Array", second.Description + " (IC8)");
                 Assert.Equal(1, project.ArrayCount);
                 Assert.Equal(RHArrayType.IC32, project.getArray(0).ArrayType);
 
                 // The layout's menu edits and removes the array selected in the list of arrays.
-                RHArray first = project.getArray(0);
                 ContextMenuStrip layoutMenu = Window.Find<BeamWare2.LayoutControl.LayoutControl>(window).ContextMenuStripArrays;
                 first.ListOfArrayItem.Selected = true;
                 layoutMenu.Show(Window.LayoutView(window), 10, 10);
