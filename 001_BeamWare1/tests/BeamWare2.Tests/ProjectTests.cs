@@ -69,6 +69,15 @@ namespace BeamWare2.Tests
                 FormBeamWare2 next = Window.Open();
                 Window.Click(next, "File", "1 " + Path.GetFileName(file));
                 Assert.Equal(file, Window.Project(next).Filename);
+                // A recent project that is gone leaves the list.
+                File.Delete(file);
+                List<string> error = new List<string>();
+                ui.ExpectMessage(DialogResult.OK, error);
+                Window.Click(next, "File", "1 " + Path.GetFileName(file));
+                Assert.Contains(file, error[0]);
+                ToolStripMenuItem fileMenu = (ToolStripMenuItem)Window.Item(next.MainMenuStrip, "File");
+                Assert.DoesNotContain(fileMenu.DropDownItems.Cast<ToolStripItem>(), i => i.Text.EndsWith(" " + Path.GetFileName(file)));
+                next.Close();
             });
         }
 
