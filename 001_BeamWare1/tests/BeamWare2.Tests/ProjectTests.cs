@@ -146,6 +146,11 @@ namespace BeamWare2.Tests
                         Window.Click(window, "Project", "Layout Presets", "hall.png");
                         Assert.Equal(new Size(400, 100), project.LayoutBitmap.Size);
                         Assert.Equal(new RectangleF(0, 0, 400, 100), project.LayoutBitmapBounds);
+
+                        // A new project starts on the default layout again.
+                        ui.ExpectMessage(DialogResult.No);
+                        Window.Click(window, "File", "New Project");
+                        Assert.Same(FormBeamWare2.DefaultBitmap, project.LayoutBitmap);
                     }
                 });
             }

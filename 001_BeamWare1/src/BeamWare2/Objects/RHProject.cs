@@ -144,6 +144,9 @@ namespace BeamWare2.Objects
             while (columns.Count > 0) removeColumnAt(0);
             Filename = "New Project.rhb";
             Title = Author = Notes = "";
+            // The window's default layout (none without the window).
+            Bitmap standard = FormBeamWare2.DefaultBitmap;
+            if (standard != null) SetBitmap(standard, new RectangleF(0, 0, standard.Width, standard.Height));
         }
 
         #endregion
