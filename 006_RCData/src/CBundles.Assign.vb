@@ -6,7 +6,8 @@ Partial Public MustInherit Class CBundles
 
     ''' <summary>
     ''' Routes channel ChannelNum of transceiver TransceiverNum to I/O unit IONum and writes it to the
-    ''' device. A transceiver or channel of 0 unlinks the I/O unit from every channel it had.
+    ''' device. A transceiver or channel of 0 unlinks the I/O unit from every channel it had; an I/O
+    ''' unit of 0 (a link removed in the routing matrix) unlinks the channel.
     ''' </summary>
     Public Function SetIOAssignment(ByVal IONum As Integer, ByVal TransceiverNum As Integer, ByVal ChannelNum As Integer) As Boolean Implements IBundles.SetIOAssignment
         Dim ok As Boolean = True
@@ -19,6 +20,10 @@ Partial Public MustInherit Class CBundles
             Return ok
         End If
         ClearIOAssignment(TransceiverNum, ChannelNum)
+        If IONum = 0 Then
+            _ChannelAssignments(TransceiverNum, ChannelNum) = 0
+            Return SetChannelAssignment(TransceiverNum, ChannelNum)
+        End If
         _ChannelAssignments(TransceiverNum, ChannelNum) = IONum + _OutputOffset
         Dim assignment As New IBundles.Assignment
         assignment.Transceiver = TransceiverNum

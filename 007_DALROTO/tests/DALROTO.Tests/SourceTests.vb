@@ -8,13 +8,18 @@ Imports Xunit
 <Collection("Device simulator")>
 Public Class SourceTests
     Private Const MAC As String = "00602B0C0001"
+    Private Const AmpMAC As String = "001BDE0A1001"
     Private ReadOnly F As TileFixture
 
     Public Sub New(ByVal Fixture As TileFixture)
         F = Fixture
     End Sub
 
+    ''' <summary>
+    ''' The device as a second connection reads it, once the program's queued writes have gone out.
+    ''' </summary>
     Private Function Device() As RCData.IAmp
+        TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
         Dim source As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, F.Logic.CommController)
         source.RxBundles.ReadAllValues()
         source.TxBundles.ReadAllValues()
@@ -97,6 +102,46 @@ Public Class SourceTests
             matrix.SizeButton.PerformClick()
             Assert.True(tile.RoutingPanel.Visible)
             Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+    <Fact>
+    Public Sub TheRoutingMatrixLinksAndUnlinksATransmitterChannelAndTheSmallPanelDisablesTheTransmitter()
+        Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+            Dim tile As Source = SourceOnCanvas(host)
+            Dim canvas As SystemGroupCustomContainerControl = CType(tile.Parent, SystemGroupCustomContainerControl)
+            Dim listener As New Amp(RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController))
+            canvas.Controls.Add(listener)
+            Try
+                DoubleClickOn(tile.RoutingPanel)
+                Dim matrix As SourceConnect = tile.BigPanel
+                matrix.IOTabs.SelectedTab = matrix.TabOutput
+                ClickOn(matrix.CNTx2Ch3)
+                ClickOn(matrix.CNOut4)
+                Assert.True(matrix.CNOutCanvas.HasConnection(matrix.CNOut4, matrix.CNTx2Ch3))
+                Dim linked = Device().TxBundles.IOAssignments(4).Single()
+                Assert.Equal(2, linked.Transceiver)
+                Assert.Equal(3, linked.Channel)
+                ClickOn(matrix.CNOut4)
+                ClickOn(matrix.CNTx2Ch3)
+                Assert.Equal(0, matrix.CNOutCanvas.Connections.Count)
+                Assert.Equal(0, Device().TxBundles.ChannelAssignment(2, 3))
+                matrix.SizeButton.PerformClick()
+
+                ' A transmitter clicked shows a line to each receiver of another device on its bundle.
+                Dim panel As RoutingSource = tile.RoutingPanel
+                listener.myAmp.RxBundles.SetBundle(1, 302)
+                PressEnter(panel.TxContextMenuStrip2.NewBundleItem, "302")
+                ClickOn(panel.Tx2)
+                Assert.Equal(1, canvas.CNCanvas.Connections.Count)
+                panel.TxContextMenuStrip2.DisableItem.PerformClick()
+                Assert.Equal(0, Device().TxBundles.BundleNum(2))
+                Assert.True(BitMapEquals(CType(panel.Tx2.BackgroundImage, Bitmap), DALROTO.My.Resources.out_off))
+                Assert.Equal("0", panel.TxContextMenuStrip2.NewBundleItem.Text)
+                Assert.Equal(0, canvas.CNCanvas.Connections.Count)
+                Assert.Empty(boxes.Texts)
+            Finally
+                listener.myAmp.RxBundles.SetBundle(1, 0)
+            End Try
         End Using
     End Sub
 End Class
