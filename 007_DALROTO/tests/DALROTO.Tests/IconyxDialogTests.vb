@@ -35,6 +35,37 @@ Public Class IconyxDialogTests
     End Sub
 
     <Fact>
+    Public Sub RS485ManagerSwitchesAColumnBackToTheNetworkOverTheCOMPort()
+        If F.RS485Port Is Nothing Then
+            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): RS-485 test not run")
+            Return
+        End If
+        If F.Logic.SpeakerSystem Is Nothing Then F.Logic.InitializeDeviceCollections()
+        Dim column = F.Sim.Device(IconyxMAC).Columns(0)
+        column.RS485 = True
+        Try
+            Dim manager As New ManageRS485(F.Logic)
+            ShowDriven(manager, Sub()
+                                    ' The port list is the machine's; the RS-485 line is a pty it does not list.
+                                    manager.COMPortList.Items.Add(F.RS485Port)
+                                    manager.COMPortList.SelectedItem = F.RS485Port
+                                    manager.MACoct4.Text = "0A"
+                                    manager.MACoct5.Text = "0A"
+                                    manager.MACoct6.Text = "21"
+                                    manager.ChangeFromRS485Button.PerformClick()
+                                    Assert.Equal("Message to change to CalriLix sent.", manager.ChangeFromRS485Status.Text)
+                                    manager.Close()
+                                End Sub)
+            TileFixture.Pump(Function() Not column.RS485, 2)
+            Assert.False(column.RS485)
+            ' The program reaches the column over the network again.
+            Assert.Equal(IconyxCommunication.IconyxCom.icType.icNormal, F.Logic.CommController.IconyxComm.CheckMicroControllerOnline(IconyxMAC, 0))
+        Finally
+            column.RS485 = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BuildICArraysFindsTheUnits()
         Using boxes As New MessageBoxes
             Dim scan As New GroupScan(F.Logic)

@@ -15,6 +15,13 @@ Public Class TileFixture
     Implements IDisposable
 
     Public ReadOnly Sim As DeviceSimulator.Simulator
+    ''' <summary>
+    ''' The serial port on which the Iconyx columns also sit, on an RS-485 line: one end of a socat
+    ''' pty pair whose other end the simulator holds. Nothing where the machine gives no serial port
+    ''' (socat, and the pty shim of stubs/ preloaded so Mono opens a pty).
+    ''' </summary>
+    Public ReadOnly RS485Port As String
+    Private ReadOnly Socat As Process
     Public ReadOnly Logic As BusinessLogic
     Public Window As SpeakerNetForm
     ''' <summary>
@@ -30,6 +37,16 @@ Public Class TileFixture
     Public Sub New()
         Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
         Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
+        If IO.File.Exists("/usr/bin/socat") AndAlso If(Environment.GetEnvironmentVariable("LD_PRELOAD"), "").Contains("pty") Then
+            Dim bus As String = IO.Path.Combine(IO.Path.GetTempPath(), "rs485-bus-" & Process.GetCurrentProcess().Id)
+            RS485Port = IO.Path.Combine(IO.Path.GetTempPath(), "rs485-host-" & Process.GetCurrentProcess().Id)
+            Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & bus & " pty,raw,echo=0,link=" & RS485Port) With {.UseShellExecute = False})
+            For i As Integer = 1 To 50
+                If IO.File.Exists(bus) And IO.File.Exists(RS485Port) Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+            Sim.SerialPath = bus
+        End If
         Sim.Start()
         MainPreferences.SNMPtimeout = 500
         MainPreferences.SNMPretries = 1
@@ -273,6 +290,7 @@ Public Class TileFixture
         UIThread.Join(TimeSpan.FromSeconds(30))
         Logic.Close()
         Sim.Stop()
+        If Socat IsNot Nothing Then Socat.Kill()
     End Sub
 End Class
 
