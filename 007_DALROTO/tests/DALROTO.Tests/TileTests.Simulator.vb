@@ -22,6 +22,7 @@ Public Class TileFixture
     ''' </summary>
     Public ReadOnly RS485Port As String
     Private ReadOnly Socat As Process
+    Private ReadOnly PtyFolder As String
     Public ReadOnly Logic As BusinessLogic
     Public Window As SpeakerNetForm
     ''' <summary>
@@ -38,8 +39,9 @@ Public Class TileFixture
         Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
         Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
         If IO.File.Exists("/usr/bin/socat") AndAlso If(Environment.GetEnvironmentVariable("LD_PRELOAD"), "").Contains("pty") Then
-            Dim bus As String = IO.Path.Combine(IO.Path.GetTempPath(), "rs485-bus-" & Process.GetCurrentProcess().Id)
-            RS485Port = IO.Path.Combine(IO.Path.GetTempPath(), "rs485-host-" & Process.GetCurrentProcess().Id)
+            PtyFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "rs485-" & Guid.NewGuid().ToString("N"))).FullName
+            Dim bus As String = IO.Path.Combine(PtyFolder, "bus")
+            RS485Port = IO.Path.Combine(PtyFolder, "host")
             Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & bus & " pty,raw,echo=0,link=" & RS485Port) With {.UseShellExecute = False})
             For i As Integer = 1 To 50
                 If IO.File.Exists(bus) And IO.File.Exists(RS485Port) Then Exit For
@@ -290,7 +292,10 @@ Public Class TileFixture
         UIThread.Join(TimeSpan.FromSeconds(30))
         Logic.Close()
         Sim.Stop()
-        If Socat IsNot Nothing Then Socat.Kill()
+        If Socat IsNot Nothing Then
+            Socat.Kill()
+            IO.Directory.Delete(PtyFolder, True)
+        End If
     End Sub
 End Class
 
