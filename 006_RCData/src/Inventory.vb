@@ -3,9 +3,9 @@ Imports System.Xml
 
 ''' <summary>
 ''' The models the program knows, read from inventory.xml beside the program: one "unit" element
-''' per loudspeaker or amplifier product and one "amp" element per amplifier model. Lists are
-''' attributes: names separated by ";", numbers (invariant culture) by spaces, one value per
-''' channel (LF, MF, HF).
+''' per product, or per group of products that share their data (a loudspeaker model with its
+''' amplifier), and one "amp" element per amplifier model. Lists are attributes: names separated
+''' by ";", numbers (invariant culture) by spaces, one value per channel (LF, MF, HF).
 ''' </summary>
 Public Module Inventory
     ''' <summary>
@@ -67,8 +67,9 @@ Public Module Inventory
 End Module
 
 ''' <summary>
-''' One product: the model names it answers to, its amplifier and loudspeaker, and per channel the
-''' loudspeaker name, impedance and the driver-test settings and limits.
+''' One product, or products sharing their data: the model names they answer to, the amplifier and
+''' loudspeaker, and per channel the loudspeaker name, impedance and the driver-test settings and
+''' limits.
 ''' </summary>
 Public Class InventoryUnit
     Public UnitName() As String

@@ -434,6 +434,15 @@ Public Class CoreFileTests
         For Each model As String In New String() {"PN1R", "PF1-200R", "PF1-500R", "PF2-500R", "PM1LR", "PM2LR", "PM3R", "IconyxR", "ICLiveR", "ICL-FR"}
             Assert.Contains(Inventory.InventoryUnits, Function(u) u.UnitName.Contains(model))
         Next
+        ' A loudspeaker model of the add dialog's tree, made as the main window adds it, runs on
+        ' its amplifier with no "not found in inventory" box (one left open keeps the parse from ending).
+        Dim speaker As IAmp = AmpFactory.CreateUnit("CF121-52R", "v1.60")
+        speaker.UnitModel = "CF121-52R"
+        Dim parse As New Threading.Thread(AddressOf speaker.ParseUnitModel) With {.IsBackground = True}
+        parse.Start()
+        Assert.True(parse.Join(TimeSpan.FromSeconds(10)), "a box came up")
+        Assert.Equal("PF2-500R", speaker.AmpModel)
+        Assert.Equal(New String() {"LF", "HF"}, speaker.ChannelNames)
 
         Dim units As List(Of InventoryUnit) = Inventory.InventoryUnits
         Dim bad As String = Path.Combine(Path.GetTempPath(), "rccore_inventory.xml")
