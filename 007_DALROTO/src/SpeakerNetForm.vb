@@ -2355,7 +2355,7 @@ Partial Public Class SpeakerNetForm
                 ' A type holding "IC" but not listed below keeps the one-channel settings above
                 ' and its raw type as UnitModel.
                 Select Case Type
-                    Case "IC8R", "IC16R", "IC24R", "IC32R", "IC48R", "IC64R"
+                    Case "IC8R", "IC16R", "IC24R", "IC32R", "IC48", "IC64"
                         newBWUnit.UnitModel = "IconyxR"
                         If Type.StartsWith("IC8") Then
                             DirectCast(newBWUnit, RCData.IIconyx).RHArray.ArrayType = RHArrayType.IC8

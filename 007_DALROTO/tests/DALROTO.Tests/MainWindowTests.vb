@@ -272,8 +272,8 @@ Public Class MainWindowTests
         Return App.Ui(Function() TryCast(Form.SystemGrouping.Controls(Node.Name), Amp))
     End Function
 
-    ''' <summary>Adds virtual units through Add Virtual Device(s). The inventory lacks the loudspeaker models,
-    ''' so each unit says which amplifier it is taken for.</summary>
+    ''' <summary>Adds virtual units through Add Virtual Device(s); the inventory knows their models, so no box
+    ''' comes up (the test's end fails on one).</summary>
     Private Function AddVirtualUnits(ByVal Model As String, ByVal Count As Integer) As List(Of Amp)
         App.BeginUi(Sub() Form.AddAmpButton.PerformClick())
         Dim menu As AddNewSpeakerMenu = App.Dialog(Of AddNewSpeakerMenu)()
@@ -283,9 +283,6 @@ Public Class MainWindowTests
                         menu.AddAmount.Value = Count
                         menu.AddButton.PerformClick()
                     End Sub)
-        For i As Integer = 1 To Count
-            Assert.True(App.Answer("OK", Containing:="not found in inventory"))
-        Next
         Dim added As List(Of Amp) = Nothing
         MainWindowFixture.WaitFor(Function()
                                       added = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Amp)().Except(before).ToList())
@@ -359,6 +356,11 @@ Public Class MainWindowTests
         Dim added As List(Of Amp) = AddVirtualUnits("CF61-2R", 2)
         Assert.Equal(2, added.Count)
         Assert.All(added, Sub(a) Assert.Equal("", a.myAmp.MACAddress(0)))
+        Assert.All(added, Sub(a) Assert.Equal("PF1-200R", a.myAmp.AmpModel))
+        ' the tree's IC48 and IC64 get their array type and drivers
+        Dim ic48 As RCData.IIconyx = DirectCast(AddVirtualUnits("IC48", 1).Single().myAmp, RCData.IIconyx)
+        Assert.Equal(BeamWare2.Objects.RHArrayType.IC48, ic48.RHArray.ArrayType)
+        Assert.Equal(48, ic48.Drivers)
     End Sub
 
     <Fact>
