@@ -357,7 +357,7 @@ Public Class MainWindowTests
         Assert.Equal(2, added.Count)
         Assert.All(added, Sub(a) Assert.Equal("", a.myAmp.MACAddress(0)))
         Assert.All(added, Sub(a) Assert.Equal("PF1-200R", a.myAmp.AmpModel))
-        ' the tree's IC48 and IC64 get their array type and drivers
+        ' the tree's IC48 (as IC64) gets its array type and drivers
         Dim ic48 As RCData.IIconyx = DirectCast(AddVirtualUnits("IC48", 1).Single().myAmp, RCData.IIconyx)
         Assert.Equal(BeamWare2.Objects.RHArrayType.IC48, ic48.RHArray.ArrayType)
         Assert.Equal(48, ic48.Drivers)
