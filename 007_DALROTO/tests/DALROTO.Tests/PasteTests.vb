@@ -8,6 +8,7 @@ Imports Xunit
 Public Class PasteTests
     Private Const FromMAC As String = "001BDE0A1001"
     Private Const ToMAC As String = "001BDE0A1002"
+    Private Const IconyxMAC As String = "001BDE0A0A21"
     Private ReadOnly F As TileFixture
 
     Public Sub New(ByVal Fixture As TileFixture)
@@ -87,4 +88,130 @@ Public Class PasteTests
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
+    ''' <summary>
+    ''' A group's EQ band that the group has taken over goes from the group's tile to an amp's tile
+    ''' and reaches the amp.
+    ''' </summary>
+    <Fact>
+    Public Sub AGroupsEQGoesToAnAmp()
+        F.OnUI(Sub()
+                   Dim target As Amp = Joined(F.AmpTile(ToMAC))
+                   target.myAmp.UserEqualizer(0).Gain = 0
+                   target.myAmp.UserEqualizer(0).WriteGain()
+                   Dim copied As Group = Joined(F.GroupTile("Front"))
+                   copied.myGroup.UseAttribute("EQ1")
+                   copied.myGroup.SetEQGain(1, 4.5)
+                   CopyAndPaste(copied, target, Sub(paste) paste.CheckEQ.Checked = True)
+                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+                   device.UserEqualizer(0).ReadAllValues()
+                   Assert.Equal(4.5, device.UserEqualizer(0).Gain, 1)
+               End Sub, ExpectDialogs:=True)
+        F.ClearCanvas()
+    End Sub
+
+    ''' <summary>
+    ''' A group's delay pasted to another group moves that group, and its members with it, to that
+    ''' delay.
+    ''' </summary>
+    <Fact>
+    Public Sub AGroupsDelayGoesToAnotherGroup()
+        F.OnUI(Sub()
+                   Dim member As Amp = F.AmpTile(ToMAC)
+                   member.myAmp.UserDelay.Value = 0
+                   member.myAmp.UserDelay.WriteDelay()
+                   Dim target As Group = Joined(F.GroupTile("Stage", member))
+                   Dim copied As Group = Joined(F.GroupTile("Front"))
+                   copied.myGroup.Delay = 3
+                   CopyAndPaste(copied, target, Sub(paste) paste.CheckDelay.Checked = True)
+                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+                   Assert.Equal(3.0, target.myGroup.Delay, 1)
+                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+                   device.UserDelay.ReadAllValues()
+                   Assert.Equal(3.0, device.UserDelay.Value, 1)
+               End Sub, ExpectDialogs:=True)
+        F.ClearCanvas()
+    End Sub
+
+    ''' <summary>
+    ''' Export on the Iconyx page of a column's tile: the presets chosen in "Select Presets to
+    ''' Export" are read from the column and written to the file the user names.
+    ''' </summary>
+    <Fact>
+    Public Sub APresetOfAnIconyxColumnIsExportedToAFile()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "presets-" & Guid.NewGuid.ToString("N") & ".rpx")
+        Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
+        Try
+            F.OnUI(Sub()
+                       ' A preset the column holds in slot 3, made for the unit's array (hardware
+                       ' data byte 6: position 1 in the array, and the array type).
+                       Dim unit As RCData.IIconyx = CType(RCData.AmpFactory.CreateUnit(IconyxMAC, F.Logic.CommController), RCData.IIconyx)
+                       Dim stored As Byte() = Enumerable.Range(0, 128).Select(Function(b) CByte(b)).ToArray()
+                       stored(6) = CByte(32 + unit.RHArray.ArrayType)
+                       column.HardwareData(3) = stored
+                       column.ExtraData(3) = Enumerable.Repeat(CByte(7), 128).ToArray()
+                       column.FPData(3) = Enumerable.Repeat(CByte(9), 256).ToArray()
+                       Dim tile As Amp = F.AmpTile(IconyxMAC)
+                       tile.SetForBig()
+                       TileFixture.OpenTab(tile, tile.BigPanel.TabControlIC)
+                       Dim answers As DialogAnswerer = Nothing
+                       Using shown As New WhenShown(Of PasteSelectMenu)(Sub(choice)
+                                                                            Assert.Equal("Select Presets to Export...", choice.Text)
+                                                                            ' The file dialog that follows is given the file.
+                                                                            answers = New DialogAnswerer(DialogResult.OK) With {.FileName = file}
+                                                                            choice.CheckPreset3.Checked = True
+                                                                            choice.ButtonOK.PerformClick()
+                                                                        End Sub)
+                           ClickOn(tile.BigPanel._IconyxPanel.ExportPresetsToFileButton)
+                           Assert.True(shown.Ran)
+                       End Using
+                       answers.Dispose()
+                       Assert.Empty(answers.Texts)
+                       Dim presets As New Xml.XmlDocument
+                       presets.Load(file)
+                       Dim preset As Xml.XmlNode = presets.SelectSingleNode("/presets/preset")
+                       Assert.Equal("3", preset("location").InnerText)
+                       Assert.Equal(BitConverter.ToString(stored).Replace("-", ""), preset("hwdata1").InnerText)
+                   End Sub, ExpectDialogs:=True)
+        Finally
+            IO.File.Delete(file)
+            column.HardwareData.Remove(3)
+            column.ExtraData.Remove(3)
+            column.FPData.Remove(3)
+            F.ClearCanvas()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Joins a tile to the main window as the window joins a tile it adds: its copy, paste and
+    ''' selection events.
+    ''' </summary>
+    Private Function Joined(Of T As SystemGroupItem)(ByVal Tile As T) As T
+        Dim join As String = If(TypeOf Tile Is Group, "AddGroupUI", "AddAmpUI")
+        GetType(SpeakerNetForm).GetMethod(join, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(F.Window, New Object() {Tile, False})
+        Return Tile
+    End Function
+
+    ''' <summary>
+    ''' Copy on the copied tile's menu, then Paste Settings... on the target's menu; Choose ticks
+    ''' the boxes of the dialog, then OK is clicked.
+    ''' </summary>
+    Private Shared Sub CopyAndPaste(ByVal Copied As SystemGroupItem, ByVal Target As SystemGroupItem, ByVal Choose As Action(Of PasteSelectMenu))
+        Copied.SetSelected()
+        MenuOf(Copied).CopyItem.PerformClick()
+        Assert.Same(Copied, CType(Copied.Parent, SystemGroupCustomContainerControl).CopyItem)
+        Target.SetSelected()
+        Using shown As New WhenShown(Of PasteSelectMenu)(Sub(paste)
+                                                             Choose(paste)
+                                                             paste.ButtonOK.PerformClick()
+                                                         End Sub)
+            MenuOf(Target).PasteSelectItem.PerformClick()
+            Assert.True(shown.Ran)
+        End Using
+    End Sub
+
+    Private Shared Function MenuOf(ByVal Tile As SystemGroupItem) As AmpOnNetworkContextMenuStrip
+        If TypeOf Tile Is Group Then Return CType(Tile, Group).TinyPanelContextMenuStrip
+        Return CType(Tile, Amp).TinyPanelContextMenuStrip
+    End Function
 End Class
