@@ -134,53 +134,91 @@ Public Class PasteTests
     End Sub
 
     ''' <summary>
-    ''' Export on the Iconyx page of a column's tile: the presets chosen in "Select Presets to
-    ''' Export" are read from the column and written to the file the user names.
+    ''' Export on the Iconyx page of a column's tile, and of an IC array's tile: the preset chosen
+    ''' in "Select Presets to Export" is read from the column and written to the file the user
+    ''' names.
     ''' </summary>
     <Fact>
-    Public Sub APresetOfAnIconyxColumnIsExportedToAFile()
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "presets-" & Guid.NewGuid.ToString("N") & ".rpx")
+    Public Sub APresetIsExportedFromAnIconyxColumnAndFromItsArray()
         Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
         Try
             F.OnUI(Sub()
-                       ' A preset the column holds in slot 3, made for the unit's array (hardware
-                       ' data byte 6: position 1 in the array, and the array type).
+                       ' The column holds a preset saved from the unit in slot 3, and one saved from
+                       ' an array of the unit in slot 4: each carries the array type it was made for.
                        Dim unit As RCData.IIconyx = CType(RCData.AmpFactory.CreateUnit(IconyxMAC, F.Logic.CommController), RCData.IIconyx)
-                       Dim stored As Byte() = Enumerable.Range(0, 128).Select(Function(b) CByte(b)).ToArray()
-                       stored(6) = CByte(32 + unit.RHArray.ArrayType)
-                       column.HardwareData(3) = stored
-                       column.ExtraData(3) = Enumerable.Repeat(CByte(7), 128).ToArray()
-                       column.FPData(3) = Enumerable.Repeat(CByte(9), 256).ToArray()
+                       Dim unitPreset As String = StorePreset(column, 3, unit.RHArray.ArrayType)
+                       Dim arrayOfUnit As New RCData.CICArray("Array")
+                       arrayOfUnit.AddToGroup(unit)
+                       Dim arrayPreset As String = StorePreset(column, 4, arrayOfUnit.RHArray.ArrayType)
+
                        Dim tile As Amp = F.AmpTile(IconyxMAC)
                        tile.SetForBig()
                        TileFixture.OpenTab(tile, tile.BigPanel.TabControlIC)
-                       Dim answers As DialogAnswerer = Nothing
-                       Using shown As New WhenShown(Of PasteSelectMenu)(Sub(choice)
-                                                                            Assert.Equal("Select Presets to Export...", choice.Text)
-                                                                            ' The file dialog that follows is given the file.
-                                                                            answers = New DialogAnswerer(DialogResult.OK) With {.FileName = file}
-                                                                            choice.CheckPreset3.Checked = True
-                                                                            choice.ButtonOK.PerformClick()
-                                                                        End Sub)
-                           ClickOn(tile.BigPanel._IconyxPanel.ExportPresetsToFileButton)
-                           Assert.True(shown.Ran)
-                       End Using
-                       answers.Dispose()
-                       Assert.Empty(answers.Texts)
-                       Dim presets As New Xml.XmlDocument
-                       presets.Load(file)
-                       Dim preset As Xml.XmlNode = presets.SelectSingleNode("/presets/preset")
+                       Dim preset As Xml.XmlNode = ExportedPreset(tile.BigPanel, 3)
                        Assert.Equal("3", preset("location").InnerText)
-                       Assert.Equal(BitConverter.ToString(stored).Replace("-", ""), preset("hwdata1").InnerText)
+                       Assert.Equal(unitPreset, preset("hwdata1").InnerText)
+
+                       tile.myAmp.Parent.DelFromGroup(tile.myAmp)
+                       Dim model As New RCData.CICArray("Array")
+                       model.AddToGroup(tile.myAmp)
+                       Dim array As New Group(model)
+                       F.Window.SystemGrouping.Controls.Add(array)
+                       array.SetForBig()
+                       TileFixture.OpenTab(array.BigPanel, array.BigPanel.TabControlIC)
+                       preset = ExportedPreset(array.BigPanel, 4)
+                       Assert.Equal("4", preset("location").InnerText)
+                       Assert.Equal(arrayPreset, preset("hwdata1").InnerText)
                    End Sub, ExpectDialogs:=True)
         Finally
-            IO.File.Delete(file)
-            column.HardwareData.Remove(3)
-            column.ExtraData.Remove(3)
-            column.FPData.Remove(3)
+            For Each slot As Integer In {3, 4}
+                column.HardwareData.Remove(slot)
+                column.ExtraData.Remove(slot)
+                column.FPData.Remove(slot)
+            Next
             F.ClearCanvas()
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Stores a preset in a slot of the column, made for an array of the given type (hardware data
+    ''' byte 6: position 1 in the array, and the type); its hardware data as the file shows it.
+    ''' </summary>
+    Private Shared Function StorePreset(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Slot As Integer, ByVal Type As Integer) As String
+        Dim hardware As Byte() = Enumerable.Range(Slot, 128).Select(Function(b) CByte(b)).ToArray()
+        hardware(6) = CByte(32 + Type)
+        Column.HardwareData(Slot) = hardware
+        Column.ExtraData(Slot) = Enumerable.Repeat(CByte(7), 128).ToArray()
+        Column.FPData(Slot) = Enumerable.Repeat(CByte(9), 256).ToArray()
+        Return BitConverter.ToString(hardware).Replace("-", "")
+    End Function
+
+    ''' <summary>
+    ''' Export on the panel's Iconyx page with one preset chosen, to a file; the preset the file
+    ''' holds.
+    ''' </summary>
+    Private Shared Function ExportedPreset(ByVal Panel As BigAmpPanel, ByVal Slot As Integer) As Xml.XmlNode
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "presets-" & Guid.NewGuid.ToString("N") & ".rpx")
+        Dim answers As DialogAnswerer = Nothing
+        Try
+            Using shown As New WhenShown(Of PasteSelectMenu)(Sub(choice)
+                                                                 Assert.Equal("Select Presets to Export...", choice.Text)
+                                                                 ' The file dialog that follows is given the file.
+                                                                 answers = New DialogAnswerer(DialogResult.OK) With {.FileName = file}
+                                                                 Child(Of CheckBox)(choice.Iconyx, "CheckPreset" & Slot).Checked = True
+                                                                 choice.ButtonOK.PerformClick()
+                                                             End Sub)
+                ClickOn(Panel._IconyxPanel.ExportPresetsToFileButton)
+                Assert.True(shown.Ran)
+            End Using
+            answers.Dispose()
+            Assert.Empty(answers.Texts)
+            Dim presets As New Xml.XmlDocument
+            presets.Load(file)
+            Return presets.SelectSingleNode("/presets/preset")
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Function
 
     ''' <summary>
     ''' Joins a tile to the main window as the window joins a tile it adds: its copy, paste and
