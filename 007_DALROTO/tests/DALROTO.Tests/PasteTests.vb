@@ -1,8 +1,9 @@
 Imports Xunit
 
 ''' <summary>
-''' Edit › Paste Settings: the choices of the dialog pasted from the copied amp's tile to a selected
-''' amp's tile, as the main window pastes them, and what reaches the device.
+''' Paste Settings: Copy on a tile's menu, then Paste Settings... on the menu of the selected tile,
+''' as the main window joins the tiles; the choices of the dialog reach the devices. And the
+''' preset export, which opens the same dialog as "Select Presets to Export".
 ''' </summary>
 <Collection("Device simulator")>
 Public Class PasteTests
@@ -17,37 +18,24 @@ Public Class PasteTests
 
     <Fact>
     Public Sub ChosenSettingsGoFromAmpToAmp()
-        Using host As New Form With {.Size = New Size(1000, 800)}, boxes As New MessageBoxes
-            Dim canvas As New SystemGroupCustomContainerControl With {.Dock = DockStyle.Fill}
-            host.Controls.Add(canvas)
-            Dim copied As New Amp(RCData.AmpFactory.CreateUnit(FromMAC, F.Logic.CommController))
-            Dim target As New Amp(RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController))
-            canvas.Controls.Add(copied)
-            canvas.Controls.Add(target)
-            host.Show()
-            copied.myAmp.UserGain.Value = -7.5
-            copied.myAmp.UserGain.WriteGain()
-            copied.myAmp.TotalDelay = 0.0
-            target.myAmp.UserGain.Value = 0
-            target.myAmp.UserGain.WriteGain()
-
-            Dim paste As New PasteSelectMenu
-            paste.DisableChecksAmp(copied)
-            paste.DisableChecksAmp(target)
-            Dim result = ShowDriven(paste, Sub()
-                                               Assert.True(paste.CheckGain.Enabled)
-                                               paste.CheckGain.Checked = True
-                                               paste.CheckDelay.Checked = False
-                                               paste.ButtonOK.PerformClick()
-                                           End Sub)
-            Assert.Equal(DialogResult.OK, result)
-            paste.PasteChecked(copied, target)
-            TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
-            Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
-            device.UserGain.ReadAllValues()
-            Assert.Equal(-7.5, device.UserGain.Value, 1)
-            Assert.Empty(boxes.Texts)
-        End Using
+        F.OnUI(Sub()
+                   Dim copied As Amp = Joined(F.AmpTile(FromMAC))
+                   Dim target As Amp = Joined(F.AmpTile(ToMAC))
+                   copied.myAmp.UserGain.Value = -7.5
+                   copied.myAmp.UserGain.WriteGain()
+                   target.myAmp.UserGain.Value = 0
+                   target.myAmp.UserGain.WriteGain()
+                   CopyAndPaste(copied, target, Sub(paste)
+                                                    Assert.True(paste.CheckGain.Enabled)
+                                                    paste.CheckGain.Checked = True
+                                                    paste.CheckDelay.Checked = False
+                                                End Sub)
+                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+                   device.UserGain.ReadAllValues()
+                   Assert.Equal(-7.5, device.UserGain.Value, 1)
+               End Sub, ExpectDialogs:=True)
+        F.ClearCanvas()
     End Sub
 
     ''' <summary>
@@ -55,39 +43,23 @@ Public Class PasteTests
     ''' </summary>
     <Fact>
     Public Sub TheGainGoesFromAmpToGroup()
-        OnOwnThread(AddressOf GainFromAmpToGroup)
+        F.OnUI(Sub()
+                   Dim copied As Amp = Joined(F.AmpTile(FromMAC))
+                   Dim member As Amp = F.AmpTile(ToMAC)
+                   member.myAmp.UserGain.Value = -1
+                   member.myAmp.UserGain.WriteGain()
+                   Dim target As Group = Joined(F.GroupTile("Stage", member))
+                   copied.myAmp.UserGain.Value = -6
+                   CopyAndPaste(copied, target, Sub(paste) paste.CheckGain.Checked = True)
+                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+                   Assert.Equal(-6.0, target.myGroup.Gain, 1)
+                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+                   device.UserGain.ReadAllValues()
+                   Assert.Equal(-7.0, device.UserGain.Value, 1)
+               End Sub, ExpectDialogs:=True)
+        F.ClearCanvas()
     End Sub
 
-    Private Sub GainFromAmpToGroup()
-        Using main As New SpeakerNetForm, boxes As New MessageBoxes
-            Dim copied As New Amp(RCData.AmpFactory.CreateUnit(FromMAC, F.Logic.CommController))
-            Dim member As New Amp(RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController))
-            member.myAmp.UserGain.Value = -1
-            member.myAmp.UserGain.WriteGain()
-            Dim stage As New RCData.CGroup("Stage")
-            stage.AddToGroup(member.myAmp)
-            Dim target As New Group(stage)
-            For Each tile As SystemGroupItem In {copied, member, target}
-                tile.Name = tile.MyObject.Name
-                main.SystemGrouping.Controls.Add(tile)
-            Next
-            copied.myAmp.UserGain.Value = -6
-            Dim paste As New PasteSelectMenu
-            paste.DisableChecksAmp(copied)
-            paste.DisableChecksGroup(target)
-            ShowDriven(paste, Sub()
-                                  paste.CheckGain.Checked = True
-                                  paste.ButtonOK.PerformClick()
-                              End Sub)
-            paste.PasteChecked(copied, target)
-            TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
-            Assert.Equal(-6.0, stage.Gain, 1)
-            Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
-            device.UserGain.ReadAllValues()
-            Assert.Equal(-7.0, device.UserGain.Value, 1)
-            Assert.Empty(boxes.Texts)
-        End Using
-    End Sub
     ''' <summary>
     ''' A group's EQ band that the group has taken over goes from the group's tile to an amp's tile
     ''' and reaches the amp.
