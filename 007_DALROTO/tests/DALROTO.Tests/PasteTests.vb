@@ -10,6 +10,7 @@ Public Class PasteTests
     Private Const FromMAC As String = "001BDE0A1001"
     Private Const ToMAC As String = "001BDE0A1002"
     Private Const IconyxMAC As String = "001BDE0A0A21"
+    Private Const LiveMAC As String = "001BDE0A0A42"
     Private ReadOnly F As TileFixture
 
     Public Sub New(ByVal Fixture As TileFixture)
@@ -90,8 +91,8 @@ Public Class PasteTests
     Public Sub AGroupsDelayGoesToAnotherGroup()
         F.OnUI(Sub()
                    Dim member As Amp = F.AmpTile(ToMAC)
-                   member.myAmp.UserDelay.Value = 0
-                   member.myAmp.UserDelay.WriteDelay()
+                   member.myAmp.TotalDelay = 0
+                   member.myAmp.SetDelays()
                    Dim target As Group = Joined(F.GroupTile("Stage", member))
                    Dim copied As Group = Joined(F.GroupTile("Front"))
                    copied.myGroup.Delay = 3
@@ -106,12 +107,30 @@ Public Class PasteTests
     End Sub
 
     ''' <summary>
-    ''' Export on the Iconyx page of a column's tile, and of an IC array's tile: the preset chosen
-    ''' in "Select Presets to Export" is read from the column and written to the file the user
-    ''' names.
+    ''' Presets and steering go only between Iconyx units of one type and driver count: from an
+    ''' Iconyx column to an ICLive unit the user is told that only the basic settings can be
+    ''' pasted, and the dialog offers no presets.
     ''' </summary>
     <Fact>
-    Public Sub APresetIsExportedFromAnIconyxColumnAndFromItsArray()
+    Public Sub NoPresetsGoBetweenIconyxUnitsOfTwoTypes()
+        F.OnUI(Sub()
+                   Using boxes As New MessageBoxes
+                       Dim copied As Amp = Joined(New Amp(RCData.AmpFactory.CreateUnit(IconyxMAC, F.Logic.CommController)))
+                       Dim target As Amp = Joined(New Amp(RCData.AmpFactory.CreateUnit(LiveMAC, F.Logic.CommController)))
+                       CopyAndPaste(copied, target, Sub(paste) Assert.False(paste.Iconyx.Visible))
+                       Assert.StartsWith("You are attempting to copy/paste between two different Iconyx/ICLive units", boxes.Texts.Single())
+                   End Using
+               End Sub, ExpectDialogs:=True)
+        F.ClearCanvas()
+    End Sub
+
+    ''' <summary>
+    ''' Export on the Iconyx page of a column's tile, and of an IC array's tile: the presets chosen
+    ''' in "Select Presets to Export" are read from the column and written to the file the user
+    ''' names, but only those made for the array type of the tile.
+    ''' </summary>
+    <Fact>
+    Public Sub PresetsAreExportedFromAnIconyxColumnAndFromItsArray()
         Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
         Try
             F.OnUI(Sub()
@@ -126,9 +145,11 @@ Public Class PasteTests
                        Dim tile As Amp = F.AmpTile(IconyxMAC)
                        tile.SetForBig()
                        TileFixture.OpenTab(tile, tile.BigPanel.TabControlIC)
-                       Dim preset As Xml.XmlNode = ExportedPreset(tile.BigPanel, 3)
-                       Assert.Equal("3", preset("location").InnerText)
-                       Assert.Equal(unitPreset, preset("hwdata1").InnerText)
+                       Dim boxes As New List(Of String)
+                       Dim presets As List(Of Xml.XmlNode) = Exported(tile.BigPanel, boxes, 3, 4)
+                       Assert.Equal({"3"}, presets.Select(Function(p) p("location").InnerText))
+                       Assert.Equal(unitPreset, presets(0)("hwdata1").InnerText)
+                       Assert.Contains("Preset 4 cannot be exported.", boxes.Single())
 
                        tile.myAmp.Parent.DelFromGroup(tile.myAmp)
                        Dim model As New RCData.CICArray("Array")
@@ -137,9 +158,11 @@ Public Class PasteTests
                        F.Window.SystemGrouping.Controls.Add(array)
                        array.SetForBig()
                        TileFixture.OpenTab(array.BigPanel, array.BigPanel.TabControlIC)
-                       preset = ExportedPreset(array.BigPanel, 4)
-                       Assert.Equal("4", preset("location").InnerText)
-                       Assert.Equal(arrayPreset, preset("hwdata1").InnerText)
+                       boxes.Clear()
+                       presets = Exported(array.BigPanel, boxes, 4)
+                       Assert.Equal({"4"}, presets.Select(Function(p) p("location").InnerText))
+                       Assert.Equal(arrayPreset, presets(0)("hwdata1").InnerText)
+                       Assert.Empty(boxes)
                    End Sub, ExpectDialogs:=True)
         Finally
             For Each slot As Integer In {3, 4}
@@ -165,10 +188,10 @@ Public Class PasteTests
     End Function
 
     ''' <summary>
-    ''' Export on the panel's Iconyx page with one preset chosen, to a file; the preset the file
-    ''' holds.
+    ''' Export on the panel's Iconyx page with the given presets chosen, to a file; the presets the
+    ''' file holds. The texts of the message boxes shown meanwhile go to Boxes.
     ''' </summary>
-    Private Shared Function ExportedPreset(ByVal Panel As BigAmpPanel, ByVal Slot As Integer) As Xml.XmlNode
+    Private Shared Function Exported(ByVal Panel As BigAmpPanel, ByVal Boxes As List(Of String), ParamArray Slots() As Integer) As List(Of Xml.XmlNode)
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "presets-" & Guid.NewGuid.ToString("N") & ".rpx")
         Dim answers As DialogAnswerer = Nothing
         Try
@@ -176,17 +199,19 @@ Public Class PasteTests
                                                                  Assert.Equal("Select Presets to Export...", choice.Text)
                                                                  ' The file dialog that follows is given the file.
                                                                  answers = New DialogAnswerer(DialogResult.OK) With {.FileName = file}
-                                                                 Child(Of CheckBox)(choice.Iconyx, "CheckPreset" & Slot).Checked = True
+                                                                 For Each slot As Integer In Slots
+                                                                     Child(Of CheckBox)(choice.Iconyx, "CheckPreset" & slot).Checked = True
+                                                                 Next
                                                                  choice.ButtonOK.PerformClick()
                                                              End Sub)
                 ClickOn(Panel._IconyxPanel.ExportPresetsToFileButton)
                 Assert.True(shown.Ran)
             End Using
             answers.Dispose()
-            Assert.Empty(answers.Texts)
+            Boxes.AddRange(answers.Texts)
             Dim presets As New Xml.XmlDocument
             presets.Load(file)
-            Return presets.SelectSingleNode("/presets/preset")
+            Return presets.SelectNodes("/presets/preset").Cast(Of Xml.XmlNode).ToList()
         Finally
             IO.File.Delete(file)
         End Try
