@@ -31,8 +31,7 @@ Public Class PasteTests
                                                     paste.CheckGain.Checked = True
                                                     paste.CheckDelay.Checked = False
                                                 End Sub)
-                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
-                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+                   Dim device As RCData.IAmp = TargetUnit()
                    device.UserGain.ReadAllValues()
                    Assert.Equal(-7.5, device.UserGain.Value, 1)
                End Sub, ExpectDialogs:=True)
@@ -52,9 +51,8 @@ Public Class PasteTests
                    Dim target As Group = Joined(F.GroupTile("Stage", member))
                    copied.myAmp.UserGain.Value = -6
                    CopyAndPaste(copied, target, Sub(paste) paste.CheckGain.Checked = True)
-                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+                   Dim device As RCData.IAmp = TargetUnit()
                    Assert.Equal(-6.0, target.myGroup.Gain, 1)
-                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
                    device.UserGain.ReadAllValues()
                    Assert.Equal(-7.0, device.UserGain.Value, 1)
                End Sub, ExpectDialogs:=True)
@@ -75,8 +73,7 @@ Public Class PasteTests
                    copied.myGroup.UseAttribute("EQ1")
                    copied.myGroup.SetEQGain(1, 4.5)
                    CopyAndPaste(copied, target, Sub(paste) paste.CheckEQ.Checked = True)
-                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
-                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
+                   Dim device As RCData.IAmp = TargetUnit()
                    device.UserEqualizer(0).ReadAllValues()
                    Assert.Equal(4.5, device.UserEqualizer(0).Gain, 1)
                End Sub, ExpectDialogs:=True)
@@ -97,9 +94,8 @@ Public Class PasteTests
                    Dim copied As Group = Joined(F.GroupTile("Front"))
                    copied.myGroup.Delay = 3
                    CopyAndPaste(copied, target, Sub(paste) paste.CheckDelay.Checked = True)
-                   TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+                   Dim device As RCData.IAmp = TargetUnit()
                    Assert.Equal(3.0, target.myGroup.Delay, 1)
-                   Dim device As RCData.IAmp = RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
                    device.UserDelay.ReadAllValues()
                    Assert.Equal(3.0, device.UserDelay.Value, 1)
                End Sub, ExpectDialogs:=True)
@@ -215,6 +211,14 @@ Public Class PasteTests
         Finally
             IO.File.Delete(file)
         End Try
+    End Function
+
+    ''' <summary>
+    ''' The unit at ToMAC as the device holds it once the queued writes have gone out.
+    ''' </summary>
+    Private Function TargetUnit() As RCData.IAmp
+        TileFixture.Pump(Function() F.Logic.CommController.SetSNMPQueueEmpty, 5)
+        Return RCData.AmpFactory.CreateUnit(ToMAC, F.Logic.CommController)
     End Function
 
     ''' <summary>
