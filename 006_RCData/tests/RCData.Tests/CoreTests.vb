@@ -443,6 +443,11 @@ Public Class CoreFileTests
         Assert.True(parse.Join(TimeSpan.FromSeconds(10)), "a box came up")
         Assert.Equal("PF2-500R", speaker.AmpModel)
         Assert.Equal(New String() {"LF", "HF"}, speaker.ChannelNames)
+        Assert.Equal("CF121", speaker.SpeakerModel)
+        ' An Iconyx column of the network takes its array type from its speaker model.
+        Dim column As IAmp = F.Amp("001BDE0A0A21")
+        Assert.Equal("Iconyx", column.SpeakerModel)
+        Assert.Equal(BeamWare2.Objects.RHArrayType.IC8, CType(column, IIconyx).RHArray.ArrayType)
 
         Dim units As List(Of InventoryUnit) = Inventory.InventoryUnits
         Dim bad As String = Path.Combine(Path.GetTempPath(), "rccore_inventory.xml")
