@@ -123,20 +123,20 @@ Public Class PasteTests
     ''' <summary>
     ''' Export on the Iconyx page of a column's tile, and of an IC array's tile: the presets chosen
     ''' in "Select Presets to Export" are read from the column and written to the file the user
-    ''' names, but only those made for the array type of the tile.
+    ''' names, but only those made for the array type of the tile. A column's tile and the tile of
+    ''' its one-column array both export a preset saved from that array.
     ''' </summary>
     <Fact>
     Public Sub PresetsAreExportedFromAnIconyxColumnAndFromItsArray()
         Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
         Try
             F.OnUI(Sub()
-                       ' The column holds a preset saved from the unit in slot 3, and one saved from
-                       ' an array of the unit in slot 4: each carries the array type it was made for.
-                       Dim unit As RCData.IIconyx = CType(RCData.AmpFactory.CreateUnit(IconyxMAC, F.Logic.CommController), RCData.IIconyx)
-                       Dim unitPreset As String = StorePreset(column, 3, unit.RHArray.ArrayType)
+                       ' The column holds a preset saved from an array of the column in slot 3, and
+                       ' one made for an array of 16 drivers in slot 4.
                        Dim arrayOfUnit As New RCData.CICArray("Array")
-                       arrayOfUnit.AddToGroup(unit)
-                       Dim arrayPreset As String = StorePreset(column, 4, arrayOfUnit.RHArray.ArrayType)
+                       arrayOfUnit.AddToGroup(RCData.AmpFactory.CreateUnit(IconyxMAC, F.Logic.CommController))
+                       Dim arrayPreset As String = StorePreset(column, 3, arrayOfUnit.RHArray.ArrayType)
+                       StorePreset(column, 4, BeamWare2.Objects.RHArrayType.IC16)
 
                        Dim tile As Amp = F.AmpTile(IconyxMAC)
                        tile.SetForBig()
@@ -144,7 +144,7 @@ Public Class PasteTests
                        Dim boxes As New List(Of String)
                        Dim presets As List(Of Xml.XmlNode) = Exported(tile.BigPanel, boxes, 3, 4)
                        Assert.Equal({"3"}, presets.Select(Function(p) p("location").InnerText))
-                       Assert.Equal(unitPreset, presets(0)("hwdata1").InnerText)
+                       Assert.Equal(arrayPreset, presets(0)("hwdata1").InnerText)
                        Assert.Contains("Preset 4 cannot be exported.", boxes.Single())
 
                        tile.myAmp.Parent.DelFromGroup(tile.myAmp)
@@ -155,10 +155,10 @@ Public Class PasteTests
                        array.SetForBig()
                        TileFixture.OpenTab(array.BigPanel, array.BigPanel.TabControlIC)
                        boxes.Clear()
-                       presets = Exported(array.BigPanel, boxes, 4)
-                       Assert.Equal({"4"}, presets.Select(Function(p) p("location").InnerText))
+                       presets = Exported(array.BigPanel, boxes, 3, 4)
+                       Assert.Equal({"3"}, presets.Select(Function(p) p("location").InnerText))
                        Assert.Equal(arrayPreset, presets(0)("hwdata1").InnerText)
-                       Assert.Empty(boxes)
+                       Assert.Contains("Preset 4 cannot be exported.", boxes.Single())
                    End Sub, ExpectDialogs:=True)
         Finally
             For Each slot As Integer In {3, 4}
