@@ -289,6 +289,8 @@ Public Class MainWindowTests
                                       Return added.Count = Count
                                   End Function)
         App.Ui(Sub() menu.CloseButton.PerformClick())
+        ' the window disposes the dialog once its modal loop has ended; a next dialog is not this one
+        Assert.True(MainWindowFixture.WaitFor(Function() menu.IsDisposed))
         Return added
     End Function
 
