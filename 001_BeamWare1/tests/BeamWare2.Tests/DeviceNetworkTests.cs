@@ -1,7 +1,5 @@
 using System;
 using System.Collections.Generic;
-using System.Diagnostics;
-using System.IO;
 using System.Linq;
 using System.Threading;
 using System.Windows.Forms;
@@ -23,22 +21,16 @@ namespace BeamWare2.Tests
         public const int HardwareID = 0x0A21;
         public readonly DeviceSimulator.Simulator Simulator;
         public readonly string Line;
-        private readonly Process socat;
-        private readonly string folder;
+        private readonly DeviceSimulator.SerialLine line;
 
         public SimulatedNetwork()
         {
             Simulator = new DeviceSimulator.Simulator(new[] { Mac + " 127.0.0.47 RH DALROTO 48kHz Iconyx IC8-R v4.10 1 2 3" });
-            if (File.Exists("/usr/bin/socat") && (Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "").Contains("pty"))
+            line = DeviceSimulator.SerialLine.Open();
+            if (line != null)
             {
-                folder = Path.Combine(Path.GetTempPath(), "bw2-rs485-" + Guid.NewGuid().ToString("N"));
-                Directory.CreateDirectory(folder);
-                string bus = Path.Combine(folder, "bus");
-                Line = Path.Combine(folder, "host");
-                socat = Process.Start(new ProcessStartInfo("socat", "pty,raw,echo=0,link=" + bus + " pty,raw,echo=0,link=" + Line) { UseShellExecute = false });
-                for (int i = 0; i < 50 && !(File.Exists(bus) && File.Exists(Line)); i++)
-                    Thread.Sleep(100);
-                Simulator.SerialPath = bus;
+                Line = line.Host;
+                Simulator.SerialPath = line.Bus;
             }
             Simulator.Start();
         }
@@ -57,11 +49,8 @@ namespace BeamWare2.Tests
         public void Dispose()
         {
             Simulator.Stop();
-            if (socat != null)
-            {
-                socat.Kill();
-                Directory.Delete(folder, true);
-            }
+            if (line != null)
+                line.Dispose();
         }
     }
 

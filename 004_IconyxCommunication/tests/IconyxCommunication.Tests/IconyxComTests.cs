@@ -1,5 +1,4 @@
 using System;
-using System.Diagnostics;
 using System.IO;
 using System.Linq;
 using System.Threading;
@@ -18,25 +17,18 @@ public sealed class ColumnFixture : IDisposable
     public const string Mac = "001BDE00A041";
     public const string IP = "127.0.0.41";
     private readonly DeviceSimulator.Simulator simulator;
-    private readonly Process socat;
-    private readonly string ptyDir;
+    private readonly DeviceSimulator.SerialLine line;
     public readonly IconyxCom Com;
     public readonly string RS485Port;
 
     public ColumnFixture()
     {
         simulator = new DeviceSimulator.Simulator(new[] { Mac + " " + IP + " RH DALROTO 48kHz Iconyx IC16-R v4.10 1 2 3" });
-        if (File.Exists("/usr/bin/socat") && (Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "").Contains("pty"))
+        line = DeviceSimulator.SerialLine.Open();
+        if (line != null)
         {
-            ptyDir = Path.Combine(Path.GetTempPath(), "rs485-" + Guid.NewGuid().ToString("N"));
-            Directory.CreateDirectory(ptyDir);
-            string busEnd = Path.Combine(ptyDir, "bus"), hostEnd = Path.Combine(ptyDir, "host");
-            socat = Process.Start(new ProcessStartInfo("socat",
-                "pty,raw,echo=0,link=" + busEnd + " pty,raw,echo=0,link=" + hostEnd) { UseShellExecute = false });
-            for (int i = 0; i < 50 && !(File.Exists(busEnd) && File.Exists(hostEnd)); i++)
-                Thread.Sleep(100);
-            simulator.SerialPath = busEnd;
-            RS485Port = hostEnd;
+            simulator.SerialPath = line.Bus;
+            RS485Port = line.Host;
         }
         // Another test run on this machine may hold the simulator's ports for a while: wait for them.
         for (DateTime giveUp = DateTime.Now.AddMinutes(3); ; Thread.Sleep(500))
@@ -50,11 +42,8 @@ public sealed class ColumnFixture : IDisposable
     public void Dispose()
     {
         simulator.Stop();
-        if (socat != null)
-        {
-            socat.Kill();
-            Directory.Delete(ptyDir, true);
-        }
+        if (line != null)
+            line.Dispose();
     }
 }
 

@@ -21,8 +21,7 @@ Public Class TileFixture
     ''' (socat, and the pty shim of stubs/ preloaded so Mono opens a pty).
     ''' </summary>
     Public ReadOnly RS485Port As String
-    Private ReadOnly Socat As Process
-    Private ReadOnly PtyFolder As String
+    Private ReadOnly Line As DeviceSimulator.SerialLine
     Public ReadOnly Logic As BusinessLogic
     Public Window As SpeakerNetForm
     ''' <summary>
@@ -38,16 +37,10 @@ Public Class TileFixture
     Public Sub New()
         Inventory.ParseBoxInventory(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "inventory.xml"))
         Sim = New DeviceSimulator.Simulator(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "devices.cfg"))
-        If IO.File.Exists("/usr/bin/socat") AndAlso If(Environment.GetEnvironmentVariable("LD_PRELOAD"), "").Contains("pty") Then
-            PtyFolder = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "rs485-" & Guid.NewGuid().ToString("N"))).FullName
-            Dim bus As String = IO.Path.Combine(PtyFolder, "bus")
-            RS485Port = IO.Path.Combine(PtyFolder, "host")
-            Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & bus & " pty,raw,echo=0,link=" & RS485Port) With {.UseShellExecute = False})
-            For i As Integer = 1 To 50
-                If IO.File.Exists(bus) And IO.File.Exists(RS485Port) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Sim.SerialPath = bus
+        Line = DeviceSimulator.SerialLine.Open()
+        If Line IsNot Nothing Then
+            RS485Port = Line.Host
+            Sim.SerialPath = Line.Bus
         End If
         Sim.Start()
         MainPreferences.SNMPtimeout = 500
@@ -292,10 +285,7 @@ Public Class TileFixture
         UIThread.Join(TimeSpan.FromSeconds(30))
         Logic.Close()
         Sim.Stop()
-        If Socat IsNot Nothing Then
-            Socat.Kill()
-            IO.Directory.Delete(PtyFolder, True)
-        End If
+        If Line IsNot Nothing Then Line.Dispose()
     End Sub
 End Class
 
