@@ -20,9 +20,7 @@ Public Class FirmwareTests
     ''' </summary>
     Private Function PolledAmp() As RCData.IAmp
         Dim amp As RCData.IAmp = RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController)
-        amp.SendStateReq()
-        TileFixture.Pump(Function() amp.MicroCversion <> "", 60)
-        Assert.True(amp.MicroCversion <> "", "The amp did not tell its microcontroller version.")
+        TileFixture.AskState(amp, 60)
         Return amp
     End Function
 

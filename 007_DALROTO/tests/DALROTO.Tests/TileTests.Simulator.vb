@@ -235,8 +235,7 @@ Public Class TileFixture
         ' The tile shows the unit's power and mutes as its microcontroller last reported them, so an
         ' amp reports them first, as after the program's first serial poll.
         If Not TypeOf tile.myAmp Is IIconyx Then
-            tile.myAmp.SendStateReq()
-            Pump(Function() tile.myAmp.MicroCversion <> "", 10)
+            AskState(tile.myAmp, 30)
         End If
         Dim synced As Boolean = False
         AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
@@ -253,12 +252,45 @@ Public Class TileFixture
     End Function
 
     ''' <summary>
-    ''' Takes every tile off the canvas and disposes it, as deleting them does.
+    ''' Asks the unit for its status report once a second, as the program's serial poll does, until
+    ''' its microcontroller's version is known. A failure tells how many serial frames came from it.
+    ''' </summary>
+    Public Shared Sub AskState(ByVal Device As IAmp, ByVal Seconds As Integer)
+        Dim asked As DateTime = DateTime.MinValue
+        Dim frames As Integer = 0
+        Dim count As CommController.SerialDataReceivedEventHandler = Sub(MAC, Data)
+                                                                         If MAC = Device.MACAddress(0) Then Threading.Interlocked.Increment(frames)
+                                                                     End Sub
+        AddHandler Device.CommController.SerialDataReceived, count
+        Pump(Function()
+                 If DateTime.Now > asked.AddSeconds(1) Then
+                     Device.SendStateReq()
+                     asked = DateTime.Now
+                 End If
+                 Return Device.MicroCversion <> ""
+             End Function, Seconds)
+        RemoveHandler Device.CommController.SerialDataReceived, count
+        Assert.True(Device.MicroCversion <> "", "The unit did not report its status; serial frames from it: " & frames)
+    End Sub
+
+    ''' <summary>
+    ''' Takes every tile off the canvas and disposes it, as deleting them does. An amp tile is first
+    ''' unhooked from its unit, whose events come on the serial thread and Invoke the tile: a call
+    ''' that meets the tile while it is disposed may never be run, and the thread would wait for it
+    ''' for good. The unit's polls stop as the tile's Dispose stops them.
     ''' </summary>
     Public Sub ClearCanvas()
         OnUI(Sub()
                  For Each tile As SystemGroupItem In Window.SystemGrouping.Controls.OfType(Of SystemGroupItem).ToList
                      Window.SystemGrouping.Controls.Remove(tile)
+                     Dim device As IAmp = If(TypeOf tile Is Amp, DirectCast(tile, Amp).myAmp, Nothing)
+                     If device IsNot Nothing Then
+                         DirectCast(tile, Amp).myAmp = Nothing
+                         device.StopMeters()
+                         device.StopLEDs()
+                         device.StopCompressor()
+                         device.StopLimiters()
+                     End If
                      tile.Dispose()
                  Next
              End Sub)
