@@ -274,23 +274,12 @@ Public Class TileFixture
     End Sub
 
     ''' <summary>
-    ''' Takes every tile off the canvas and disposes it, as deleting them does. An amp tile is first
-    ''' unhooked from its unit, whose events come on the serial thread and Invoke the tile: a call
-    ''' that meets the tile while it is disposed may never be run, and the thread would wait for it
-    ''' for good. The unit's polls stop as the tile's Dispose stops them.
+    ''' Takes every tile off the canvas and disposes it, as deleting them does.
     ''' </summary>
     Public Sub ClearCanvas()
         OnUI(Sub()
                  For Each tile As SystemGroupItem In Window.SystemGrouping.Controls.OfType(Of SystemGroupItem).ToList
                      Window.SystemGrouping.Controls.Remove(tile)
-                     Dim device As IAmp = If(TypeOf tile Is Amp, DirectCast(tile, Amp).myAmp, Nothing)
-                     If device IsNot Nothing Then
-                         DirectCast(tile, Amp).myAmp = Nothing
-                         device.StopMeters()
-                         device.StopLEDs()
-                         device.StopCompressor()
-                         device.StopLimiters()
-                     End If
                      tile.Dispose()
                  Next
              End Sub)
