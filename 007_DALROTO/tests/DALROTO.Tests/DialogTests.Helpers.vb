@@ -102,6 +102,25 @@ Public Module Dialogs
         GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
     End Sub
 
+    ''' <summary>
+    ''' A click where the target is shown (its middle, or At in its client coordinates), as a user's
+    ''' click lands: on the visible control on top at that point of its window, which must be the
+    ''' target. It gets MouseDown at that point, then the click (ClickOn).
+    ''' </summary>
+    Public Sub ClickWhereShown(ByVal Target As Control, Optional ByVal At As Point? = Nothing)
+        Dim onScreen As Point = Target.PointToScreen(If(At, New Point(Target.Width \ 2, Target.Height \ 2)))
+        Dim landed As Control = Target.FindForm()
+        Dim inner As Control = landed
+        While inner IsNot Nothing
+            landed = inner
+            inner = landed.GetChildAtPoint(landed.PointToClient(onScreen), GetChildAtPointSkip.Invisible)
+        End While
+        Assert.True(landed Is Target, Target.Name & " is not on top where it is shown; a click there lands on " & landed.GetType().Name & " " & landed.Name & ".")
+        Dim point As Point = landed.PointToClient(onScreen)
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(landed, {New MouseEventArgs(MouseButtons.Left, 1, point.X, point.Y, 0)})
+        ClickOn(landed)
+    End Sub
+
     Public Sub DoubleClickOn(ByVal Target As Control)
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
     End Sub

@@ -45,6 +45,12 @@ Public Class SourceTests
         Return tile
     End Function
 
+    Private Shared Sub ClickOnTab(ByVal Matrix As SourceConnect, ByVal Page As TabPage)
+        Dim tab As Rectangle = Matrix.IOTabs.GetTabRect(Matrix.IOTabs.TabPages.IndexOf(Page))
+        ClickWhereShown(Matrix.IOTabs, New Point(tab.X + tab.Width \ 2, tab.Y + tab.Height \ 2))
+        Assert.Same(Page, Matrix.IOTabs.SelectedTab)
+    End Sub
+
     <Fact>
     Public Sub TheSmallPanelSetsBundlesAndLatency()
         Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
@@ -84,8 +90,8 @@ Public Class SourceTests
             Assert.True(matrix.Visible)
             Assert.Equal(matrix.Size, tile.Size)
 
-            ClickOn(matrix.CNRx3Ch4)
-            ClickOn(matrix.CNIn5)
+            ClickWhereShown(matrix.CNRx3Ch4)
+            ClickWhereShown(matrix.CNIn5)
             Dim linked = Device().RxBundles.IOAssignments(5).Single()
             Assert.Equal(3, linked.Transceiver)
             Assert.Equal(4, linked.Channel)
@@ -94,7 +100,7 @@ Public Class SourceTests
             matrix.CNRx3Bundle.Focus()
             matrix.CNRx3Bundle.Value = 123
             Assert.Equal(123, Device().RxBundles.BundleNum(3))
-            matrix.IOTabs.SelectedTab = matrix.TabOutput
+            ClickOnTab(matrix, matrix.TabOutput)
             matrix.CNTx2BR1.Focus()
             matrix.CNTx2BR1.SelectedItem = "20"
             Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 1))
@@ -114,15 +120,15 @@ Public Class SourceTests
             Try
                 DoubleClickOn(tile.RoutingPanel)
                 Dim matrix As SourceConnect = tile.BigPanel
-                matrix.IOTabs.SelectedTab = matrix.TabOutput
-                ClickOn(matrix.CNTx2Ch3)
-                ClickOn(matrix.CNOut4)
+                ClickOnTab(matrix, matrix.TabOutput)
+                ClickWhereShown(matrix.CNTx2Ch3)
+                ClickWhereShown(matrix.CNOut4)
                 Assert.True(matrix.CNOutCanvas.HasConnection(matrix.CNOut4, matrix.CNTx2Ch3))
                 Dim linked = Device().TxBundles.IOAssignments(4).Single()
                 Assert.Equal(2, linked.Transceiver)
                 Assert.Equal(3, linked.Channel)
-                ClickOn(matrix.CNOut4)
-                ClickOn(matrix.CNTx2Ch3)
+                ClickWhereShown(matrix.CNOut4)
+                ClickWhereShown(matrix.CNTx2Ch3)
                 Assert.Equal(0, matrix.CNOutCanvas.Connections.Count)
                 Assert.Equal(0, Device().TxBundles.ChannelAssignment(2, 3))
                 matrix.SizeButton.PerformClick()
