@@ -56,7 +56,10 @@ namespace BeamWare1
             parent.RaiseLobeParameterChangedEvent();
         }
 
-        /// <summary>The acoustic centre, 0 .. NumberOfCenters-1.</summary>
+        /// <summary>
+        /// The acoustic centre, 0 .. NumberOfCenters-1. A centre the array type no longer has (its
+        /// type just changed) has no position, so the stored focal point is kept as it is.
+        /// </summary>
         public int BeamCenter
         {
             get { return beamCenter; }
@@ -64,7 +67,7 @@ namespace BeamWare1
             {
                 if (beamCenter != value)
                 {
-                    PointF fp = FocalPoint;
+                    PointF fp = beamCenter < parent.NumberOfCenters ? FocalPoint : focalPoint;
                     beamCenter = value;
                     if (isAngleControlled) focalPoint = fp;
                     Changed();

@@ -101,6 +101,40 @@ namespace BeamWare2.Tests
             });
         }
 
+        private static void Edit(FormBeamWare2 window, RHArray array)
+        {
+            Window.Click(window, "Project", "Edit Array", array.Description + " (" + array.ArrayTypeStr + ")");
+        }
+
+        [Fact]
+        public void TheEditedArraySwitchesBetweenTypesWithEachArraysValues()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                foreach (string type in new[] { "IC32", "IC8", "IC16" }) Window.Click(window, "Project", "Add Array", type);
+                LineArrayApplication properties = Window.Find<LineArrayApplication>(window);
+                Edit(window, project.getArray(0));
+                SBProperties scene = properties.getProjectProperties();
+                scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", -10f);
+                properties.setProjectProperties(scene);
+                // The IC32's beam starts at a centre the IC8 does not have.
+                foreach (int i in new[] { 1, 2, 0 })
+                {
+                    RHArray array = project.getArray(i);
+                    Edit(window, array);
+                    scene = properties.getProjectProperties();
+                    Assert.Equal(array.ID, properties.BeamWare2ArrayID);
+                    Assert.Equal(array.ArrayType, RHArray.getIndexFromBW1FixingObject(scene.getValue("Szene.LineArrays[0].FixingObject.Identifier", "")));
+                    Assert.Equal(array.Lobes[0].BeamCenter, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[0].SelectedCenter", -1));
+                    Assert.Equal(array.Lobes[0].Degrees, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", 99f), 1);
+                }
+                Assert.Equal(-10f, project.getArray(0).Lobes[0].Degrees, 1);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
         [Fact]
         public void DesignByArrayPropertiesTakesTheTypeChosenOnTheTab()
         {
