@@ -228,8 +228,8 @@ namespace BeamWare2
 			root.SetValue("AppPath", Application.StartupPath);
 			root.Close();
 
-			// This increment is paired with the decrement near the end of the constructor. If
-			// InitializeComponent throws, that branch is skipped and the counter stays raised.
+			// The counter stays raised while the Array Properties tab is not shown (the window
+			// starts on the Layout tab); tabControl1_Selecting lowers it when the tab is entered.
 			LineArrayApplication.SuspendEvents++;
 			project = new RHProject();
             SBTools.UnitChangedEvent += project.OnNetworkChange;
@@ -303,7 +303,6 @@ namespace BeamWare2
 				project.SavedProjectData = getProjectProperties();
 				networkControl1.Project = project;
 				project.SuspendEvents--;
-				LineArrayApplication.SuspendEvents--;
 
 				// Layout is restored last, after every control has its project. This is because it
 				// ends by calling tabControl1_Selected, which shows or hides their contents.
@@ -1028,10 +1027,11 @@ namespace BeamWare2
 				    }
                 }
 
-				// The calculation flag and the event counter are released even when the switch was
-				// cancelled above. This balances the increment made by Deselecting.
+				// The calculation flag is released even when the switch was cancelled above; the
+				// event counter only when the tab is entered, balancing the increment made by
+				// Deselecting (or at the start).
 				LineArrayApplication.DisableCalculations = false;
-				LineArrayApplication.SuspendEvents--;
+				if (!e.Cancel) LineArrayApplication.SuspendEvents--;
 				LineArrayApplication.ProjectStatic.Update();
 			}
 		}

@@ -136,6 +136,30 @@ namespace BeamWare2.Tests
         }
 
         [Fact]
+        public void TheSideViewFollowsAnEditOnThePropertiesTab()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                // The tab stays closed while the project has no array.
+                ui.ExpectMessage(DialogResult.OK);
+                Tabs(window).SelectedIndex = 1;
+                Assert.Equal(0, Tabs(window).SelectedIndex);
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Edit(window, Window.Project(window).getArray(0));
+                SideView side = Window.Find<LineArrayApplication>(window).panelMainView.SideView;
+                Assert.InRange(side.RealArea.Bottom, 3, 14);
+                TextBox height = (TextBox)window.Controls.Find("textBoxPickY", true)[0];
+                height.Text = "15.00";
+                typeof(Control).GetMethod("OnLeave", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(height, new object[] { EventArgs.Empty });
+                // The view is fitted around the array again.
+                Assert.InRange(side.RealArea.Bottom, 15.3, 30);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
         public void DesignByArrayPropertiesTakesTheTypeChosenOnTheTab()
         {
             ui.Run(() =>

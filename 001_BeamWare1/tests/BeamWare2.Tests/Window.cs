@@ -19,7 +19,9 @@ namespace BeamWare2.Tests
 
         /// <summary>
         /// Disposes the windows a test opened. The program has one window for its whole run, so its
-        /// project stays subscribed to the unit changes; here each window's project lets go of them.
+        /// project stays subscribed to the unit changes, and the designer's event counter stays
+        /// raised while another tab shows; here each window's project lets go of them and the next
+        /// window starts from a counter of 0 again.
         /// </summary>
         public static void CloseAll()
         {
@@ -29,6 +31,7 @@ namespace BeamWare2.Tests
                 window.Key.Dispose();
             }
             opened.Clear();
+            BeamWare1.LineArrayApplication.SuspendEvents = 0;
         }
 
         public static T Find<T>(Control root) where T : Control
