@@ -156,18 +156,36 @@ namespace Crownwood.Magic.Docking
             c.page.ToolTipText = c.FullTitle;
             c.Control.Dock = DockStyle.Fill;
             c.page.Controls.Add(c.Control);
-            tabs.TabPages.Add(c.page);
+            Unfocused(delegate { tabs.TabPages.Add(c.page); });
         }
 
         internal override void Remove(Content c)
         {
-            tabs.TabPages.Remove(c.page);
+            Unfocused(delegate
+            {
+                tabs.TabPages.Remove(c.page);
+                // Mono keeps the index of a removed selected page without showing the page now there.
+                int selected = tabs.SelectedIndex;
+                tabs.SelectedIndex = -1;
+                tabs.SelectedIndex = selected;
+            });
             Visible = tabs.TabPages.Count > 0;
+        }
+
+        /// <summary>
+        /// Mono's tab control takes the focus whenever its selection changes; pages come and go while
+        /// the user edits elsewhere, so they change while it cannot take it.
+        /// </summary>
+        private void Unfocused(MethodInvoker change)
+        {
+            tabs.Enabled = false;
+            change();
+            tabs.Enabled = true;
         }
 
         internal void Show(Content c)
         {
-            if (!tabs.TabPages.Contains(c.page)) tabs.TabPages.Add(c.page);
+            if (!tabs.TabPages.Contains(c.page)) Unfocused(delegate { tabs.TabPages.Add(c.page); });
             Visible = true;
         }
 

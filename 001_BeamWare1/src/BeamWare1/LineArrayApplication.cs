@@ -206,6 +206,7 @@ namespace BeamWare1
             panelAudienceAreas.Controls.Remove(area.MyPropertiesGroupBox);
             dockingManager.HideContent(areaContents[i]);
             dockingManager.Contents.Remove(areaContents[i]);
+            if (hiddenContents != null) hiddenContents.Remove(areaContents[i]);
             areaContents.RemoveAt(i);
             panelICConfiguration.SetNumberOfAudienceAreas(project.AudienceAreaCount);
             for (int j = 0; j < project.AudienceAreaCount; j++) project.GetAudienceArea(j).updateDialog();

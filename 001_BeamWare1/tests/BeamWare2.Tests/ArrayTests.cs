@@ -160,6 +160,48 @@ namespace BeamWare2.Tests
         }
 
         [Fact]
+        public void ArraysLoadedOneAfterAnotherLeaveOneLevelViewPerAudienceArea()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Window.Click(window, "Project", "Add Array", "IC16");
+                foreach (int i in new[] { 0, 1, 0 }) Edit(window, project.getArray(i));
+                TabControl levelViews = Window.All<TabControl>(Window.Find<LineArrayApplication>(window)).Single();
+                Assert.Equal(new[] { "All Areas", "Audience Area 1" }, levelViews.TabPages.Cast<TabPage>().Select(p => p.Text).OrderBy(t => t));
+                Assert.True(levelViews.SelectedTab.Visible);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
+        public void AnAngleTypedForOneArrayStaysWithIt()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC16");
+                Window.Click(window, "Project", "Add Array", "IC16");
+                Edit(window, project.getArray(0));
+                TextBox angle = (TextBox)window.Controls.Find("textBoxDegrees1", true)[0];
+                window.Activate();
+                angle.Focus();
+                Assert.True(angle.Focused);
+                angle.Text = "20";
+                typeof(Control).GetMethod("OnKeyPress", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(angle, new object[] { new KeyPressEventArgs('\r') });
+                Edit(window, project.getArray(1));
+                Edit(window, project.getArray(0));
+                Assert.Equal(0f, project.getArray(1).Lobes[0].Degrees, 1);
+                Assert.Equal(20f, project.getArray(0).Lobes[0].Degrees, 1);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
         public void DesignByArrayPropertiesTakesTheTypeChosenOnTheTab()
         {
             ui.Run(() =>
