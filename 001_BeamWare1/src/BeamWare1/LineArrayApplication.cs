@@ -543,9 +543,13 @@ namespace BeamWare1
             hiddenContents = null;
         }
 
+        /// <summary>Saves the level views as the user left them, also while hidden for another page.</summary>
         public void saveLayoutToRegistry(RegistryKey key)
         {
+            bool hidden = hiddenContents != null;
+            if (hidden) showContents();
             key.SetValue("BeamWare1Docking", Convert.ToBase64String(dockingManager.SaveConfigToArray()));
+            if (hidden) hideContents();
         }
 
         public void loadLayoutFromRegistry(RegistryKey key)
