@@ -105,7 +105,6 @@ namespace BeamWare1
             Controls.Add(panelAudienceAreas);
             Controls.Add(panelICConfiguration);
             Controls.Add(panelProjectStatus);
-            Controls.Add(menuStripView);
             Controls.Add(menuStripArray);
 
             dockingManager = new CALDATO.FixedDockingManager(this, VisualStyle.IDE);
@@ -141,8 +140,11 @@ namespace BeamWare1
             });
             menuStripArray.Items.Add(arrayMenu);
 
-            menuStripView = new MenuStrip();
+            // One strip holds both menus: a host merges them into its own menu, and Mono merges a
+            // strip into one target only once.
+            menuStripView = menuStripArray;
             ToolStripMenuItem viewMenu = new ToolStripMenuItem("&View");
+            viewMenu.MergeAction = MergeAction.Replace;
             viewMenu.DropDownItems.Add("SPL Mapping...", null, delegate
             {
                 FormStartMapping dlg = new FormStartMapping();

@@ -292,6 +292,8 @@ namespace BeamWare2
 			{
 				lineArrayApplication1.ShowOptions += new EventHandler(lineArrayApplication1_ShowOptions);
 				lineArrayApplication1.CopySetupRequest += new CopySetupEventHandler(lineArrayApplication1_CopySetupRequest);
+				// The designer's menus are merged into the main menu (updateViewMenuMerging).
+				lineArrayApplication1.menuStripArray.Visible = false;
 				this.mru = new MruStripMenuInline(this.fileToolStripMenuItem, this.mruMenuItemToolStripMenuItem, OnMruClicked, "Software\\ObveVan\\RH BeamWare II", true, 4);
 				project.ListViewArrays = layoutControl1.ListViewArrays;
 				project.ListViewColumns = networkControl1.ListViewColumns;

@@ -202,6 +202,47 @@ namespace BeamWare2.Tests
         }
 
         [Fact]
+        public void OnThePropertiesTabTheMainViewMenuHoldsTheDesignersItems()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Edit(window, Window.Project(window).getArray(0));
+                ToolStripMenuItem view = (ToolStripMenuItem)Window.Item(window.MainMenuStrip, "View");
+                Assert.Equal(new[] { "SPL Mapping...", "Show Level Views", "Scales...", "Appearance..." },
+                    view.DropDownItems.Cast<ToolStripItem>().Where(i => i.Available && i.Text != "").Select(i => i.Text));
+                Assert.DoesNotContain(Window.All<MenuStrip>(Window.Find<LineArrayApplication>(window)), s => s.Visible);
+                Tabs(window).SelectedIndex = 0;
+                Assert.NotNull(Window.Item(window.MainMenuStrip, "View", "List of Arrays"));
+            });
+        }
+
+        [Fact]
+        public void SplMappingRunsToItsEndAndShowsTheMap()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Edit(window, Window.Project(window).getArray(0));
+                ui.Expect<FormStartMapping>(f =>
+                {
+                    Window.All<Button>(f).First(b => b.Text == "Low Resolution").PerformClick();
+                    // The dialog closes itself when the map is done; one that never ends is cancelled.
+                    Timer stop = new Timer { Interval = 60000 };
+                    stop.Tick += delegate { stop.Stop(); f.DialogResult = DialogResult.Cancel; };
+                    stop.Start();
+                });
+                Window.Click(window, "View", "SPL Mapping...");
+                ExtendedSideView map = Window.Find<LineArrayApplication>(window).panelMainView;
+                Assert.True(map.ShowMapping);
+                Assert.NotNull(map.aktBitmap);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
         public void DesignByArrayPropertiesTakesTheTypeChosenOnTheTab()
         {
             ui.Run(() =>
