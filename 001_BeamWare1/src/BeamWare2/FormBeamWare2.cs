@@ -1569,12 +1569,12 @@ namespace BeamWare2
 				LineArrayApplication.Settings.setScalingLevelView(dlg.LevelViewLowerLimit, dlg.LevelViewUpperLimit);
                 LineArrayApplication.Settings.setScalingMapping(dlg.MappingLowerLimit, dlg.MappingUpperLimit);
 
-                this.lineArrayApplication1.panelMainView.SideView.DrawLevelLines = dlg.DrawLevelLines;
-                this.lineArrayApplication1.panelMainView.SideView.DrawGrid = dlg.DrawGrid;
-                this.lineArrayApplication1.panelMainView.SideView.DrawAxis = dlg.DrawAxis;
-                this.lineArrayApplication1.panelMainView.SideView.DrawFocalPoint = dlg.DrawFocalPoint;
-                this.lineArrayApplication1.panelMainView.SideView.DrawOpeningAngle = dlg.DrawOpeningAngle;
-                this.lineArrayApplication1.panelMainView.SideView.DrawSteeringAngle = dlg.DrawSteeringAngle;
+                this.lineArrayApplication1.panelMainView.SideView.DrawLevelLines = LineArrayApplication.Settings.DrawLevelLines = dlg.DrawLevelLines;
+                this.lineArrayApplication1.panelMainView.SideView.DrawGrid = LineArrayApplication.Settings.DrawGrid = dlg.DrawGrid;
+                this.lineArrayApplication1.panelMainView.SideView.DrawAxis = LineArrayApplication.Settings.DrawAxis = dlg.DrawAxis;
+                this.lineArrayApplication1.panelMainView.SideView.DrawFocalPoint = LineArrayApplication.Settings.DrawFocalPoint = dlg.DrawFocalPoint;
+                this.lineArrayApplication1.panelMainView.SideView.DrawOpeningAngle = LineArrayApplication.Settings.DrawOpeningAngle = dlg.DrawOpeningAngle;
+                this.lineArrayApplication1.panelMainView.SideView.DrawSteeringAngle = LineArrayApplication.Settings.DrawSteeringAngle = dlg.DrawSteeringAngle;
 
 				SBTools.ShowThirds = dlg.ShowThirds;
 				this.lineArrayApplication1.panelMappingSettings.updateComboboxes();

@@ -170,6 +170,7 @@ namespace BeamWare2.Tests
             Program.Settings.setValue("COM-Port[0]", "COM1");
             RHPorts.InitializePortsFromSettings(Program.Settings);
             bool metric = SBTools.MetricUnits;
+            bool grid = LineArrayApplication.Settings.DrawGrid;
             float earHeight = LineArrayApplication.GlobalEarHeight;
             float mapping = LineArrayApplication.Settings.MappingLowerLimit;
             try
@@ -182,7 +183,7 @@ namespace BeamWare2.Tests
                         f.MetricUnits = false;
                         f.AudienceAreaEarHeight = 1.2f;
                         f.MappingLowerLimit = 70;
-                        f.DrawGrid = false;
+                        f.DrawGrid = !grid;
                         f.HorizontalOpeningAngle = false;
                         Window.All<Button>(f).First(b => b.Text == "Add Port").PerformClick();
                         ComboBox port = Window.All<RHPortUserControl>(f).Last().Controls.OfType<ComboBox>().First();
@@ -195,7 +196,7 @@ namespace BeamWare2.Tests
                     Assert.False(SBTools.MetricUnits);
                     Assert.Equal(1.2f, LineArrayApplication.GlobalEarHeight);
                     Assert.Equal(70f, LineArrayApplication.Settings.MappingLowerLimit);
-                    Assert.False(Window.Find<LineArrayApplication>(window).panelMainView.SideView.DrawGrid);
+                    Assert.Equal(!grid, Window.Find<LineArrayApplication>(window).panelMainView.SideView.DrawGrid);
                     Assert.Equal(new[] { "COM1", "COM2" }, RHPorts.GetComPorts().Select(p => p.Portname));
                     Assert.Contains(status.Items.Cast<ToolStripItem>(), i => i.Text == "COM2");
                     // The units and scales are the user's own: they are put back before the window keeps them.
@@ -210,9 +211,14 @@ namespace BeamWare2.Tests
                     Assert.Equal("COM2", key.GetValue("COM-Port[1]"));
                     Assert.Equal("0", key.GetValue("ShowHorizontalOpeningAngle"));
                 }
+                // The drawing choices come back with the next start.
+                using (RegistryKey key = Registry.CurrentUser.OpenSubKey("Software\\ObveVan\\RH BeamWare II"))
+                    Assert.Equal(grid ? "0" : "1", key.GetValue("DrawGrid"));
             }
             finally
             {
+                LineArrayApplication.Settings.DrawGrid = grid;
+                LineArrayApplication.Settings.save();
                 File.Delete(second);
                 Program.Settings.setValue("ShowHorizontalOpeningAngle", 1);
 
