@@ -105,7 +105,6 @@ namespace BeamWare1
             Controls.Add(panelAudienceAreas);
             Controls.Add(panelICConfiguration);
             Controls.Add(panelProjectStatus);
-            Controls.Add(menuStripView);
             Controls.Add(menuStripArray);
 
             dockingManager = new CALDATO.FixedDockingManager(this, VisualStyle.IDE);
@@ -141,8 +140,11 @@ namespace BeamWare1
             });
             menuStripArray.Items.Add(arrayMenu);
 
-            menuStripView = new MenuStrip();
+            // One strip holds both menus: a host merges them into its own menu, and Mono merges a
+            // strip into one target only once.
+            menuStripView = menuStripArray;
             ToolStripMenuItem viewMenu = new ToolStripMenuItem("&View");
+            viewMenu.MergeAction = MergeAction.Replace;
             viewMenu.DropDownItems.Add("SPL Mapping...", null, delegate
             {
                 FormStartMapping dlg = new FormStartMapping();
@@ -206,6 +208,7 @@ namespace BeamWare1
             panelAudienceAreas.Controls.Remove(area.MyPropertiesGroupBox);
             dockingManager.HideContent(areaContents[i]);
             dockingManager.Contents.Remove(areaContents[i]);
+            if (hiddenContents != null) hiddenContents.Remove(areaContents[i]);
             areaContents.RemoveAt(i);
             panelICConfiguration.SetNumberOfAudienceAreas(project.AudienceAreaCount);
             for (int j = 0; j < project.AudienceAreaCount; j++) project.GetAudienceArea(j).updateDialog();
@@ -542,9 +545,13 @@ namespace BeamWare1
             hiddenContents = null;
         }
 
+        /// <summary>Saves the level views as the user left them, also while hidden for another page.</summary>
         public void saveLayoutToRegistry(RegistryKey key)
         {
+            bool hidden = hiddenContents != null;
+            if (hidden) showContents();
             key.SetValue("BeamWare1Docking", Convert.ToBase64String(dockingManager.SaveConfigToArray()));
+            if (hidden) hideContents();
         }
 
         public void loadLayoutFromRegistry(RegistryKey key)

@@ -228,8 +228,8 @@ namespace BeamWare2
 			root.SetValue("AppPath", Application.StartupPath);
 			root.Close();
 
-			// This increment is paired with the decrement near the end of the constructor. If
-			// InitializeComponent throws, that branch is skipped and the counter stays raised.
+			// The counter stays raised while the Array Properties tab is not shown (the window
+			// starts on the Layout tab); tabControl1_Selecting lowers it when the tab is entered.
 			LineArrayApplication.SuspendEvents++;
 			project = new RHProject();
             SBTools.UnitChangedEvent += project.OnNetworkChange;
@@ -292,6 +292,8 @@ namespace BeamWare2
 			{
 				lineArrayApplication1.ShowOptions += new EventHandler(lineArrayApplication1_ShowOptions);
 				lineArrayApplication1.CopySetupRequest += new CopySetupEventHandler(lineArrayApplication1_CopySetupRequest);
+				// The designer's menus are merged into the main menu (updateViewMenuMerging).
+				lineArrayApplication1.menuStripArray.Visible = false;
 				this.mru = new MruStripMenuInline(this.fileToolStripMenuItem, this.mruMenuItemToolStripMenuItem, OnMruClicked, "Software\\ObveVan\\RH BeamWare II", true, 4);
 				project.ListViewArrays = layoutControl1.ListViewArrays;
 				project.ListViewColumns = networkControl1.ListViewColumns;
@@ -303,7 +305,6 @@ namespace BeamWare2
 				project.SavedProjectData = getProjectProperties();
 				networkControl1.Project = project;
 				project.SuspendEvents--;
-				LineArrayApplication.SuspendEvents--;
 
 				// Layout is restored last, after every control has its project. This is because it
 				// ends by calling tabControl1_Selected, which shows or hides their contents.
@@ -1028,10 +1029,11 @@ namespace BeamWare2
 				    }
                 }
 
-				// The calculation flag and the event counter are released even when the switch was
-				// cancelled above. This balances the increment made by Deselecting.
+				// The calculation flag is released even when the switch was cancelled above; the
+				// event counter only when the tab is entered, balancing the increment made by
+				// Deselecting (or at the start).
 				LineArrayApplication.DisableCalculations = false;
-				LineArrayApplication.SuspendEvents--;
+				if (!e.Cancel) LineArrayApplication.SuspendEvents--;
 				LineArrayApplication.ProjectStatic.Update();
 			}
 		}
@@ -1567,12 +1569,12 @@ namespace BeamWare2
 				LineArrayApplication.Settings.setScalingLevelView(dlg.LevelViewLowerLimit, dlg.LevelViewUpperLimit);
                 LineArrayApplication.Settings.setScalingMapping(dlg.MappingLowerLimit, dlg.MappingUpperLimit);
 
-                this.lineArrayApplication1.panelMainView.SideView.DrawLevelLines = dlg.DrawLevelLines;
-                this.lineArrayApplication1.panelMainView.SideView.DrawGrid = dlg.DrawGrid;
-                this.lineArrayApplication1.panelMainView.SideView.DrawAxis = dlg.DrawAxis;
-                this.lineArrayApplication1.panelMainView.SideView.DrawFocalPoint = dlg.DrawFocalPoint;
-                this.lineArrayApplication1.panelMainView.SideView.DrawOpeningAngle = dlg.DrawOpeningAngle;
-                this.lineArrayApplication1.panelMainView.SideView.DrawSteeringAngle = dlg.DrawSteeringAngle;
+                this.lineArrayApplication1.panelMainView.SideView.DrawLevelLines = LineArrayApplication.Settings.DrawLevelLines = dlg.DrawLevelLines;
+                this.lineArrayApplication1.panelMainView.SideView.DrawGrid = LineArrayApplication.Settings.DrawGrid = dlg.DrawGrid;
+                this.lineArrayApplication1.panelMainView.SideView.DrawAxis = LineArrayApplication.Settings.DrawAxis = dlg.DrawAxis;
+                this.lineArrayApplication1.panelMainView.SideView.DrawFocalPoint = LineArrayApplication.Settings.DrawFocalPoint = dlg.DrawFocalPoint;
+                this.lineArrayApplication1.panelMainView.SideView.DrawOpeningAngle = LineArrayApplication.Settings.DrawOpeningAngle = dlg.DrawOpeningAngle;
+                this.lineArrayApplication1.panelMainView.SideView.DrawSteeringAngle = LineArrayApplication.Settings.DrawSteeringAngle = dlg.DrawSteeringAngle;
 
 				SBTools.ShowThirds = dlg.ShowThirds;
 				this.lineArrayApplication1.panelMappingSettings.updateComboboxes();

@@ -101,6 +101,147 @@ namespace BeamWare2.Tests
             });
         }
 
+        private static void Edit(FormBeamWare2 window, RHArray array)
+        {
+            Window.Click(window, "Project", "Edit Array", array.Description + " (" + array.ArrayTypeStr + ")");
+        }
+
+        [Fact]
+        public void TheEditedArraySwitchesBetweenTypesWithEachArraysValues()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                foreach (string type in new[] { "IC32", "IC8", "IC16" }) Window.Click(window, "Project", "Add Array", type);
+                LineArrayApplication properties = Window.Find<LineArrayApplication>(window);
+                Edit(window, project.getArray(0));
+                SBProperties scene = properties.getProjectProperties();
+                scene.setValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", -10f);
+                properties.setProjectProperties(scene);
+                // The IC32's beam starts at a centre the IC8 does not have.
+                foreach (int i in new[] { 1, 2, 0 })
+                {
+                    RHArray array = project.getArray(i);
+                    Edit(window, array);
+                    scene = properties.getProjectProperties();
+                    Assert.Equal(array.ID, properties.BeamWare2ArrayID);
+                    Assert.Equal(array.ArrayType, RHArray.getIndexFromBW1FixingObject(scene.getValue("Szene.LineArrays[0].FixingObject.Identifier", "")));
+                    Assert.Equal(array.Lobes[0].BeamCenter, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[0].SelectedCenter", -1));
+                    Assert.Equal(array.Lobes[0].Degrees, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[0].Degrees", 99f), 1);
+                }
+                Assert.Equal(-10f, project.getArray(0).Lobes[0].Degrees, 1);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
+        public void TheSideViewFollowsAnEditOnThePropertiesTab()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                // The tab stays closed while the project has no array.
+                ui.ExpectMessage(DialogResult.OK);
+                Tabs(window).SelectedIndex = 1;
+                Assert.Equal(0, Tabs(window).SelectedIndex);
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Edit(window, Window.Project(window).getArray(0));
+                SideView side = Window.Find<LineArrayApplication>(window).panelMainView.SideView;
+                Assert.InRange(side.RealArea.Bottom, 3, 14);
+                TextBox height = (TextBox)window.Controls.Find("textBoxPickY", true)[0];
+                height.Text = "15.00";
+                typeof(Control).GetMethod("OnLeave", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(height, new object[] { EventArgs.Empty });
+                // The view is fitted around the array again.
+                Assert.InRange(side.RealArea.Bottom, 15.3, 30);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
+        public void ArraysLoadedOneAfterAnotherLeaveOneLevelViewPerAudienceArea()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Window.Click(window, "Project", "Add Array", "IC16");
+                foreach (int i in new[] { 0, 1, 0 }) Edit(window, project.getArray(i));
+                TabControl levelViews = Window.All<TabControl>(Window.Find<LineArrayApplication>(window)).Single();
+                Assert.Equal(new[] { "All Areas", "Audience Area 1" }, levelViews.TabPages.Cast<TabPage>().Select(p => p.Text).OrderBy(t => t));
+                Assert.True(levelViews.SelectedTab.Visible);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
+        public void AnAngleTypedForOneArrayStaysWithIt()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC16");
+                Window.Click(window, "Project", "Add Array", "IC16");
+                Edit(window, project.getArray(0));
+                TextBox angle = (TextBox)window.Controls.Find("textBoxDegrees1", true)[0];
+                window.Activate();
+                angle.Focus();
+                Assert.True(angle.Focused);
+                angle.Text = "20";
+                typeof(Control).GetMethod("OnKeyPress", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance)
+                    .Invoke(angle, new object[] { new KeyPressEventArgs('\r') });
+                Edit(window, project.getArray(1));
+                Edit(window, project.getArray(0));
+                Assert.Equal(0f, project.getArray(1).Lobes[0].Degrees, 1);
+                Assert.Equal(20f, project.getArray(0).Lobes[0].Degrees, 1);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
+        [Fact]
+        public void OnThePropertiesTabTheMainViewMenuHoldsTheDesignersItems()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Edit(window, Window.Project(window).getArray(0));
+                ToolStripMenuItem view = (ToolStripMenuItem)Window.Item(window.MainMenuStrip, "View");
+                Assert.Equal(new[] { "SPL Mapping...", "Show Level Views", "Scales...", "Appearance..." },
+                    view.DropDownItems.Cast<ToolStripItem>().Where(i => i.Available && i.Text != "").Select(i => i.Text));
+                Assert.DoesNotContain(Window.All<MenuStrip>(Window.Find<LineArrayApplication>(window)), s => s.Visible);
+                Tabs(window).SelectedIndex = 0;
+                Assert.NotNull(Window.Item(window.MainMenuStrip, "View", "List of Arrays"));
+            });
+        }
+
+        [Fact]
+        public void SplMappingRunsToItsEndAndShowsTheMap()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = Window.Open();
+                Window.Click(window, "Project", "Add Array", "IC8");
+                Edit(window, Window.Project(window).getArray(0));
+                ui.Expect<FormStartMapping>(f =>
+                {
+                    Window.All<Button>(f).First(b => b.Text == "Low Resolution").PerformClick();
+                    // The dialog closes itself when the map is done; one that never ends is cancelled.
+                    Timer stop = new Timer { Interval = 60000 };
+                    stop.Tick += delegate { stop.Stop(); f.DialogResult = DialogResult.Cancel; };
+                    stop.Start();
+                });
+                Window.Click(window, "View", "SPL Mapping...");
+                ExtendedSideView map = Window.Find<LineArrayApplication>(window).panelMainView;
+                Assert.True(map.ShowMapping);
+                Assert.NotNull(map.aktBitmap);
+                Tabs(window).SelectedIndex = 0;
+            });
+        }
+
         [Fact]
         public void DesignByArrayPropertiesTakesTheTypeChosenOnTheTab()
         {
