@@ -1278,7 +1278,9 @@ Public Class CGroup
     ''' <summary>
     ''' Reads what WriteProjectStats wrote. The reader starts inside the "Group" element, on the
     ''' node after its start tag, and is left on the group's end tag. Amps are made offline from
-    ''' their model and version and read their own element, from its start tag to its end tag.
+    ''' their model and version, keep both and the inventory data of the model until a device read
+    ''' replaces them (as a unit added offline does), and read their own element, from its start
+    ''' tag to its end tag.
     ''' </summary>
     Public Sub ReadProjectStats(ByRef infile As XmlReader) Implements IGroup.ReadProjectStats
         If infile.NodeType = XmlNodeType.EndElement Then Exit Sub
@@ -1314,6 +1316,9 @@ Public Class CGroup
                     Case "pinktest" : If StepIn(infile) Then _PinkTone.Read_Stats(infile)
                     Case "Amp"
                         Dim amp As IAmp = AmpFactory.CreateUnit(infile.GetAttribute("model"), infile.GetAttribute("version"))
+                        amp.UnitModel = infile.GetAttribute("model")
+                        amp.DSPversion = infile.GetAttribute("version")
+                        amp.ParseUnitModel()
                         amp.ReadProjectStats(infile)
                         AddToGroup(amp)
                     Case "Group"

@@ -22,6 +22,44 @@ Public Class CoreTests
         Return Path.Combine(Path.GetTempPath(), "rccore_" & Name)
     End Function
 
+    ''' <summary>
+    ''' Writes a project as the main window's SaveFile writes it: the system group, then the sources.
+    ''' </summary>
+    Private Shared Sub SaveProject(ByVal File As String, ByVal System As IGroup, ParamArray Sources() As CSource)
+        Using w As New XmlTextWriter(File, Text.Encoding.UTF8)
+            w.WriteStartElement("ProjectState")
+            Assert.True(System.WriteProjectStats(w))
+            For Each s As CSource In Sources
+                Assert.True(s.WriteProjectStats(w))
+            Next
+            w.WriteEndElement()
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Reads a project as the main window's ReadFile reads it; the sources are added to Sources.
+    ''' </summary>
+    Private Shared Function OpenProject(ByVal File As String, ByVal Sources As List(Of CSource)) As IGroup
+        Dim speakers As IGroup = New CGroup
+        Using r As New XmlTextReader(File)
+            Do While r.Read()
+                Select Case r.Name
+                    Case "Group"
+                        r.MoveToFirstAttribute()
+                        If r.Value = "Speaker System" Then
+                            r.Read()
+                            speakers.ReadProjectStats(r)
+                        End If
+                    Case "Source"
+                        Dim s As New CSource
+                        s.ReadProjectStats(r)
+                        Sources.Add(s)
+                End Select
+            Loop
+        End Using
+        Return speakers
+    End Function
+
 #Region "Jobs"
     <Fact>
     Public Sub BusinessLogicStartsCommsOnTheAdapter()
@@ -74,31 +112,9 @@ Public Class CoreTests
         stage.UseAttribute("Compressor")
         Dim source As New CSource(SourceMAC, F.Logic.CommController)
         Dim file As String = TempFile("project.rhx")
-        Using w As New XmlTextWriter(file, Text.Encoding.UTF8)
-            w.WriteStartElement("ProjectState")
-            Assert.True(system.WriteProjectStats(w))
-            Assert.True(source.WriteProjectStats(w))
-            w.WriteEndElement()
-        End Using
-
-        ' Read as the main window's ReadFile reads a project.
-        Dim speakers As IGroup = New CGroup, sources As New List(Of CSource)
-        Using r As New XmlTextReader(file)
-            Do While r.Read()
-                Select Case r.Name
-                    Case "Group"
-                        r.MoveToFirstAttribute()
-                        If r.Value = "Speaker System" Then
-                            r.Read()
-                            speakers.ReadProjectStats(r)
-                        End If
-                    Case "Source"
-                        Dim s As New CSource
-                        s.ReadProjectStats(r)
-                        sources.Add(s)
-                End Select
-            Loop
-        End Using
+        SaveProject(file, system, source)
+        Dim sources As New List(Of CSource)
+        Dim speakers As IGroup = OpenProject(file, sources)
         Dim readStage As IGroup = CType(speakers.FetchObject("Stage"), IGroup)
         Assert.Equal(-3.0, readStage.Gain)
         Assert.True(readStage.isAttributeInUse("Compressor"))
@@ -116,6 +132,40 @@ Public Class CoreTests
         readAmp.UserCompressor.Threshold = 0
         readAmp.UserCompressor.ReadThresh()
         Assert.Equal(-12.0, readAmp.UserCompressor.Threshold)
+    End Sub
+
+    <Fact>
+    Public Sub AProjectSavedRightAfterItWasOpenedKeepsItsAmps()
+        ' An amp on the network, an offline one (its MAC is not on the network) and a virtual one,
+        ' set up from their model and version as Add Speakers sets them up.
+        Dim system As New CGroup
+        system.AddToGroup(F.Amp(AmpMAC))
+        For Each unit As String() In {New String() {"PM2R", "v2.10", "001BDE0AFFFF"}, New String() {"PN1R", "v1.60", ""}}
+            Dim amp As IAmp = AmpFactory.CreateUnit(unit(0), unit(1))
+            amp.UnitModel = unit(0)
+            amp.DSPversion = unit(1)
+            amp.MACAddress(0) = unit(2)
+            amp.ParseUnitModel()
+            system.AddToGroup(amp)
+        Next
+        Dim file As String = TempFile("opened.rhx")
+        SaveProject(file, system)
+
+        ' Opened, its amps connected as OpenProject connects them, and saved again before any of
+        ' them is synced with its device.
+        Dim opened As IGroup = OpenProject(file, New List(Of CSource))
+        opened.checkAssignedIPs(F.Logic.CommController)
+        SaveProject(file, opened)
+        Dim again As IGroup = OpenProject(file, New List(Of CSource))
+        Assert.Equal(system.ObjectCount, again.ObjectCount)
+        For i As Integer = 0 To system.ObjectCount - 1
+            Dim saved As IAmp = CType(system(i), IAmp), read As IAmp = CType(again(i), IAmp)
+            Assert.IsType(saved.GetType, read)
+            Assert.Equal(saved.UnitModel, read.UnitModel)
+            Assert.Equal(saved.DSPversion, read.DSPversion)
+            Assert.Equal(saved.AmpModel, read.AmpModel)
+            Assert.Equal(saved.ChannelNames, read.ChannelNames)
+        Next
     End Sub
 
     <Fact>
