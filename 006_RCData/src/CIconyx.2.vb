@@ -135,6 +135,48 @@ Partial Public Class CIconyx
         Return True
     End Function
 
+    ''' <summary>
+    ''' Reads back what WriteProjectStats wrote: the driver count from the Amp element, then its
+    ''' children as CAmp reads them.
+    ''' </summary>
+    Public Overrides Function ReadProjectStats(ByRef infile As System.Xml.XmlReader) As Boolean
+        Drivers = CInt(infile.GetAttribute("drivers"))
+        Return MyBase.ReadProjectStats(infile)
+    End Function
+
+    ''' <summary>
+    ''' Reads the hardware data and the presets into the copies kept from the project; other
+    ''' elements as CAmp reads them.
+    ''' </summary>
+    Protected Overrides Function ReadProjectElement(ByRef infile As System.Xml.XmlReader) As Boolean
+        Select Case infile.Name
+            Case "hwdata1" : _hwDataFromFile = FetchBytes(infile.ReadString)
+            Case "hwdata2" : _hwExtraFromFile = FetchBytes(infile.ReadString)
+            Case "hwdata3" : _hwFPFromFile = FetchBytes(infile.ReadString)
+            Case "presets"
+                Dim presets As New XmlDocument
+                ' Once the subtree is read, infile is left on the end tag of presets.
+                Using subtree As XmlReader = infile.ReadSubtree
+                    presets.Load(subtree)
+                End Using
+                _presetsRawMetadata.Clear()
+                For Each node As XmlNode In presets.DocumentElement.ChildNodes
+                    Dim preset As New IIconyx.PresetData
+                    preset.MemoryLocation = CInt(FetchValue(node, "location"))
+                    preset.FIRMetaData = New List(Of Byte())
+                    preset.DSPData = New List(Of Byte())
+                    For Each data As XmlNode In node.ChildNodes
+                        If data.Name.StartsWith("hwdata") Then preset.FIRMetaData.Add(FetchBytes(data.InnerText))
+                        If data.Name.StartsWith("dspdata") Then preset.DSPData.Add(FetchBytes(data.InnerText))
+                    Next
+                    _presetsRawMetadata.Add(preset)
+                Next
+            Case Else
+                Return MyBase.ReadProjectElement(infile)
+        End Select
+        Return True
+    End Function
+
     Protected Overrides Sub CheckBlown()
     End Sub
 

@@ -136,11 +136,11 @@ Public Class CoreTests
 
     <Fact>
     Public Sub AProjectSavedRightAfterItWasOpenedKeepsItsAmps()
-        ' An amp on the network, an offline one (its MAC is not on the network) and a virtual one,
+        ' An amp on the network, an offline one (its MAC is not on the network) and virtual ones,
         ' set up from their model and version as Add Speakers sets them up.
         Dim system As New CGroup
         system.AddToGroup(F.Amp(AmpMAC))
-        For Each unit As String() In {New String() {"PM2R", "v2.10", "001BDE0AFFFF"}, New String() {"PN1R", "v1.60", ""}}
+        For Each unit As String() In {New String() {"PM2R", "v2.10", "001BDE0AFFFF"}, New String() {"PN1R", "v1.60", ""}, New String() {"IconyxR", "v2.08", ""}}
             Dim amp As IAmp = AmpFactory.CreateUnit(unit(0), unit(1))
             amp.UnitModel = unit(0)
             amp.DSPversion = unit(1)
@@ -148,6 +148,11 @@ Public Class CoreTests
             amp.ParseUnitModel()
             system.AddToGroup(amp)
         Next
+        ' A virtual two-column Iconyx with its hardware data and a preset.
+        Dim column As IIconyx = CType(system(3), IIconyx)
+        column.Drivers = 16
+        column.HardwareDataFromFile = Enumerable.Repeat(CByte(7), 128).ToArray
+        column.PresetsRawMetadata.Add(New IIconyx.PresetData With {.MemoryLocation = 3, .FIRMetaData = New List(Of Byte()) From {New Byte() {1, 2}}, .DSPData = New List(Of Byte()) From {New Byte() {3, 4}}})
         Dim file As String = TempFile("opened.rhx")
         SaveProject(file, system)
 
@@ -166,6 +171,13 @@ Public Class CoreTests
             Assert.Equal(saved.AmpModel, read.AmpModel)
             Assert.Equal(saved.ChannelNames, read.ChannelNames)
         Next
+        Dim readColumn As IIconyx = CType(again(3), IIconyx)
+        Assert.Equal(16, readColumn.Drivers)
+        Assert.Equal(column.HardwareDataFromFile, readColumn.HardwareDataFromFile)
+        Dim preset As IIconyx.PresetData = readColumn.PresetsRawMetadata.Single
+        Assert.Equal(3, preset.MemoryLocation)
+        Assert.Equal(New Byte() {1, 2}, preset.FIRMetaData.Single)
+        Assert.Equal(New Byte() {3, 4}, preset.DSPData.Single)
     End Sub
 
     <Fact>
