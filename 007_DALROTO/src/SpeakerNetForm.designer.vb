@@ -107,6 +107,9 @@ Partial Class SpeakerNetForm
         'MenuStrip1
         '
         Me.MenuStrip1.AutoSize = False
+        ' Set before the item joins MenuStrip1: Mono takes an item's shortcut as it joins its strip, or as it is set on an item the strip shows, and the Password item is hidden.
+        Me.PasswordToolStripMenuItem.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Alt) _
+            Or System.Windows.Forms.Keys.P), System.Windows.Forms.Keys)
         Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileMenu, Me.EditMenuItem, Me.OptionsMenuItem, Me.PasswordToolStripMenuItem, Me.HelpMenuItem, Me.ToolStripMenuItem1})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
@@ -255,8 +258,6 @@ Partial Class SpeakerNetForm
         'PasswordToolStripMenuItem
         '
         Me.PasswordToolStripMenuItem.Name = "PasswordToolStripMenuItem"
-        Me.PasswordToolStripMenuItem.ShortcutKeys = CType(((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.Alt) _
-            Or System.Windows.Forms.Keys.P), System.Windows.Forms.Keys)
         Me.PasswordToolStripMenuItem.ShowShortcutKeys = False
         Me.PasswordToolStripMenuItem.Size = New System.Drawing.Size(69, 20)
         Me.PasswordToolStripMenuItem.Text = "Password"

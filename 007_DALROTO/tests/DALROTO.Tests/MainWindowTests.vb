@@ -387,6 +387,15 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub CtrlAltP_OpensThePasswordDialog()
+        Dim key As Message = App.Ui(Function() Message.Create(Form.SystemView.Handle, &H104, New IntPtr(Keys.P), IntPtr.Zero))
+        App.BeginUi(Sub() MainWindowFixture.Member(Form, "ProcessCmdKey", key, Keys.Control Or Keys.Alt Or Keys.P))
+        Dim dlg As PasswordProtect = App.Dialog(Of PasswordProtect)(10)
+        Assert.NotNull(dlg)
+        App.Ui(Sub() dlg.OKButton.PerformClick())
+    End Sub
+
+    <Fact>
     Public Sub RenameByLabelEdit_WritesTheNameToTheDeviceAndTheTile()
         Dim node As CSpeakerTreeNode = NetworkNode("PF1-200R")
         Dim tile As Amp = DropOnCanvas(node)
