@@ -3,7 +3,8 @@
 ' (Ctrl+click toggles, Shift+click takes the range among siblings); dragging a node drags the whole
 ' selection as an ArrayList of MWTreeNodeWrapper (with the selection Hashtable beside it); a drop
 ' inside the tree first moves the nodes (in, above or below the node under the mouse), and only
-' then raises DragDrop, where tnDragAndDropOldParent still tells where they came from.
+' then raises DragDrop, where tnDragAndDropOldParent still tells where they came from. Each DragOver
+' starts from the effect DragEnter set.
 
 Public Enum DropMode
     DropIn
@@ -53,6 +54,7 @@ Public Class MWTreeView
     Private _anchor As TreeNode
     Private _pressedOnSelection As TreeNode
     Private _ownDrag As Boolean
+    Private _enterEffect As DragDropEffects
 
     ''' <summary>The parent the dragged nodes had when the drag started.</summary>
     Protected tnDragAndDropOldParent As TreeNode
@@ -196,6 +198,18 @@ Public Class MWTreeView
         Dim dragged As TreeNode = TryCast(e.Item, TreeNode)
         If dragged Is Nothing Then Return
         MyBase.DoDragDrop(CreateDragData(dragged), DragDropEffects.Move)
+    End Sub
+
+    ''' <summary>Each DragOver starts from the effect DragEnter gave the drag, not from the one the last
+    ''' DragOver left (Mono hands that on), so a place refused on the way refuses no later one.</summary>
+    Protected Overrides Sub OnDragEnter(ByVal e As DragEventArgs)
+        MyBase.OnDragEnter(e)
+        _enterEffect = e.Effect
+    End Sub
+
+    Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
+        e.Effect = _enterEffect
+        MyBase.OnDragOver(e)
     End Sub
 
     ''' <summary>Moves the dragged nodes to the drop place, then raises DragDrop.</summary>

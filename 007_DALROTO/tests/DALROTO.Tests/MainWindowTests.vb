@@ -190,12 +190,14 @@ Public Class MainWindowFixture
 
     ''' <summary>The drag payload the tree gives for these nodes.</summary>
     Public Shared Function NodeDrag(ByVal ParamArray Nodes() As TreeNode) As DataObject
-        Dim list As New ArrayList
+        Dim list As New ArrayList, selection As New Hashtable
         For Each n As TreeNode In Nodes
             list.Add(New MWControlSuite.MWTreeNodeWrapper(n))
+            selection.Add(n, list(list.Count - 1))
         Next
         Dim data As New DataObject
         data.SetData(GetType(ArrayList).ToString, list)
+        data.SetData(GetType(Hashtable).ToString, selection)
         Return data
     End Function
 
@@ -365,25 +367,40 @@ Public Class MainWindowTests
         Assert.Equal(48, ic48.Drivers)
     End Sub
 
+    ''' <summary>Drags Node in the tree as a drag under Mono does: DragEnter on the first row of Path, then a
+    ''' DragOver on the middle of each row of Path, each starting from the effect the event before it left,
+    ''' and a DragDrop on the last row unless that refused.</summary>
+    Private Sub TreeDrag(ByVal Node As TreeNode, ByVal ParamArray Path() As TreeNode)
+        App.Ui(Sub()
+                   MainWindowFixture.SetField(Form.SystemView, "tnDragAndDropOldParent", Node.Parent)
+                   Dim data As DataObject = MainWindowFixture.NodeDrag(Node)
+                   Dim effect As DragDropEffects = DragDropEffects.None
+                   Dim send As Action(Of String, TreeNode) = Sub(handler, row)
+                                                                 row.EnsureVisible()
+                                                                 Dim at As Point = Form.SystemView.PointToScreen(New Point(row.Bounds.X + 5, row.Bounds.Y + row.Bounds.Height \ 2))
+                                                                 Dim e As New DragEventArgs(data, 0, at.X, at.Y, DragDropEffects.Move, effect)
+                                                                 MainWindowFixture.Member(Form.SystemView, handler, e)
+                                                                 effect = e.Effect
+                                                             End Sub
+                   send("OnDragEnter", Path(0))
+                   For Each row As TreeNode In Path
+                       send("OnDragOver", row)
+                   Next
+                   If effect <> DragDropEffects.None Then send("OnDragDrop", Path.Last())
+               End Sub)
+    End Sub
+
     <Fact>
-    Public Sub TreeDragDrop_MovesAnAmpIntoAGroup()
-        Dim tile As Amp = DropOnCanvas(NetworkNode("PN1R"))
+    Public Sub TreeDrag_PutsANetworkAmpIntoAGroupPastRowsThatRefuseIt()
         Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
         App.Ui(Sub() Form.AddGroupButton.PerformClick())
         Dim group As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
-        App.Ui(Sub()
-                   Dim ampNode As TreeNode = Form.SystemView.Nodes("Speaker System").Nodes(tile.Name)
-                   Dim groupNode As TreeNode = Form.SystemView.Nodes("Speaker System").Nodes(group.Name)
-                   MainWindowFixture.SetField(Form.SystemView, "tnDragAndDropOldParent", ampNode.Parent)
-                   groupNode.EnsureVisible()
-                   Dim b As Rectangle = groupNode.Bounds
-                   Dim at As Point = Form.SystemView.PointToScreen(New Point(b.X + 5, b.Y + b.Height \ 2))
-                   Dim e As New DragEventArgs(MainWindowFixture.NodeDrag(ampNode), 0, at.X, at.Y, DragDropEffects.Move, DragDropEffects.Move)
-                   MainWindowFixture.Member(Form.SystemView, "OnDragDrop", e)
-               End Sub)
-        Assert.True(App.Ui(Function() group.myGroup.HasName(tile.Name)))
-        Assert.True(App.Ui(Function() tile.AmTiny))
-        Assert.Equal(group.Name, App.Ui(Function() Form.SystemView.Nodes.Find(tile.Name, True)(0).Parent.Name))
+        Dim amp As CSpeakerTreeNode = NetworkNode("PN1R")
+        ' the drag starts on the amp's own row and crosses the Network row, where nothing may be dropped
+        TreeDrag(amp, amp, App.Ui(Function() Form.SystemView.Nodes("Network")), App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes(group.Name)))
+        Assert.Equal(group.Name, App.Ui(Function() amp.Parent.Name))
+        Assert.True(App.Ui(Function() group.myGroup.HasName(amp.Name)))
+        Assert.True(App.Ui(Function() CType(Form.SystemGrouping.Controls(amp.Name), Amp).AmTiny))
     End Sub
 
     <Fact>
@@ -482,7 +499,10 @@ Public Class MainWindowTests
     Public Sub ScanNetwork_ListsTheDevicesThatAreNotInTheSystem()
         App.BeginUi(Sub() Form.SystemView.RefreshNetworkItem.PerformClick())
         App.Answer("OK", 5)
-        Dim listed As Func(Of Integer) = Function() App.Ui(Function() Form.SystemView.Nodes("Network").Nodes.Count + Form.SystemView.Nodes("Speaker System").Nodes.Cast(Of CSpeakerTreeNode)().Count(Function(n) TypeOf n.MyObject Is RCData.IAmp AndAlso CType(n.MyObject, RCData.IAmp).MACAddress(0) <> ""))
+        ' the units of the system, in its groups too (another test may have put one there)
+        Dim placed As Func(Of TreeNode, Integer) = Nothing
+        placed = Function(g) g.Nodes.Cast(Of CSpeakerTreeNode)().Sum(Function(n) If(TypeOf n.MyObject Is RCData.IAmp, If(CType(n.MyObject, RCData.IAmp).MACAddress(0) <> "", 1, 0), placed(n)))
+        Dim listed As Func(Of Integer) = Function() App.Ui(Function() Form.SystemView.Nodes("Network").Nodes.Count + placed(Form.SystemView.Nodes("Speaker System")))
         Assert.True(MainWindowFixture.WaitFor(Function() listed() >= App.Sim.Devices.Count))
     End Sub
 
