@@ -99,6 +99,41 @@ Public Class TileTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The names and places of the controls under Parent that show, hold no controls themselves and
+    ''' lie partly outside Shown. Origin is where Parent's client area starts; both are in the tile's
+    ''' client coordinates. Labels are left out: a heading may run past the edge as designed (the
+    ''' Control tab's PRIORITY OVERRIDE SETTINGS does).
+    ''' </summary>
+    Private Shared Function Cut(ByVal Parent As Windows.Forms.Control, ByVal Origin As Drawing.Point, ByVal Shown As Drawing.Rectangle) As List(Of String)
+        Dim found As New List(Of String)
+        For Each child As Windows.Forms.Control In Parent.Controls
+            ' The test's window is never shown, so the selected tab page is the one a user sees.
+            If Not If(TypeOf child Is Windows.Forms.TabPage, CType(Parent, Windows.Forms.TabControl).SelectedTab Is child, Showing(child)) Then Continue For
+            Dim place As New Drawing.Rectangle(Origin + CType(child.Location, Drawing.Size), child.Size)
+            If child.Controls.Count = 0 And Not TypeOf child Is Windows.Forms.Label And Not Shown.Contains(place) Then found.Add(child.Name & " " & place.ToString)
+            Dim border As New Drawing.Size((child.Width - child.ClientSize.Width) \ 2, (child.Height - child.ClientSize.Height) \ 2)
+            found.AddRange(Cut(child, place.Location + border, Shown))
+        Next
+        Return found
+    End Function
+
+    <Fact>
+    Public Sub EveryControlOfTheBigPanelsLiesInTheShownArea()
+        F.OnUI(Sub()
+                   Dim outside As New List(Of String)
+                   For Each MAC As String In {AmpMAC, IconyxMAC}
+                       Dim tile As Amp = F.AmpTile(MAC)
+                       tile.SetForBig()
+                       For Each tab As Windows.Forms.TabPage In tile.BigPanel.MainTabs.TabPages
+                           TileFixture.OpenTab(tile, tab)
+                           outside.AddRange(Cut(tile, Drawing.Point.Empty, Drawing.Rectangle.Intersect(tile.ClientRectangle, tile.BigPanel.Bounds)).Select(Function(c) tab.Text & ": " & c))
+                       Next
+                   Next
+                   Assert.True(outside.Count = 0, String.Join(Environment.NewLine, outside))
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub PowerGoesOffAndOnAtTheDevice()
         F.OnUI(Sub()
