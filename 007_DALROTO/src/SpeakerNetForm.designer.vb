@@ -518,7 +518,7 @@ Partial Class SpeakerNetForm
         Me.GroupPanelSplit.Panel2.Controls.Add(Me.SystemView)
         Me.GroupPanelSplit.Size = New System.Drawing.Size(200, 597)
         Me.GroupPanelSplit.SplitterAlwaysFixed = True
-        Me.GroupPanelSplit.SplitterDistance = 72
+        Me.GroupPanelSplit.SplitterDistance = 79
         Me.GroupPanelSplit.SplitterWidth = 5
         Me.GroupPanelSplit.TabIndex = 9
         '
