@@ -80,6 +80,8 @@ Partial Class DataMismatchDialog
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoSize = True
+        ' The title goes before the client size: Mono keeps the window's size, not its client size, when a caption comes later.
+        Me.Text = "DSP Data Mismatch"
         Me.ClientSize = New System.Drawing.Size(367, 188)
         Me.ControlBox = False
         Me.Controls.Add(Me.Button1)
@@ -92,7 +94,6 @@ Partial Class DataMismatchDialog
         Me.Name = "DataMismatchDialog"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "DSP Data Mismatch"
         Me.ResumeLayout(False)
 
     End Sub

@@ -101,6 +101,8 @@ Partial Class GroupScan
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        ' The title goes before the client size: Mono keeps the window's size, not its client size, when a caption comes later.
+        Me.Text = "Array Builder"
         Me.ClientSize = New System.Drawing.Size(180, 105)
         Me.ControlBox = False
         Me.Controls.Add(Me.OKButton)
@@ -117,7 +119,6 @@ Partial Class GroupScan
         Me.ShowIcon = False
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Array Builder"
         Me.ResumeLayout(False)
 
     End Sub
