@@ -778,9 +778,7 @@ Partial Class SourceConnect
         'SourceConnect
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        ' Not scaled to the font: Source gives the panel its designed box, and contents scaled to
-        ' another font's size (Mono's 7x14) put the tabs and the inputs/outputs outside it.
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(201, Byte), Integer), CType(CType(203, Byte), Integer), CType(CType(202, Byte), Integer))
         Me.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.Controls.Add(Me.SizeButton)
