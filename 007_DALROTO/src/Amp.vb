@@ -2015,7 +2015,11 @@ Partial Public Class Amp
   ''' </summary>
   Friend Sub SwitchPower(ByVal isOn As Boolean) Handles myAmp.PowerSwitch
 
-    If isOn Then
+    ' PowerSwitch comes with every status report, on the serial receive thread: marshalled as
+    ' SwitchMuteAll is.
+    If InvokeRequired Then
+      Invoke(New BooleanStatusChangedDelegate(AddressOf SwitchPower), New Object() {isOn})
+    ElseIf isOn Then
       TinyPanel.PowerButton.BackgroundImage = My.Resources.small_power_on
       BigPanel.PowerButton.BackgroundImage = My.Resources.power_on
       Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") has power ON.")
