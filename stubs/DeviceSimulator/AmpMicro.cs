@@ -237,8 +237,7 @@ namespace DeviceSimulator
                 case 0x01: // stop
                     BootLoader = false;
                     reply(Ack('C', 'P'));
-                    if (!erasedAll)
-                        Later(1000, () => reply(Frame(0x0D, 0, 0xB7)));
+                    Later(1000, () => reply(Frame(0x0D, 0, 0xB7)));
                     break;
             }
         }

@@ -91,7 +91,10 @@ Public Class FirmwareTests
                                        Assert.Equal({"PF1200R v1.42"}, update.FirmwareBox.Items.Cast(Of String))
                                        update.FirmwareBox.SelectedIndex = 0
                                        update.DownloadButton.PerformClick()
-                                       TileFixture.Pump(Function() update.Enabled, 60)
+                                       ' The progress window closes when the transfer ends.
+                                       Dim showing As Func(Of Boolean) = Function() Application.OpenForms.OfType(Of DownUpProgress).Any(Function(p) p.Visible)
+                                       TileFixture.Pump(Function() update.Enabled And Not showing(), 60)
+                                       Assert.False(showing())
                                        update.DoneButton.PerformClick()
                                    End Sub)
                 Assert.Empty(boxes.Texts)
