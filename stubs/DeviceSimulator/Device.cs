@@ -2,6 +2,7 @@
 // bridge endpoint (UDP 30304), all bound on the device's own loopback address.
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
@@ -63,6 +64,9 @@ namespace DeviceSimulator
                 Snmp["1.3.6.1.4.1.2680.1.3.3.3.1.2.1"] = SnmpValue.Int(macBytes[4]);            // unique ID MSB
                 Snmp["1.3.6.1.4.1.2680.1.3.3.3.1.2.2"] = SnmpValue.Int(macBytes[5]);            // unique ID LSB
             }
+            if (Kind != DeviceKind.Source)
+                foreach (KeyValuePair<string, long> register in StartRegisters())
+                    Snmp[register.Key] = SnmpValue.Int(register.Value);
             Snmp.Written += OnSnmpWritten;
 
             Tftp = new Tftp(SysDescr);
@@ -77,6 +81,19 @@ namespace DeviceSimulator
                 int n = options.TryGetValue("columns", out count) ? int.Parse(count) : 1;
                 Columns = Enumerable.Range(0, n).Select(c => new IconyxColumn((byte)c, macBytes, micro ?? "v6.20", words[3].StartsWith("ICL"))).ToArray();
             }
+        }
+
+        /// <summary>The DSP registers a DALROTO unit starts with (registers.cfg, built in): OID and value.</summary>
+        private static IEnumerable<KeyValuePair<string, long>> StartRegisters()
+        {
+            using (StreamReader reader = new StreamReader(typeof(SimDevice).Assembly.GetManifestResourceStream("registers.cfg")))
+                foreach (string line in reader.ReadToEnd().Split('\n'))
+                {
+                    string[] tokens = line.Split('#')[0].Split(new[] { ' ', '\t', '\r' }, StringSplitOptions.RemoveEmptyEntries);
+                    foreach (string pair in tokens.Skip(1))
+                        yield return new KeyValuePair<string, long>("1.3.6.1.4.1.2680.1.4.2." + tokens[0] + ".2.1.2." + pair.Split('=')[0],
+                            long.Parse(pair.Split('=')[1]));
+                }
         }
 
         /// <summary>A flash write returns to 0 when done; a written latency becomes the current one.</summary>
