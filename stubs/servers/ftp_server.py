@@ -16,8 +16,9 @@ from pyftpdlib.filesystems import AbstractedFS
 from pyftpdlib.handlers import FTPHandler
 from pyftpdlib.servers import FTPServer
 
-# DSP images "RH<rate digit><model>v<version> DALROTO.bin" and microcontroller images
-# "<model>v<version>.hex", for the models of the simulator's default devices.
+# DSP images "RH<rate digit><model>v<version> DALROTO.bin" (the model without dashes, as Update DSP Firmware
+# looks for an amplifier's model in the name) and microcontroller images "<model>v<version>.hex", for the
+# models of the simulator's default devices.
 DSP_IMAGES = [("4", "PF1-200R", "v1.62"), ("4", "PM2R", "v2.12"), ("9", "PN1R", "v1.62"),
               ("4", "Iconyx", "v2.62"), ("4", "ICLive", "v4.12")]
 MICRO_IMAGES = [("PF1200R", "v1.42"), ("PM2R", "v1.42"), ("PN1R", "v1.42"),
@@ -49,7 +50,7 @@ def make_firmware(root):
     os.makedirs(dsp, exist_ok=True)
     os.makedirs(micro, exist_ok=True)
     for rate, model, version in DSP_IMAGES:
-        path = os.path.join(dsp, "RH%s%s%s DALROTO.bin" % (rate, model, version))
+        path = os.path.join(dsp, "RH%s%s%s DALROTO.bin" % (rate, model.replace("-", ""), version))
         if os.path.exists(path):
             continue
         text = ("RH DALROTO %skHz %s %s firmware image\0" % ("48" if rate == "4" else "96", model, version)).encode()
