@@ -1,9 +1,11 @@
 // Stand-in for an amplifier's microcontroller behind the serial bridge: frames "AA addr data CC"
-// and bootloader frames "55 addr data checksum". It keeps what is written, so reads return it.
+// and bootloader frames "55 addr data checksum". It keeps what is written, so reads return it; after a
+// bootloader update it reports the version that the flashed application carries as text.
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;
+using System.Text.RegularExpressions;
 using System.Threading.Tasks;
 
 namespace DeviceSimulator
@@ -200,6 +202,13 @@ namespace DeviceSimulator
             return (byte)(b ? 1 : 0);
         }
 
+        /// <summary>The version that an application image carries as text ("v1.42"), or null when it holds none.</summary>
+        internal static string ImageVersion(IEnumerable<byte> image)
+        {
+            Match m = Regex.Match(Encoding.ASCII.GetString(image.ToArray()), @"v\d\.\d\d");
+            return m.Success ? m.Value : null;
+        }
+
         private void BootLoaderFrame(byte[] f, Action<byte[]> reply)
         {
             if (f.Length < 4)
@@ -236,6 +245,7 @@ namespace DeviceSimulator
                 case 0x04: // jump to the application
                 case 0x01: // stop
                     BootLoader = false;
+                    Version = ImageVersion(Flash.Values.SelectMany(b => b)) ?? Version;
                     reply(Ack('C', 'P'));
                     if (!erasedAll)
                         Later(1000, () => reply(Frame(0x0D, 0, 0xB7)));

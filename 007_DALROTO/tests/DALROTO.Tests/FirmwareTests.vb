@@ -66,8 +66,9 @@ Public Class FirmwareTests
     End Sub
 
     ''' <summary>
-    ''' The model's files in the MicroC_Firmware folder beside the program are listed, and the
-    ''' chosen one goes through the device's bootloader into its flash.
+    ''' The model's files in the MicroC_Firmware folder beside the program are listed, the chosen
+    ''' one goes through the device's bootloader into its flash, and the dialog then shows the
+    ''' version the unit reports: the one its image carries.
     ''' </summary>
     <Fact>
     Public Sub TheChosenMicroImageIsFlashed()
@@ -76,8 +77,9 @@ Public Class FirmwareTests
         IO.Directory.CreateDirectory(folder)
         Dim hexFile As String = IO.Path.Combine(folder, "PF1200Rv1.42.hex")
         Dim records As New List(Of String)
+        Dim data As Byte() = Text.Encoding.ASCII.GetBytes("PF1200R v1.42 ap").Concat(Enumerable.Range(16, 48).Select(Function(b) CByte(b))).ToArray()
         For n As Integer = 0 To 3
-            Dim record As Byte() = New Byte() {16, &H20, CByte(16 * n), 0}.Concat(Enumerable.Range(16 * n, 16).Select(Function(b) CByte(b))).ToArray()
+            Dim record As Byte() = New Byte() {16, &H20, CByte(16 * n), 0}.Concat(data.Skip(16 * n).Take(16)).ToArray()
             records.Add(":" & BitConverter.ToString(record).Replace("-", "") & (((256 - record.Sum(Function(b) CInt(b)) Mod 256) Mod 256)).ToString("X2"))
         Next
         records.Add(":00000001FF")
@@ -87,14 +89,18 @@ Public Class FirmwareTests
             Dim amp As RCData.IAmp = PolledAmp()
             Using boxes As New MessageBoxes
                 Dim update As New UpdateMicroFirmware(amp)
+                Dim shown As String = Nothing
                 ShowDriven(update, Sub()
                                        Assert.Equal({"PF1200R v1.42"}, update.FirmwareBox.Items.Cast(Of String))
                                        update.FirmwareBox.SelectedIndex = 0
                                        update.DownloadButton.PerformClick()
                                        TileFixture.Pump(Function() update.Enabled, 60)
+                                       TileFixture.Pump(Function() update.Firmware.Text.EndsWith("v1.42"), 30)
+                                       shown = update.Firmware.Text
                                        update.DoneButton.PerformClick()
                                    End Sub)
                 Assert.Empty(boxes.Texts)
+                Assert.Equal("PF1-200R v1.42", shown)
             End Using
             Assert.Equal(Enumerable.Range(16, 16).Select(Function(b) CByte(b)), micro.Flash(&H2010))
             Assert.False(micro.BootLoader)
