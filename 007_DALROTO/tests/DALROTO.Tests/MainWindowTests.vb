@@ -38,14 +38,8 @@ Public Class MainWindowFixture
         UiThread.IsBackground = True
         UiThread.Start()
         If Not shown.WaitOne(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("the main window was not shown")
-        ' The simulator's DSP registers read 0 until written: the units get the test tone a unit leaves the factory with.
+        ' The window has listed the simulator's devices.
         WaitFor(Function() Ui(Function() If(Form.SystemView.Nodes("Network")?.Nodes.Count, 0)) >= Sim.Devices.Count)
-        For Each node As CSpeakerTreeNode In Ui(Function() Form.SystemView.Nodes("Network").Nodes.Cast(Of CSpeakerTreeNode)().ToList())
-            Dim unit As RCData.IAmp = TryCast(node.MyObject, RCData.IAmp)
-            If unit Is Nothing OrElse unit.SineTone Is Nothing OrElse unit.PinkTone Is Nothing Then Continue For
-            unit.RegisterVariables()
-            TileFixture.FactoryTone(unit)
-        Next
     End Sub
 
     ''' <summary>Runs f on the window's thread, for at most a minute; an exception there is thrown here.</summary>

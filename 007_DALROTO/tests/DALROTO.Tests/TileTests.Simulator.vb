@@ -157,56 +157,13 @@ Public Class TileFixture
         Return tile
     End Function
 
-    ''' <summary>Writes the test tone a unit leaves the factory with (the simulator's registers read 0).</summary>
-    Public Shared Sub FactoryTone(ByVal device As IAmp)
-        device.SineTone.Frequency = 1000
-        device.SineTone.WriteFrequency()
-        device.SineTone.Gain = -20
-        device.SineTone.WriteGain()
-        device.PinkTone.Gain = -20
-        device.PinkTone.WriteGain()
-    End Sub
-
     ''' <summary>
-    ''' A unit of the simulator, connected as the network scan connects it. The simulator's DSP
-    ''' registers start at 0, so the test tone and the user filters first get the values a unit
-    ''' leaves the factory with.
+    ''' A unit of the simulator, connected as the network scan connects it. The program gives the
+    ''' limit-band filters no start frequency (the simulator's registers start them at 0 Hz), so
+    ''' they first get one within the band.
     ''' </summary>
     Public Function Unit(ByVal MAC As String) As IAmp
         Dim device As IAmp = AmpFactory.CreateUnit(MAC, Logic.CommController)
-        FactoryTone(device)
-        If device.UserLowShelf IsNot Nothing Then
-            device.UserLowShelf.Frequency = 100
-            device.UserLowShelf.WriteFrequency()
-            device.UserHighShelf.Frequency = 10000
-            device.UserHighShelf.WriteFrequency()
-            For Each band As CEqualizer In device.UserEqualizer
-                band.Frequency = 1000
-                band.WriteFrequency()
-                band.Bandwidth = 1
-                band.WriteBandwidth()
-            Next
-            device.UserHighPass.Slope = 1
-            device.UserHighPass.Frequency = 20
-            device.UserHighPass.WriteFilter()
-            device.UserLowPass.Slope = 1
-            device.UserLowPass.Frequency = 20000
-            device.UserLowPass.WriteFilter()
-        End If
-        ' The driver protection the engineering page shows.
-        For Each excursion As CEqualizer In {device.LFExcursion, device.MFExcursion, device.HFExcursion}
-            If excursion Is Nothing Then Continue For
-            excursion.Frequency = 50
-            excursion.Bandwidth = 1
-            excursion.WriteAllValues()
-        Next
-        For Each limiter As CCompressor In {device.LFThermal, device.LFPeak, device.MFThermal, device.MFPeak, device.HFThermal, device.HFPeak}
-            If limiter Is Nothing Then Continue For
-            limiter.Ratio = 10
-            limiter.AttackTime = 10
-            limiter.ReleaseTime = 100
-            limiter.WriteAllRWValues()
-        Next
         If TypeOf device Is CPx1v200 Then
             For Each band As CPass In {CType(device, CPx1v200).LFLimitLowPass, CType(device, CPx1v200).MFLimitHighPass}
                 band.Slope = 1
