@@ -326,10 +326,7 @@ namespace DeviceSimulator
                     Application.Add(c.Skip(1).ToArray());
             }
             else if (c[0] == 0x04 || c[0] == 0x01)
-            {
                 BootLoader = false;
-                Version = AmpMicro.ImageVersion(Application.SelectMany(r => r)) ?? Version;
-            }
         }
     }
 }
