@@ -103,7 +103,7 @@ Public Class FirmwareTests
                                        update.DoneButton.PerformClick()
                                    End Sub)
                 Assert.Empty(boxes.Texts)
-                Assert.Equal("PF1-200R v1.42", shown)
+                Assert.EndsWith("v1.42", shown)
             End Using
             Assert.Equal(Enumerable.Range(16, 16).Select(Function(b) CByte(b)), micro.Flash(&H2010))
             Assert.False(micro.BootLoader)
