@@ -3011,12 +3011,14 @@ Partial Public Class SpeakerNetForm
     End Sub
 
     Private Sub RemoveTileUI(ByVal Item As SystemGroupItem)
-        SystemGrouping.Controls.Remove(Item)
         If Item.Name <> "All Loudspeakers" Then
             For Each node As TreeNode In SystemView.Nodes.Find(Item.Name, True)
                 If node.Parent IsNot SystemView.Nodes("Network") Then node.Remove()
             Next
         End If
+        ' Dispose takes the tile off the canvas after it has destroyed the tile's window. Taken off
+        ' first, a tile leaving the canvas that OpenProject disables became enabled and was
+        ' repainted at once on Mono, without a parent (Source's Paint handler reads its canvas).
         Item.Dispose()
         SetDirty()
     End Sub

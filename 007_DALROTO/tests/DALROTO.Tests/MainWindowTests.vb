@@ -470,6 +470,26 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub OpenProject_WithASourceTileOnTheCanvas_LoadsTheProject()
+        App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
+        Dim name As String = NetworkNode("CalriLix").Name
+        DropOnCanvas(NetworkNode(name))
+        Dim tile As Control = App.Ui(Function() Form.SystemGrouping.Controls(name))
+        Dim project As String = Path.Combine(Path.GetTempPath(), "dalroto-source.rhx")
+        File.Delete(project)
+        App.BeginUi(Sub() Form.SaveAsPresetItem.PerformClick())
+        App.ChooseFile(project, "Save")
+        Assert.True(MainWindowFixture.WaitFor(Function() File.Exists(project) AndAlso App.Ui(Function() Form.Text.Contains("dalroto-source.rhx") AndAlso Not Form.Text.EndsWith("*"))))
+
+        ' the canvas is disabled while the project opens, and its tiles are taken off it
+        App.BeginUi(Sub() Form.OpenProjectItem.PerformClick())
+        App.ChooseFile(project)
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() Form.MainScreenSplit.Enabled AndAlso TypeOf Form.SystemGrouping.Controls(name) Is Source AndAlso Form.SystemGrouping.Controls(name) IsNot tile), 60))
+        ' the source goes back to the Network branch, where the other tests count the devices
+        App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
+    End Sub
+
+    <Fact>
     Public Sub ScanNetwork_ListsTheDevicesThatAreNotInTheSystem()
         App.BeginUi(Sub() Form.SystemView.RefreshNetworkItem.PerformClick())
         App.Answer("OK", 5)
