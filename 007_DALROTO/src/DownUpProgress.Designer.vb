@@ -65,6 +65,8 @@ Partial Class DownUpProgress
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        ' The title goes before the client size: Mono keeps the window's size, not its client size, when a caption comes later.
+        Me.Text = "Firmware Transfer in Progress......"
         Me.ClientSize = New System.Drawing.Size(304, 106)
         Me.ControlBox = False
         Me.Controls.Add(Me.ExplainLabel)
@@ -74,7 +76,6 @@ Partial Class DownUpProgress
         Me.Name = "DownUpProgress"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Firmware Transfer in Progress......"
         Me.UseWaitCursor = True
         Me.ResumeLayout(False)
 

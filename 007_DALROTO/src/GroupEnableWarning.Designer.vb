@@ -72,6 +72,8 @@ Partial Class GroupEnableWarning
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        ' The title goes before the client size: Mono keeps the window's size, not its client size, when a caption comes later.
+        Me.Text = "Warning!"
         Me.ClientSize = New System.Drawing.Size(311, 143)
         Me.ControlBox = False
         Me.Controls.Add(Me.mainTextLabel)
@@ -84,7 +86,6 @@ Partial Class GroupEnableWarning
         Me.Name = "GroupEnableWarning"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "Warning!"
         Me.ResumeLayout(False)
         Me.PerformLayout()
 

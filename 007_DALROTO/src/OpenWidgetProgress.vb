@@ -35,6 +35,8 @@ Public Class OpenWidgetProgress
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        ' The title goes before the client size: Mono keeps the window's size, not its client size, when a caption comes later.
+        Me.Text = "Opening Project..."
         Me.ClientSize = New System.Drawing.Size(304, 76)
         Me.ControlBox = False
         Me.Controls.Add(Me.ObjectProgress)
@@ -43,7 +45,6 @@ Public Class OpenWidgetProgress
         Me.Name = "OpenWidgetProgress"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Opening Project..."
         Me.ResumeLayout(False)
     End Sub
 End Class

@@ -80,6 +80,20 @@ Public Class SmallDialogTests
         Assert.Equal("Fetching/Half way/50", progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
     End Sub
 
+    ''' <summary>
+    ''' The dialogs whose caption comes with their title show their lowest controls (buttons,
+    ''' progress bar) whole.
+    ''' </summary>
+    <Fact>
+    Public Sub CaptionedDialogsShowTheirLowestControlsWhole()
+        For Each dlg As Form In {New DownUpProgress, New GroupEnableWarning, New OpenWidgetProgress}
+            ShowDriven(dlg, Sub()
+                                Assert.True(dlg.Controls.Cast(Of Control).Max(Function(c) c.Bottom) <= dlg.ClientSize.Height, dlg.Name & " " & dlg.ClientSize.ToString())
+                                dlg.Close()
+                            End Sub)
+        Next
+    End Sub
+
     <Fact>
     Public Sub AddVirtualSpeakersNamesTheModelAndAmount()
         Dim menu As New AddNewSpeakerMenu
