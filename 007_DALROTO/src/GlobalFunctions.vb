@@ -124,8 +124,8 @@ Module GlobalFunctions
         Try
             Process.Start("notepad.exe", logfile)
         Catch ex As System.ComponentModel.Win32Exception
-            ' no Notepad (Linux): the desktop's viewer for text files
-            Process.Start(logfile)
+            ' no Notepad (Linux): the desktop's viewer for text files (Mono's shell start would run the file itself)
+            Process.Start("xdg-open", """" & logfile & """")
         End Try
     End Sub
     '  write a line to the log, return success or fail

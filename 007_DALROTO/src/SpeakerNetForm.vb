@@ -432,7 +432,7 @@ Partial Public Class SpeakerNetForm
             CreateDirectory(Application.StartupPath + "\logs")
         End If
         ' logfile must be set before the queue timer starts and the first entry is logged.
-        logfile = Application.StartupPath + "\logs\DALROTO - " + Date.Now.ToShortDateString.Replace("/", "-") + " - " + Date.Now.ToLongTimeString.Replace(":", ";") + ".log" 'Slashes and colons cannot appear in a file name.
+        logfile = Path.Combine(Application.StartupPath, "logs", "DALROTO - " + Date.Now.ToShortDateString.Replace("/", "-") + " - " + Date.Now.ToLongTimeString.Replace(":", ";") + ".log") 'Slashes and colons cannot appear in a file name.
         Me.LogQueueTimer.Start()
         LogAndNotify("opened", "Opened DALROTO")
         Me.LogAmpTempsTimer.Start()

@@ -633,4 +633,40 @@ Public Class MainWindowTests
         App.BeginUi(Sub() Form.DALROTOManualItem.PerformClick())
         Assert.True(App.Answer("OK", Containing:="Unable to open manual."))
     End Sub
+
+    ''' <summary>Help › View Log, as View Log on an amp's Supervise tab, opens the log in a text viewer, which stays open.</summary>
+    <Fact>
+    Public Sub ViewLog_OpensTheLogInATextViewer()
+        App.Ui(Sub() Form.ViewLogMenuItem.PerformClick())
+        Dim viewers As Integer() = {}
+        Assert.True(MainWindowFixture.WaitFor(Function()
+                                                  Dim before As Integer() = Opening(GlobalFunctions.logfile)
+                                                  Thread.Sleep(2000)
+                                                  viewers = Opening(GlobalFunctions.logfile).Intersect(before).ToArray()
+                                                  Return viewers.Length > 0
+                                              End Function))
+        ' the viewer and what started it, each by its id
+        For Each id As Integer In viewers.OrderBy(Function(i) i)
+            Try
+                Diagnostics.Process.GetProcessById(id).Kill()
+            Catch ex As ArgumentException
+                ' ended with the one before
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>The processes whose command line names the file.</summary>
+    Private Shared Function Opening(ByVal FileName As String) As Integer()
+        Dim found As New List(Of Integer)
+        For Each dir As String In Directory.GetDirectories("/proc")
+            Dim id As Integer
+            If Not Integer.TryParse(Path.GetFileName(dir), id) Then Continue For
+            Try
+                If File.ReadAllText(Path.Combine(dir, "cmdline")).Contains(FileName) Then found.Add(id)
+            Catch ex As IOException
+                ' the process has ended
+            End Try
+        Next
+        Return found.ToArray()
+    End Function
 End Class
