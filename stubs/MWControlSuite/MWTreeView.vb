@@ -1,6 +1,6 @@
 ' Stand-in for the outside MWControlSuite library (a multi-select TreeView), written for DALROTO's
 ' CSpeakerTreeView from the members it calls: several nodes of one branch can be selected
-' (Ctrl+click toggles, Shift+click takes the range among siblings); dragging a node drags the whole
+' (Ctrl+click toggles, Shift+click takes the range among siblings); dragging the pressed node drags the whole
 ' selection as an ArrayList of MWTreeNodeWrapper (with the selection Hashtable beside it); a drop
 ' inside the tree first moves the nodes (in, above or below the node under the mouse), and only
 ' then raises DragDrop, where tnDragAndDropOldParent still tells where they came from. Each DragOver
@@ -53,6 +53,7 @@ Public Class MWTreeView
     Private _selNodes As New Hashtable
     Private _anchor As TreeNode
     Private _pressedOnSelection As TreeNode
+    Private _pressed As TreeNode
     Private _ownDrag As Boolean
     Private _enterEffect As DragDropEffects
 
@@ -127,6 +128,7 @@ Public Class MWTreeView
 
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Dim n As TreeNode = GetNodeAt(e.Location)
+        _pressed = n
         _pressedOnSelection = Nothing
         If n IsNot Nothing Then
             Dim sameBranch As Boolean = _anchor IsNot Nothing AndAlso _anchor.TreeView Is Me AndAlso _anchor.Parent Is n.Parent
@@ -190,7 +192,11 @@ Public Class MWTreeView
         Return data
     End Function
 
+    ''' <summary>Mono raises ItemDrag with the node under the mouse once it has moved a few pixels; the
+    ''' drag is of the node that was pressed, as a user expects.</summary>
     Protected Overrides Sub OnItemDrag(ByVal e As ItemDragEventArgs)
+        If _pressed Is Nothing Then Return
+        e = New ItemDragEventArgs(e.Button, _pressed)
         _pressedOnSelection = Nothing
         _ownDrag = False
         MyBase.OnItemDrag(e)

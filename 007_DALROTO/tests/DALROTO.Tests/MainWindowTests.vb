@@ -384,12 +384,33 @@ Public Class MainWindowTests
                End Sub)
     End Sub
 
+    ''' <summary>Presses the left button on Node's row and moves the mouse onto Over's row at once; the tree's
+    ''' drag (a loop of its own under Mono) is ended with Escape. Returns the selection the drag carried.</summary>
+    Private Function PressAndMove(ByVal Node As TreeNode, ByVal Over As TreeNode) As TreeNode()
+        Dim tree As CSpeakerTreeView = Form.SystemView
+        Dim mouse As Func(Of TreeNode, MouseEventArgs) = Function(n) New MouseEventArgs(MouseButtons.Left, 1, n.Bounds.X + 5, n.Bounds.Y + n.Bounds.Height \ 2, 0)
+        App.BeginUi(Sub()
+                        MainWindowFixture.Member(tree, "OnMouseDown", mouse(Node))
+                        MainWindowFixture.Member(tree, "OnMouseMove", mouse(Over))
+                    End Sub)
+        ' the drag's loop runs this call and then takes the Escape
+        App.Ui(Sub()
+                   Dim swf As Assembly = GetType(Control).Assembly
+                   Dim msg As Type = swf.GetType("System.Windows.Forms.Msg")
+                   swf.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing) _
+                       .Invoke(Nothing, {tree.Handle, [Enum].ToObject(msg, &H100), New IntPtr(Keys.Escape), IntPtr.Zero})
+               End Sub)
+        Return App.Ui(Function() tree.SelNodes.Keys.Cast(Of TreeNode)().ToArray())
+    End Function
+
     <Fact>
     Public Sub TreeDrag_PutsANetworkAmpIntoAGroupPastRowsThatRefuseIt()
         Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
         App.Ui(Sub() Form.AddGroupButton.PerformClick())
         Dim group As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
         Dim amp As CSpeakerTreeNode = NetworkNode("PN1R")
+        ' a quick move from the amp's row onto another row drags the amp, not the row the mouse got to
+        Assert.Equal({CType(amp, TreeNode)}, PressAndMove(amp, App.Ui(Function() Form.SystemView.Nodes("Network"))))
         ' the drag starts on the amp's own row and crosses the Network row, where nothing may be dropped
         TreeDrag(amp, amp, App.Ui(Function() Form.SystemView.Nodes("Network")), App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes(group.Name)))
         Assert.Equal(group.Name, App.Ui(Function() amp.Parent.Name))
