@@ -54,6 +54,7 @@ Public Class MWTreeView
     Private _anchor As TreeNode
     Private _pressedOnSelection As TreeNode
     Private _pressed As TreeNode
+    Private _pressedAt As Point
     Private _ownDrag As Boolean
     Private _enterEffect As DragDropEffects
 
@@ -129,6 +130,7 @@ Public Class MWTreeView
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
         Dim n As TreeNode = GetNodeAt(e.Location)
         _pressed = n
+        _pressedAt = e.Location
         _pressedOnSelection = Nothing
         If n IsNot Nothing Then
             Dim sameBranch As Boolean = _anchor IsNot Nothing AndAlso _anchor.TreeView Is Me AndAlso _anchor.Parent Is n.Parent
@@ -160,6 +162,7 @@ Public Class MWTreeView
     Protected Overrides Sub OnMouseUp(ByVal e As MouseEventArgs)
         If _pressedOnSelection IsNot Nothing AndAlso GetNodeAt(e.Location) Is _pressedOnSelection Then SelectSingle(_pressedOnSelection)
         _pressedOnSelection = Nothing
+        _pressed = Nothing
         MyBase.OnMouseUp(e)
     End Sub
 
@@ -192,11 +195,23 @@ Public Class MWTreeView
         Return data
     End Function
 
-    ''' <summary>Mono raises ItemDrag with the node under the mouse once it has moved a few pixels; the
-    ''' drag is of the node that was pressed, as a user expects.</summary>
+    ''' <summary>The drag of the pressed node starts once the mouse leaves the drag rectangle around the
+    ''' press with the button held. Mono's own ItemDrag comes later and is of the node the mouse got to,
+    ''' or does not come when there is none.</summary>
+    Protected Overrides Sub OnMouseMove(ByVal e As MouseEventArgs)
+        Dim drag As Size = SystemInformation.DragSize
+        If _pressed IsNot Nothing AndAlso (e.Button = MouseButtons.Left OrElse e.Button = MouseButtons.Right) AndAlso
+            Not New Rectangle(_pressedAt.X - drag.Width \ 2, _pressedAt.Y - drag.Height \ 2, drag.Width, drag.Height).Contains(e.Location) Then
+            OnItemDrag(New ItemDragEventArgs(e.Button, _pressed))
+        End If
+        MyBase.OnMouseMove(e)
+    End Sub
+
+    ''' <summary>One drag a press, of the node pressed.</summary>
     Protected Overrides Sub OnItemDrag(ByVal e As ItemDragEventArgs)
         If _pressed Is Nothing Then Return
         e = New ItemDragEventArgs(e.Button, _pressed)
+        _pressed = Nothing
         _pressedOnSelection = Nothing
         _ownDrag = False
         MyBase.OnItemDrag(e)
