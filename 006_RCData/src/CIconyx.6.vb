@@ -814,6 +814,7 @@ Partial Public Class CIconyx
     End Sub
     Private Function SwitchToBootLoader(ByVal column As Byte) As Boolean
 
+        WaitOne()
         _CommController.IconyxComm.SwitchToBootLoader(MACAddress, column)
         ' Gives the device time to restart in the bootloader. The result depends only on whether
         ' the status query answers; the reply bytes are not checked.
@@ -822,6 +823,7 @@ Partial Public Class CIconyx
         Dim bytes As Byte() = Nothing
 
         Dim result As Boolean = _CommController.IconyxComm.GetFlashStatus(MACAddress, column, bytes)
+        Release()
 
         Return result
 
@@ -829,6 +831,7 @@ Partial Public Class CIconyx
     Private Function EraseFlashArea(ByVal EraseData As Boolean, ByVal column As Byte) As Boolean
 
         ' Erase flash
+        WaitOne()
         If (EraseData) Then
             ' With EraseData, the saved data is erased as well.
             _CommController.IconyxComm.EraseApplicationAndSavedCode(MACAddress, column)
@@ -845,14 +848,17 @@ Partial Public Class CIconyx
 
         ' Status byte 4 equal to 1 marks the erase as done.
         If (_CommController.IconyxComm.GetFlashStatus(MACAddress, column, bytes) AndAlso (bytes(pos).Equals(exp))) Then
+            Release()
             Return True
         Else
+            Release()
             Return False
         End If
 
     End Function
     Private Function WriteBootLoaderCommand(ByVal bytes As Byte(), ByVal column As Byte) As Boolean
 
+        WaitOne()
         _CommController.IconyxComm.WriteBootLoaderData(MACAddress, column, bytes)
         ' At 120 ms per packet plus the status query, 1000 packets take at least two minutes.
         Wait(120)
@@ -863,15 +869,19 @@ Partial Public Class CIconyx
         Dim exp As Byte = 1
         ' Both status bytes 4 and 5 must be 1 for the packet to count as written.
         If ((_CommController.IconyxComm.GetFlashStatus(MACAddress, column, response)) AndAlso ((response(pos).Equals(exp)) And response(5).Equals(exp))) Then
+            Release()
             Return True
         Else
+            Release()
             Return False
         End If
 
     End Function
    Private Sub FetchBootloaderVersion(ByVal column As Byte)
 
+        WaitOne()
         _MicroBLversion = _CommController.IconyxComm.FetchMicroC_BootloaderVer(MACAddress, column)
+        Release()
 
     End Sub
 
