@@ -1,7 +1,8 @@
 // Stand-in for the microcontroller of one Iconyx column: frames "AA id cmd... CC" and bootloader
 // frames "55 id cmd... checksum", where id is the column byte (bridge) or three id bytes (RS-485).
 // It keeps what is written (volume, delay, switches, hardware data, DSP and FIR presets, FIR
-// filters), so reads return it.
+// filters), so reads return it; after a bootloader update it reports the version that the flashed
+// application carries as text.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -326,7 +327,10 @@ namespace DeviceSimulator
                     Application.Add(c.Skip(1).ToArray());
             }
             else if (c[0] == 0x04 || c[0] == 0x01)
+            {
                 BootLoader = false;
+                Version = AmpMicro.ImageVersion(Application.SelectMany(r => r)) ?? Version;
+            }
         }
     }
 }

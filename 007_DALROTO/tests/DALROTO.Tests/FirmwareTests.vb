@@ -7,6 +7,7 @@ Imports Xunit
 <Collection("Device simulator")>
 Public Class FirmwareTests
     Private Const AmpMAC As String = "001BDE0A1001"
+    Private Const IconyxMAC As String = "001BDE0A0A21"
     Private ReadOnly F As TileFixture
 
     Public Sub New(ByVal Fixture As TileFixture)
@@ -66,6 +67,24 @@ Public Class FirmwareTests
     End Sub
 
     ''' <summary>
+    ''' Writes a microcontroller image of that file name into the firmware folder (made when missing):
+    ''' four HEX records from 2000h, the given 16-byte text (its version) and then the bytes 16 to 63.
+    ''' </summary>
+    Private Shared Function MicroImage(ByVal Folder As String, ByVal Name As String, ByVal Head As String) As String
+        IO.Directory.CreateDirectory(Folder)
+        Dim hexFile As String = IO.Path.Combine(Folder, Name)
+        Dim records As New List(Of String)
+        Dim data As Byte() = Text.Encoding.ASCII.GetBytes(Head).Concat(Enumerable.Range(16, 48).Select(Function(b) CByte(b))).ToArray()
+        For n As Integer = 0 To 3
+            Dim record As Byte() = New Byte() {16, &H20, CByte(16 * n), 0}.Concat(data.Skip(16 * n).Take(16)).ToArray()
+            records.Add(":" & BitConverter.ToString(record).Replace("-", "") & (((256 - record.Sum(Function(b) CInt(b)) Mod 256) Mod 256)).ToString("X2"))
+        Next
+        records.Add(":00000001FF")
+        IO.File.WriteAllLines(hexFile, records)
+        Return hexFile
+    End Function
+
+    ''' <summary>
     ''' The model's files in the MicroC_Firmware folder beside the program are listed, the chosen
     ''' one goes through the device's bootloader into its flash, and the dialog then shows the
     ''' version the unit reports: the one its image carries.
@@ -74,16 +93,7 @@ Public Class FirmwareTests
     Public Sub TheChosenMicroImageIsFlashed()
         Dim folder As String = IO.Path.Combine(Application.StartupPath, "MicroC_Firmware")
         Dim made As Boolean = Not IO.Directory.Exists(folder)
-        IO.Directory.CreateDirectory(folder)
-        Dim hexFile As String = IO.Path.Combine(folder, "PF1200Rv1.42.hex")
-        Dim records As New List(Of String)
-        Dim data As Byte() = Text.Encoding.ASCII.GetBytes("PF1200R v1.42 ap").Concat(Enumerable.Range(16, 48).Select(Function(b) CByte(b))).ToArray()
-        For n As Integer = 0 To 3
-            Dim record As Byte() = New Byte() {16, &H20, CByte(16 * n), 0}.Concat(data.Skip(16 * n).Take(16)).ToArray()
-            records.Add(":" & BitConverter.ToString(record).Replace("-", "") & (((256 - record.Sum(Function(b) CInt(b)) Mod 256) Mod 256)).ToString("X2"))
-        Next
-        records.Add(":00000001FF")
-        IO.File.WriteAllLines(hexFile, records)
+        Dim hexFile As String = MicroImage(folder, "PF1200Rv1.42.hex", "PF1200R v1.42 ap")
         Dim micro = F.Sim.Device(AmpMAC).Amp
         Try
             Dim amp As RCData.IAmp = PolledAmp()
@@ -107,6 +117,45 @@ Public Class FirmwareTests
             End Using
             Assert.Equal(Enumerable.Range(16, 16).Select(Function(b) CByte(b)), micro.Flash(&H2010))
             Assert.False(micro.BootLoader)
+        Finally
+            IO.File.Delete(hexFile)
+            If made Then IO.Directory.Delete(folder)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The same on an Iconyx unit that the program polls, as it polls the units on the canvas
+    ''' (each column's hardware status): the chosen image goes through the column's bootloader
+    ''' into its flash, and the dialog then shows the version the column reports.
+    ''' </summary>
+    <Fact>
+    Public Sub TheChosenMicroImageIsFlashedIntoAPolledIconyxColumn()
+        Dim folder As String = IO.Path.Combine(Application.StartupPath, "MicroC_Firmware")
+        Dim made As Boolean = Not IO.Directory.Exists(folder)
+        Dim hexFile As String = MicroImage(folder, "ICRv6.22.hex", "ICR v6.22 microc")
+        Dim column = F.Sim.Device(IconyxMAC).Columns(0)
+        Try
+            Dim unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(IconyxMAC, F.Logic.CommController)
+            unit.Alive = True
+            unit.StartSerial(100)
+            Using boxes As New MessageBoxes
+                ' The dialog stops the poll when it closes.
+                Dim update As New UpdateMicroFirmware(unit)
+                Dim shown As String = Nothing
+                ShowDriven(update, Sub()
+                                       Assert.Equal({"ICR v6.22"}, update.FirmwareBox.Items.Cast(Of String))
+                                       update.FirmwareBox.SelectedIndex = 0
+                                       update.DownloadButton.PerformClick()
+                                       Dim showing As Func(Of Boolean) = Function() Application.OpenForms.OfType(Of DownUpProgress).Any(Function(p) p.Visible)
+                                       TileFixture.Pump(Function() update.Enabled And Not showing(), 120)
+                                       Assert.False(showing())
+                                       shown = update.Firmware.Text
+                                       update.DoneButton.PerformClick()
+                                   End Sub)
+                Assert.Empty(boxes.Texts)
+                Assert.Equal("ICR v6.22", shown)
+            End Using
+            Assert.False(column.BootLoader)
         Finally
             IO.File.Delete(hexFile)
             If made Then IO.Directory.Delete(folder)
