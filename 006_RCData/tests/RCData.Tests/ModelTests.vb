@@ -186,6 +186,10 @@ Public Class ModelTests
             amp.StartCompressor()
             amp.StartLimiters()
             SimulatorFixture.WaitFor(Function() meters And inputs And leds And compressor And limiters And hardLimit And presence)
+            ' Read while the device still holds the values: a poll in flight may read them reset below.
+            Assert.Equal(IAmp.LimiterState.HardLimiting, amp.LFLimiterState)
+            Assert.Equal(-12.0, amp.InputMeters.RMSValues(0))
+            Assert.True(amp.Presence)
         Finally
             amp.StopMeters()
             amp.StopLEDs()
@@ -197,9 +201,6 @@ Public Class ModelTests
         End Try
         Assert.True(meters And inputs And leds And compressor And limiters)
         Assert.True(hardLimit)
-        Assert.Equal(IAmp.LimiterState.HardLimiting, amp.LFLimiterState)
-        Assert.True(amp.Presence)
-        Assert.Equal(-12.0, amp.InputMeters.RMSValues(0))
     End Sub
 
     ''' <summary>
