@@ -69,7 +69,7 @@ namespace DeviceSimulator
                     Snmp[register.Key] = SnmpValue.Int(register.Value);
             Snmp.Written += OnSnmpWritten;
 
-            Tftp = new Tftp(SysDescr);
+            Tftp = new Tftp(SysDescr) { Stored = TakeImageDescription };
             string micro;
             options.TryGetValue("micro", out micro);
             Columns = new IconyxColumn[0];
@@ -94,6 +94,22 @@ namespace DeviceSimulator
                         yield return new KeyValuePair<string, long>("1.3.6.1.4.1.2680.1.4.2." + tokens[0] + ".2.1.2." + pair.Split('=')[0],
                             long.Parse(pair.Split('=')[1]));
                 }
+        }
+
+        /// <summary>
+        /// A DSP image's boot part s01 begins with the description of the code it holds ("RH DALROTO
+        /// 48kHz PF1-200R v1.62 ..."): the device reports its rate, model and version from then on, as a
+        /// unit does when the program restarts it on the new image. A part without one changes nothing.
+        /// </summary>
+        private void TakeImageDescription(string part, byte[] data)
+        {
+            string[] image = System.Text.Encoding.ASCII.GetString(data).Split('\0')[0].Split(' ');
+            string[] words = SysDescr.Split(' ');
+            if (part != "s01" || image.Length < 5 || image[0] != "RH" || image[1] != "DALROTO")
+                return;
+            Array.Copy(image, words, 5);
+            SysDescr = string.Join(" ", words);
+            Snmp[SnmpAgent.SysDescr] = SnmpValue.Text(SysDescr);
         }
 
         /// <summary>A flash write returns to 0 when done; a written latency becomes the current one.</summary>

@@ -35,10 +35,13 @@ namespace DeviceSimulator
             }
         }
 
+        /// <summary>Called with each part that is put or set.</summary>
+        public Action<string, byte[]> Stored;
+
         public byte[] this[string name]
         {
             get { lock (files) { byte[] f; return files.TryGetValue(name, out f) ? f : null; } }
-            set { lock (files) files[name] = value; }
+            set { lock (files) files[name] = value; if (Stored != null) Stored(name, value); }
         }
 
         internal void Handle(byte[] request, EndPoint from, IPAddress local)

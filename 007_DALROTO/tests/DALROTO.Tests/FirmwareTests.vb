@@ -33,11 +33,14 @@ Public Class FirmwareTests
     Public Sub TheChosenDSPImageIsSentAndTheDeviceRestarted()
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "daldialogs_DSP_Firmware")
         IO.Directory.CreateDirectory(folder)
+        Array.ForEach(IO.Directory.GetFiles(folder), AddressOf IO.File.Delete) ' an earlier run's images would be listed too
         Dim image(4095) As Byte
         For i As Integer = 0 To image.Length - 1
             image(i) = CByte(i Mod 251)
         Next
-        IO.File.WriteAllBytes(IO.Path.Combine(folder, "RH4PF1200Rv1.62 DALROTO.bin"), image)
+        ' The image's boot part begins with the description of the code it holds.
+        Text.Encoding.ASCII.GetBytes("RH DALROTO 48kHz PF1-200R v1.42" & ChrW(0)).CopyTo(image, 0)
+        IO.File.WriteAllBytes(IO.Path.Combine(folder, "RH4PF1200Rv1.42 DALROTO.bin"), image)
         IO.File.WriteAllBytes(IO.Path.Combine(folder, "RH4PM2Rv2.20 DALROTO.bin"), image)
         Dim kept As String = MainPreferences.FirmwareFolder
         MainPreferences.FirmwareFolder = folder
@@ -48,7 +51,7 @@ Public Class FirmwareTests
                 Dim update As New UpdateDSPFirmware(amp)
                 amp.Updating = True
                 ShowDriven(update, Sub()
-                                       Assert.Equal({"PF1200R 48kHz v1.62"}, update.FirmwareBox.Items.Cast(Of String))
+                                       Assert.Equal({"PF1200R 48kHz v1.42"}, update.FirmwareBox.Items.Cast(Of String))
                                        update.FirmwareBox.SelectedIndex = 0
                                        update.DownloadButton.PerformClick()
                                        Assert.False(update.DownloadButton.Enabled)
@@ -64,6 +67,9 @@ Public Class FirmwareTests
         End Try
         Assert.NotEqual(before, F.Sim.Device(AmpMAC).Tftp("s01"))
         Assert.Equal(image.Take(16), F.Sim.Device(AmpMAC).Tftp("s01").Take(16))
+        ' Restarted, the unit reports the version its new image carries.
+        Assert.Equal("v1.42", amp.DSPversion)
+        F.Sim.Device(AmpMAC).Tftp("s01") = before
     End Sub
 
     ''' <summary>
