@@ -2998,6 +2998,8 @@ Partial Public Class SpeakerNetForm
     Private Sub DeleteAmpUI(ByVal Item As Amp)
         RemoveTileUI(Item)
         RemoveFromModel(Item.myAmp)
+        ' The unit outlives its tile: a pull started for it still raises its end on its own thread.
+        Item.myAmp = Nothing
     End Sub
 
     Private Sub DeleteGroupUI(ByVal Item As Group)

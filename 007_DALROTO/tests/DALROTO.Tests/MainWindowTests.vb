@@ -440,12 +440,15 @@ Public Class MainWindowTests
     <Fact>
     Public Sub DeleteNode_RemovesTileNodeAndModelObject()
         Dim tile As Amp = DropOnCanvas(NetworkNode("Iconyx"))
+        Dim unit As RCData.IAmp = tile.myAmp
         Dim node As CSpeakerTreeNode = App.Ui(Function() CType(Form.SystemView.Nodes("Speaker System").Nodes(tile.Name), CSpeakerTreeNode))
         App.Ui(Sub() Form.SystemView.RequestNodeDelete(node))
         Assert.False(App.Ui(Function() Form.SystemGrouping.Controls.Contains(tile)))
         Assert.Null(App.Ui(Function() Form.SystemView.Nodes("Speaker System").Nodes(tile.Name)))
         Dim logic As RCData.BusinessLogic = CType(GetType(SpeakerNetForm).GetField("Logic", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form), RCData.BusinessLogic)
         Assert.False(App.Ui(Function() logic.SpeakerSystem.HasName(tile.Name)))
+        ' the pull the drop started ends later, on its own thread, and no longer reaches the deleted tile
+        Tasks.Task.Run(Sub() unit.RaiseSyncEnd()).Wait()
     End Sub
 
     <Fact>
