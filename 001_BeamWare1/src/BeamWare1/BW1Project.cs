@@ -190,7 +190,7 @@ namespace BeamWare1
                     if (Setting(settings, "sideview.drawOpeningAngle") && lobe.LobeSize > 0)
                     {
                         double length = Math.Sqrt((f.X - c.X) * (f.X - c.X) + (f.Y - c.Y) * (f.Y - c.Y));
-                        double elevation = (array.CradleAngle - lobe.BeamAngle) * Math.PI / 180;
+                        double elevation = (array.CradleAngle + lobe.BeamAngle) * Math.PI / 180;
                         foreach (int side in new int[] { -1, 1 })
                         {
                             double e = elevation + side * lobe.LobeSize * Math.PI / 360;

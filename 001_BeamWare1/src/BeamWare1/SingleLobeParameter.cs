@@ -189,7 +189,7 @@ namespace BeamWare1
         }
 
         /// <summary>
-        /// The steering angle in degrees against the front of the column, positive downwards. While
+        /// The steering angle in degrees against the front of the column, positive upwards. While
         /// the beam aims at the focal point, it is the angle towards that point.
         /// </summary>
         public float BeamAngle
@@ -199,7 +199,7 @@ namespace BeamWare1
                 if (isAngleControlled) return beamAngle;
                 PointF c = CenterPosition;
                 double elevation = Math.Atan2(focalPoint.Y - c.Y, focalPoint.X - c.X) * 180 / Math.PI;
-                return (float)(Array.CradleAngle - elevation);
+                return (float)(elevation - Array.CradleAngle);
             }
             set
             {
@@ -224,7 +224,7 @@ namespace BeamWare1
                 if (!isAngleControlled) return focalPoint;
                 PointF c = CenterPosition;
                 double dist = Math.Sqrt((focalPoint.X - c.X) * (focalPoint.X - c.X) + (focalPoint.Y - c.Y) * (focalPoint.Y - c.Y));
-                double elevation = (Array.CradleAngle - beamAngle) * Math.PI / 180;
+                double elevation = (Array.CradleAngle + beamAngle) * Math.PI / 180;
                 return new PointF((float)(c.X + dist * Math.Cos(elevation)), (float)(c.Y + dist * Math.Sin(elevation)));
             }
             set

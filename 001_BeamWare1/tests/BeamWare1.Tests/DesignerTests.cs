@@ -73,12 +73,12 @@ namespace BeamWare1.Tests
             Assert.True(app.Project.changeMade);
             Assert.True(Differences(before, SideView(app)) > 50);
             Assert.Equal(1, app.panelICConfiguration.comboBoxLobeCount.SelectedIndex);
-            // A beam steered down by 25 degrees aims below its centre.
-            Assert.True(lp.Lobes[0].FocalPoint.Y < lp.Lobes[0].CenterPosition.Y);
+            // A beam steered up by 25 degrees aims above its centre.
+            Assert.True(lp.Lobes[0].FocalPoint.Y > lp.Lobes[0].CenterPosition.Y);
 
             lp.Lobes[1].IsAngleControlled = false;
             lp.Lobes[1].FocalPoint = new PointF(10, lp.Lobes[1].CenterPosition.Y - 10);
-            Assert.Equal(45f, lp.Lobes[1].BeamAngle, 2);
+            Assert.Equal(-45f, lp.Lobes[1].BeamAngle, 2);
 
             SBProperties scene = app.getProjectProperties();
             Assert.Equal(2, scene.getValue("Szene.LineArrays[0].LobeParameter.LobeCount", 0));
@@ -86,7 +86,7 @@ namespace BeamWare1.Tests
             Assert.Equal(3, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].SelectedCenter", 0));
             Assert.Equal(30, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].LobeSize", 0));
             Assert.Equal(0, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].IsDegrees", 1));
-            Assert.Equal(45f, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].Degrees", 0f), 2);
+            Assert.Equal(-45f, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].Degrees", 0f), 2);
             Assert.Equal(4, scene.getValue("Szene.LineArrays[0].LobeParameter.Lobes[1].HighPassFrequencyIndex", 0));
             Assert.Equal("frameDCC-16", scene.getValue("Szene.LineArrays[0].FixingObject.Identifier", ""));
         }
@@ -101,12 +101,13 @@ namespace BeamWare1.Tests
             WaitFor(() => results == 1);
             LobeParameter lp = app.Project.Array.LobeParameter;
 
-            lp.Lobes[0].BeamAngle = -40;
+            // Steered 8 degrees up, then aimed at the area's near end, 8 degrees below the beam's centre.
+            lp.Lobes[0].BeamAngle = 8;
             WaitFor(() => results == 2);
             float[] up = calc.getAudienceAreaPegel(0, false, 10, 1, false);
 
             lp.Lobes[0].IsAngleControlled = false;
-            lp.Lobes[0].FocalPoint = new PointF(12, 1.7f);
+            lp.Lobes[0].FocalPoint = new PointF(5, 1.7f);
             WaitFor(() => results == 3);
             float[] aimed = calc.getAudienceAreaPegel(0, false, 10, 1, false);
             Assert.True(aimed.Length > 100);
