@@ -145,12 +145,15 @@ Partial Public Class CIconyx
     End Sub
 
     ''' <summary>
-    ''' Counts the columns behind this unit's bridge; each carries eight drivers.
+    ''' Counts the columns behind this unit's bridge; each carries eight drivers, and the array
+    ''' type follows (ReadModel's ICLive8 with two columns is ICLive16), so beams reach each column.
     ''' </summary>
     Public Sub FindSlaves() Implements IIconyx.FindSlaves
         If _CommController Is Nothing Or MACAddress(0) = "" Then Exit Sub
         Dim columns As Integer = TotalColumns()
         If columns * 8 <> Drivers Then Drivers = columns * 8
+        Dim ofColumns As BeamWare2.Objects.RHArrayType
+        If [Enum].TryParse(RHArray.ArrayType.ToString.Replace("8", Drivers.ToString), ofColumns) Then RHArray.ArrayType = ofColumns
     End Sub
 
     ''' <summary>

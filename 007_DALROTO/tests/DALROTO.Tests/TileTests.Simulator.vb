@@ -82,6 +82,10 @@ Public Class TileFixture
         Dim failure As Exception = Nothing
         Running = Window.BeginInvoke(New Action(Sub()
                                                     Dim before As Integer = Unasked.Texts.Count
+                                                    ' What the body's workers post comes back to this thread, as on the program's
+                                                    ' window thread; a control made meanwhile keeps that context.
+                                                    Threading.SynchronizationContext.SetSynchronizationContext(New WindowContext(Window))
+                                                    WindowsFormsSynchronizationContext.AutoInstall = False
                                                     Try
                                                         If ExpectDialogs Then
                                                             Body()
@@ -94,6 +98,8 @@ Public Class TileFixture
                                                         Assert.True(Unasked.Texts.Count = before, "Unasked: " & String.Join(Environment.NewLine, Unasked.Texts.Skip(before)))
                                                     Catch ex As Exception
                                                         failure = ex
+                                                    Finally
+                                                        WindowsFormsSynchronizationContext.AutoInstall = True
                                                     End Try
                                                 End Sub))
         Assert.True(Running.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(5)), "The test's body did not end within five minutes.")
@@ -268,9 +274,38 @@ Public Class TileFixture
 End Class
 
 ''' <summary>
+''' The context of the window's thread, as the program's window thread has one: what a worker posts
+''' there (its progress, its end) runs on that thread. Mono's WindowsFormsSynchronizationContext
+''' posts through one control of the process, made on the thread that made the first control, and
+''' a control made on a thread installs one there unless AutoInstall is off.
+''' </summary>
+Public Class WindowContext
+    Inherits Threading.SynchronizationContext
+
+    Private ReadOnly Window As Windows.Forms.Control
+
+    Public Sub New(ByVal Window As Windows.Forms.Control)
+        Me.Window = Window
+    End Sub
+
+    Public Overrides Sub Post(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+        Window.BeginInvoke(d, state)
+    End Sub
+
+    Public Overrides Sub Send(ByVal d As Threading.SendOrPostCallback, ByVal state As Object)
+        Window.Invoke(d, state)
+    End Sub
+
+    Public Overrides Function CreateCopy() As Threading.SynchronizationContext
+        Return Me
+    End Function
+End Class
+
+''' <summary>
 ''' Answers the message boxes and other modal dialogs the program opens on this thread while it
-''' lives, and keeps their texts; other threads' forms are left alone. It works through a timer, so
-''' the dialogs are answered while a message loop runs.
+''' lives, and keeps their texts; other threads' forms are left alone (see Workers), and so are the
+''' progress windows, which close when their work ends. It works through a timer, so the dialogs
+''' are answered while a message loop runs.
 ''' </summary>
 Public Class DialogAnswerer
     Implements IDisposable
@@ -297,10 +332,18 @@ Public Class DialogAnswerer
     ''' </summary>
     Public FileName As String
 
+    ''' <summary>
+    ''' When set, the message boxes that the program's workers show on their own threads are answered
+    ''' too.
+    ''' </summary>
+    Public Workers As Boolean
+
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         Answered.RemoveWhere(Function(f) Not f.Visible)
         For Each dialog As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).ToList
-            If dialog.InvokeRequired OrElse Answered.Contains(dialog) Then Continue For
+            ' A progress window closes itself when its work ends.
+            If TypeOf dialog Is DownUpProgress OrElse Answered.Contains(dialog) Then Continue For
+            If dialog.InvokeRequired AndAlso Not (Workers AndAlso dialog.GetType.Name.StartsWith("MessageBox")) Then Continue For
             If Patience > 0 Then
                 If Not dialog.GetType.Name.StartsWith("MessageBox") Then Continue For
                 If Not Seen.ContainsKey(dialog) Then Seen(dialog) = DateTime.Now
@@ -319,7 +362,8 @@ Public Class DialogAnswerer
                 Next
                 Texts.Add(String.Join(" | ", words))
                 Answered.Add(dialog)
-                dialog.DialogResult = Answer
+                Dim box As Windows.Forms.Form = dialog
+                If dialog.InvokeRequired Then dialog.BeginInvoke(New Action(Sub() box.DialogResult = Answer)) Else dialog.DialogResult = Answer
             End If
         Next
     End Sub

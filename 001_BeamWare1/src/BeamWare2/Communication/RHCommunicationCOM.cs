@@ -963,7 +963,7 @@ namespace BeamWare2.Communication
         
         private bool columnExists()
         {
-            return com.ColumnExists();
+            return !byDiscovery || com.ColumnExists();
         }
         private bool readHardwareData(byte column, bool useBW3, out byte[] result)
         {

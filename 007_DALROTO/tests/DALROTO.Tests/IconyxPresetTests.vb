@@ -1,0 +1,166 @@
+Imports Xunit
+
+''' <summary>
+''' The Beams/Presets page of an Iconyx tile's big view, on the simulated columns: Beam Steering's
+''' writes, through the page's buttons.
+''' </summary>
+<Collection("Device simulator")>
+Public Class IconyxPresetTests
+    Implements IDisposable
+
+    Private Const IconyxMAC As String = "001BDE0A0A21"
+    Private Const LiveMAC As String = "001BDE0A0A42"
+    Private ReadOnly F As TileFixture
+    ''' <summary>Whether the main window counts as shown (see New).</summary>
+    Private Shared ReadOnly Shown As Reflection.FieldInfo = GetType(Control).GetField("is_visible", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private ReadOnly WarnDisabled As Boolean = MainPreferences.BeamSteerWarnDisable
+
+    Public Sub New(ByVal Fixture As TileFixture)
+        F = Fixture
+        ' The user has turned the Beam Steering notices off.
+        MainPreferences.BeamSteerWarnDisable = True
+        ' The page reads the preset numbers from its controls only while they show, as on the
+        ' program's main window; the fixture's window is never shown (that starts the program), so
+        ' it counts as shown while these tests run.
+        Shown.SetValue(F.Window, True)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MainPreferences.BeamSteerWarnDisable = WarnDisabled
+        F.ClearCanvas()
+        Shown.SetValue(F.Window, False)
+    End Sub
+
+    ''' <summary>
+    ''' The unit's tile, synced, its big view on the Beams/Presets page.
+    ''' </summary>
+    Private Function PresetsPage(ByVal MAC As String) As Amp
+        Dim tile As Amp = Nothing
+        F.OnUI(Sub()
+                   tile = F.AmpTile(MAC)
+                   ' The shown tabs have their window: the chosen page shows.
+                   Dim tabsHandle As IntPtr = tile.BigPanel.MainTabs.Handle
+                   tile.SetForBig()
+                   TileFixture.OpenTab(tile, tile.BigPanel.TabControlIC)
+               End Sub)
+        Return tile
+    End Function
+
+    ''' <summary>
+    ''' Beam Steering opened from the page, with two beams, the second one 30° wide and aimed at a
+    ''' focal point.
+    ''' </summary>
+    Private Shared Function BeamSteering(ByVal Tile As Amp) As BeamAimingWindow
+        ClickOn(Tile.BigPanel._IconyxPanel.BeamButton)
+        Dim window As BeamAimingWindow = Application.OpenForms.OfType(Of BeamAimingWindow).Single(Function(w) w.Visible)
+        window.LineArrayApplication.panelICConfiguration.comboBoxLobeCount.SelectedIndex = 1
+        Dim beams As BeamWare1.LobeParameter = window.LineArrayApplication.Project.Array.LobeParameter
+        beams.Lobes(1).LobeSize = 30
+        beams.Lobes(1).IsAngleControlled = False
+        beams.Lobes(1).FocalPoint = New PointF(10, beams.Lobes(1).CenterPosition.Y - 2)
+        Return window
+    End Function
+
+    ''' <summary>
+    ''' Save To Preset in Beam Steering, to the preset in the window's box, answering No to also
+    ''' saving the DSP settings there; the texts of the message boxes.
+    ''' </summary>
+    Private Shared Function SaveToPreset(ByVal Tile As Amp, ByVal Preset As Integer) As List(Of String)
+        Dim window As BeamAimingWindow = BeamSteering(Tile)
+        window.PresetToWrite.Value = Preset
+        window.LineArrayApplication.panelProjectStatus.textBoxComments.Text = "Stage"
+        Using answers As New DialogAnswerer(DialogResult.No, Patience:=100)
+            window.Activate()
+            window.WritePresetButton.Focus()
+            ClickOn(window.WritePresetButton)
+            window.Hide()
+            Return answers.Texts
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Load Preset with the preset's row chosen in the table; the texts of the message boxes.
+    ''' </summary>
+    Private Shared Function LoadPreset(ByVal Tile As Amp, ByVal Preset As Integer) As List(Of String)
+        Choose(Tile, Preset)
+        Using answers As New DialogAnswerer(Patience:=100)
+            ClickOn(Tile.BigPanel._IconyxPanel.LoadPresetButton)
+            Return answers.Texts
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' A click on the preset's row of the table (which, shown, has its window).
+    ''' </summary>
+    Private Shared Sub Choose(ByVal Tile As Amp, ByVal Preset As Integer)
+        Dim table As ListView = Tile.BigPanel._IconyxPanel.PresetsView
+        Dim tableHandle As IntPtr = table.Handle
+        table.Items(Preset.ToString).Selected = True
+    End Sub
+
+    <Fact>
+    Public Sub SendToWorkingMemoryWritesEveryColumn()
+        For Each MAC As String In {IconyxMAC, LiveMAC}
+            For Each column As DeviceSimulator.IconyxColumn In F.Sim.Device(MAC).Columns
+                column.HardwareData.Remove(&H20)
+                Array.Clear(column.Fir, 0, column.Fir.Length)
+            Next
+            Dim tile As Amp = PresetsPage(MAC)
+            F.OnUI(Sub()
+                       Dim window As BeamAimingWindow = BeamSteering(tile)
+                       Using answers As New DialogAnswerer(DialogResult.OK) With {.Workers = True}
+                           ClickOn(window.WriteFIRButton)
+                           TileFixture.Pump(Function() answers.Texts.Count > 0, 5)
+                           Assert.DoesNotContain("Error", answers.Texts.Single)
+                           For Each column As DeviceSimulator.IconyxColumn In F.Sim.Device(MAC).Columns
+                               Assert.Contains("Column " & column.Column & " successfully written", answers.Texts.Single)
+                           Next
+                       End Using
+                       window.Hide()
+                   End Sub, ExpectDialogs:=True)
+            For Each column As DeviceSimulator.IconyxColumn In F.Sim.Device(MAC).Columns
+                Assert.True(column.HardwareData.ContainsKey(&H20), "hardware data of column " & column.Column)
+                Assert.True(column.Fir.Any(Function(b) b <> 0), "FIR of column " & column.Column)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SaveToPresetWritesThePresetAndLoadPresetBringsItBack()
+        Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
+        Dim tile As Amp = PresetsPage(IconyxMAC)
+        Try
+            F.OnUI(Sub() Assert.Contains("Your Beam Steering Preset was successfully written.", SaveToPreset(tile, 3).Single), ExpectDialogs:=True)
+            Assert.True(column.HardwareData.ContainsKey(3) And column.ExtraData.ContainsKey(3) And column.FPData.ContainsKey(3), "beams")
+            Assert.NotEmpty(Blocks(column.FirPresets, 3))
+            ' The preset holds beams only, so Load Preset asks first.
+            F.OnUI(Sub() Assert.Contains("DSP data not present, Beam data present.", LoadPreset(tile, 3).Single), ExpectDialogs:=True)
+            Assert.Equal(3, column.LastPreset)
+        Finally
+            ErasePresets(column)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A preset's blocks in a store of the column, by address.
+    ''' </summary>
+    Private Shared Function Blocks(ByVal Store As Dictionary(Of Integer, Byte()), ByVal Preset As Integer) As List(Of String)
+        Return Store.Where(Function(p) p.Key \ 256 = Preset).OrderBy(Function(p) p.Key).Select(Function(p) (p.Key Mod 256) & ":" & BitConverter.ToString(p.Value)).ToList
+    End Function
+
+    ''' <summary>
+    ''' The column's presets as the simulator starts them: none, none loaded.
+    ''' </summary>
+    Private Shared Sub ErasePresets(ByVal Column As DeviceSimulator.IconyxColumn)
+        SyncLock Column
+            For Each store As Dictionary(Of Integer, Byte()) In {Column.HardwareData, Column.ExtraData, Column.FPData}
+                For Each key As Integer In store.Keys.Where(Function(k) k <> &H20).ToList
+                    store.Remove(key)
+                Next
+            Next
+            Column.DspPresets.Clear()
+            Column.FirPresets.Clear()
+            Column.LastPreset = 0
+        End SyncLock
+    End Sub
+End Class
