@@ -2986,7 +2986,7 @@ Partial Public Class Amp
                 ' Otherwise the table is rebuilt from what is already held.
                 If myAmp.Alive And myAmp.MACAddress(0) <> "" Then
                     Dim Icx As RCData.IIconyx = DirectCast(myAmp, RCData.IIconyx)
-                    Icx.RefreshPresetsRawMetaData(False)
+                    Icx.RefreshPresetsRawMetaData(True)
 
                 End If
                 RebuildPresetsTable()

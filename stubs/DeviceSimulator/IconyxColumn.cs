@@ -247,6 +247,10 @@ namespace DeviceSimulator
                         Dictionary<int, byte[]> store = sector.Value ? FirPresets : DspPresets;
                         foreach (int key in store.Keys.Where(k => k / 256 == p).ToList())
                             store.Remove(key);
+                        // A preset's FIR sector also holds its hardware, extra and FP data.
+                        if (sector.Value)
+                            foreach (Dictionary<int, byte[]> data in new[] { HardwareData, ExtraData, FPData })
+                                data.Remove(p);
                     }
                     break;
             }

@@ -2,7 +2,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The Beams/Presets page of an Iconyx tile's big view, on the simulated columns: Beam Steering's
-''' writes, through the page's buttons.
+''' writes and the preset table's deletes, through the page's buttons.
 ''' </summary>
 <Collection("Device simulator")>
 Public Class IconyxPresetTests
@@ -13,6 +13,8 @@ Public Class IconyxPresetTests
     Private ReadOnly F As TileFixture
     ''' <summary>Whether the main window counts as shown (see New).</summary>
     Private Shared ReadOnly Shown As Reflection.FieldInfo = GetType(Control).GetField("is_visible", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    ''' <summary>An empty preset's row in the table.</summary>
+    Private Const Empty As String = "|No Data.|N"
     Private ReadOnly WarnDisabled As Boolean = MainPreferences.BeamSteerWarnDisable
 
     Public Sub New(ByVal Fixture As TileFixture)
@@ -98,6 +100,13 @@ Public Class IconyxPresetTests
         table.Items(Preset.ToString).Selected = True
     End Sub
 
+    ''' <summary>
+    ''' The rows of the preset table: number, comment, beams and DSP ("Y"/"N").
+    ''' </summary>
+    Private Shared Function Rows(ByVal Tile As Amp) As Dictionary(Of String, String)
+        Return Tile.BigPanel._IconyxPanel.PresetsView.Items.Cast(Of ListViewItem).ToDictionary(Function(r) r.Text, Function(r) String.Join("|", r.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Select(Function(s) s.Text)))
+    End Function
+
     <Fact>
     Public Sub SendToWorkingMemoryWritesEveryColumn()
         For Each MAC As String In {IconyxMAC, LiveMAC}
@@ -139,6 +148,49 @@ Public Class IconyxPresetTests
         Finally
             ErasePresets(column)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Delete Preset on the row of a preset with DSP settings, then Delete All with another that
+    ''' holds beams: the table then shows both empty, as the column holds them.
+    ''' </summary>
+    <Fact>
+    Public Sub DeletedPresetsShowAsEmptyInTheTable()
+        Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
+        StoreDSP(column, 3)
+        PasteTests.StorePreset(column, 5, BeamWare2.Objects.RHArrayType.IC8)
+        Dim tile As Amp = PresetsPage(IconyxMAC)
+        Try
+            Assert.EndsWith("|Y", Rows(tile)("3"))
+            Assert.NotEqual(Empty, Rows(tile)("5"))
+            F.OnUI(Sub()
+                       Choose(tile, 3)
+                       Using answers As New DialogAnswerer(Patience:=100)
+                           ClickOn(tile.BigPanel._IconyxPanel.DeletePresetButton)
+                           Assert.Equal("DALROTO | Preset 3 has been deleted.", answers.Texts.Single)
+                       End Using
+                   End Sub, ExpectDialogs:=True)
+            Assert.Equal(Empty, Rows(tile)("3"))
+            Assert.NotEqual(Empty, Rows(tile)("5"))
+            F.OnUI(Sub()
+                       Using answers As New DialogAnswerer(Patience:=100)
+                           ClickOn(tile.BigPanel._IconyxPanel.DeleteAllPresetsButton)
+                           Assert.StartsWith("DALROTO | Warning: This will delete all User-Stored Presets!", answers.Texts.Single)
+                       End Using
+                   End Sub, ExpectDialogs:=True)
+            Assert.All(Enumerable.Range(1, 9), Sub(slot) Assert.Equal(Empty, Rows(tile)(slot.ToString)))
+        Finally
+            ErasePresets(column)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Stores DSP settings in a preset of the column, as a unit saves them.
+    ''' </summary>
+    Private Shared Sub StoreDSP(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Preset As Integer)
+        For block As Integer = 0 To 4
+            Column.DspPresets(Preset * 256 + block) = Enumerable.Range(block, 256).Select(Function(b) CByte(b Mod 251)).ToArray
+        Next
     End Sub
 
     ''' <summary>

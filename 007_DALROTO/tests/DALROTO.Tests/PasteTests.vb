@@ -174,7 +174,7 @@ Public Class PasteTests
     ''' Stores a preset in a slot of the column, made for an array of the given type (hardware data
     ''' byte 6: position 1 in the array, and the type); its hardware data as the file shows it.
     ''' </summary>
-    Private Shared Function StorePreset(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Slot As Integer, ByVal Type As Integer) As String
+    Friend Shared Function StorePreset(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Slot As Integer, ByVal Type As Integer) As String
         Dim hardware As Byte() = Enumerable.Range(Slot, 128).Select(Function(b) CByte(b)).ToArray()
         hardware(6) = CByte(32 + Type)
         Column.HardwareData(Slot) = hardware
