@@ -196,7 +196,7 @@ Partial Public Class CIconyx
     End Function
     Private Function FetchAttribute(ByVal node As System.Xml.XmlNode, ByVal itemName As String) As String
         ' Returns "" when the attribute is missing, because the exception is swallowed.
-        Dim att As XmlAttribute = node.Attributes.Item(itemName)
+        Dim att As XmlAttribute = node.Attributes(itemName)
         Try
             Return att.FirstChild.Value
         Catch ex As Exception

@@ -3289,9 +3289,7 @@ Partial Public Class Amp
                         Dim waitBox2 As New DownUpProgress
                         ' The title shows location Mod 10. For example, 23 shows as "3".
                         waitBox2.Text = "Writing Preset " & (preset.MemoryLocation Mod 10).ToString & ""
-                        AddHandler waitBox2.worker.DoWork, _
-                                   Sub(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
-                                   End Sub
+                        AddHandler waitBox2.worker.DoWork, AddressOf Iconyx.WritePreset
 
                         'Read in existing talkback
                         Dim talkBackLobes As New BeamWare2.Communication.RHColumnData(preset.FIRMetaData(0))
@@ -3368,7 +3366,7 @@ Partial Public Class Amp
     ''' Returns "" when the attribute is missing.
     ''' </summary>
     Private Function FetchAttribute(ByVal node As System.Xml.XmlNode, ByVal itemName As String) As String
-        Dim rootElement As System.Xml.XmlAttribute = node.Attributes.Item(itemName)
+        Dim rootElement As System.Xml.XmlAttribute = node.Attributes(itemName)
         Dim itemVal As String = ""
         Try
             itemVal = rootElement.FirstChild.Value

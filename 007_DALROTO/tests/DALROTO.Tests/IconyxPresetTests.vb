@@ -2,7 +2,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The Beams/Presets page of an Iconyx tile's big view, on the simulated columns: Beam Steering's
-''' writes and the preset table's deletes, through the page's buttons.
+''' writes, the preset table's deletes and the presets file import, through the page's buttons.
 ''' </summary>
 <Collection("Device simulator")>
 Public Class IconyxPresetTests
@@ -185,6 +185,63 @@ Public Class IconyxPresetTests
     End Sub
 
     ''' <summary>
+    ''' Import on the page, with a presets file exported from the column (a preset with beams and
+    ''' DSP settings) whose preset was moved to another slot: the column then holds the same blocks
+    ''' there, and Load Preset brings it back. The same file made for another model is refused.
+    ''' </summary>
+    <Fact>
+    Public Sub APresetsFileIsImportedAndOneForAnotherModelRefused()
+        Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
+        ' Preset 4 holds DSP settings; Save To Preset adds beams to it.
+        StoreDSP(column, 4)
+        Dim tile As Amp = PresetsPage(IconyxMAC)
+        ' The import leaves the file it read open, so the second import reads another file.
+        Dim files As String() = {"other", "own"}.Select(Function(f) IO.Path.Combine(IO.Path.GetTempPath, "presets-" & f & Guid.NewGuid.ToString("N") & ".rpx")).ToArray
+        Try
+            F.OnUI(Sub()
+                       SaveToPreset(tile, 4)
+                       ClickOn(tile.BigPanel._IconyxPanel.RefreshTableButton)
+                       Dim presets As List(Of Xml.XmlNode) = PasteTests.Exported(tile.BigPanel, New List(Of String), 4)
+                       presets.Single()("location").InnerText = "6"
+                       Dim document As Xml.XmlDocument = presets.Single().OwnerDocument
+                       ' As ICLive-0A42 exports it.
+                       document.DocumentElement.SetAttribute("model", "ICLiveR")
+                       document.Save(files(0))
+                       Assert.Contains("This file was not created for this model of amplifier.", Imported(tile, files(0)).Single)
+                       Assert.False(column.DspPresets.ContainsKey(6 * 256))
+                       document.DocumentElement.SetAttribute("model", tile.myAmp.AmpModel)
+                       document.Save(files(1))
+                       Assert.Empty(Imported(tile, files(1)))
+                   End Sub, ExpectDialogs:=True)
+            Assert.Equal(5, Blocks(column.DspPresets, 6).Count)
+            Assert.Equal(Blocks(column.DspPresets, 4), Blocks(column.DspPresets, 6))
+            ' The beams, the hardware data's first 118 bytes (the time of writing follows).
+            Assert.Equal(column.HardwareData(4).Take(118), column.HardwareData(6).Take(118))
+            ' The filters are computed again from the beams as the file keeps them (rounded), so
+            ' they match the exported preset's to a thousandth of full scale.
+            Dim source As List(Of Integer) = Coefficients(column, 4), copy As List(Of Integer) = Coefficients(column, 6)
+            Assert.NotEmpty(copy)
+            Assert.Equal(source.Count, copy.Count)
+            Assert.All(Enumerable.Range(0, source.Count), Sub(i) Assert.InRange(copy(i) - source(i), -8389, 8389))
+            F.OnUI(Sub() Assert.Empty(LoadPreset(tile, 6)), ExpectDialogs:=True)
+            Assert.Equal(6, column.LastPreset)
+        Finally
+            Array.ForEach(files, AddressOf IO.File.Delete)
+            ErasePresets(column)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Import on the page with the file given to its file dialog; the texts of the message boxes.
+    ''' </summary>
+    Private Shared Function Imported(ByVal Tile As Amp, ByVal File As String) As List(Of String)
+        Using answers As New DialogAnswerer(DialogResult.OK) With {.FileName = File}
+            ClickOn(Tile.BigPanel._IconyxPanel.ImportPresetsFromFileButton)
+            Return answers.Texts
+        End Using
+    End Function
+
+    ''' <summary>
     ''' Stores DSP settings in a preset of the column, as a unit saves them.
     ''' </summary>
     Private Shared Sub StoreDSP(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Preset As Integer)
@@ -198,6 +255,20 @@ Public Class IconyxPresetTests
     ''' </summary>
     Private Shared Function Blocks(ByVal Store As Dictionary(Of Integer, Byte()), ByVal Preset As Integer) As List(Of String)
         Return Store.Where(Function(p) p.Key \ 256 = Preset).OrderBy(Function(p) p.Key).Select(Function(p) (p.Key Mod 256) & ":" & BitConverter.ToString(p.Value)).ToList
+    End Function
+
+    ''' <summary>
+    ''' The FIR coefficients of a preset of the column: its blocks hold them as a 4-byte address and
+    ''' a 24-bit value each.
+    ''' </summary>
+    Private Shared Function Coefficients(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Preset As Integer) As List(Of Integer)
+        Dim values As New List(Of Integer)
+        For Each block As KeyValuePair(Of Integer, Byte()) In Column.FirPresets.Where(Function(p) p.Key \ 256 = Preset).OrderBy(Function(p) p.Key)
+            For i As Integer = 0 To block.Value.Length - 7 Step 7
+                values.Add((CInt(block.Value(i + 4)) << 24 Or CInt(block.Value(i + 5)) << 16 Or CInt(block.Value(i + 6)) << 8) >> 8)
+            Next
+        Next
+        Return values
     End Function
 
     ''' <summary>

@@ -187,7 +187,7 @@ Public Class PasteTests
     ''' Export on the panel's Iconyx page with the given presets chosen, to a file; the presets the
     ''' file holds. The texts of the message boxes shown meanwhile go to Boxes.
     ''' </summary>
-    Private Shared Function Exported(ByVal Panel As BigAmpPanel, ByVal Boxes As List(Of String), ParamArray Slots() As Integer) As List(Of Xml.XmlNode)
+    Friend Shared Function Exported(ByVal Panel As BigAmpPanel, ByVal Boxes As List(Of String), ParamArray Slots() As Integer) As List(Of Xml.XmlNode)
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "presets-" & Guid.NewGuid.ToString("N") & ".rpx")
         Dim answers As DialogAnswerer = Nothing
         Try
