@@ -174,7 +174,7 @@ Public Class PasteTests
     ''' Stores a preset in a slot of the column, made for an array of the given type (hardware data
     ''' byte 6: position 1 in the array, and the type); its hardware data as the file shows it.
     ''' </summary>
-    Private Shared Function StorePreset(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Slot As Integer, ByVal Type As Integer) As String
+    Friend Shared Function StorePreset(ByVal Column As DeviceSimulator.IconyxColumn, ByVal Slot As Integer, ByVal Type As Integer) As String
         Dim hardware As Byte() = Enumerable.Range(Slot, 128).Select(Function(b) CByte(b)).ToArray()
         hardware(6) = CByte(32 + Type)
         Column.HardwareData(Slot) = hardware
@@ -187,7 +187,7 @@ Public Class PasteTests
     ''' Export on the panel's Iconyx page with the given presets chosen, to a file; the presets the
     ''' file holds. The texts of the message boxes shown meanwhile go to Boxes.
     ''' </summary>
-    Private Shared Function Exported(ByVal Panel As BigAmpPanel, ByVal Boxes As List(Of String), ParamArray Slots() As Integer) As List(Of Xml.XmlNode)
+    Friend Shared Function Exported(ByVal Panel As BigAmpPanel, ByVal Boxes As List(Of String), ParamArray Slots() As Integer) As List(Of Xml.XmlNode)
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath, "presets-" & Guid.NewGuid.ToString("N") & ".rpx")
         Dim answers As DialogAnswerer = Nothing
         Try
