@@ -3,7 +3,9 @@ Imports Xunit
 ''' <summary>
 ''' The CalriLix source item on the canvas, made for the simulated source as the main window makes
 ''' it: its small panel (Rx/Tx buttons and menus, latency menu) and, on a double-click, its routing
-''' matrix. What it sets is read back from the device by a second connection.
+''' matrix. What it sets is read back from the device by a second connection. The windows are made
+''' and driven on the fixture's window thread, as the tiles' are: made on the test's thread beside
+''' that one, the test host now and then crashed in native code as they first painted.
 ''' </summary>
 <Collection("Device simulator")>
 Public Class SourceTests
@@ -53,101 +55,107 @@ Public Class SourceTests
 
     <Fact>
     Public Sub TheSmallPanelSetsBundlesAndLatency()
-        Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
-            Dim tile As Source = SourceOnCanvas(host)
-            Dim panel As RoutingSource = tile.RoutingPanel
-            PressEnter(panel.RxContextMenuStrip2.NewBundleItem, "300")
-            PressEnter(panel.TxContextMenuStrip1.NewBundleItem, "301")
-            Assert.Equal(300, Device().RxBundles.BundleNum(2))
-            Assert.Equal(301, Device().TxBundles.BundleNum(1))
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+                       Dim tile As Source = SourceOnCanvas(host)
+                       Dim panel As RoutingSource = tile.RoutingPanel
+                       PressEnter(panel.RxContextMenuStrip2.NewBundleItem, "300")
+                       PressEnter(panel.TxContextMenuStrip1.NewBundleItem, "301")
+                       Assert.Equal(300, Device().RxBundles.BundleNum(2))
+                       Assert.Equal(301, Device().TxBundles.BundleNum(1))
 
-            panel.TxContextMenuStrip1.MaxUnicastComboBox.SelectedIndex = 2
-            Assert.Equal(3, CType(Device().TxBundles, RCData.CTxBundles).MaxUnicast(1))
+                       panel.TxContextMenuStrip1.MaxUnicastComboBox.SelectedIndex = 2
+                       Assert.Equal(3, CType(Device().TxBundles, RCData.CTxBundles).MaxUnicast(1))
 
-            ' A transmitter armed on this device refuses its own receivers.
-            ClickOn(panel.Tx1)
-            Assert.True(BitMapEquals(CType(panel.Tx1.BackgroundImage, Bitmap), DALROTO.My.Resources.out_on))
-            ClickOn(panel.Rx2)
-            Assert.Equal("You cannot transmit to a receiver on the same device.", boxes.Texts.Last())
+                       ' A transmitter armed on this device refuses its own receivers.
+                       ClickOn(panel.Tx1)
+                       Assert.True(BitMapEquals(CType(panel.Tx1.BackgroundImage, Bitmap), DALROTO.My.Resources.out_on))
+                       ClickOn(panel.Rx2)
+                       Assert.Equal("You cannot transmit to a receiver on the same device.", boxes.Texts.Last())
 
-            panel.RxContextMenuStrip2.DisableItem.PerformClick()
-            Assert.Equal(0, Device().RxBundles.BundleNum(2))
-            Assert.Equal("0", panel.RxContextMenuStrip2.NewBundleItem.Text)
+                       panel.RxContextMenuStrip2.DisableItem.PerformClick()
+                       Assert.Equal(0, Device().RxBundles.BundleNum(2))
+                       Assert.Equal("0", panel.RxContextMenuStrip2.NewBundleItem.Text)
 
-            panel.RoutingContextMenuStrip.LowLatencyMenuItem.PerformClick()
-            Assert.Equal("New Latency set.", boxes.Texts.Last())
-            Assert.Equal(RCData.IAmp.LatencyType.Low, Device().Latency)
-            Assert.False(panel.RoutingContextMenuStrip.StandardLatencyMenuItem.Checked)
-        End Using
+                       panel.RoutingContextMenuStrip.LowLatencyMenuItem.PerformClick()
+                       Assert.Equal("New Latency set.", boxes.Texts.Last())
+                       Assert.Equal(RCData.IAmp.LatencyType.Low, Device().Latency)
+                       Assert.False(panel.RoutingContextMenuStrip.StandardLatencyMenuItem.Checked)
+                   End Using
+               End Sub, ExpectDialogs:=True)
     End Sub
 
     <Fact>
     Public Sub TheRoutingMatrixLinksChannelsAndSetsBundlesAndResolution()
-        Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
-            Dim tile As Source = SourceOnCanvas(host)
-            DoubleClickOn(tile.RoutingPanel)
-            Dim matrix As SourceConnect = tile.BigPanel
-            Assert.True(matrix.Visible)
-            Assert.Equal(matrix.Size, tile.Size)
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+                       Dim tile As Source = SourceOnCanvas(host)
+                       DoubleClickOn(tile.RoutingPanel)
+                       Dim matrix As SourceConnect = tile.BigPanel
+                       Assert.True(matrix.Visible)
+                       Assert.Equal(matrix.Size, tile.Size)
 
-            ClickWhereShown(matrix.CNRx3Ch4)
-            ClickWhereShown(matrix.CNIn5)
-            Dim linked = Device().RxBundles.IOAssignments(5).Single()
-            Assert.Equal(3, linked.Transceiver)
-            Assert.Equal(4, linked.Channel)
+                       ClickWhereShown(matrix.CNRx3Ch4)
+                       ClickWhereShown(matrix.CNIn5)
+                       Dim linked = Device().RxBundles.IOAssignments(5).Single()
+                       Assert.Equal(3, linked.Transceiver)
+                       Assert.Equal(4, linked.Channel)
 
-            host.Activate()
-            matrix.CNRx3Bundle.Focus()
-            matrix.CNRx3Bundle.Value = 123
-            Assert.Equal(123, Device().RxBundles.BundleNum(3))
-            ClickOnTab(matrix, matrix.TabOutput)
-            matrix.CNTx2BR1.Focus()
-            matrix.CNTx2BR1.SelectedItem = "20"
-            Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 1))
+                       host.Activate()
+                       matrix.CNRx3Bundle.Focus()
+                       matrix.CNRx3Bundle.Value = 123
+                       Assert.Equal(123, Device().RxBundles.BundleNum(3))
+                       ClickOnTab(matrix, matrix.TabOutput)
+                       matrix.CNTx2BR1.Focus()
+                       matrix.CNTx2BR1.SelectedItem = "20"
+                       Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 1))
 
-            matrix.SizeButton.PerformClick()
-            Assert.True(tile.RoutingPanel.Visible)
-            Assert.Empty(boxes.Texts)
-        End Using
+                       matrix.SizeButton.PerformClick()
+                       Assert.True(tile.RoutingPanel.Visible)
+                       Assert.Empty(boxes.Texts)
+                   End Using
+               End Sub, ExpectDialogs:=True)
     End Sub
     <Fact>
     Public Sub TheRoutingMatrixLinksAndUnlinksATransmitterChannelAndTheSmallPanelDisablesTheTransmitter()
-        Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
-            Dim tile As Source = SourceOnCanvas(host)
-            Dim canvas As SystemGroupCustomContainerControl = CType(tile.Parent, SystemGroupCustomContainerControl)
-            Dim listener As New Amp(RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController))
-            canvas.Controls.Add(listener)
-            Try
-                DoubleClickOn(tile.RoutingPanel)
-                Dim matrix As SourceConnect = tile.BigPanel
-                ClickOnTab(matrix, matrix.TabOutput)
-                ClickWhereShown(matrix.CNTx2Ch3)
-                ClickWhereShown(matrix.CNOut4)
-                Assert.True(matrix.CNOutCanvas.HasConnection(matrix.CNOut4, matrix.CNTx2Ch3))
-                Dim linked = Device().TxBundles.IOAssignments(4).Single()
-                Assert.Equal(2, linked.Transceiver)
-                Assert.Equal(3, linked.Channel)
-                ClickWhereShown(matrix.CNOut4)
-                ClickWhereShown(matrix.CNTx2Ch3)
-                Assert.Equal(0, matrix.CNOutCanvas.Connections.Count)
-                Assert.Equal(0, Device().TxBundles.ChannelAssignment(2, 3))
-                matrix.SizeButton.PerformClick()
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+                       Dim tile As Source = SourceOnCanvas(host)
+                       Dim canvas As SystemGroupCustomContainerControl = CType(tile.Parent, SystemGroupCustomContainerControl)
+                       Dim listener As New Amp(RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController))
+                       canvas.Controls.Add(listener)
+                       Try
+                           DoubleClickOn(tile.RoutingPanel)
+                           Dim matrix As SourceConnect = tile.BigPanel
+                           ClickOnTab(matrix, matrix.TabOutput)
+                           ClickWhereShown(matrix.CNTx2Ch3)
+                           ClickWhereShown(matrix.CNOut4)
+                           Assert.True(matrix.CNOutCanvas.HasConnection(matrix.CNOut4, matrix.CNTx2Ch3))
+                           Dim linked = Device().TxBundles.IOAssignments(4).Single()
+                           Assert.Equal(2, linked.Transceiver)
+                           Assert.Equal(3, linked.Channel)
+                           ClickWhereShown(matrix.CNOut4)
+                           ClickWhereShown(matrix.CNTx2Ch3)
+                           Assert.Equal(0, matrix.CNOutCanvas.Connections.Count)
+                           Assert.Equal(0, Device().TxBundles.ChannelAssignment(2, 3))
+                           matrix.SizeButton.PerformClick()
 
-                ' A transmitter clicked shows a line to each receiver of another device on its bundle.
-                Dim panel As RoutingSource = tile.RoutingPanel
-                listener.myAmp.RxBundles.SetBundle(1, 302)
-                PressEnter(panel.TxContextMenuStrip2.NewBundleItem, "302")
-                ClickOn(panel.Tx2)
-                Assert.Equal(1, canvas.CNCanvas.Connections.Count)
-                panel.TxContextMenuStrip2.DisableItem.PerformClick()
-                Assert.Equal(0, Device().TxBundles.BundleNum(2))
-                Assert.True(BitMapEquals(CType(panel.Tx2.BackgroundImage, Bitmap), DALROTO.My.Resources.out_off))
-                Assert.Equal("0", panel.TxContextMenuStrip2.NewBundleItem.Text)
-                Assert.Equal(0, canvas.CNCanvas.Connections.Count)
-                Assert.Empty(boxes.Texts)
-            Finally
-                listener.myAmp.RxBundles.SetBundle(1, 0)
-            End Try
-        End Using
+                           ' A transmitter clicked shows a line to each receiver of another device on its bundle.
+                           Dim panel As RoutingSource = tile.RoutingPanel
+                           listener.myAmp.RxBundles.SetBundle(1, 302)
+                           PressEnter(panel.TxContextMenuStrip2.NewBundleItem, "302")
+                           ClickOn(panel.Tx2)
+                           Assert.Equal(1, canvas.CNCanvas.Connections.Count)
+                           panel.TxContextMenuStrip2.DisableItem.PerformClick()
+                           Assert.Equal(0, Device().TxBundles.BundleNum(2))
+                           Assert.True(BitMapEquals(CType(panel.Tx2.BackgroundImage, Bitmap), DALROTO.My.Resources.out_off))
+                           Assert.Equal("0", panel.TxContextMenuStrip2.NewBundleItem.Text)
+                           Assert.Equal(0, canvas.CNCanvas.Connections.Count)
+                           Assert.Empty(boxes.Texts)
+                       Finally
+                           listener.myAmp.RxBundles.SetBundle(1, 0)
+                       End Try
+                   End Using
+               End Sub, ExpectDialogs:=True)
     End Sub
 End Class
