@@ -430,7 +430,11 @@ Public Class MainWindowTests
     <Fact>
     Public Sub RenameByLabelEdit_WritesTheNameToTheDeviceAndTheTile()
         Dim node As CSpeakerTreeNode = NetworkNode("PF1-200R")
+        ' the drop's pull reads the device's name into the unit; the user renames the tile after it
+        Dim pulled As New ManualResetEvent(False)
+        AddHandler CType(node.MyObject, RCData.IAmp).SyncingValEnd, Sub(ok) pulled.Set()
         Dim tile As Amp = DropOnCanvas(node)
+        Assert.True(pulled.WaitOne(30000))
         Dim mac As String = tile.myAmp.MACAddress(0)
         App.Ui(Sub() MainWindowFixture.Member(Form.SystemView, "OnAfterLabelEdit", New NodeLabelEditEventArgs(node, "Stage Left")))
         Assert.Equal("Stage Left", App.Ui(Function() tile.Name))
