@@ -152,9 +152,6 @@ namespace BeamWare1
 
                 this.comboBoxSetup.Text = this.myLineArray.FixingObject.FixingObjectType.ToString();
             }
-
-            // The setup box is left disabled after every refresh.
-            this.comboBoxSetup.Enabled = false;
         }
 
         /// <summary>

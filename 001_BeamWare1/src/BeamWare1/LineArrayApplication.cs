@@ -51,7 +51,19 @@ namespace BeamWare1
         public event EventHandler ShowOptions;
         public event CopySetupEventHandler CopySetupRequest;
 
-        public bool IsFixedArrayType { get; set; }
+        private bool isFixedArrayType;
+        /// <summary>While set, the editor's Setup box (the array type) is greyed.</summary>
+        public bool IsFixedArrayType
+        {
+            get { return isFixedArrayType; }
+            set
+            {
+                isFixedArrayType = value;
+                panelICConfiguration.comboBoxSetup.Enabled = !value;
+                // Mono leaves the focus, and with it the arrow keys, on a box greyed while focused.
+                if (value && panelICConfiguration.comboBoxSetup.ContainsFocus) panelICConfiguration.SelectNextControl(panelICConfiguration.comboBoxSetup, true, true, true, true);
+            }
+        }
         public bool EngineeringMode { get; set; }
         public string ProjectFileName { get; set; }
 

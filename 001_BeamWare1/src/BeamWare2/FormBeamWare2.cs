@@ -848,7 +848,8 @@ namespace BeamWare2
 
         /// <summary>
         /// Selects the array in the list. If the properties tab is already open, it stores the
-        /// current edits and loads this array. Otherwise the tab switch loads the selected array.
+        /// current edits, ends design mode and loads this array. Otherwise the tab switch loads
+        /// the selected array.
         /// </summary>
         public void editArray(RHArray anArray)
         {
@@ -856,6 +857,7 @@ namespace BeamWare2
             if (tabControl1.SelectedTab == tabPageBeamWare1)
             {
                 applyBW1Data();
+                this.isDesigningArray = false;
                 setBW1ArrayProperties(anArray);
             }
             else

@@ -249,16 +249,25 @@ namespace BeamWare2.Tests
             {
                 FormBeamWare2 window = Window.Open();
                 RHProject project = Window.Project(window);
+                Window.Click(window, "Project", "Add Array", "IC16");
                 Window.Click(window, "Project", "Add Array", "Design by Array Properties");
                 Assert.Equal("Array Properties", Tabs(window).SelectedTab.Text);
-                LineArrayApplication properties = Window.Find<LineArrayApplication>(window);
-                Assert.False(properties.IsFixedArrayType);
+                EditorLineArray editor = Window.Find<LineArrayApplication>(window).panelICConfiguration;
+                ComboBox setup = editor.comboBoxSetup.ComboBox;
+                Assert.True(setup.Enabled);
 
-                SBProperties scene = properties.getProjectProperties();
-                scene.setValue("Szene.LineArrays[0].FixingObject.Identifier", "frame" + DCCReader.DCCLabels[3]);
-                properties.setProjectProperties(scene);
+                // The side view and the beam centres follow the type chosen in the Setup box.
+                setup.SelectedItem = setup.Items.Cast<object>().First(t => t.ToString() == "IC8");
+                float ic8 = editor.myLineArray.GetBoundingBox().Height;
+                setup.SelectedItem = setup.Items.Cast<object>().First(t => t.ToString() == "IC32");
+                Assert.True(editor.myLineArray.GetBoundingBox().Height > 3 * ic8);
+                Assert.Equal(32, editor.myLineArray.LobeParameter.Lobes[0].getAllCenters().Length);
+
+                // Editing another array applies the design; the placed array's type stays fixed.
+                Window.Click(window, "Project", "Edit Array", project.getArray(0).Description + " (IC16)");
+                Assert.Equal(RHArrayType.IC32, project.getArray(1).ArrayType);
+                Assert.False(setup.Enabled);
                 Tabs(window).SelectedIndex = 0;
-                Assert.Equal(RHArrayType.IC32, project.getArray(0).ArrayType);
             });
         }
 
