@@ -5,6 +5,13 @@ Namespace My
     Partial Friend Class MyApplication
 
         ''' <summary>
+        ''' The number boxes take clicks on their arrows, Tab and double-clicks as on Windows (UpDownInput).
+        ''' </summary>
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As ApplicationServices.StartupEventArgs) Handles Me.Startup
+            System.Windows.Forms.Application.AddMessageFilter(New UpDownInput)
+        End Sub
+
+        ''' <summary>
         ''' Last stop for an exception nobody caught: the main form is marked as crashed (its close
         ''' prompts then offer only Yes or No), the exception is logged and shown in the bug report
         ''' dialog, and the application exits. The Throw Exception menu item calls this directly.

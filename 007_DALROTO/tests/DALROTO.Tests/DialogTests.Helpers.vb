@@ -121,6 +121,39 @@ Public Module Dialogs
         ClickOn(landed)
     End Sub
 
+    Public Const WM_KEYDOWN As Integer = &H100, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
+
+    ''' <summary>
+    ''' A mouse or key message as the program's message loop hands it to a control: to the message filters first, a
+    ''' key then to the control's key handling (Tab, Return), and then to the control. At is in its client coordinates.
+    ''' </summary>
+    Public Sub Deliver(ByVal Target As Control, ByVal Msg As Integer, ByVal WParam As Integer, Optional ByVal At As Point = Nothing)
+        Dim m As Message = Message.Create(Target.Handle, Msg, New IntPtr(WParam), New IntPtr(At.Y << 16 Or At.X))
+        If Application.FilterMessage(m) Then Return
+        If Msg = WM_KEYDOWN AndAlso Target.PreProcessControlMessage(m) = PreProcessControlState.MessageProcessed Then Return
+        GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {m})
+    End Sub
+
+    ''' <summary>
+    ''' A click on the up or down arrow of a NumericUpDown or DomainUpDown.
+    ''' </summary>
+    Public Sub ClickArrow(ByVal Box As UpDownBase, ByVal Up As Boolean)
+        Dim arrows As Control = Box.Controls.Cast(Of Control).Single(Function(c) Not TypeOf c Is TextBox)
+        Dim At As New Point(arrows.Width \ 2, If(Up, arrows.Height \ 4, arrows.Height * 3 \ 4))
+        Deliver(arrows, WM_LBUTTONDOWN, 1, At)
+        Deliver(arrows, WM_LBUTTONUP, 0, At)
+    End Sub
+
+    ''' <summary>
+    ''' Text typed into a NumericUpDown or DomainUpDown, then the key (Tab, Return).
+    ''' </summary>
+    Public Sub TypeInto(ByVal Box As UpDownBase, ByVal Text As String, ByVal Key As Keys)
+        Dim edit As TextBox = Box.Controls.OfType(Of TextBox).Single
+        edit.Focus()
+        edit.Text = Text
+        Deliver(edit, WM_KEYDOWN, Key)
+    End Sub
+
     Public Sub DoubleClickOn(ByVal Target As Control)
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Target, {EventArgs.Empty})
     End Sub

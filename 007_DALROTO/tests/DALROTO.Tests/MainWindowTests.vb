@@ -350,6 +350,31 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub AddGroup_ItsMainInputTickedThroughTheWarningIsKept()
+        Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
+        App.Ui(Sub() Form.AddGroupButton.PerformClick())
+        Dim added As Group = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
+        Dim warned As Boolean = MainPreferences.GroupWarnDisabled
+        MainPreferences.GroupWarnDisabled = False
+        Try
+            App.Ui(Sub()
+                       added.SetForBig()
+                       TileFixture.OpenTab(added.BigPanel, added.BigPanel.TabIO)
+                   End Sub)
+            ' The user clicks the MAIN box and answers the warning with Yes.
+            Dim box As CheckBox = added.BigPanel._ConnectPanel.InputCheck
+            App.BeginUi(Sub()
+                            Deliver(box, WM_LBUTTONDOWN, 1, New Point(5, 5))
+                            Deliver(box, WM_LBUTTONUP, 0, New Point(5, 5))
+                        End Sub)
+            Assert.True(App.Answer("Yes"))
+            Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() added.myGroup.isAttributeInUse("Input")), 5))
+        Finally
+            MainPreferences.GroupWarnDisabled = warned
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AddVirtualDevices_AddsOfflineUnitsOfTheChosenType()
         Dim added As List(Of Amp) = AddVirtualUnits("CF61-2R", 2)
         Assert.Equal(2, added.Count)

@@ -101,14 +101,17 @@ Public Class SourceTests
                        Assert.Equal(3, linked.Transceiver)
                        Assert.Equal(4, linked.Channel)
 
+                       ' A bundle typed and left with Tab; a resolution set with the arrows, then typed and ended
+                       ' with Return.
                        host.Activate()
-                       matrix.CNRx3Bundle.Focus()
-                       matrix.CNRx3Bundle.Value = 123
+                       TypeInto(matrix.CNRx3Bundle, "123", Keys.Tab)
                        Assert.Equal(123, Device().RxBundles.BundleNum(3))
                        ClickOnTab(matrix, matrix.TabOutput)
-                       matrix.CNTx2BR1.Focus()
-                       matrix.CNTx2BR1.SelectedItem = "20"
+                       matrix.CNTx2BR1.SelectedItem = "24"
+                       ClickArrow(matrix.CNTx2BR1, Up:=False)
                        Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 1))
+                       TypeInto(matrix.CNTx2BR1, "16", Keys.Return)
+                       Assert.Equal(RCData.IBundles.BitResolution.SixteenBit, Device().TxBundles.GetResolution(2, 1))
 
                        matrix.SizeButton.PerformClick()
                        Assert.True(tile.RoutingPanel.Visible)

@@ -50,6 +50,8 @@ Public Class TileFixture
         Logic.CommController.StartComm()
         GlobalFunctions.SetDirty = Sub()
                                    End Sub
+        ' As the program's start adds it.
+        Windows.Forms.Application.AddMessageFilter(New UpDownInput)
         Dim ready As New Threading.ManualResetEvent(False)
         UIThread = New Threading.Thread(Sub()
                                             Window = New SpeakerNetForm
