@@ -5287,9 +5287,9 @@ Partial Public Class Amp
                     If CurrentlySelectedColumn Then
                         Dim myTemp As AntiAliasLabel = BigPanel._SupervisePanelIC.Controls.Item("ICStatusPanel" & CurrentlySelectedColumn).Controls.Item("ICTemperature" & CurrentlySelectedColumn)
                         Dim myTempLabel As AntiAliasLabel = BigPanel._SupervisePanelIC.Controls.Item("ICStatusPanel" & CurrentlySelectedColumn).Controls.Item("LabelTempDegIC" & CurrentlySelectedColumn)
-                        If MainPreferences.Measurement = 1 Then
-                            ' Temperatures arrive in Fahrenheit. Measurement 1 shows Celsius, e.g.
-                            ' 104 gives (72 * 5) / 9 = 40. Math.Round rounds halves to even.
+                        If MainPreferences.Measurement = Prefs.MeausurementSystem.Metric Then
+                            ' Temperatures arrive in Fahrenheit. The metric system shows Celsius,
+                            ' e.g. 104 gives (72 * 5) / 9 = 40. Math.Round rounds halves to even.
                             myTemp.Text = Math.Round(((myIC.Temperatures(i - 1) - 32) * 5) / 9)
                             myTempLabel.Text = "C"
                         Else

@@ -174,8 +174,8 @@ Public Class SupervisePanel
         If amp.ErrorDisplay > 0 Then ErrorsDetected.Text = "ECode " & (amp.ErrorDisplay Mod 256).ToString
         versionDSP.Text = amp.DSPversion
         versionMicro.Text = amp.MicroCversion
-        ' Temperatures arrive in Fahrenheit; Measurement 1 shows Celsius.
-        If MainPreferences.Measurement = 1 Then
+        ' Temperatures arrive in Fahrenheit; the metric system shows Celsius.
+        If MainPreferences.Measurement = RCData.Prefs.MeausurementSystem.Metric Then
             TempLabel.Text = Math.Round(((amp.Temperature - 32) * 5) / 9) & " C"
         Else
             TempLabel.Text = amp.Temperature & " F"

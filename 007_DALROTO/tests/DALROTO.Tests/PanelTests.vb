@@ -164,6 +164,21 @@ Public Class PanelTests
         Assert.Equal(-20.0, Listener.myAmp.UserGain.Value)
     End Sub
 
+    ''' <summary>
+    ''' The amp reports 125 °F: Preferences › Metric shows it in Celsius.
+    ''' </summary>
+    <Fact>
+    Public Sub SuperviseShowsTheTemperatureInTheChosenUnits()
+        Dim Kept As RCData.Prefs.MeausurementSystem = MainPreferences.Measurement
+        MainPreferences.Measurement = RCData.Prefs.MeausurementSystem.Metric
+        Try
+            Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabAbout)
+            Assert.Equal("52 C", Tile.BigPanel._SupervisePanel.TempLabel.Text)
+        Finally
+            MainPreferences.Measurement = Kept
+        End Try
+    End Sub
+
     <Fact>
     Public Sub SuperviseICWinksAndTestsAColumn()
         Dim Tile As Amp = F.OpenTab(ColumnMAC, Function(p) p.TabSuperviseIC)
