@@ -5274,15 +5274,14 @@ Partial Public Class Amp
             Dim i As Integer
             If BigPanel.MainTabs.SelectedTab Is BigPanel.TabSuperviseIC Then
                 ' One pass per column of 8 drivers, so 48 drivers gives i = 1 to 6. Each Dip holds
-                ' the 0-based column that one of six status panels shows. When several Dips match,
-                ' the last one checked wins.
+                ' the 0-based column that one of six status panels shows. Only the unit's own
+                ' panels (one per column) are looked at: the hidden ones' Dips hold 0 as well.
+                ' When several Dips match, the last one checked wins.
+                Dim Dips() As NumericUpDown = {BigPanel._SupervisePanelIC.Dip1, BigPanel._SupervisePanelIC.Dip2, BigPanel._SupervisePanelIC.Dip3, BigPanel._SupervisePanelIC.Dip4, BigPanel._SupervisePanelIC.Dip5, BigPanel._SupervisePanelIC.Dip6}
                 For i = 1 To myIC.Drivers / 8
-                    If BigPanel._SupervisePanelIC.Dip1.Value = i - 1 Then CurrentlySelectedColumn = 1
-                    If BigPanel._SupervisePanelIC.Dip2.Value = i - 1 Then CurrentlySelectedColumn = 2
-                    If BigPanel._SupervisePanelIC.Dip3.Value = i - 1 Then CurrentlySelectedColumn = 3
-                    If BigPanel._SupervisePanelIC.Dip4.Value = i - 1 Then CurrentlySelectedColumn = 4
-                    If BigPanel._SupervisePanelIC.Dip5.Value = i - 1 Then CurrentlySelectedColumn = 5
-                    If BigPanel._SupervisePanelIC.Dip6.Value = i - 1 Then CurrentlySelectedColumn = 6
+                    For n As Integer = 1 To Math.Min(Dips.Length, myIC.Drivers / 8)
+                        If Dips(n - 1).Value = i - 1 Then CurrentlySelectedColumn = n
+                    Next
                     ' Any nonzero slot number counts as True here.
                     If CurrentlySelectedColumn Then
                         Dim myTemp As AntiAliasLabel = BigPanel._SupervisePanelIC.Controls.Item("ICStatusPanel" & CurrentlySelectedColumn).Controls.Item("ICTemperature" & CurrentlySelectedColumn)

@@ -497,8 +497,10 @@ Public Class TileTests
     <Fact>
     Public Sub AnIconyxColumnsDisplayLockAndLEDAreSetFromItsPages()
         F.OnUI(Sub()
-                   Dim tile As Amp = F.AmpTile(IconyxMAC)
                    Dim column As DeviceSimulator.IconyxColumn = F.Sim.Device(IconyxMAC).Columns(0)
+                   ' The column was set up as the first of its array, as Beam Steering leaves it.
+                   column.HardwareData(&H20) = (New BeamWare2.Communication.RHColumnData With {.PosInArray = 1}).Encode(False)
+                   Dim tile As Amp = F.AmpTile(IconyxMAC)
                    tile.SetForBig()
                    TileFixture.OpenTab(tile, tile.BigPanel.TabControlIC)
                    Dim panel As IconyxPanel = tile.BigPanel._IconyxPanel
@@ -511,8 +513,11 @@ Public Class TileTests
                    Assert.True(column.ButtonLock = Shows(panel.LockButtonsButton, Res.lock_icon), "button lock")
                    TileFixture.OpenTab(tile, tile.BigPanel.TabSuperviseIC)
                    Dim supervise As SupervisePanelIC = tile.BigPanel._SupervisePanelIC
-                   ' The first column's switch addresses the first column of the unit.
+                   ' The first column's switch addresses the first column of the unit, whose
+                   ' status poll shows its temperature (125 °F) on the column's panel.
                    Assert.Equal(0D, supervise.Dip1.Value)
+                   tile.myAmp.CheckSerial()
+                   Assert.Equal("125 F", supervise.ICTemperature1.Text & " " & supervise.LabelTempDegIC1.Text)
                    Dim ledOn As Boolean = Not Shows(supervise.ToggleLEDButtonIC1, Res.wink_on_IC)
                    Click(supervise.ToggleLEDButtonIC1)
                    TileFixture.Pump(Function() column.Led = ledOn)
