@@ -135,8 +135,9 @@ Public Class CICArray
 	''' </summary>
 	Public ReadOnly Property Drivers() As UInteger
 		Get
-			' Eight drivers per module, so three modules give 24.
-			Return CUInt(Me._Objects.Count * 8)
+			' Each device counts its own drivers, eight per column it found (FindSlaves), so
+			' three one-column devices give 24 and one two-column ICLive gives 16.
+			Return CUInt(Me._Objects.Sum(Function(curAmp) CType(curAmp, IIconyx).Drivers))
 		End Get
 	End Property
 
@@ -820,13 +821,13 @@ Public Class CICArray
 
 		'--Make sure the array is sane.
 		If Me._Objects.Count > 0 And Me.PresetMetaDataCollected Then
-			' The checked range depends on the array. An ICL array of three or more modules starts
-			' at 30, one of two at 10, and anything else at 0. When any member is offline, the
+			' The checked range depends on the array. An ICL array of more than 16 drivers starts
+			' at 30, one of 16 at 10, and anything else at 0. When any member is offline, the
 			' start moves up by 4 for ICL and by 1 for others.
 			Dim lastPreset As Byte = 0
-			If Me.ICType.StartsWith("ICL") And Me._Objects.Count > 2 Then
+			If Me.ICType.StartsWith("ICL") And Me.Drivers > 16 Then
 				lastPreset = 30
-			ElseIf Me.ICType.StartsWith("ICL") And Me._Objects.Count > 1 Then
+			ElseIf Me.ICType.StartsWith("ICL") And Me.Drivers > 8 Then
 				lastPreset = 10
 			End If
 			If Not Me.Alive Then

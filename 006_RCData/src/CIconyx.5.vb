@@ -299,6 +299,9 @@ Partial Public Class CIconyx
                     End If
                     If errorCount.Equals(3) Then
                         retSendStat &= "Error writing DSP Preset to column " & currentColumn.ToString & ". (" & MACAddress(0) & ")" & vbNewLine
+                        ' The third failure in a row gives the column up: the next one is written.
+                        colNum += 1
+                        errorCount = 0
                     End If
                 Next
                 Release()

@@ -151,6 +151,44 @@ Public Class IconyxPresetTests
     End Sub
 
     ''' <summary>
+    ''' Save DSP Settings to Preset on the page of an IC array of ICLive-0A42 (two columns, 16
+    ''' drivers), to preset 24 as the unit's own page offers it: both columns hold the settings in
+    ''' the slots the unit uses for it (14, and its copy 24), and the array's table shows them.
+    ''' </summary>
+    <Fact>
+    Public Sub AnArraysDSPPresetGoesWhereItsUnitKeepsIt()
+        Dim columns As List(Of DeviceSimulator.IconyxColumn) = F.Sim.Device(LiveMAC).Columns.ToList
+        Try
+            F.OnUI(Sub()
+                       Dim unit As RCData.IAmp = F.AmpTile(LiveMAC).myAmp
+                       unit.Parent.DelFromGroup(unit)
+                       ' A new array, then the unit put into it.
+                       Dim model As New RCData.CICArray("Array")
+                       Dim array As New Group(model)
+                       F.Window.SystemGrouping.Controls.Add(array)
+                       model.AddToGroup(unit)
+                       ' The shown tabs have their window: the chosen page shows.
+                       Dim tabsHandle As IntPtr = array.BigPanel.MainTabs.Handle
+                       array.SetForBig()
+                       TileFixture.OpenTab(array.BigPanel, array.BigPanel.TabControlIC)
+                       array.BigPanel._IconyxPanel.SaveDSPUpDown.Value = 24
+                       ' The DSP settings are read with the map of the unit's DSP version, from the
+                       ' program's folder (the test host's).
+                       IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Iconyx_v4.xml"), IO.Path.Combine(Application.StartupPath, "Iconyx_v4.xml"), True)
+                       Using answers As New DialogAnswerer(Patience:=100) With {.Workers = True}
+                           ClickOn(array.BigPanel._IconyxPanel.SaveDSPPresetButton)
+                           Assert.DoesNotContain("Error", answers.Texts.Single)
+                           Assert.Contains("Successfully wrote DSP Preset to column 1.", answers.Texts.Single)
+                       End Using
+                       Assert.Equal("Y", array.BigPanel._IconyxPanel.PresetsView.Items("24").SubItems(3).Text)
+                   End Sub, ExpectDialogs:=True)
+            Assert.All(columns, Sub(column) Assert.Equal({14, 24}, column.DspPresets.Keys.Select(Function(k) k \ 256).Distinct.OrderBy(Function(p) p)))
+        Finally
+            columns.ForEach(AddressOf ErasePresets)
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Delete Preset on the row of a preset with DSP settings, then Delete All with another that
     ''' holds beams: the table then shows both empty, as the column holds them.
     ''' </summary>
