@@ -88,26 +88,43 @@ Partial Public Class CIconyx
 
     ''' <summary>
     ''' Reads, for each preset number, column 0's hardware, extra and front-panel data and its five
-    ''' DSP blocks.
+    ''' DSP blocks. The column's ADC pauses once for the whole read, as the readers' flags allow
+    ''' (each reader's own pause costs about half a second), and each is read once: an empty slot
+    ''' reads all FF however often it is read.
     ''' </summary>
     Protected Function FetchPresetMetaData(ByVal presets As List(Of Byte)) As List(Of IIconyx.PresetData)
         Dim result As New List(Of IIconyx.PresetData)
         If _CommController Is Nothing Or MACAddress(0) = "" Or Not Alive Then Return result
-        For Each presetNum As Byte In presets
-            Dim preset As New IIconyx.PresetData
-            preset.MemoryLocation = presetNum
-            preset.FIRMetaData = New List(Of Byte())
-            preset.DSPData = New List(Of Byte())
-            preset.FIRMetaData.Add(HardwareData(0, presetNum))
-            preset.FIRMetaData.Add(HardwareExtraData(0, presetNum))
-            preset.FIRMetaData.Add(HardwareFPData(0, presetNum))
-            For block As Byte = 0 To 4
-                Dim data() As Byte = PresetDSPData(0, presetNum, block)
-                If data Is Nothing Then Exit For
-                preset.DSPData.Add(data)
+        Dim com As IconyxCommunication.IconyxCom = _CommController.IconyxComm
+        ' The hardware pages are 256 bytes from micro v4.00 on; the front-panel page from v2.50.
+        Dim micro As Double = 0
+        If _MicroCversion(0) IsNot Nothing AndAlso _MicroCversion(0).Length >= 5 Then micro = Utils.ParseDouble(_MicroCversion(0).Substring(1, 4))
+        WaitOne()
+        Try
+            com.DisableADC(MACAddress(0), 0)
+            Wait(150)
+            For Each presetNum As Byte In presets
+                Dim preset As New IIconyx.PresetData
+                preset.MemoryLocation = presetNum
+                preset.FIRMetaData = New List(Of Byte())
+                preset.DSPData = New List(Of Byte())
+                Dim data() As Byte = Nothing
+                com.ReadHardwareData(MACAddress(0), 0, presetNum, micro >= 4.0, data, False)
+                preset.FIRMetaData.Add(data)
+                com.ReadHardwareExtraData(MACAddress(0), 0, presetNum, micro >= 4.0, data, False)
+                preset.FIRMetaData.Add(data)
+                If micro > 2.49 Then com.ReadHardwareFPData(MACAddress(0), 0, presetNum, data, False) Else data = Enumerable.Repeat(CByte(255), 256).ToArray
+                preset.FIRMetaData.Add(data)
+                For block As Byte = 0 To 4
+                    If Not com.ReadDSPPresetData(MACAddress(0), 0, presetNum, block, data, False) Then Exit For
+                    preset.DSPData.Add(data)
+                Next
+                result.Add(preset)
             Next
-            result.Add(preset)
-        Next
+        Finally
+            com.EnableADC(MACAddress(0), 0)
+            Release()
+        End Try
         Return result
     End Function
 

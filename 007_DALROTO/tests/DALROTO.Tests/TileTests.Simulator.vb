@@ -203,10 +203,9 @@ Public Class TileFixture
         Dim synced As Boolean = False
         AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
         tile.myAmp.StartPullThread()
-        ' An Iconyx unit's first pull reads its ten preset slots, about 90 s: each of the 14 reads of
-        ' a slot pauses the column's ADC for about half a second, and the simulator's empty slots
-        ' (all FF) make the program read each of their three descriptions three times. An amp's
-        ' takes about a second.
+        ' An Iconyx unit's first pull reads its ten preset slots, 8 reads each with the column's ADC
+        ' paused once for them all, about 15 s with the rest of the pull. An amp's takes about a
+        ' second.
         Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, If(TypeOf tile.myAmp Is IIconyx, 150, 30))
         Assert.True(synced, "The unit did not finish syncing.")
         answers.Dispose()
