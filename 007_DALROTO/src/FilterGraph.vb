@@ -249,10 +249,12 @@ Public Class FilterGraph
         ''' </summary>
         ''' <summary>
         ''' The chart is see-through onto its owner's colour only: the owner's axis labels, drawn
-        ''' around the chart, are not painted into it.
+        ''' around the chart, are not painted into it. An owner that is see-through itself (the
+        ''' panels lay the FilterGraph over their art) leaves the chart on black, the FilterGraph's
+        ''' own colour: a see-through fill would leave the old curves under a redrawn one.
         ''' </summary>
         Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
-            Using Back As New SolidBrush(If(Parent Is Nothing, BackColor, Parent.BackColor))
+            Using Back As New SolidBrush(If(Parent Is Nothing OrElse Parent.BackColor.A < 255, Color.Black, Parent.BackColor))
                 e.Graphics.FillRectangle(Back, ClientRectangle)
             End Using
         End Sub
@@ -393,6 +395,14 @@ Public Class FilterGraph
             ''' </summary>
             Public MustOverride Sub RefreshPath()
             Protected Friend MustOverride Sub Draw(ByRef g As Graphics)
+
+            ''' <summary>
+            ''' The chart draws every curve (FilterChart.OnPaint), and the curves on top show that
+            ''' drawing through: a changed curve has the chart and its curves repainted.
+            ''' </summary>
+            Public Shadows Sub Invalidate()
+                If Parent IsNot Nothing Then Parent.Invalidate(True)
+            End Sub
 
 
 #Region "Bessel R values"

@@ -37,6 +37,32 @@ Public Class PanelTests
         Assert.Equal(CInt(6 * 8388608).ToString, F.DeviceValue(Tile.myAmp, Tile.myAmp.UserEqualizer(2).OffsetGain))
     End Sub
 
+    ''' <summary>
+    ''' A typed high-pass corner shows on the graph at once: the chart on the screen changes, and
+    ''' the old corner's curve goes (back at 100 Hz the chart is as it was).
+    ''' </summary>
+    <Fact>
+    Public Sub FiltersHighPassFrequencyRedrawsTheGraph()
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(b) b.TabFilters)
+        Dim Panel As ControlPanel = Tile.BigPanel._ControlPanel
+        Dim Chart As Control = Panel.FilterGraph.Chart
+        Dim Shown As Func(Of Drawing.Bitmap) = Function()
+                                                   Application.DoEvents()
+                                                   Dim Screen As New Drawing.Bitmap(Chart.Width, Chart.Height)
+                                                   Using g As Drawing.Graphics = Drawing.Graphics.FromImage(Screen)
+                                                       g.CopyFromScreen(Chart.PointToScreen(Drawing.Point.Empty), Drawing.Point.Empty, Chart.Size)
+                                                   End Using
+                                                   Return Screen
+                                               End Function
+        Dim Before As Drawing.Bitmap = Shown()
+        PanelFixture.UserSets(Panel.FreqhighListBox, 200)
+        PanelFixture.WaitFor(Function() Not BitMapEquals(Before, Shown()), 2)
+        Assert.False(BitMapEquals(Before, Shown()))
+        PanelFixture.UserSets(Panel.FreqhighListBox, 100)
+        PanelFixture.WaitFor(Function() BitMapEquals(Before, Shown()), 2)
+        Assert.True(BitMapEquals(Before, Shown()))
+    End Sub
+
     <Fact>
     Public Sub FiltersLinkwitzRileySendsAnEvenSlope()
         Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabFilters)
