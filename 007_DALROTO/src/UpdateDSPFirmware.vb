@@ -328,7 +328,10 @@ Public Class UpdateDSPFirmware
             Wait(10)
             progress = amp.CommController.GetJobProgress
         End While
+        ' Mono refuses to close a window while another window that is modal (this dialog) is the
+        ' active one, so the window is disposed of as well.
         progressDlg.Close()
+        progressDlg.Dispose()
         If progress.StatusCode <> 1 Then
             MsgBox("There was an error sending the new device firmware.")
             Me.Cursor = Cursors.Default

@@ -25,6 +25,23 @@ Public Class FirmwareTests
         Return amp
     End Function
 
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XOpenDisplay(ByVal Name As String) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XSetInputFocus(ByVal Display As IntPtr, ByVal Window As IntPtr, ByVal RevertTo As Integer, ByVal Time As IntPtr) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("libX11.so.6")> Private Shared Function XCloseDisplay(ByVal Display As IntPtr) As Integer
+    End Function
+
+    ''' <summary>
+    ''' Gives the window the X input focus, as a window manager gives it to the window clicked:
+    ''' with no window manager (the tests' X server) Mono takes that window as the active one.
+    ''' </summary>
+    Private Shared Sub GiveFocus(ByVal Window As Form)
+        Dim display As IntPtr = XOpenDisplay(Nothing)
+        XSetInputFocus(display, Window.Handle, 2, IntPtr.Zero)
+        XCloseDisplay(display)
+    End Sub
+
     ''' <summary>
     ''' The device's image is read, the compatible files of the firmware folder are listed, the
     ''' chosen one is sent to the device and the device is restarted.
@@ -53,12 +70,16 @@ Public Class FirmwareTests
                 ShowDriven(update, Sub()
                                        Assert.Equal({"PF1200R 48kHz v1.42"}, update.FirmwareBox.Items.Cast(Of String))
                                        update.FirmwareBox.SelectedIndex = 0
+                                       ' The click on Download leaves the dialog the active window.
+                                       GiveFocus(update)
                                        update.DownloadButton.PerformClick()
                                        Assert.False(update.DownloadButton.Enabled)
                                        update.DoneButton.PerformClick()
                                    End Sub)
                 amp.Updating = False
                 Assert.Equal({"New Firmware uploaded successfully. We will now restart the device to complete the update."}, boxes.Texts)
+                ' The progress window went at the transfer's end.
+                Assert.Empty(Application.OpenForms.OfType(Of DownUpProgress).Where(Function(p) p.Visible).Select(Function(p) p.TaskLabel.Text))
             End Using
         Finally
             ' Had the dialog to ask for the version, it left the amp polled.
