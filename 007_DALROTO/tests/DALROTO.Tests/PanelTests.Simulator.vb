@@ -110,15 +110,15 @@ Public Class PanelFixture
     Private Function NewUnit(ByVal MAC As String) As RCData.IAmp
         WaitFor(Function() Logic.CommController.DeviceOnline(MAC))
         Dim Unit As RCData.IAmp = RCData.AmpFactory.CreateUnit(MAC, Logic.CommController)
-        ' A device set up in the field has its pass filters at the ends of the band; the
-        ' simulator's registers start at 0 Hz.
+        ' The pass and all-pass filters show what the device holds, read as the pull at the drop
+        ' reads them: the program gives the pass filters no start frequency.
         Dim Passes As New List(Of RCData.CPass) From {Unit.UserHighPass, Unit.UserLowPass, Unit.LFHighPass, Unit.LFLowPass, Unit.MFHighPass, Unit.MFLowPass, Unit.HFHighPass}
         If TypeOf Unit Is RCData.CPx1v200 Then Passes.AddRange({CType(Unit, RCData.CPx1v200).LFLimitLowPass, CType(Unit, RCData.CPx1v200).MFLimitHighPass})
         For Each Pass As RCData.CPass In Passes
-            If Pass IsNot Nothing AndAlso Pass.Frequency = 0 Then
-                Pass.Frequency = If(Pass.IsHighPass, 20, 20000)
-                Pass.WriteFilter()
-            End If
+            If Pass IsNot Nothing Then Pass.ReadAllValues()
+        Next
+        For Each AllPass As RCData.IAllPass In Unit.AllPassFilters
+            AllPass.ReadAllValues()
         Next
         ' The tile shows the unit's state once its microcontroller has reported it, as after the
         ' program's first serial poll.

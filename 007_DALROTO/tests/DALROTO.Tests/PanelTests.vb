@@ -114,7 +114,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub XoverAllPassGainAndPolarityReachTheAmp()
-        Dim Tile As Amp = F.OpenTab(LimitAmpMAC, Function(p) p.TabXover, True)
+        Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabXover, True)
         Dim Panel As CrossoverPanel = Tile.BigPanel._CrossoverPanel
         Dim Unit As RCData.IAmp = Tile.myAmp
         Panel.TabControlCrossover.SelectedTab = Panel.TabAllPass

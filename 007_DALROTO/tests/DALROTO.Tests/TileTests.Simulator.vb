@@ -164,20 +164,10 @@ Public Class TileFixture
     End Function
 
     ''' <summary>
-    ''' A unit of the simulator, connected as the network scan connects it. The program gives the
-    ''' limit-band filters no start frequency (the simulator's registers start them at 0 Hz), so
-    ''' they first get one within the band.
+    ''' A unit of the simulator, connected as the network scan connects it.
     ''' </summary>
     Public Function Unit(ByVal MAC As String) As IAmp
-        Dim device As IAmp = AmpFactory.CreateUnit(MAC, Logic.CommController)
-        If TypeOf device Is CPx1v200 Then
-            For Each band As CPass In {CType(device, CPx1v200).LFLimitLowPass, CType(device, CPx1v200).MFLimitHighPass}
-                band.Slope = 1
-                band.Frequency = 500
-                band.WriteFilter()
-            Next
-        End If
-        Return device
+        Return AmpFactory.CreateUnit(MAC, Logic.CommController)
     End Function
 
     ''' <summary>
