@@ -2010,8 +2010,9 @@ Partial Public Class Amp
 #Region "POWER CONTROL"
 
   ''' <summary>
-  ''' Shows the power state the amp reports. Unlike PowerButton_Click it sends nothing and does not
-  ''' enable or disable controls.
+  ''' Shows the power state the amp reports. Unlike PowerButton_Click it sends nothing; controls left
+  ''' disabled for power off (by a sync that ran before the unit's first report, say) are synced again
+  ''' once it reports power on. The groups that hold the amp follow it, as they follow its mutes.
   ''' </summary>
   Friend Sub SwitchPower(ByVal isOn As Boolean) Handles myAmp.PowerSwitch
 
@@ -2028,6 +2029,9 @@ Partial Public Class Amp
       BigPanel.PowerButton.BackgroundImage = My.Resources.power_off
       Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") has power OFF.")
     End If
+    If InvokeRequired Then Exit Sub
+    If isOn AndAlso Not BigPanel.MainTabs.Enabled Then SyncSideData()
+    RaiseEvent ItemPowerClicked(Me)
   End Sub
 
   Private Sub PowerButton_Click(ByVal PowerOn As Boolean) Handles BigPanel.PowerButtonClick, TinyPanel.PowerButtonClick

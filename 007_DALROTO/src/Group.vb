@@ -457,6 +457,7 @@ Partial Public Class Group
             Next
             myGroup.MuteGroupAll(False)
         End If
+        UpdateMuteLEDs()
         ' Re-enables the buttons from a pool thread so the UI thread is not held for the delay.
         ' UnsafeQueueUserWorkItem does not carry the caller's execution context over to that
         ' thread.

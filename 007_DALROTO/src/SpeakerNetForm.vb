@@ -3894,57 +3894,28 @@ Partial Public Class SpeakerNetForm
 
 #Region " Private Methods "
 
+    ''' <summary>
+    ''' The groups that hold the item, up to "All Loudspeakers", take their state from their members
+    ''' as those last reported it; the item keeps showing what it sent or reported.
+    ''' </summary>
     Private Sub PowerStatusUpdates(ByRef Item As SystemGroupItem)
-        If TypeOf Item Is Amp Then
-            Dim tmpAmp As Amp = DirectCast(Item, Amp)
-            Dim G As Group
-
-            ' Group slots are walked from the last index down to 1. Each named group recalculates
-            ' its status before its LEDs are redrawn.
-            For GIndex = tmpAmp.myAmp.Groups.Length - 1 To 1 Step -1
-                If Not Object.Equals(tmpAmp.myAmp.Groups(GIndex), Nothing) Or
-                   Not Object.Equals(tmpAmp.myAmp.Groups(GIndex), "") Then
-                    G = DirectCast(SystemGrouping.Controls(tmpAmp.myAmp.Groups(GIndex)), Group)
-                    If Not Object.Equals(G, Nothing) Then
-                        G.myGroup.CheckPowerStatus()
-                        G.UpdatePowerLEDs()
-                    End If
-                End If
-            Next
-
-            ' The whole system and the "All Loudspeakers" group are refreshed after the amp's own
-            ' groups, so their state includes those groups.
-            Logic.SpeakerSystem.CheckPowerStatus()
-            DirectCast(SystemGrouping.Controls("All Loudspeakers"), Group).UpdatePowerLEDs()
-        ElseIf TypeOf Item Is Group Then
-            ' A group item refreshes the whole speaker system rather than single groups.
-            UpdatePowerLEDs(Logic.SpeakerSystem)
-        End If
+        Dim Owner As IGroup = Item.MyObject.Parent
+        While Owner IsNot Nothing
+            Owner.CheckPowerStatus()
+            Dim G As Group = TryCast(SystemGrouping.Controls(Owner.Name), Group)
+            If G IsNot Nothing Then G.UpdatePowerLEDs()
+            Owner = Owner.Parent
+        End While
     End Sub
 
     Private Sub MuteStatusUpdates(ByRef Item As SystemGroupItem)
-        If TypeOf Item Is Amp Then
-            Dim tmpAmp As Amp = DirectCast(Item, Amp)
-            Dim G As Group
-
-            For GIndex = tmpAmp.myAmp.Groups.Length - 1 To 1 Step -1
-                If Not Object.Equals(tmpAmp.myAmp.Groups(GIndex), Nothing) Or
-                   Not Object.Equals(tmpAmp.myAmp.Groups(GIndex), "") Then
-                    G = DirectCast(SystemGrouping.Controls(tmpAmp.myAmp.Groups(GIndex)), Group)
-                    If Not Object.Equals(G, Nothing) Then
-                        G.myGroup.CheckAllMuteStatus()
-                        G.UpdateMuteLEDs()
-                    End If
-                End If
-            Next
-
-            ' The system mute state is recalculated before the "All Loudspeakers" LEDs read it.
-            Logic.SpeakerSystem.CheckAllMuteStatus()
-
-            DirectCast(SystemGrouping.Controls("All Loudspeakers"), Group).UpdateMuteLEDs()
-        ElseIf TypeOf Item Is Group Then
-            UpdateMuteLEDs(Logic.SpeakerSystem)
-        End If
+        Dim Owner As IGroup = Item.MyObject.Parent
+        While Owner IsNot Nothing
+            Owner.CheckAllMuteStatus()
+            Dim G As Group = TryCast(SystemGrouping.Controls(Owner.Name), Group)
+            If G IsNot Nothing Then G.UpdateMuteLEDs()
+            Owner = Owner.Parent
+        End While
     End Sub
 
     Private Sub DirtyHandler()

@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Threading
 Imports Xunit
+Imports Res = DALROTO.My.Resources.Resources
 
 ''' <summary>
 ''' The program as it starts: the device simulator, then SpeakerNetForm with its own message loop
@@ -250,10 +251,11 @@ Public Class MainWindowTests
         Assert.True(boxes.Count = 0, "Unanswered: " & String.Join(" | ", boxes))
     End Sub
 
+    ''' <summary>The Network node of the unit with this model (or this MAC, whatever its name).</summary>
     Private Function NetworkNode(ByVal Model As String) As CSpeakerTreeNode
         Dim node As CSpeakerTreeNode = Nothing
         MainWindowFixture.WaitFor(Function()
-                                      node = App.Ui(Function() Form.SystemView.Nodes("Network").Nodes.Cast(Of CSpeakerTreeNode)().FirstOrDefault(Function(n) n.Text.StartsWith(Model)))
+                                      node = App.Ui(Function() Form.SystemView.Nodes("Network").Nodes.Cast(Of CSpeakerTreeNode)().FirstOrDefault(Function(n) n.Text.StartsWith(Model) OrElse DirectCast(n.MyObject, RCData.IAmp).MACAddress(0) = Model))
                                       Return node IsNot Nothing
                                   End Function)
         Return node
@@ -515,6 +517,63 @@ Public Class MainWindowTests
         Assert.Contains("dalroto-test.rhx", App.Ui(Function() Form.Text))
         ' the opening ends once the devices are synced
         Assert.True(MainWindowFixture.WaitFor(Function() Not App.Ui(Function() Application.OpenForms.OfType(Of OpenWidgetProgress)().Any(Function(f) f.Visible)), 150))
+    End Sub
+
+    ''' <summary>A new project's group of the PF1-200R and PM2R units, made by Group Items on their tiles
+    ''' (the second one Ctrl+clicked) once their drops' pulls have ended.</summary>
+    Private Function StageGroup() As Group
+        App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
+        Dim tiles As New List(Of Amp)
+        For Each mac As String In {"001BDE0A1001", "001BDE0A1002"}
+            Dim node As CSpeakerTreeNode = NetworkNode(mac)
+            Dim pulled As New ManualResetEvent(False)
+            AddHandler CType(node.MyObject, RCData.IAmp).SyncingValEnd, Sub(ok) pulled.Set()
+            tiles.Add(DropOnCanvas(node))
+            Assert.True(pulled.WaitOne(30000) AndAlso MainWindowFixture.WaitFor(Function() App.Ui(Function() tiles.Last.TinyPanel.StatLabel.Text <> "SYNCING")))
+        Next
+        Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
+        App.Ui(Sub()
+                   tiles(0).SetSelected()
+                   Form.SystemGrouping.SelectedItem.Add(tiles(1))
+                   tiles(1).multiSelectContextMenuStrip.GroupItems.PerformClick()
+               End Sub)
+        Return App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).Single())
+    End Function
+
+    ''' <summary>Clicks the button of the group's big panel: it shows Sent at once, and still shows it once the
+    ''' units have reported what the click did to them.</summary>
+    Private Sub ClickAndSee(ByVal Group As Group, ByVal Button As Button, ByVal Sent As Image, ByVal Done As Func(Of DeviceSimulator.AmpMicro, RCData.IAmp, Boolean))
+        Dim units As DeviceSimulator.AmpMicro() = {App.Sim.Device("001BDE0A1001").Amp, App.Sim.Device("001BDE0A1002").Amp}
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() Button.Enabled)))
+        Assert.True(App.Ui(Function()
+                               Button.PerformClick()
+                               Return GlobalFunctions.BitMapEquals(Button.BackgroundImage, Sent)
+                           End Function))
+        Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() Enumerable.Range(0, 2).All(Function(i) Done(units(i), CType(Group.myGroup.Item(i), RCData.IAmp))) AndAlso GlobalFunctions.BitMapEquals(Button.BackgroundImage, Sent))))
+    End Sub
+
+    <Fact>
+    Public Sub GroupPanel_PowerAndMuteReachTheUnitsAndTheButtonsShowTheirState()
+        Dim group As Group = StageGroup()
+        Try
+            App.Ui(Sub() group.SetForBig())
+            ClickAndSee(group, group.BigPanel.PowerButton, Res.power_off, Function(u, a) Not u.Power And Not a.PowerOn)
+            ClickAndSee(group, group.BigPanel.PowerButton, Res.power_on, Function(u, a) u.Power And a.PowerOn)
+            ' (the PM2R reports its first output muted when it is not)
+            ClickAndSee(group, group.BigPanel.MuteallButton, Res.mute_all_on, Function(u, a) u.Mutes.All(Function(m) m) And a.MutesOn(1))
+            ClickAndSee(group, group.BigPanel.MuteallButton, Res.mute_all_off, Function(u, a) Not u.Mutes.Any(Function(m) m) And Not a.MutesOn(1))
+            ' switched off at the units themselves: the button follows their reports
+            SetPower(False)
+            Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() GlobalFunctions.BitMapEquals(group.BigPanel.PowerButton.BackgroundImage, Res.power_off))))
+        Finally
+            SetPower(True)
+            App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
+        End Try
+    End Sub
+
+    Private Sub SetPower(ByVal PowerOn As Boolean)
+        App.Sim.Device("001BDE0A1001").Amp.Power = PowerOn
+        App.Sim.Device("001BDE0A1002").Amp.Power = PowerOn
     End Sub
 
     <Fact>

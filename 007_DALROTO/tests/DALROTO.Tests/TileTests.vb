@@ -151,6 +151,27 @@ Public Class TileTests
                End Sub)
     End Sub
 
+    ''' <summary>
+    ''' A tile synced while its unit was taken as off (before its first report, say) has its mutes and
+    ''' inputs disabled; they come back once the unit reports its power on.
+    ''' </summary>
+    <Fact>
+    Public Sub ATileSyncedAsOffComesBackWhenItsUnitReportsPowerOn()
+        F.OnUI(Sub()
+                   Dim tile As Amp = F.AmpTile(AmpMAC)
+                   Micro(AmpMAC).Power = False
+                   tile.myAmp.SendStateReq()
+                   TileFixture.Pump(Function() Not tile.myAmp.PowerOn)
+                   tile.myAmp.RaiseSyncEnd()
+                   Assert.False(tile.TinyPanel.MuteButton.Enabled)
+                   Micro(AmpMAC).Power = True
+                   tile.myAmp.SendStateReq()
+                   TileFixture.Pump(Function() tile.myAmp.PowerOn And tile.TinyPanel.MuteButton.Enabled)
+                   Assert.True(tile.TinyPanel.MuteButton.Enabled)
+                   Assert.True(tile.BigPanel.MainTabs.Enabled)
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub MuteAllAndOneMuteReachTheDeviceAndEchoOnEveryView()
         F.OnUI(Sub()
