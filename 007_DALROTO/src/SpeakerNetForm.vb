@@ -3110,13 +3110,12 @@ Partial Public Class SpeakerNetForm
                 Dim NewAmp As New Amp(Amp)
                 AddAmpUI(NewAmp, False)
                 tempArray(LenOfArray) = Amp.Name
-                ' Only top-level items (path length 1) are placed on the canvas. Nested items are
-                ' moved into their parent group's control.
+                ' Items go back where they were saved, nested ones too (a closed group places none of
+                ' its members), and nested items are moved into their parent group's control.
+                If UseStoredLocation Then NewAmp.Location = CType(NewAmp.myAmp, IAmp).FormLocation
                 If Not Path.Length = 1 Then
                     MoveObjToGroup(Amp.Name, SrcGroup.Name, tempArray, False)
-                ElseIf UseStoredLocation Then
-                    NewAmp.Location = CType(NewAmp.myAmp, IAmp).FormLocation
-                Else
+                ElseIf Not UseStoredLocation Then
                     PutInPlace(NewAmp)
 
                 End If

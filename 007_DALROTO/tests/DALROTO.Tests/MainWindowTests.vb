@@ -576,6 +576,35 @@ Public Class MainWindowTests
         App.Sim.Device("001BDE0A1002").Amp.Power = PowerOn
     End Sub
 
+    ''' <summary>A saved group opens with its member tiles where it showed them, and mutes once its units,
+    ''' which report after it is made, have turned its power on.</summary>
+    <Fact>
+    Public Sub OpenProject_PutsAGroupsTilesBackAndTheGroupMutes()
+        Dim group As Group = StageGroup()
+        Try
+            Dim members As String() = App.Ui(Function() New String() {group.myGroup.Item(0).Name, group.myGroup.Item(1).Name})
+            Dim places As Func(Of Point()) = Function() App.Ui(Function() members.Select(Function(m) Form.SystemGrouping.Controls(m).Location).ToArray())
+            Dim shown As Point() = places()
+            Dim project As String = Path.Combine(Path.GetTempPath(), "dalroto-group.rhx")
+            File.Delete(project)
+            App.BeginUi(Sub() Form.SaveAsPresetItem.PerformClick())
+            App.ChooseFile(project, "Save")
+            Assert.True(MainWindowFixture.WaitFor(Function() File.Exists(project) AndAlso App.Ui(Function() Not Form.Text.EndsWith("*"))))
+            App.BeginUi(Sub() Form.OpenProjectItem.PerformClick())
+            App.ChooseFile(project)
+            Assert.True(App.Answer("Upload"))
+            Assert.True(MainWindowFixture.WaitFor(Function() Not App.Ui(Function() Application.OpenForms.OfType(Of OpenWidgetProgress)().Any(Function(f) f.Visible)), 150))
+            Assert.Equal(shown, places())
+            group = App.Ui(Function() CType(Form.SystemGrouping.Controls(group.Name), Group))
+            App.Ui(Sub() group.SetForBig())
+            Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() GlobalFunctions.BitMapEquals(group.BigPanel.PowerButton.BackgroundImage, Res.power_on))))
+            ClickAndSee(group, group.BigPanel.MuteallButton, Res.mute_all_on, Function(u, a) u.Mutes.All(Function(m) m) And a.MutesOn(1))
+            ClickAndSee(group, group.BigPanel.MuteallButton, Res.mute_all_off, Function(u, a) Not u.Mutes.Any(Function(m) m) And Not a.MutesOn(1))
+        Finally
+            App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
+        End Try
+    End Sub
+
     <Fact>
     Public Sub OpenProject_WithASourceTileOnTheCanvas_LoadsTheProject()
         App.Ui(Sub() Form.BlankProjectToolStripMenuItem.PerformClick())
