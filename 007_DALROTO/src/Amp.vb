@@ -2011,8 +2011,9 @@ Partial Public Class Amp
 
   ''' <summary>
   ''' Shows the power state the amp reports. Unlike PowerButton_Click it sends nothing; controls left
-  ''' disabled for power off (by a sync that ran before the unit's first report, say) are synced again
-  ''' once it reports power on. The groups that hold the amp follow it, as they follow its mutes.
+  ''' disabled for power off (by a sync that ran before the unit's first report, say) are enabled again
+  ''' when it reports power on while it shows off. The groups that hold the amp follow it, as they
+  ''' follow its mutes.
   ''' </summary>
   Friend Sub SwitchPower(ByVal isOn As Boolean) Handles myAmp.PowerSwitch
 
@@ -2021,6 +2022,7 @@ Partial Public Class Amp
     If InvokeRequired Then
       Invoke(New BooleanStatusChangedDelegate(AddressOf SwitchPower), New Object() {isOn})
     ElseIf isOn Then
+      If BitMapEquals(TinyPanel.PowerButton.BackgroundImage, My.Resources.small_power_off) Then EnableForPowerOn()
       TinyPanel.PowerButton.BackgroundImage = My.Resources.small_power_on
       BigPanel.PowerButton.BackgroundImage = My.Resources.power_on
       Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") has power ON.")
@@ -2030,7 +2032,6 @@ Partial Public Class Amp
       Log("Amp '" & myAmp.Name & "' (" & myAmp.MACAddress(0) & ") has power OFF.")
     End If
     If InvokeRequired Then Exit Sub
-    If isOn AndAlso Not BigPanel.MainTabs.Enabled Then SyncSideData()
     RaiseEvent ItemPowerClicked(Me)
   End Sub
 
