@@ -1201,11 +1201,20 @@ Partial Public MustInherit Class CAmp
 
 #Region "Serial"
     ''' <summary>
+    ''' The amp that last sent to each MAC: the unit's replies are its own. Amps left behind for the
+    ''' same unit (deleted from the system, or network entries a scan replaced) take none.
+    ''' </summary>
+    Private Shared ReadOnly SerialOwners As New Dictionary(Of String, CAmp)(StringComparer.OrdinalIgnoreCase)
+
+    ''' <summary>
     ''' Sends one frame to the unit's microcontroller through the comm controller's serial object for
     ''' MACAddress(0). Returns the number of bytes sent, 0 when it failed.
     ''' </summary>
     Public Function SendSerialCommand(ByVal command As Byte()) As Integer Implements IAmp.SendSerialCommand
         If _CommController Is Nothing OrElse MACAddress(0) = "" Then Return 0
+        SyncLock SerialOwners
+            SerialOwners(MACAddress(0)) = Me
+        End SyncLock
         Try
             If Not _CommController.SerialCreated(MACAddress(0)) Then _CommController.CreateSerialObject(MACAddress(0))
             Return _CommController.SendSerial(MACAddress(0), command)
@@ -1216,11 +1225,14 @@ Partial Public MustInherit Class CAmp
 
     ''' <summary>
     ''' Replies from the microcontroller arrive here, one frame at a time, for every unit the comm
-    ''' controller serves; each amp keeps its own.
+    ''' controller serves; the amp that last sent to the unit keeps them.
     ''' </summary>
     Private Sub _CommController_SerialDataReceived(ByVal MAC As String, ByVal data As Byte()) Handles _CommController.SerialDataReceived
         If data Is Nothing OrElse data.Length < 2 Then Exit Sub
         If Not String.Equals(MAC, MACAddress(0), StringComparison.OrdinalIgnoreCase) Then Exit Sub
+        SyncLock SerialOwners
+            If SerialOwners.ContainsKey(MAC) AndAlso SerialOwners(MAC) IsNot Me Then Exit Sub
+        End SyncLock
         Try
             ParseRecvData(data)
         Catch

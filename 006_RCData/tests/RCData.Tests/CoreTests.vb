@@ -287,6 +287,26 @@ Public Class CoreTests
         Assert.Equal(0, cc.SendSerial("001BDE0AFFFF", New Byte() {&HAA, &H9, &HE0, &HCC}))
     End Sub
 
+    ''' <summary>An amp left behind for a unit (deleted from the system, or a network entry a scan
+    ''' replaced) takes none of the replies to the amp that now talks to it.</summary>
+    <Fact>
+    Public Sub AUnitsRepliesGoToTheAmpThatLastSentToIt()
+        Dim old As IAmp = F.Amp("001BDE0A1002"), current As IAmp = F.Amp("001BDE0A1002")
+        Dim oldReports, reports As Integer
+        AddHandler old.PowerSwitch, Sub(isOn) Threading.Interlocked.Increment(oldReports)
+        AddHandler current.PowerSwitch, Sub(isOn) Threading.Interlocked.Increment(reports)
+        old.CheckSerial()
+        SimulatorFixture.WaitFor(Function() oldReports > 0)
+        Assert.True(oldReports > 0)
+        current.CheckSerial()
+        SimulatorFixture.WaitFor(Function() reports > 0)
+        oldReports = 0
+        current.CheckSerial()
+        SimulatorFixture.WaitFor(Function() reports > 1)
+        Assert.True(reports > 1)
+        Assert.Equal(0, oldReports)
+    End Sub
+
     <Fact>
     Public Sub ADeviceWithoutAnAddressGetsOneFromTheRange()
         Dim cc As CommController = F.Logic.CommController
