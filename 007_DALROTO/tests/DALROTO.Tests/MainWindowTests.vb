@@ -582,6 +582,8 @@ Public Class MainWindowTests
         Dim group As Group = StageGroup()
         Try
             App.Ui(Sub() group.SetForBig())
+            ' (made before the units' first reports, it shows them on once they come)
+            Assert.True(MainWindowFixture.WaitFor(Function() App.Ui(Function() GlobalFunctions.BitMapEquals(group.BigPanel.PowerButton.BackgroundImage, Res.power_on))))
             ClickAndSee(group, group.BigPanel.PowerButton, Res.power_off, Function(u, a) Not u.Power And Not a.PowerOn)
             ClickAndSee(group, group.BigPanel.PowerButton, Res.power_on, Function(u, a) u.Power And a.PowerOn)
             ' (the PM2R reports its first output muted when it is not)
