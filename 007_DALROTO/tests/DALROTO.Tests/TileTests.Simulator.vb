@@ -43,8 +43,10 @@ Public Class TileFixture
             Sim.SerialPath = Line.Bus
         End If
         Sim.Start()
-        MainPreferences.SNMPtimeout = 500
-        MainPreferences.SNMPretries = 1
+        ' Shorter than the program's 3 s and three retries, so that tests of a unit that is away end
+        ' sooner, but with room for a busy machine: a read lost there fails the test's read-back.
+        MainPreferences.SNMPtimeout = 1000
+        MainPreferences.SNMPretries = 2
         Logic = New BusinessLogic
         Logic.InitializeComm(MainPreferences)
         Logic.CommController.StartComm()
