@@ -59,43 +59,21 @@ Partial Public Class SourceConnect
                     End If
                 Next
             Next
-            ' Only Tx bundles 1 and 2, channels 1 and 2, have resolution controls. A resolution
-            ' not listed here leaves the current selection unchanged.
-            Select Case amp.TxBundles.GetResolution(1, 1)
-                Case IBundles.BitResolution.Bits16
-                    CNTx1BR1.SelectedItem = "16"
-                Case IBundles.BitResolution.Bits20
-                    CNTx1BR1.SelectedItem = "20"
-                Case IBundles.BitResolution.Bits24
-                    CNTx1BR1.SelectedItem = "24"
-            End Select
-
-            Select Case amp.TxBundles.GetResolution(1, 2)
-                Case IBundles.BitResolution.Bits16
-                    CNTx1BR2.SelectedItem = "16"
-                Case IBundles.BitResolution.Bits20
-                    CNTx1BR2.SelectedItem = "20"
-                Case IBundles.BitResolution.Bits24
-                    CNTx1BR2.SelectedItem = "24"
-            End Select
-
-            Select Case amp.TxBundles.GetResolution(2, 1)
-                Case IBundles.BitResolution.Bits16
-                    CNTx2BR1.SelectedItem = "16"
-                Case IBundles.BitResolution.Bits20
-                    CNTx2BR1.SelectedItem = "20"
-                Case IBundles.BitResolution.Bits24
-                    CNTx2BR1.SelectedItem = "24"
-            End Select
-
-            Select Case amp.TxBundles.GetResolution(2, 2)
-                Case IBundles.BitResolution.Bits16
-                    CNTx2BR2.SelectedItem = "16"
-                Case IBundles.BitResolution.Bits20
-                    CNTx2BR2.SelectedItem = "20"
-                Case IBundles.BitResolution.Bits24
-                    CNTx2BR2.SelectedItem = "24"
-            End Select
+            ' Each Tx bundle's channel has a resolution box named from both, e.g. "CNTx3BR1" for
+            ' bundle 3, channel 1. A resolution not listed here leaves the current selection unchanged.
+            For TxNum As Integer = 1 To 4
+                For ChNum As Integer = 1 To 8
+                    Dim box As DomainUpDown = CType(TxRoutingPanel.Controls("CNTx" & TxNum).Controls("CNTx" & TxNum & "BR" & ChNum), DomainUpDown)
+                    Select Case amp.TxBundles.GetResolution(TxNum, ChNum)
+                        Case IBundles.BitResolution.Bits16
+                            box.SelectedItem = "16"
+                        Case IBundles.BitResolution.Bits20
+                            box.SelectedItem = "20"
+                        Case IBundles.BitResolution.Bits24
+                            box.SelectedItem = "24"
+                    End Select
+                Next
+            Next
             ' ResumeLayout runs on both paths, so the layout is never left suspended.
             ResumeLayout()
         Catch ex As Exception
@@ -348,8 +326,14 @@ Partial Public Class SourceConnect
     End Sub
 
     Private Sub CNTxBR_SelectedItemChanged(ByVal sender As Object, ByVal e As System.EventArgs) _
-        Handles CNTx1BR1.SelectedItemChanged, CNTx1BR2.SelectedItemChanged, _
-        CNTx2BR1.SelectedItemChanged, CNTx2BR2.SelectedItemChanged
+        Handles CNTx1BR1.SelectedItemChanged, CNTx1BR2.SelectedItemChanged, CNTx1BR3.SelectedItemChanged, CNTx1BR4.SelectedItemChanged, _
+        CNTx1BR5.SelectedItemChanged, CNTx1BR6.SelectedItemChanged, CNTx1BR7.SelectedItemChanged, CNTx1BR8.SelectedItemChanged, _
+        CNTx2BR1.SelectedItemChanged, CNTx2BR2.SelectedItemChanged, CNTx2BR3.SelectedItemChanged, CNTx2BR4.SelectedItemChanged, _
+        CNTx2BR5.SelectedItemChanged, CNTx2BR6.SelectedItemChanged, CNTx2BR7.SelectedItemChanged, CNTx2BR8.SelectedItemChanged, _
+        CNTx3BR1.SelectedItemChanged, CNTx3BR2.SelectedItemChanged, CNTx3BR3.SelectedItemChanged, CNTx3BR4.SelectedItemChanged, _
+        CNTx3BR5.SelectedItemChanged, CNTx3BR6.SelectedItemChanged, CNTx3BR7.SelectedItemChanged, CNTx3BR8.SelectedItemChanged, _
+        CNTx4BR1.SelectedItemChanged, CNTx4BR2.SelectedItemChanged, CNTx4BR3.SelectedItemChanged, CNTx4BR4.SelectedItemChanged, _
+        CNTx4BR5.SelectedItemChanged, CNTx4BR6.SelectedItemChanged, CNTx4BR7.SelectedItemChanged, CNTx4BR8.SelectedItemChanged
         Dim ctrl As DomainUpDown = DirectCast(sender, DomainUpDown)
         ' For example, "CNTx2BR1" gives TxNum 2 and ChNum 1.
         Dim TxNum As Integer = Integer.Parse(ctrl.Name.Substring(4, 1))

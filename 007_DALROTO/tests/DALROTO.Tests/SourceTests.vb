@@ -120,6 +120,30 @@ Public Class SourceTests
                End Sub, ExpectDialogs:=True)
     End Sub
     <Fact>
+    Public Sub EachTransmitterChannelsResolutionReachesTheSourceAndShowsWhenTheMatrixIsMadeAgain()
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+                       Dim tile As Source = SourceOnCanvas(host)
+                       DoubleClickOn(tile.RoutingPanel)
+                       Dim matrix As SourceConnect = tile.BigPanel
+                       ClickOnTab(matrix, matrix.TabOutput)
+                       matrix.CNTx2BR5.SelectedItem = "24"
+                       ClickArrow(matrix.CNTx2BR5, Up:=False)
+                       host.Activate()
+                       TypeInto(matrix.CNTx3BR1, "24", Keys.Return)
+                       Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 5))
+                       Assert.Equal(RCData.IBundles.BitResolution.TwentyFourBit, Device().TxBundles.GetResolution(3, 1))
+
+                       ' As an opened project or a new start makes it, from the unit.
+                       Using again As New Source(RCData.AmpFactory.CreateUnit(MAC, F.Logic.CommController))
+                           Assert.Equal("20", again.BigPanel.CNTx2BR5.Text)
+                           Assert.Equal("24", again.BigPanel.CNTx3BR1.Text)
+                       End Using
+                       Assert.Empty(boxes.Texts)
+                   End Using
+               End Sub, ExpectDialogs:=True)
+    End Sub
+    <Fact>
     Public Sub TheRoutingMatrixLinksAndUnlinksATransmitterChannelAndTheSmallPanelDisablesTheTransmitter()
         F.OnUI(Sub()
                    Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
