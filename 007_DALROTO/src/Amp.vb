@@ -5072,7 +5072,7 @@ Partial Public Class Amp
     Private Sub TinyPanelContextMenuStrip_ControlInSysTuneClicked() Handles TinyPanelContextMenuStrip.ControlInSysTuneClicked
         RaiseEvent ControlInSysTune(Me, TinyPanelContextMenuStrip.ControlInSysTuneItem.Checked)
     End Sub
-    Private Sub TinyPanelContextMenuStrip_ImportFromGFBClicked() Handles multiSelectContextMenuStrip.ImportGFBClicked, TinyPanelContextMenuStrip.ImportFromGFBClicked
+    Friend Sub TinyPanelContextMenuStrip_ImportFromGFBClicked() Handles multiSelectContextMenuStrip.ImportGFBClicked, TinyPanelContextMenuStrip.ImportFromGFBClicked
         ' Import is refused for grouped amps. Export below has no such check.
         If myAmp.Groups(1) <> "" Then
             MsgBox("This Speaker is grouped. Please ungroup before importing from a GFB file.", MsgBoxStyle.MsgBoxSetForeground)
@@ -5088,7 +5088,7 @@ Partial Public Class Amp
         End If
     End Sub
 
-    Private Sub TinyPanelContextMenuStrip_ExportToGFBClicked() Handles TinyPanelContextMenuStrip.ExportToGFBClicked
+    Friend Sub TinyPanelContextMenuStrip_ExportToGFBClicked() Handles TinyPanelContextMenuStrip.ExportToGFBClicked
         Dim SFD As SaveFileDialog = New SaveFileDialog()
         SFD.InitialDirectory = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal)
         SFD.Filter = "EASE Generic Filter Bank (*.xgfb)|*.xgfb|All files (*.*)|*.*"

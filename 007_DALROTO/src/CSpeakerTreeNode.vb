@@ -408,6 +408,12 @@ Public Class CSpeakerTreeNode
             End If
         End If
     End Sub
+    Private Sub ImportFromGFB() Handles _AmpOnNetworkContextMenuStrip.ImportFromGFBClicked
+        If TypeOf TreeView Is CSpeakerTreeView Then CType(TreeView, CSpeakerTreeView).RequestNodeGFB(Me, True)
+    End Sub
+    Private Sub ExportToGFB() Handles _AmpOnNetworkContextMenuStrip.ExportToGFBClicked
+        If TypeOf TreeView Is CSpeakerTreeView Then CType(TreeView, CSpeakerTreeView).RequestNodeGFB(Me, False)
+    End Sub
     Private Sub Rename() Handles _AmpOnNetworkContextMenuStrip.RenameClicked, _ScannedAmpContextMenuStrip.Renameclicked, _SourceOnNetworkContextMenuStrip.RenameClicked, _ScannedSourceContextMenuStrip.RenameClicked, _GroupNodeContextMenustrip.RenameClicked
         Me.BeginEdit()
     End Sub

@@ -16,6 +16,7 @@ Partial Public Class CSpeakerTreeView
     Public Event DeleteNode(ByRef NodeToDelete As CSpeakerTreeNode)
     Public Event UpdateNodeDSP(ByRef NodeToUpdate As CSpeakerTreeNode)
     Public Event UpdateNodeMicro(ByRef NodeToUpdate As CSpeakerTreeNode)
+    Public Event NodeGFB(ByRef NodeToUse As CSpeakerTreeNode, ByVal Import As Boolean)
     Public Event ScanNetworkRequest()
     Public Event BuildArraysRequest()
 #End Region
@@ -552,6 +553,10 @@ Partial Public Class CSpeakerTreeView
 
     Friend Sub RequestNodeMicroUpdate(ByRef NodeToUpdate As CSpeakerTreeNode)
         RaiseEvent UpdateNodeMicro(NodeToUpdate)
+    End Sub
+
+    Friend Sub RequestNodeGFB(ByRef NodeToUse As CSpeakerTreeNode, ByVal Import As Boolean)
+        RaiseEvent NodeGFB(NodeToUse, Import)
     End Sub
 
     Friend Sub RequestNodeControlInSysTune(ByRef NodeToControl As CSpeakerTreeNode, ByVal Controlled As Boolean)

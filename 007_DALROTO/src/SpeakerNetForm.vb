@@ -2832,6 +2832,11 @@ Partial Public Class SpeakerNetForm
         NodeToUpdate.GenerateAmpToolTip()
     End Sub
 
+    ' An amp node's GFB items do what its tile's do, refusal of a grouped amp included.
+    Private Sub NodeGFB(ByRef NodeToUse As CSpeakerTreeNode, ByVal Import As Boolean) Handles SystemView.NodeGFB
+        Dim AmpItem As Amp = CType(SystemGrouping.Controls.Item(NodeToUse.Name), Amp)
+        If Import Then AmpItem.TinyPanelContextMenuStrip_ImportFromGFBClicked() Else AmpItem.TinyPanelContextMenuStrip_ExportToGFBClicked()
+    End Sub
 
     Private Sub ControlInSysTune(ByRef NodeToControl As CSpeakerTreeNode, ByVal Controlled As Boolean) Handles SystemView.ControlNodeInSysTune
         Dim UIObj As SystemGroupItem = SystemGrouping.Controls.Item(NodeToControl.Name)
