@@ -42,7 +42,8 @@ Partial Class PreferencesMenu
         '================================================================
         CheckUseSerialPort.Checked = MainPreferences.SerialPortOn
         If MainPreferences.SerialPortOn Then
-            ' If the stored name is not in the list, the selection does not change.
+            ' A stored port that the machine does not list (e.g. a pty) is added, so that OK keeps it.
+            If MainPreferences.SerialPortName <> "" AndAlso Not SerialPortName.Items.Contains(MainPreferences.SerialPortName) Then SerialPortName.Items.Add(MainPreferences.SerialPortName)
             SerialPortName.SelectedItem = MainPreferences.SerialPortName
             SerialBaudRate.SelectedItem = MainPreferences.SerialPortBaud.ToString
             SerialParity.SelectedIndex = MainPreferences.SerialPortParity

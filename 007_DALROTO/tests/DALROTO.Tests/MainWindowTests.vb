@@ -723,6 +723,46 @@ Public Class MainWindowTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' On a serial port that the machine does not list (a pty of socat; without socat and the pty shim
+    ''' there is none): OK keeps it, saves it and restarts the server on it.
+    ''' </summary>
+    <Fact>
+    Public Sub PreferencesOK_RestartsTheSerialRemoteControlServerOnItsPort()
+        Using line As DeviceSimulator.SerialLine = DeviceSimulator.SerialLine.Open(), kept As New PreferencesFileKept
+            If line Is Nothing Then
+                Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): serial test not run")
+                Return
+            End If
+            Dim name As String = MainPreferences.SerialPortName
+            MainPreferences.SerialPortOn = True
+            MainPreferences.SerialPortName = line.Host
+            Try
+                App.BeginUi(Sub() Form.PreferencesToolStripMenuItem.PerformClick())
+                Dim preferences As PreferencesMenu = App.Dialog(Of PreferencesMenu)()
+                App.Ui(Sub() preferences.OKButton.PerformClick())
+                ' The window's thread takes this call after HandlePreferences, which ends with the cursor back.
+                Assert.Equal(Cursors.Default, App.Ui(Function() Form.Cursor))
+                Using bus As New IO.Ports.SerialPort(line.Bus)
+                    bus.Open()
+                    bus.Write("<DALROTORemoteRequest/>")
+                    Dim reply As String = ""
+                    Assert.True(MainWindowFixture.WaitFor(Function()
+                                                              reply &= bus.ReadExisting()
+                                                              Return reply = "<DALROTORemoteResponse />"
+                                                          End Function), reply)
+                End Using
+                Dim saved As New RCData.Prefs
+                saved.ReadPrefs()
+                Assert.Equal(line.Host, saved.SerialPortName)
+            Finally
+                MainPreferences.SerialPortOn = False
+                MainPreferences.SerialPortName = name
+                App.Ui(Sub() GetType(SpeakerNetForm).GetField("Logic", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form).ExternalCommController.StopComm())
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PipeAttach_OpensTheSysTuneWindowAndRepliesWithItsHandle()
         Using pipe As New IO.Pipes.NamedPipeClientStream("DALROTO")
