@@ -18,20 +18,8 @@ Partial Public Class ControlPanel
         ' flickering.
         Me.SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.UserPaint, True)
         SetUpGraph()
-        NumbersBesideArrows(Me)
         canvas.Controls.Add(Me)
         Me.Location = New Point(0, 0)
-    End Sub
-
-    ''' <summary>
-    ''' Mono's up-down lays its text box over its whole width, under its arrows, so a right-aligned number ends
-    ''' beneath them (in the 43-px boxes "63" shows nothing, "1000" shows "1("). With the text box in front the
-    ''' arrows take their place first and the text box the rest, as on Windows; the boxes keep their size.
-    ''' </summary>
-    Private Shared Sub NumbersBesideArrows(ByVal Parent As Control)
-        For Each child As Control In Parent.Controls
-            If TypeOf child Is UpDownBase Then child.Controls.OfType(Of TextBox).First.BringToFront() Else NumbersBesideArrows(child)
-        Next
     End Sub
 
     Private Sub SetUpGraph()

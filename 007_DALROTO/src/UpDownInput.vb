@@ -4,8 +4,9 @@
 ''' while the box still has the focus, and a DomainUpDown takes a typed item on Return. Mono's boxes focus nothing on
 ''' a click on their arrows, take a typed number only once the focus has gone, and never take a typed item (a Return
 ''' goes into the text); and a double-click in their text throws in Mono's word selection when the text is one
-''' character. The program adds this filter as it starts (My.Application's Startup), so each mouse and key message
-''' to a box comes here first.
+''' character. Mono's boxes also lay their text box over their whole width, under their arrows, so a right-aligned
+''' number ends beneath them (in a 43-px box "63" shows nothing, "1000" shows "1("). The program adds this filter as it
+''' starts (My.Application's Startup), so each message to a box (its first paint at the latest) comes here first.
 ''' </summary>
 Friend Class UpDownInput
     Implements IMessageFilter
@@ -16,12 +17,16 @@ Friend Class UpDownInput
     ' The text of the box pressed last, and when: a press on it again within the double-click time is a double-click.
     Private LastPressed As Control
     Private LastPress As DateTime
+    Private Shared ReadOnly ValidateEditText As Reflection.MethodInfo = GetType(UpDownBase).GetMethod("ValidateEditText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private Shared ReadOnly UserEdit As Reflection.PropertyInfo = GetType(UpDownBase).GetProperty("UserEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
 
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         Dim part As Control = Control.FromHandle(m.HWnd)
         Dim box As UpDownBase = If(part Is Nothing, Nothing, TryCast(part.Parent, UpDownBase))
         If box Is Nothing Then Return False
         Dim edit As TextBox = box.Controls.OfType(Of TextBox).First
+        ' With the text box in front the arrows take their place first and the text box the rest, as on Windows.
+        If box.Controls(0) IsNot edit Then edit.BringToFront()
         If m.Msg = WM_LBUTTONDOWN Or m.Msg = WM_LBUTTONDBLCLK Then
             If part IsNot edit Then
                 edit.Focus()
@@ -29,14 +34,17 @@ Friend Class UpDownInput
                 Dim again As Boolean = part Is LastPressed AndAlso (DateTime.Now - LastPress).TotalMilliseconds <= SystemInformation.DoubleClickTime
                 LastPressed = part
                 LastPress = DateTime.Now
-                ' Mono's text box would select the word itself; the number is selected whole here instead.
+                ' Mono's text box would select the word itself; the number is selected whole here instead. A Mono
+                ' DomainUpDown still marked as typed into would take the selection as typed and append to it.
+                If again And TypeOf box Is DomainUpDown Then UserEdit.SetValue(box, False, Nothing)
                 If again Then edit.SelectAll()
                 Return again
             End If
         ElseIf m.Msg = WM_KEYDOWN And (m.WParam.ToInt32 = Keys.Tab Or m.WParam.ToInt32 = Keys.Return) Then
             If TypeOf box Is NumericUpDown Then
-                ' Reading the value takes the typed text.
-                Dim value As Decimal = CType(box, NumericUpDown).Value
+                ' Takes the typed text, as Mono's Return does: Mono's box may not have marked it as typed (reading
+                ' Value would then keep the old value), when the text it last wrote itself was already shown.
+                ValidateEditText.Invoke(box, Nothing)
             Else
                 Dim list As DomainUpDown = CType(box, DomainUpDown)
                 For index As Integer = 0 To list.Items.Count - 1

@@ -101,11 +101,13 @@ Public Class SourceTests
                        Assert.Equal(3, linked.Transceiver)
                        Assert.Equal(4, linked.Channel)
 
-                       ' A bundle typed and left with Tab; a resolution set with the arrows, then typed and ended
-                       ' with Return.
+                       ' A bundle typed and left with Tab, and typed again; a resolution set with the arrows, then
+                       ' typed and ended with Return.
                        host.Activate()
                        TypeInto(matrix.CNRx3Bundle, "123", Keys.Tab)
                        Assert.Equal(123, Device().RxBundles.BundleNum(3))
+                       TypeInto(matrix.CNRx3Bundle, "9", Keys.Tab)
+                       Assert.Equal(9, Device().RxBundles.BundleNum(3))
                        ClickOnTab(matrix, matrix.TabOutput)
                        matrix.CNTx2BR1.SelectedItem = "24"
                        ClickArrow(matrix.CNTx2BR1, Up:=False)
