@@ -42,7 +42,10 @@ Public Class CommController
     Private _SerialThread As Thread
 
     Private ReadOnly _SetQueue As New Queue(Of KeyValuePair(Of String, Object()()))
-    Private _SetBusy As Boolean
+    ''' <summary>
+    ''' The address of the write being sent; Nothing while none is.
+    ''' </summary>
+    Private _SetAddress As String
     Private _SetThread As Thread
     Private _Disposed As Boolean
 
@@ -299,8 +302,21 @@ Public Class CommController
         Return s
     End Function
 
+    ''' <summary>
+    ''' A read of a device first waits for the writes queued to it, so it reads what they wrote.
+    ''' </summary>
+    Private Sub WaitForQueuedSets(ByVal IP As Object)
+        Dim address As String = IPText(IP)
+        SyncLock _SetQueue
+            While Not _Disposed And (address.Equals(_SetAddress) Or _SetQueue.Any(Function(job) job.Key = address))
+                Monitor.Wait(_SetQueue)
+            End While
+        End SyncLock
+    End Sub
+
     Public Function GetSNMPInt(ByVal IP As Object, ByVal OID As String, ByRef Value As Integer) As Boolean
         Try
+            WaitForQueuedSets(IP)
             Value = NewSnmp(IP).GetInteger(OID, False)
             Return True
         Catch
@@ -310,6 +326,7 @@ Public Class CommController
 
     Public Function GetSNMPString(ByVal IP As Object, ByVal OID As String, ByRef Value As String) As Boolean
         Try
+            WaitForQueuedSets(IP)
             Value = NewSnmp(IP).GetString(OID, False)
             Return True
         Catch
@@ -319,6 +336,7 @@ Public Class CommController
 
     Public Function GetSNMPIP(ByVal IP As Object, ByVal OID As String, ByRef Value As String) As Boolean
         Try
+            WaitForQueuedSets(IP)
             Value = NewSnmp(IP).GetIPAddress(OID, False)
             Return True
         Catch
@@ -332,6 +350,7 @@ Public Class CommController
     ''' </summary>
     Public Function GetSNMPBulk(ByVal IP As Object, ByVal OIDs() As String, ByRef Values As Object()()) As Boolean
         Try
+            WaitForQueuedSets(IP)
             Dim rows As New List(Of Object())
             For start As Integer = 0 To OIDs.Length - 1 Step 30
                 Dim count As Integer = Math.Min(30, OIDs.Length - start)
@@ -402,7 +421,7 @@ Public Class CommController
     ''' </summary>
     Public Function SetSNMPQueueEmpty() As Boolean
         SyncLock _SetQueue
-            Return _SetQueue.Count = 0 And Not _SetBusy
+            Return _SetQueue.Count = 0 And _SetAddress Is Nothing
         End SyncLock
     End Function
 
@@ -429,13 +448,14 @@ Public Class CommController
         While Not _Disposed
             Dim job As KeyValuePair(Of String, Object()())
             SyncLock _SetQueue
-                _SetBusy = False
+                _SetAddress = Nothing
+                Monitor.PulseAll(_SetQueue)
                 While _SetQueue.Count = 0 And Not _Disposed
                     Monitor.Wait(_SetQueue)
                 End While
                 If _Disposed Then Exit While
                 job = _SetQueue.Dequeue
-                _SetBusy = True
+                _SetAddress = job.Key
             End SyncLock
             Try
                 NewSnmp(job.Key).SetBulk(job.Value, False)

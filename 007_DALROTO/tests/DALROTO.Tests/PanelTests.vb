@@ -151,6 +151,21 @@ Public Class PanelTests
         End With
     End Sub
 
+    ''' <summary>
+    ''' A new limit is read back from the amp after its write: back on the tab, the boxes show the
+    ''' limits last typed, not the ones before.
+    ''' </summary>
+    <Fact>
+    Public Sub EngineeringLimitsShowTheLastEditAfterATabSwitch()
+        Dim Tile As Amp = F.OpenTab(LimitAmpMAC, Function(p) p.TabEngineering, True)
+        PanelFixture.UserSets(Tile.BigPanel._EngineeringPanel.LFThermalLimit, -4)
+        PanelFixture.UserSets(Tile.BigPanel._EngineeringPanel.LFPeakLimit, -3)
+        Tile.BigPanel.MainTabs.SelectedTab = Tile.BigPanel.TabAbout
+        Tile.BigPanel.MainTabs.SelectedTab = Tile.BigPanel.TabEngineering
+        Assert.Equal(-4D, Tile.BigPanel._EngineeringPanel.LFThermalLimit.Value)
+        Assert.Equal(-3D, Tile.BigPanel._EngineeringPanel.LFPeakLimit.Value)
+    End Sub
+
     <Fact>
     Public Sub IOInputsPadAndCalriLixRoutingReachTheAmp()
         Dim Tile As Amp = F.OpenTab(AmpMAC, Function(p) p.TabIO)
