@@ -687,6 +687,9 @@ Public Class UpdateDSPFirmware
         Dim newAmp As IAmp = AmpFactory.CreateUnit(amp.MACAddress(0), amp.CommController)
         If amp.GetType() IsNot newAmp.GetType() Then
             'we changed models
+            ' Its tile shows the new unit from here on, so its values are read first, as a drop
+            ' onto a tile reads them.
+            newAmp.pullAllValues(Nothing)
             DirectCast(Owner, SpeakerNetForm).ReplaceAmp(amp, newAmp)
             amp = newAmp
             If TypeOf amp Is IIconyx Then
