@@ -101,7 +101,7 @@ Public Class SourceTests
                        Assert.Equal(3, linked.Transceiver)
                        Assert.Equal(4, linked.Channel)
 
-                       ' A bundle typed and left with Tab, and typed again; a resolution set with the arrows, then
+                       ' A bundle typed and left with Tab, and typed again; a resolution set with the arrows, another
                        ' typed and ended with Return.
                        host.Activate()
                        TypeInto(matrix.CNRx3Bundle, "123", Keys.Tab)
@@ -109,38 +109,19 @@ Public Class SourceTests
                        TypeInto(matrix.CNRx3Bundle, "9", Keys.Tab)
                        Assert.Equal(9, Device().RxBundles.BundleNum(3))
                        ClickOnTab(matrix, matrix.TabOutput)
-                       matrix.CNTx2BR1.SelectedItem = "24"
-                       ClickArrow(matrix.CNTx2BR1, Up:=False)
-                       Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 1))
-                       TypeInto(matrix.CNTx2BR1, "16", Keys.Return)
-                       Assert.Equal(RCData.IBundles.BitResolution.SixteenBit, Device().TxBundles.GetResolution(2, 1))
-
-                       matrix.SizeButton.PerformClick()
-                       Assert.True(tile.RoutingPanel.Visible)
-                       Assert.Empty(boxes.Texts)
-                   End Using
-               End Sub, ExpectDialogs:=True)
-    End Sub
-    <Fact>
-    Public Sub EachTransmitterChannelsResolutionReachesTheSourceAndShowsWhenTheMatrixIsMadeAgain()
-        F.OnUI(Sub()
-                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
-                       Dim tile As Source = SourceOnCanvas(host)
-                       DoubleClickOn(tile.RoutingPanel)
-                       Dim matrix As SourceConnect = tile.BigPanel
-                       ClickOnTab(matrix, matrix.TabOutput)
                        matrix.CNTx2BR5.SelectedItem = "24"
                        ClickArrow(matrix.CNTx2BR5, Up:=False)
-                       host.Activate()
-                       TypeInto(matrix.CNTx3BR1, "24", Keys.Return)
                        Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 5))
-                       Assert.Equal(RCData.IBundles.BitResolution.TwentyFourBit, Device().TxBundles.GetResolution(3, 1))
-
+                       TypeInto(matrix.CNTx3BR1, "16", Keys.Return)
+                       Assert.Equal(RCData.IBundles.BitResolution.SixteenBit, Device().TxBundles.GetResolution(3, 1))
                        ' As an opened project or a new start makes it, from the unit.
                        Using again As New Source(RCData.AmpFactory.CreateUnit(MAC, F.Logic.CommController))
                            Assert.Equal("20", again.BigPanel.CNTx2BR5.Text)
-                           Assert.Equal("24", again.BigPanel.CNTx3BR1.Text)
+                           Assert.Equal("16", again.BigPanel.CNTx3BR1.Text)
                        End Using
+
+                       matrix.SizeButton.PerformClick()
+                       Assert.True(tile.RoutingPanel.Visible)
                        Assert.Empty(boxes.Texts)
                    End Using
                End Sub, ExpectDialogs:=True)
