@@ -36,10 +36,11 @@ Partial Public Class PreferencesMenu
 
     ''' <summary>
     ''' Clearing the check here means minimize-to-tray can never stay on while the tray is unused.
-    ''' Re-enabling does not restore the earlier check.
+    ''' Re-enabling does not restore the earlier check. Only an unticked tray clears it: Mono also
+    ''' disables the whole dialog while a message box is up.
     ''' </summary>
     Private Sub CheckMinimizeToSysTray_EnabledChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckMinimizeToSysTray.EnabledChanged
-        If Not CheckMinimizeToSysTray.Enabled Then
+        If Not CheckUseSysTray.Checked Then
             CheckMinimizeToSysTray.Checked = False
         End If
     End Sub

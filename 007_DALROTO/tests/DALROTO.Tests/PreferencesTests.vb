@@ -56,7 +56,10 @@ Public Class PreferencesTests
         Try
             Using sink As New SmtpSink, boxes As New MessageBoxes
                 Dim dlg As New PreferencesMenu(F.Logic.CommController)
+                Dim trayKept As Boolean
                 ShowDriven(dlg, Sub()
+                                    dlg.CheckUseSysTray.Checked = True
+                                    dlg.CheckMinimizeToSysTray.Checked = True
                                     dlg.PrefsTabs.SelectedTab = dlg.ErrorNotifTab
                                     dlg.NewNotifName.Text = "Desk"
                                     dlg.NewNotifEmail.Text = "desk@example.com"
@@ -66,9 +69,12 @@ Public Class PreferencesTests
                                     dlg.SMTPPort.Text = sink.Port.ToString()
                                     dlg.SMTPAuthCheck.Checked = False
                                     dlg.SendTestEmail.PerformClick()
+                                    ' The box disabled the dialog while it was up (Mono); the tray ticks stay.
+                                    trayKept = dlg.CheckUseSysTray.Checked And dlg.CheckMinimizeToSysTray.Checked
                                     dlg.Cancel_Button.PerformClick()
                                 End Sub)
                 Assert.Contains("Send successful. Please check your Inbox!", boxes.Texts)
+                Assert.True(trayKept, "The message box unticked Minimize to System Tray.")
                 Assert.Contains("RCPT TO:<desk@example.com>", sink.Messages.Single())
                 Assert.Contains("Testing, Testing... 1, 2, 3...", sink.Messages.Single())
             End Using
