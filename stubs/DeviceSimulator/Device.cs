@@ -65,7 +65,7 @@ namespace DeviceSimulator
                 Snmp["1.3.6.1.4.1.2680.1.3.3.3.1.2.2"] = SnmpValue.Int(macBytes[5]);            // unique ID LSB
             }
             if (Kind != DeviceKind.Source)
-                foreach (KeyValuePair<string, long> register in StartRegisters())
+                foreach (KeyValuePair<string, long> register in StartRegisters(words[2]))
                     Snmp[register.Key] = SnmpValue.Int(register.Value);
             Snmp.Written += OnSnmpWritten;
 
@@ -83,13 +83,15 @@ namespace DeviceSimulator
             }
         }
 
-        /// <summary>The DSP registers a DALROTO unit starts with (registers.cfg, built in): OID and value.</summary>
-        private static IEnumerable<KeyValuePair<string, long>> StartRegisters()
+        /// <summary>The DSP registers a DALROTO unit at rate ("48kHz", "96kHz") starts with (registers.cfg, built in): OID and value.</summary>
+        private static IEnumerable<KeyValuePair<string, long>> StartRegisters(string rate)
         {
             using (StreamReader reader = new StreamReader(typeof(SimDevice).Assembly.GetManifestResourceStream("registers.cfg")))
                 foreach (string line in reader.ReadToEnd().Split('\n'))
                 {
                     string[] tokens = line.Split('#')[0].Split(new[] { ' ', '\t', '\r' }, StringSplitOptions.RemoveEmptyEntries);
+                    if (tokens.Length > 0 && tokens[0].EndsWith("kHz"))
+                        tokens = tokens[0] == rate ? tokens.Skip(1).ToArray() : new string[0];
                     foreach (string pair in tokens.Skip(1))
                         yield return new KeyValuePair<string, long>("1.3.6.1.4.1.2680.1.4.2." + tokens[0] + ".2.1.2." + pair.Split('=')[0],
                             long.Parse(pair.Split('=')[1]));
