@@ -12,16 +12,24 @@ Friend Class UpDownInput
     Implements IMessageFilter
 
     Private Const WM_KEYDOWN As Integer = &H100
+    Private Const WM_CHAR As Integer = &H102
     Private Const WM_LBUTTONDOWN As Integer = &H201
     Private Const WM_LBUTTONDBLCLK As Integer = &H203
     ' The text of the box pressed last, and when: a press on it again within the double-click time is a double-click.
     Private LastPressed As Control
     Private LastPress As DateTime
+    ' The text a character was typed into last, until a key or a press, and whether the key now down came right after.
+    Private Typed As Control
+    Private Typing As Boolean
     Private Shared ReadOnly ValidateEditText As Reflection.MethodInfo = GetType(UpDownBase).GetMethod("ValidateEditText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
     Private Shared ReadOnly UserEdit As Reflection.PropertyInfo = GetType(UpDownBase).GetProperty("UserEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
 
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         Dim part As Control = Control.FromHandle(m.HWnd)
+        If m.Msg = WM_KEYDOWN Or m.Msg = WM_LBUTTONDOWN Then
+            Typing = part Is Typed
+            Typed = Nothing
+        End If
         Dim box As UpDownBase = If(part Is Nothing, Nothing, TryCast(part.Parent, UpDownBase))
         If box Is Nothing Then Return False
         Dim edit As TextBox = box.Controls.OfType(Of TextBox).First
@@ -34,9 +42,7 @@ Friend Class UpDownInput
                 Dim again As Boolean = part Is LastPressed AndAlso (DateTime.Now - LastPress).TotalMilliseconds <= SystemInformation.DoubleClickTime
                 LastPressed = part
                 LastPress = DateTime.Now
-                ' Mono's text box would select the word itself; the number is selected whole here instead. A Mono
-                ' DomainUpDown still marked as typed into would take the selection as typed and append to it.
-                If again And TypeOf box Is DomainUpDown Then UserEdit.SetValue(box, False, Nothing)
+                ' Mono's text box would select the word itself; the number is selected whole here instead.
                 If again Then edit.SelectAll()
                 Return again
             End If
@@ -53,6 +59,13 @@ Friend Class UpDownInput
                 ' Mono's DomainUpDown would put the Return into its text.
                 Return m.WParam.ToInt32 = Keys.Return
             End If
+        ElseIf m.Msg = WM_CHAR And TypeOf box Is DomainUpDown Then
+            ' Mono's DomainUpDown, while marked as typed into (the designer's Text marks it), takes its selected text as
+            ' the item typed so far and adds the key to it. A key typed after a press or after a key that types nothing
+            ' starts a new item instead, as it replaces a selection from the start on Windows (Mono's box replaces one
+            ' further on as Windows does).
+            If Not Typing And edit.SelectionStart = 0 Then UserEdit.SetValue(box, False, Nothing)
+            Typed = part
         End If
         Return False
     End Function

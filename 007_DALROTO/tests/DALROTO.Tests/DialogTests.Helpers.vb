@@ -121,7 +121,7 @@ Public Module Dialogs
         ClickOn(landed)
     End Sub
 
-    Public Const WM_KEYDOWN As Integer = &H100, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
+    Public Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
 
     ''' <summary>
     ''' A mouse or key message as the program's message loop hands it to a control: to the message filters first, a
@@ -152,6 +152,21 @@ Public Module Dialogs
         edit.Focus()
         edit.Text = Text
         Deliver(edit, WM_KEYDOWN, Key)
+    End Sub
+
+    ''' <summary>
+    ''' Keys pressed on the focused control as Mono's message loop hands them on (see Deliver): each its WM_KEYDOWN, a
+    ''' digit then its WM_CHAR; Shift is down (in Mono's X11 key state) for a key given with Keys.Shift.
+    ''' </summary>
+    Public Sub PressKeys(ByVal Target As Control, ByVal ParamArray KeyData() As Keys)
+        Dim keyboard As Object = Type.GetType("System.Windows.Forms.XplatUIX11, System.Windows.Forms").GetField("Keyboard", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing)
+        Dim state As Byte() = keyboard.GetType().GetField("key_state_table", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(keyboard)
+        For Each key As Keys In KeyData
+            state(Keys.ShiftKey) = If(key.HasFlag(Keys.Shift), &H80, 0)
+            Deliver(Target, WM_KEYDOWN, key And Keys.KeyCode)
+            If key >= Keys.D0 And key <= Keys.D9 Then Deliver(Target, WM_CHAR, key)
+        Next
+        state(Keys.ShiftKey) = 0
     End Sub
 
     Public Sub DoubleClickOn(ByVal Target As Control)

@@ -102,7 +102,7 @@ Public Class SourceTests
                        Assert.Equal(4, linked.Channel)
 
                        ' A bundle typed and left with Tab, and typed again; a resolution set with the arrows, another
-                       ' typed and ended with Return.
+                       ' typed and ended with Return, and typed over once its text is selected by keys.
                        host.Activate()
                        TypeInto(matrix.CNRx3Bundle, "123", Keys.Tab)
                        Assert.Equal(123, Device().RxBundles.BundleNum(3))
@@ -114,10 +114,12 @@ Public Class SourceTests
                        Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(2, 5))
                        TypeInto(matrix.CNTx3BR1, "16", Keys.Return)
                        Assert.Equal(RCData.IBundles.BitResolution.SixteenBit, Device().TxBundles.GetResolution(3, 1))
+                       PressKeys(matrix.CNTx3BR1.Controls.OfType(Of TextBox).Single, Keys.End, Keys.Shift Or Keys.Home, Keys.D2, Keys.D0, Keys.Return)
+                       Assert.Equal(RCData.IBundles.BitResolution.TwentyBit, Device().TxBundles.GetResolution(3, 1))
                        ' As an opened project or a new start makes it, from the unit.
                        Using again As New Source(RCData.AmpFactory.CreateUnit(MAC, F.Logic.CommController))
                            Assert.Equal("20", again.BigPanel.CNTx2BR5.Text)
-                           Assert.Equal("16", again.BigPanel.CNTx3BR1.Text)
+                           Assert.Equal("20", again.BigPanel.CNTx3BR1.Text)
                        End Using
 
                        matrix.SizeButton.PerformClick()
