@@ -15,7 +15,8 @@ Friend Class UpDownInput
     Private Const WM_CHAR As Integer = &H102
     Private Const WM_LBUTTONDOWN As Integer = &H201
     Private Const WM_LBUTTONDBLCLK As Integer = &H203
-    ' The text of the box pressed last, and when: a press on it again within the double-click time is a double-click.
+    ' The text of the box pressed last, and when: a press on it again within the double-click time, while it still has
+    ' the focus, is a double-click.
     Private LastPressed As Control
     Private LastPress As DateTime
     ' The text a character was typed into last, until a key or a press, and whether the key now down came right after.
@@ -26,7 +27,7 @@ Friend Class UpDownInput
 
     Public Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
         Dim part As Control = Control.FromHandle(m.HWnd)
-        If m.Msg = WM_KEYDOWN Or m.Msg = WM_LBUTTONDOWN Then
+        If m.Msg = WM_KEYDOWN Or m.Msg = WM_LBUTTONDOWN Or m.Msg = WM_LBUTTONDBLCLK Then
             Typing = part Is Typed
             Typed = Nothing
         End If
@@ -39,9 +40,12 @@ Friend Class UpDownInput
             If part IsNot edit Then
                 edit.Focus()
             Else
-                Dim again As Boolean = part Is LastPressed AndAlso (DateTime.Now - LastPress).TotalMilliseconds <= SystemInformation.DoubleClickTime
+                Dim again As Boolean = part Is LastPressed AndAlso part.Focused AndAlso (DateTime.Now - LastPress).TotalMilliseconds <= SystemInformation.DoubleClickTime
                 LastPressed = part
                 LastPress = DateTime.Now
+                ' Else a single click: it focuses the box, which Mono's text box does not on a press that comes as a
+                ' double-click (WM_LBUTTONDBLCLK: a press again within the double-click time, e.g. back after a Tab).
+                If Not again Then edit.Focus()
                 ' Mono's text box would select the word itself; the number is selected whole here instead.
                 If again Then edit.SelectAll()
                 Return again

@@ -121,7 +121,7 @@ Public Module Dialogs
         ClickOn(landed)
     End Sub
 
-    Public Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202
+    Public Const WM_KEYDOWN As Integer = &H100, WM_CHAR As Integer = &H102, WM_LBUTTONDOWN As Integer = &H201, WM_LBUTTONUP As Integer = &H202, WM_LBUTTONDBLCLK As Integer = &H203
 
     ''' <summary>
     ''' A mouse or key message as the program's message loop hands it to a control: to the message filters first, a
@@ -145,11 +145,13 @@ Public Module Dialogs
     End Sub
 
     ''' <summary>
-    ''' Text typed into a NumericUpDown or DomainUpDown, then the key (Tab, Return).
+    ''' A click in the text of a NumericUpDown or DomainUpDown, text typed into it, then the key (Tab, Return). Mono
+    ''' hands a press within the double-click time of the one before at the same place on as WM_LBUTTONDBLCLK.
     ''' </summary>
-    Public Sub TypeInto(ByVal Box As UpDownBase, ByVal Text As String, ByVal Key As Keys)
+    Public Sub TypeInto(ByVal Box As UpDownBase, ByVal Text As String, ByVal Key As Keys, Optional ByVal Press As Integer = WM_LBUTTONDOWN)
         Dim edit As TextBox = Box.Controls.OfType(Of TextBox).Single
-        edit.Focus()
+        Deliver(edit, Press, 1, New Point(5, 5))
+        Deliver(edit, WM_LBUTTONUP, 0, New Point(5, 5))
         edit.Text = Text
         Deliver(edit, WM_KEYDOWN, Key)
     End Sub

@@ -101,12 +101,13 @@ Public Class SourceTests
                        Assert.Equal(3, linked.Transceiver)
                        Assert.Equal(4, linked.Channel)
 
-                       ' A bundle typed and left with Tab, and typed again; a resolution set with the arrows, another
-                       ' typed and ended with Return, and typed over once its text is selected by keys.
+                       ' A bundle typed and left with Tab, and typed again after a click back into it at once (within
+                       ' the double-click time); a resolution set with the arrows, another typed and ended with Return,
+                       ' and typed over once its text is selected by keys.
                        host.Activate()
                        TypeInto(matrix.CNRx3Bundle, "123", Keys.Tab)
-                       Assert.Equal(123, Device().RxBundles.BundleNum(3))
-                       TypeInto(matrix.CNRx3Bundle, "9", Keys.Tab)
+                       Assert.Equal(123, tile.myAmp.RxBundles.BundleNum(3))
+                       TypeInto(matrix.CNRx3Bundle, "9", Keys.Tab, WM_LBUTTONDBLCLK)
                        Assert.Equal(9, Device().RxBundles.BundleNum(3))
                        ClickOnTab(matrix, matrix.TabOutput)
                        matrix.CNTx2BR5.SelectedItem = "24"
