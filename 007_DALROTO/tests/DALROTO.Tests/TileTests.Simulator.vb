@@ -195,6 +195,15 @@ Public Class TileFixture
             AskState(tile.myAmp, 30)
         End If
         Dim synced As Boolean = False
+        Dim answered As Boolean = False
+        ' The pull ends by asking for the unit's status, and the tile's unit rereads its delay from the
+        ' device when the answer comes (CalcMaxDelay, on the serial thread): a delay set before then
+        ' could be read back over with the one the device still held. This handler runs after the
+        ' unit's own.
+        Dim status As CommController.SerialDataReceivedEventHandler = Sub(From, Data)
+                                                                          If synced And From = MAC And Data.Length > 1 AndAlso Data(1) = &HA Then answered = True
+                                                                      End Sub
+        AddHandler Logic.CommController.SerialDataReceived, status
         AddHandler tile.myAmp.SyncingValEnd, Sub(ok) synced = True
         tile.myAmp.StartPullThread()
         ' An Iconyx unit's first pull reads its ten preset slots, 8 reads each with the column's ADC
@@ -202,6 +211,8 @@ Public Class TileFixture
         ' second.
         Pump(Function() synced And tile.TinyPanel.StatLabel.Text <> "SYNCING" And Logic.CommController.SetSNMPQueueEmpty, If(TypeOf tile.myAmp Is IIconyx, 150, 30))
         Assert.True(synced, "The unit did not finish syncing.")
+        Pump(Function() answered, 3)
+        RemoveHandler Logic.CommController.SerialDataReceived, status
         answers.Dispose()
         Assert.True(answers.Texts.Count = 0, String.Join(Environment.NewLine, answers.Texts))
         Return tile
