@@ -246,8 +246,13 @@ Public Class TileFixture
     Public Sub ClearCanvas()
         OnUI(Sub()
                  For Each tile As SystemGroupItem In Window.SystemGrouping.Controls.OfType(Of SystemGroupItem).ToList
+                     ' An Invoke that a device thread (the serial one) posted to the tile runs before the
+                     ' tile's window goes: Mono drops it with the window, and the poster waits forever.
+                     Windows.Forms.Application.DoEvents()
                      Window.SystemGrouping.Controls.Remove(tile)
                      tile.Dispose()
+                     ' As DeleteAmpUI: the unit outlives its tile, and its events no longer reach it.
+                     If TypeOf tile Is Amp Then DirectCast(tile, Amp).myAmp = Nothing
                  Next
              End Sub)
     End Sub
