@@ -28,9 +28,11 @@ Public Class MainWindowFixture
         UiThread = New Thread(Sub()
                                   Form = New SpeakerNetForm
                                   AddHandler Form.Shown, Sub() shown.Set()
-                                  ' A box left open 10 s is closed, so a test that did not expect it fails instead of hanging.
+                                  ' A box left open 30 s is closed, so a test that did not expect it fails instead of hanging.
+                                  ' (Add New Speaker(s) stays open about 11 s while a virtual IC48 asks its six columns
+                                  ' for their versions, 1.5 s each.)
                                   Using watch As New System.Windows.Forms.Timer With {.Interval = 250}
-                                      AddHandler watch.Tick, Sub() CloseBoxes(TimeSpan.FromSeconds(10))
+                                      AddHandler watch.Tick, Sub() CloseBoxes(TimeSpan.FromSeconds(30))
                                       watch.Start()
                                       Application.Run(Form)
                                   End Using
