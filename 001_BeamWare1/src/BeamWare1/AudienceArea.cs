@@ -289,7 +289,8 @@ namespace BeamWare1 {
 							float x2=(float)(Length*(comp)/(SPLdata.Length-1));
 							float y1=(SPLdata[comp-1]-absMinLevel)/(absMaxLevel-absMinLevel)*resultHeight+pressureTextDist/scale;
 							float y2=(SPLdata[comp]-absMinLevel)/(absMaxLevel-absMinLevel)*resultHeight+pressureTextDist/scale;
-							if (float.IsNaN(y1) || float.IsNegativeInfinity(y1) || float.IsPositiveInfinity(y1)) {
+							if (float.IsNaN(y1) || float.IsNegativeInfinity(y1) || float.IsPositiveInfinity(y1) ||
+								float.IsNaN(y2) || float.IsNegativeInfinity(y2) || float.IsPositiveInfinity(y2)) {
 								// ignore these values
 							} else {
 								canvas.DrawLine(new Pen(Color.Black, 1/scale),x1,y1,x2,y2);
@@ -332,7 +333,7 @@ namespace BeamWare1 {
         }
 
 		public void RaiseSBPropertyChangedEvent(String property, Object newvalue) {
-			if (property!=null&&property.Equals("AudienceArea.delete")) {
+			if (property!=null&&property.Equals("AudienceArea.delete")&&LineArrayApplication.SuspendEvents!=0) {
 				if (SBPropertyChangedEvent!=null) {
 					SBPropertyChangedEvent(property, newvalue);
 				}
