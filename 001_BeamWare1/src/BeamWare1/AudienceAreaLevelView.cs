@@ -143,6 +143,8 @@ namespace BeamWare1
 					if(	ymin == yrange )
 					{
 						// error occurred - levels are not valid numbers - abort!
+						graphics.Dispose();
+						paintBitmapBuffer.Dispose();
 						return;
 					}
 					if( LineArrayApplication.Settings.LevelViewScaleFixedRange )
@@ -209,7 +211,8 @@ namespace BeamWare1
 
 					float yi1 = ( levels[i-1]-ymin)*heightTolevel+boundsGridClip.Y;			// bitmap coords
 					float yi2 = ( levels[i]-ymin)*heightTolevel+boundsGridClip.Y;			// bitmap coords
-					if(	float.IsNaN(yi1) || float.IsNegativeInfinity(yi1) || float.IsPositiveInfinity(yi1) )
+					if(	float.IsNaN(yi1) || float.IsNegativeInfinity(yi1) || float.IsPositiveInfinity(yi1) ||
+						float.IsNaN(yi2) || float.IsNegativeInfinity(yi2) || float.IsPositiveInfinity(yi2) )
 					{
 						// error occurred - levels are not valid numbers - skip!
 						continue;
@@ -220,7 +223,13 @@ namespace BeamWare1
 			}
 
 			// return:-
+			graphics.Dispose();
+			Bitmap oldPaintBitmap = paintBitmap;
 			paintBitmap = paintBitmapBuffer;
+			if( oldPaintBitmap != null )
+			{
+				oldPaintBitmap.Dispose();
+			}
 		}
 
 		protected override void OnGotFocus(	EventArgs e	)
