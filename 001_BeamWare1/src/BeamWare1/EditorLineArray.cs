@@ -342,11 +342,13 @@ namespace BeamWare1
                 }
             }
 
-            this.groupBoxLobeParameter1.Enabled = (this.myLineArray.LobeParameter.LobeCount > 0);
+            if (this.myLineArray != null)
+                this.groupBoxLobeParameter1.Enabled = (this.myLineArray.LobeParameter.LobeCount > 0);
 
             this.panelBeamParameters.ResumeLayout();
 
-            this.checkPreEQAndHighPassForOneBeam();
+            if (this.myLineArray != null)
+                this.checkPreEQAndHighPassForOneBeam();
         }
 
         #endregion
