@@ -220,7 +220,10 @@ namespace BeamWare1
 
 		private void label2_Click(object sender, System.EventArgs e)
 		{
-			radioButtonMaxPower.Checked = true;
+			if (radioButtonMaxPower.Enabled)
+			{
+				radioButtonMaxPower.Checked = true;
+			}
 		}
 
 		private void label1_Click(object sender, System.EventArgs e)

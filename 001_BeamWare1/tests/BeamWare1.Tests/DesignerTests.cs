@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Reflection;
 using System.Threading;
 using System.Windows.Forms;
 using BeamWare1;
@@ -170,6 +171,12 @@ namespace BeamWare1.Tests
             app.autoFocus(true, false, 7);
             Assert.Equal(7, lp.Lobes[0].BeamCenter);
             Assert.Equal(7, lp.Lobes[1].BeamCenter);
+
+            // With one beam the dialog has no Max Power; clicking its description leaves it unchosen.
+            FormAutoFocus dlg = new FormAutoFocus(false);
+            Control label = dlg.Controls.Find("label2", false)[0];
+            typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(label, new object[] { EventArgs.Empty });
+            Assert.False(dlg.IsMaxPower);
         }
     }
 }
