@@ -271,9 +271,9 @@ namespace BeamWare1
                             y1 = (data[p-1] - YMIN) * scale_Y + clip.Y;
                             y2 = (data[p] - YMIN) * scale_Y + clip.Y;
 
-                            // A segment is skipped when its start level is NaN or infinite. The
-                            // end level is not checked.
-                            if (float.IsNaN(y1) || float.IsNegativeInfinity(y1) || float.IsPositiveInfinity(y1))
+                            // A segment is skipped when its start or end level is NaN or infinite.
+                            if (float.IsNaN(y1) || float.IsNegativeInfinity(y1) || float.IsPositiveInfinity(y1)
+                                || float.IsNaN(y2) || float.IsNegativeInfinity(y2) || float.IsPositiveInfinity(y2))
                             {
                             }
                             else
