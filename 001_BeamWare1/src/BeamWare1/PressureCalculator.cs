@@ -567,7 +567,7 @@ namespace BeamWare1
         public Bitmap getPressureBitmap(int FrequencyIndex, int Averaging)
         {
             // Calculation is not finished
-            if (bitmapwidth < 0 || bitmapheight <= 0) return null;
+            if (bitmapwidth <= 0 || bitmapheight <= 0) return null;
 
             // check bitmapsize
             if (pressureBitmap == null
@@ -624,7 +624,7 @@ namespace BeamWare1
                             {
                                 for (int i = -SBTools.MappingAveragingCount[Averaging]; i <= SBTools.MappingAveragingCount[Averaging]; i++)
                                 {
-                                    int fi = Math.Max(FrequencyIndex + i, 0);
+                                    int fi = FrequencyIndex + i;
                                     if (fi >= 0 && fi < Box.nFrequencies)
                                     {
                                         double pa = Acoustics.GetWeighted(mappingBitmapLevels[y, x, fi], fi, SBTools.AWeighted);
