@@ -33,6 +33,12 @@ namespace BeamWare1
             //
             asComboBox = true;
             InitializeComponent();
+            ComboBox.SelectionChangeCommitted += new EventHandler(ComboBox_SelectionChangeCommitted);
+        }
+
+        private void ComboBox_SelectionChangeCommitted(object sender, EventArgs e)
+        {
+            TextBox.Text = ComboBox.GetItemText(ComboBox.SelectedItem);
         }
 
         protected override void Dispose(bool disposing)
