@@ -64,7 +64,8 @@ namespace BeamWare1
             float deltax = (float)System.Math.Pow(10, (int)(System.Math.Log10(myRealArea.Width)));
             float factorx = 1.0F;
             // Measuring surface for label sizes, independent of the target Graphics.
-            Graphics temp = Graphics.FromImage(new Bitmap(100, 100));
+            Bitmap tempBitmap = new Bitmap(100, 100);
+            Graphics temp = Graphics.FromImage(tempBitmap);
             SizeF maxXLabelSize = new SizeF(0, 0);
             int xstart = 0, xend = 0;
             for (int i = 0; i < log.Length; i++)
@@ -112,6 +113,9 @@ namespace BeamWare1
                 if (maxYLabelSize.Height * marginY < factory * this.myCanvas.Height / this.myRealArea.Height)
                     break;
             }
+
+            temp.Dispose();
+            tempBitmap.Dispose();
 
             // Define clipping rectangle
             this.clip = new Rectangle(ylabelwidth, xlabelheight, myCanvas.Width - ylabelwidth, myCanvas.Height - xlabelheight);
