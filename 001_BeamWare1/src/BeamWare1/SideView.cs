@@ -486,14 +486,22 @@ namespace BeamWare1
 			scrollableArea.Height = AutoScrollMinSize.Height > ClientSize.Height ? AutoScrollMinSize.Height : ClientSize.Height;
 
 			Bitmap b = new Bitmap(scrollableArea.Width, scrollableArea.Height);
-			drawSideviewOnGraphics(Graphics.FromImage(b), scrollableArea.Width, scrollableArea.Height, false);
+			using (Graphics gb = Graphics.FromImage(b))
+			{
+				drawSideviewOnGraphics(gb, scrollableArea.Width, scrollableArea.Height, false);
+			}
+			Bitmap old = displayImage;
 			displayImage = b;
+			if (old != null)
+			{
+				old.Dispose();
+			}
 		}
 
 		protected override void OnPaint(PaintEventArgs e)
 		{
 			// The bitmap is rebuilt on every paint, so displayImage always matches the latest
-			// state; the previous bitmap is just dropped.
+			// state; the previous bitmap is disposed.
 			UpdateSideview();
 			if (displayImage != null)
 			{
