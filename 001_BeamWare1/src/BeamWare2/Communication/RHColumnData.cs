@@ -98,6 +98,8 @@ namespace BeamWare2.Communication
         /// <param name="fromHardware">an encoded array of 128 bytes</param>
         public RHColumnData(byte[] fromHardware)
         {
+            lobes = new List<RHColumnDataLobe>();
+            FIRTestValues = new List<int>();
             LoadFromHardwareData(fromHardware);
         }
 
@@ -615,6 +617,21 @@ namespace BeamWare2.Communication
         private long GetChecksum()
         {
             byte[] encoded = this.Encode(false);
+            // The substitution is redone without the timestamp bytes 118..121 as candidates.
+            for (int i = 0; i < 126; i++)
+            {
+                if (encoded[i] == encoded[126]) encoded[i] = 0;
+                else if (encoded[i] == encoded[127]) encoded[i] = 13;
+            }
+            List<byte> available = new List<byte>();
+            for (byte p = 0x01; p < 0x82; p++) available.Add(p);
+            available.Remove(13);
+            for (int i = 0; i < 126; i++) if (i < 118 || i >= 122) available.Remove(encoded[i]);
+            for (int i = 0; i < 118; i++)
+            {
+                if (encoded[i] == 0) encoded[i] = available[0];
+                else if (encoded[i] == 13) encoded[i] = available[1];
+            }
             // The last 10 bytes are left out of the hash: 126 - 118 = 8 substitute-dependent and
             // timestamp bytes in a 128-byte packet, plus the two substitute bytes. This keeps the
             // result independent of the current time. The byte substitution still depends on the
