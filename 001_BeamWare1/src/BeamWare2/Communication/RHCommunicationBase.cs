@@ -210,10 +210,8 @@ namespace BeamWare2.Communication
             {
                 for (int j = 0; j < FIRLength; j++)
                 {
-                    if (firdata[i, j] > max)
-                        max = firdata[i, j];
-                    else if (-firdata[i, j] > max)
-                        max = -firdata[i, j];
+                    if (Math.Abs(firdata[i, j]) > max)
+                        max = Math.Abs(firdata[i, j]);
                 }
             }
 
