@@ -30,6 +30,11 @@ namespace BwBase
             do
             {
                 ok = true;
+                sumregiongesamt = 0;
+                for (int i = 0; i < regionsCount; i++)
+                {
+                    sortedRegionsize[i] = -10000;
+                }
                 for (int i = 0; i < regionsCount; i++)
                 {
                     Point3D p1 = new Point3D(0, x2[i], y2[i]);

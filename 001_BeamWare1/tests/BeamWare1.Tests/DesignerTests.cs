@@ -6,6 +6,7 @@ using System.Threading;
 using System.Windows.Forms;
 using BeamWare1;
 using BwBase;
+using BwBase.BeamWare1;
 using Xunit;
 
 namespace BeamWare1.Tests
@@ -177,6 +178,18 @@ namespace BeamWare1.Tests
             Control label = dlg.Controls.Find("label2", false)[0];
             typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(label, new object[] { EventArgs.Empty });
             Assert.False(dlg.IsMaxPower);
+
+            // The second area lies on a line through the array, so it has no size until the array
+            // point is moved up 5 cm: the beams then go where they go from there.
+            float[] x1 = { 5, 20 }, y1 = { 0, 2 }, x2 = { 15, 30 }, y2 = { 0, 2 };
+            Point3D[] onTheLine, above;
+            Geometry2D.AutoFocusHelper(4, 0, 2, x1, y1, x2, y2, out onTheLine);
+            Geometry2D.AutoFocusHelper(4, 0, 2.05f, x1, y1, x2, y2, out above);
+            for (int i = 0; i < 4; i++)
+            {
+                Assert.Equal(above[i].Y, onTheLine[i].Y, 3);
+                Assert.Equal(above[i].Z, onTheLine[i].Z, 3);
+            }
         }
     }
 }
