@@ -35,8 +35,8 @@ namespace BwBase
             double n = y1 - (m * x1);
 
             double norm = 1 / Math.Sqrt((m * m + c * c));
-            // Sign of norm is chosen from n so that p comes out non-negative.
-            if (n > 0) norm = -norm;
+            // Sign of norm is chosen from the direction so that p matches the normal alpha.
+            if (x2 > x1) norm = -norm;
 
             // The normal is the direction vector turned by 90 degrees, kept in [0, 2*pi).
             alpha = Geometry2D.GetAngleRadiant(x2-x1,y2-y1)+Math.PI/2;
@@ -57,7 +57,7 @@ namespace BwBase
             double n = y - m * x;
 
             double norm = 1.0 / Math.Sqrt((m*m + c*c));
-            if (n > 0) norm = -norm;
+            if (Math.Cos(alpha) > 0) norm = -norm;
 
             p = -n*norm;
         }
