@@ -265,7 +265,9 @@ namespace BwBase
             byte[] b = Convert.FromBase64String(encodedBitmap);
 
             System.IO.MemoryStream st = new System.IO.MemoryStream(b);
-            Bitmap bitmap = new Bitmap(st);
+            Bitmap loaded = new Bitmap(st);
+            Bitmap bitmap = new Bitmap(loaded);
+            loaded.Dispose();
             st.Close();
             return bitmap;
         }
