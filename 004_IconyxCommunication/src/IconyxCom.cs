@@ -280,7 +280,7 @@ namespace IconyxCommunication {
             int index = cobraBus ? 2 : 4; // calrilix : ethernet
             // Returns the three id bytes that follow the header, or an empty array when the reply
             // is too short.
-            return data.Length > index ? new byte[] { data[index], data[index + 1], data[index + 2] } : new byte[] { };
+            return data.Length > index + 2 ? new byte[] { data[index], data[index + 1], data[index + 2] } : new byte[] { };
         }
 
         public byte[] FetchResetCounters(string macAddress, byte column) {
@@ -309,9 +309,9 @@ namespace IconyxCommunication {
 
             string Bl_Version = "";
 
-            // The version is read as five characters from bytes 3 to 7. If nothing was received,
+            // The version is read as five characters from bytes 3 to 7. If the reply is too short,
             // an empty string is returned.
-            if (rawData.Length != 0) {
+            if (rawData.Length >= 8) {
                 for (int i = 3; i < 8; i++) {
                     Bl_Version = Bl_Version + Convert.ToChar(rawData[i]);
                 }
@@ -1400,7 +1400,7 @@ namespace IconyxCommunication {
             int dataLength = 263;
             int dataOffset = 6;
 
-            if (!cobraBus) {
+            if (!cobraBus && macAddress != "00000000") {
                 dataLength = 265;
                 dataOffset = 8;
             }
@@ -1653,7 +1653,7 @@ namespace IconyxCommunication {
                 // send FIR data
                 Send(macAddress, column, ArrayMerge(Command.WriteFirData, data));
 
-                if( DEBUG )
+                if( DEBUG && fd != null )
                 {
                     fd.WriteLine("###FIR DATA");
                     for (int i = 0; i < 8; i++)
