@@ -140,12 +140,12 @@ namespace IconyxCommunication {
           bytesList.Add(0xff);
         }
       }
-      // This is a busy wait of about 1 second before the first block. DateAndTime.Timer counts
-      // seconds since midnight.
-      double timerValue = DateAndTime.Timer + 1.0; //creat a timer gap for the eeprom to complete the request
+      // This is a busy wait of about 1 second before the first block. The stopwatch measures
+      // elapsed time.
+      System.Diagnostics.Stopwatch timerValue = System.Diagnostics.Stopwatch.StartNew(); //creat a timer gap for the eeprom to complete the request
 
       //Wait 1 second
-      for(; DateAndTime.Timer < timerValue;)
+      for(; timerValue.ElapsedMilliseconds < 1000;)
         ;
 
       //Good whether we are opnening a new Preset or writing to an existing one.
