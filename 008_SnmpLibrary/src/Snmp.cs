@@ -63,7 +63,7 @@ namespace SnmpLibrary {
 		#region private members
 		
 		/// <summary>
-		/// A session is created only when none exists and is then reused by every later call.
+		/// A session is created only when none exists and is then reused by later calls until it is closed.
 		/// Agent, Community, Timeout and Retries are read only at that moment.
 		/// </summary>
 		private ManagerSession managerSession = null;
@@ -105,12 +105,13 @@ namespace SnmpLibrary {
 		}
 		
 		/// <summary>
-		/// Only managerItem is dropped here; the managerSession reference is kept after Close.
+		/// Both managerItem and the managerSession reference are dropped here after Close.
 		/// </summary>
 		private void CloseSession()
 		{
 			if( managerSession != null )
 				managerSession.Close();
+			managerSession = null;
 			if( managerItem != null )
 				managerItem = null;
 		}
