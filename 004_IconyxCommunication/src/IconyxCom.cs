@@ -1304,9 +1304,9 @@ namespace IconyxCommunication {
             hardwareData = new byte[hardwarePacketSize - (cobraType ? 5 : 7)]; // calrilix : ethernet
 
             if (rawData.Length != hardwarePacketSize) return false;
-            int tmp = cobraType ? 4 : 6; // calrilix : ethernet
-            for (int tmp2 = 0; tmp2 < hardwareData.Length; tmp2++) {
-                hardwareData[tmp2] = rawData[tmp + tmp2];
+            int payloadOffset = cobraType ? 4 : 6; // calrilix : ethernet
+            for (int byteIndex = 0; byteIndex < hardwareData.Length; byteIndex++) {
+                hardwareData[byteIndex] = rawData[payloadOffset + byteIndex];
             }
 
             return true;
@@ -1339,9 +1339,9 @@ namespace IconyxCommunication {
             hardwareData = new byte[hardwarePacketSize - (cobraType ? 5 : 7)]; // calrilix : ethernet
 
             if (rawData.Length != hardwarePacketSize) return false;
-            int tmp = cobraType ? 4 : 6; // calrilix : ethernet
-            for (int tmp2 = 0; tmp2 < hardwareData.Length; tmp2++) {
-                hardwareData[tmp2] = rawData[tmp + tmp2];
+            int payloadOffset = cobraType ? 4 : 6; // calrilix : ethernet
+            for (int byteIndex = 0; byteIndex < hardwareData.Length; byteIndex++) {
+                hardwareData[byteIndex] = rawData[payloadOffset + byteIndex];
             }
             return true;
         }
