@@ -1224,9 +1224,9 @@ namespace IconyxCommunication {
                 byte[] rawData = ReadPacket(macAddress, hardwarePacketSize, true);
                 hardwarePacketSize = rawData.Length == 133 ? 133 : hardwarePacketSize;
                 byte[] hardwareData = new byte[hardwarePacketSize - 5];
-                int tmp = 0;
-                for (; tmp < hardwareData.Length && rawData.Length == hardwarePacketSize; tmp++) {
-                    hardwareData[tmp] = rawData[4 + tmp];
+                int byteIndex = 0;
+                for (; byteIndex < hardwareData.Length && rawData.Length == hardwarePacketSize; byteIndex++) {
+                    hardwareData[byteIndex] = rawData[4 + byteIndex];
                 }
                 retList.Add(hardwareData);
                 hardwarePacketSize = useBW3 ? 261 : 133;
@@ -1239,9 +1239,9 @@ namespace IconyxCommunication {
                 rawData = ReadPacket(macAddress, hardwarePacketSize, true);
                 hardwarePacketSize = rawData.Length == 133 ? 133 : hardwarePacketSize;
                 hardwareData = new byte[hardwarePacketSize - 5];
-                tmp = 0;
-                for (; tmp < hardwareData.Length && rawData.Length == hardwarePacketSize; tmp++) {
-                    hardwareData[tmp] = rawData[4 + tmp];
+                byteIndex = 0;
+                for (; byteIndex < hardwareData.Length && rawData.Length == hardwarePacketSize; byteIndex++) {
+                    hardwareData[byteIndex] = rawData[4 + byteIndex];
                 }
 
                 retList.Add(hardwareData);
@@ -1259,9 +1259,9 @@ namespace IconyxCommunication {
 
                 rawData = ReadPacket(macAddress, 263, true);
                 byte[] dspData = new byte[256];
-                tmp = 0;
-                for (; tmp < dspData.Length && rawData.Length == 263; tmp++) {
-                    dspData[tmp] = rawData[6 + tmp];
+                byteIndex = 0;
+                for (; byteIndex < dspData.Length && rawData.Length == 263; byteIndex++) {
+                    dspData[byteIndex] = rawData[6 + byteIndex];
                 }
 
                 retList.Add(dspData);
@@ -1465,8 +1465,8 @@ namespace IconyxCommunication {
                 return false;
             }
 
-            for (int tmp = 0; tmp < firData.Length; tmp++) {
-                firData[tmp] = rawData[(cobraType ? 6 : 8) + tmp];
+            for (int byteIndex = 0; byteIndex < firData.Length; byteIndex++) {
+                firData[byteIndex] = rawData[(cobraType ? 6 : 8) + byteIndex];
             }
 
             return true;
@@ -1563,15 +1563,15 @@ namespace IconyxCommunication {
             || rawData2.Length != 133 )
                 return false;
 
-            int tmp;
-            for( tmp = 0; tmp < hardwareData.Length; tmp++ )
+            int byteIndex;
+            for( byteIndex = 0; byteIndex < hardwareData.Length; byteIndex++ )
             {
-                hardwareData[ tmp ] = rawData[ 4 + tmp ];
+                hardwareData[ byteIndex ] = rawData[ 4 + byteIndex ];
             }
 
-            for( tmp = 0; tmp < hardwareExtraData.Length; tmp++ )
+            for( byteIndex = 0; byteIndex < hardwareExtraData.Length; byteIndex++ )
             {
-                hardwareExtraData[ tmp ] = rawData2[ 4 + tmp ];
+                hardwareExtraData[ byteIndex ] = rawData2[ 4 + byteIndex ];
             }
 
             return true;
