@@ -1628,16 +1628,16 @@ namespace IconyxCommunication {
 
             // Only the target column listens while the FIR image is sent. The others are restarted
             // after the loop, and the target column itself is not changed there.
-            byte index2;
-            for( index2 = 0; index2 < 4; index2++ )
+            byte columnIndex;
+            for( columnIndex = 0; columnIndex < 4; columnIndex++ )
             {
-                if( index2 == column )
+                if( columnIndex == column )
                 {
-                    StartListening(macAddress, index2);
+                    StartListening(macAddress, columnIndex);
                 }
                 else
                 {
-                    StopListening(macAddress, index2);
+                    StopListening(macAddress, columnIndex);
                 }
             }
 
@@ -1705,11 +1705,11 @@ namespace IconyxCommunication {
                 }
             }
 
-            for (index2 = 0; index2 < 4; index2++)
+            for (columnIndex = 0; columnIndex < 4; columnIndex++)
             {
-                if (index2 != column)
+                if (columnIndex != column)
                 {
-                    StartListening(macAddress, index2);
+                    StartListening(macAddress, columnIndex);
                 }
             }
 
@@ -1820,14 +1820,14 @@ namespace IconyxCommunication {
         }
 
         public void WritePresetDSPData(string macAddress, byte column, byte presetNum) {
-            byte tmp = 0;
-            for (; tmp < 4; tmp++) {
+            byte columnIndex = 0;
+            for (; columnIndex < 4; columnIndex++) {
                 if (cobraBus) {
-                    if (tmp == column) {
-                        StartListening(macAddress, tmp);
+                    if (columnIndex == column) {
+                        StartListening(macAddress, columnIndex);
                     }
                     else {
-                        StopListening(macAddress, tmp);
+                        StopListening(macAddress, columnIndex);
                     }
                 }
             }
@@ -1847,10 +1847,10 @@ namespace IconyxCommunication {
 
             Wait(1000);
             EnableADC(macAddress, column);
-            tmp = 0;
-            for (; tmp < 4; tmp++) {
-                if (tmp != column) {
-                    StartListening(macAddress, tmp);
+            columnIndex = 0;
+            for (; columnIndex < 4; columnIndex++) {
+                if (columnIndex != column) {
+                    StartListening(macAddress, columnIndex);
                 }
             }
         }
@@ -2001,13 +2001,13 @@ namespace IconyxCommunication {
             if (column != 0)
                 DisableADC(macAddress, 0);
 
-            byte tmp = 0;
-            for (; tmp < 4; tmp++) {
-                if (tmp == column) {
-                    StartListening(macAddress, tmp);
+            byte columnIndex = 0;
+            for (; columnIndex < 4; columnIndex++) {
+                if (columnIndex == column) {
+                    StartListening(macAddress, columnIndex);
                 }
                 else {
-                    StopListening(macAddress, tmp);
+                    StopListening(macAddress, columnIndex);
                 }
             }
             ChangeSevenSegmentDigit(macAddress, column, (byte)(preset % 10));
@@ -2085,10 +2085,10 @@ namespace IconyxCommunication {
             if (column != 0)
                 EnableADC(macAddress, 0);
 
-            tmp = 0;
-            for (; tmp < 4; tmp++) {
-                if (tmp != column) {
-                    StartListening(macAddress, tmp);
+            columnIndex = 0;
+            for (; columnIndex < 4; columnIndex++) {
+                if (columnIndex != column) {
+                    StartListening(macAddress, columnIndex);
                 }
             }
             return success;
