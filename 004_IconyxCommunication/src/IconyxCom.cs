@@ -1065,12 +1065,12 @@ namespace IconyxCommunication {
         /// the checksum is 0xED.
         /// </summary>
         byte TwosComplement(byte[] data) {
-            byte tmp = 0;
+            byte sum = 0;
 
             for (int i = 0; i < data.Length; i++)
-                tmp += data[i];
+                sum += data[i];
 
-            return (byte)((~tmp) + 1);
+            return (byte)((~sum) + 1);
         }
 
         /// <summary>
