@@ -77,12 +77,12 @@ namespace IconyxCommunication {
       snmp.Timeout = 250;
       snmpSema.WaitOne();
       List<string> oidList = new List<string>();
-      List<int> sl1 = new List<int>(), sl2 = new List<int>();
+      List<int> firstPassValues = new List<int>(), secondPassValues = new List<int>();
 
       for(int t = 0; t < 3; t++) {
         oidList.Clear();
-        sl1.Clear();
-        sl2.Clear();
+        firstPassValues.Clear();
+        secondPassValues.Clear();
         for(int i = 0; i < coeffList.Count; ++i) {
           oidList.Add(coeffList[i].OID);
 
@@ -92,7 +92,7 @@ namespace IconyxCommunication {
             try {
               object[][] values = snmp.GetBulk(oidList.ToArray(), true);
               for(int j = 0; (j < values.Length); j++) {
-                sl1.Add((int)values[j][1]);
+                firstPassValues.Add((int)values[j][1]);
               }
               Wait(25);
             } catch(Exception ex) {
@@ -101,7 +101,7 @@ namespace IconyxCommunication {
             try {
               object[][] values = snmp.GetBulk(oidList.ToArray(), true);
               for(int j = 0; j < values.Length; j++) {
-                sl2.Add((int)values[j][1]);
+                secondPassValues.Add((int)values[j][1]);
               }
               oidList.Clear();
               Wait(25);
@@ -112,9 +112,9 @@ namespace IconyxCommunication {
         }
         // The count check rejects an attempt in which both passes lost the same batch and still
         // compare equal.
-        if(sl1.SequenceEqual(sl2) && sl1.Count == coeffList.Count) {
+        if(firstPassValues.SequenceEqual(secondPassValues) && firstPassValues.Count == coeffList.Count) {
           for(int i = 0; i < coeffList.Count; ++i) {
-            coeffList[i].DeviceValue = sl1[i];
+            coeffList[i].DeviceValue = firstPassValues[i];
           }
           snmpSema.Release();
           return true;
