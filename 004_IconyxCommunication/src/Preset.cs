@@ -205,7 +205,7 @@ namespace IconyxCommunication {
 
     #region PRIVATE METHODS
     private void ClearSector(string macAddress, byte column, int presetNumber) {
-      byte[] cmdData = { 0xAA, 0x00, 0x01, 0x00, 0x02, 0x00, 0xCC };
+      byte[] cmdData = { Globals.StartPacket, 0x00, 0x01, 0x00, 0x02, 0x00, Globals.EndPacket };
 
       cmdData[3] = column;
       // presetNumber indexes sectors, so only 0 to 3 are valid.
@@ -228,7 +228,7 @@ namespace IconyxCommunication {
       if(presetNumber >= 32) {
         ++presetNumber;
       }
-      byte[] cmdData = { 0xAA, 0x00, 0x2A, 0x57, 0xB6, 0x00, 0x00, 0x00 };
+      byte[] cmdData = { Globals.StartPacket, 0x00, 0x2A, 0x57, 0xB6, 0x00, 0x00, 0x00 };
       cmdData[1] = column;
       cmdData[5] = presetNumber; // serial port commands for preset 32 and greater start at 33
       cmdData[6] = midByte;
@@ -237,7 +237,7 @@ namespace IconyxCommunication {
       var send = new List<byte>();
       send.AddRange(cmdData);
       send.AddRange(block);
-      send.Add(0xCC);
+      send.Add(Globals.EndPacket);
 
       com.SendCommand(macAddress, send.ToArray(), true);
       Wait(300);
