@@ -62,22 +62,22 @@ namespace BwBase.Acoustics
             }
 
             csComplexd[] ftmpbuffer = new csComplexd[21];
-            float tmp2 = fmydist * PIdouble_fSoundSpeed;
+            float phasePerHertz = fmydist * PIdouble_fSoundSpeed;
 
             for (int lFreq = 0; lFreq < 21; lFreq++)
             {
-                float tmp0, tmp1, tmp3;
+                float airLossDb, levelDb, amplitude;
                 double myphi, cosphi, sinphi;
-                tmp0 = -fmydist * isoAirLoss[lFreq];
-                tmp1 = -faMyLevel[lFreq] + faFilterLevel[lFreq] + faOutputLevel[lFreq] + gain + tmp0;
-                tmp3 = (float)Math.Pow(10, 0.05 * tmp1); //Sinnlos, nur Level spielt übers Winkelinterferenzmaß als Einfluss eine Rolle
+                airLossDb = -fmydist * isoAirLoss[lFreq];
+                levelDb = -faMyLevel[lFreq] + faFilterLevel[lFreq] + faOutputLevel[lFreq] + gain + airLossDb;
+                amplitude = (float)Math.Pow(10, 0.05 * levelDb); //Sinnlos, nur Level spielt übers Winkelinterferenzmaß als Einfluss eine Rolle
                 if (usesPhases)
                 {
-                    myphi = (Acoustics.PI180 * (faMyPhase[lFreq] + faFilterPhase[lFreq]) - tmp2 * Acoustics.DThirdFrequency[lFreq]); /**Hier einfach mal Phase mit auswerten**/
+                    myphi = (Acoustics.PI180 * (faMyPhase[lFreq] + faFilterPhase[lFreq]) - phasePerHertz * Acoustics.DThirdFrequency[lFreq]); /**Hier einfach mal Phase mit auswerten**/
                 }
                 else
                 {
-                    myphi = (Acoustics.PI180 * faMyPhase[lFreq] - tmp2 * Acoustics.DThirdFrequency[lFreq]);
+                    myphi = (Acoustics.PI180 * faMyPhase[lFreq] - phasePerHertz * Acoustics.DThirdFrequency[lFreq]);
                 }
                 // pressure = Amp*exp(símphi)
                 cosphi = Math.Cos(myphi);
@@ -86,7 +86,7 @@ namespace BwBase.Acoustics
                 {
                     sinphi = -sinphi;
                 }
-                ftmpbuffer[lFreq] = new csComplexd(((double)tmp3) * cosphi, ((double)tmp3) * sinphi);
+                ftmpbuffer[lFreq] = new csComplexd(((double)amplitude) * cosphi, ((double)amplitude) * sinphi);
             }
             return ftmpbuffer;
         }
