@@ -50,7 +50,7 @@ namespace BwBase.Acoustics
         {
             float[] faMyLevel, faMyPhase;
 
-            csComplexd ansdist = new csComplexd((double)(x - fX), (double)(y - fY));
+            csComplexd ansdist = new csComplexd(x - fX, y - fY);
             float fmydist = (float)ansdist.Norm();
             float fmyphi = (float)ansdist.Phase();
             fmyphi -= fVer;
@@ -86,7 +86,7 @@ namespace BwBase.Acoustics
                 {
                     sinphi = -sinphi;
                 }
-                ftmpbuffer[lFreq] = new csComplexd(((double)amplitude) * cosphi, ((double)amplitude) * sinphi);
+                ftmpbuffer[lFreq] = new csComplexd(amplitude * cosphi, amplitude * sinphi);
             }
             return ftmpbuffer;
         }
