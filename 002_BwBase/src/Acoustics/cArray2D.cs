@@ -24,7 +24,7 @@ namespace BwBase.Acoustics
             boxBuffer = new System.Collections.ArrayList();
             fMyTemperature = fTemperature;
             fSoundSpeed = (float)(0.3314 * (1 + fMyTemperature / 546.3) * 1000);
-            PIdouble_fSoundSpeed = 6.2831855f / fSoundSpeed;
+            PIdouble_fSoundSpeed = Acoustics.PI_double / fSoundSpeed;
             isoAirLoss = Acoustics.ISOAirLossPrepare(fTemperature, fPressure, fHumidity);
         }
         public int BoxCount
