@@ -75,15 +75,15 @@ namespace BwBase.BeamWare1
                 }
             }
 
-            for (int executingboxes = 0; executingboxes < numberOfCenters; executingboxes++)
+            for (int centerIndex = 0; centerIndex < numberOfCenters; centerIndex++)
             {
-                int advindex = executingboxes;
-                Point3D myCenterPos = sourcePositions[executingboxes];
+                int advindex = centerIndex;
+                Point3D myCenterPos = sourcePositions[centerIndex];
 
                 // center is mitte von 2 boxen wenn es mehr AS gibt als boxen
                 if (nrOfAdvSpeakers > numberOfCenters)
                 {
-                    advindex = 2 * executingboxes;
+                    advindex = 2 * centerIndex;
                     Point3D partCenterSpeaker1 = sourcePositions[advindex];
                     Point3D partCenterSpeaker2 = sourcePositions[advindex + 1];
 
@@ -92,39 +92,39 @@ namespace BwBase.BeamWare1
                                               0.5 * (partCenterSpeaker1.Z + partCenterSpeaker2.Z));
                 }
 
-                for (int lobeii = 0; lobeii < lobes.Count; lobeii++)
+                for (int lobeIndex = 0; lobeIndex < lobes.Count; lobeIndex++)
                 {
                     // Lobe centers are computed once, on the first center, and reused for the
                     // others.
-                    if (lobeCenterPos[lobeii] == null)
+                    if (lobeCenterPos[lobeIndex] == null)
                     {
                         // same here if more AS than boxes
                         if (nrOfAdvSpeakers > numberOfCenters)
                         {
-                            Point3D firstPart = sourcePositions[2 * lobes[lobeii].BeamCenter];
-                            Point3D secondPart = sourcePositions[2 * lobes[lobeii].BeamCenter + 1];
+                            Point3D firstPart = sourcePositions[2 * lobes[lobeIndex].BeamCenter];
+                            Point3D secondPart = sourcePositions[2 * lobes[lobeIndex].BeamCenter + 1];
 
-                            lobeCenterPos[lobeii] = new Point3D(0.5 * (firstPart.X + secondPart.X),
+                            lobeCenterPos[lobeIndex] = new Point3D(0.5 * (firstPart.X + secondPart.X),
                                                                 0.5 * (firstPart.Y + secondPart.Y),
                                                                 0.5 * (firstPart.Z + secondPart.Z));
                         }
                         else
                         {
-                            lobeCenterPos[lobeii] = sourcePositions[lobes[lobeii].BeamCenter];
+                            lobeCenterPos[lobeIndex] = sourcePositions[lobes[lobeIndex].BeamCenter];
                         }
                     }
 
                     // Distance is signed by which side of the beam center this box lies on, so
                     // steering delays have opposite signs on each side.
-                    double distMyToLobe = Point3D.GetDistance(lobeCenterPos[lobeii], myCenterPos)
-                                          * Math.Sign(executingboxes - lobes[lobeii].BeamCenter);
+                    double distMyToLobe = Point3D.GetDistance(lobeCenterPos[lobeIndex], myCenterPos)
+                                          * Math.Sign(centerIndex - lobes[lobeIndex].BeamCenter);
 
                     // Path difference for steering: a box 1 m away at 30 degrees gives 0.5 m.
-                    double steer = distMyToLobe * Math.Sin(lobes[lobeii].Degrees*Math.PI/180);
+                    double steer = distMyToLobe * Math.Sin(lobes[lobeIndex].Degrees*Math.PI/180);
 
 
                     // calc Delay
-                    double time = steer / c + filterdata[lobeii].Delay[advindex];
+                    double time = steer / c + filterdata[lobeIndex].Delay[advindex];
                     // Delay is passed to the library in milliseconds.
                     fDelay = (float) (1000*time);
 
@@ -135,8 +135,8 @@ namespace BwBase.BeamWare1
                         // Converts the 31 band levels from dB to linear gain, including lobe
                         // share, extra level and relative lobe level.
                         fFreqValues[f] = (float) Math.Pow(10,
-                                                          (filterdata[lobeii].Level[advindex, f] + addLevelAttenuation
-                                                           + addLevel + lobes[lobeii].RelativeLevel)/20);
+                                                          (filterdata[lobeIndex].Level[advindex, f] + addLevelAttenuation
+                                                           + addLevel + lobes[lobeIndex].RelativeLevel)/20);
                     }
 
                     float[] fFreqOut = new float[nSamples];
@@ -154,7 +154,7 @@ namespace BwBase.BeamWare1
                         FR2IR(501, pMagOut, pPhas, pIR);
 
                         for (int m = 0; m < 501; m++)
-                            outputs[executingboxes, m] += fIR[m];
+                            outputs[centerIndex, m] += fIR[m];
                     }
                 }
             }
