@@ -40,16 +40,15 @@ namespace BwBase
                     Point3D p1 = new Point3D(0, x2[i], y2[i]);
                     Point3D p2 = new Point3D(0, x1[i], y1[i]);
 
-                    double tanp2, tanp1;
+                    double tanp1;
 
                     tanp1 = (p1.Z - arraypoint.Z) / (p1.Y - arraypoint.Y);
-                    tanp2 = tanp1;
 
                     double asize = 0.5 * Point3D.GetDistance(arraypoint, p1) * Point3D.GetDistance(p1, p2) * Math.Sin(Point3D.GetAngle(arraypoint, p1, p2));
 
                     for (int i2fill = 0; i2fill < regionsCount; i2fill++)
                     {
-                        if (sortedRegionsize[i2fill] < tanp2)
+                        if (sortedRegionsize[i2fill] < tanp1)
                         {
                             for (int i2shift = (regionsCount - 2); i2shift >= i2fill; i2shift--)
                             {
@@ -58,7 +57,7 @@ namespace BwBase
                                 regionsize[i2shift + 1] = regionsize[i2shift];
 
                             }
-                            sortedRegionsize[i2fill] = tanp2;
+                            sortedRegionsize[i2fill] = tanp1;
                             regionsizeIndex[i2fill] = i;
                             regionsize[i2fill] = asize;
 
