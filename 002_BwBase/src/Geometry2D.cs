@@ -104,7 +104,7 @@ namespace BwBase
             }
 
 
-            int atik = 0;
+            int targetOffset = 0;
 
             targetPoints = new Point3D[lobeCount];
             for (int i2 = 0; i2 < regionsCount; i2++)
@@ -139,7 +139,7 @@ namespace BwBase
                     else
                     {
 
-                        targetPoints[j2 + atik] = new Point3D(0, yPoint, zPoint);
+                        targetPoints[j2 + targetOffset] = new Point3D(0, yPoint, zPoint);
 
                         double yshift = p1.Y + 2 * (p2.Y - p1.Y) * sizeTan / (Point3D.GetDistance(p2, p1));
                         double zshift = p1.Z + 2 * (p2.Z - p1.Z) * sizeTan / (Point3D.GetDistance(p2, p1));
@@ -148,7 +148,7 @@ namespace BwBase
                     }
 
                 }
-                atik = atik + tickCount[i2];
+                targetOffset = targetOffset + tickCount[i2];
             }
             for (int i = 0; i < targetPoints.Length; i++)
             {
