@@ -85,7 +85,7 @@ namespace BwBase
         {
             try
             {
-                return (string)(values[name].ToString());
+                return values[name].ToString();
             }
             catch
             {
