@@ -22,10 +22,10 @@ namespace IconyxCommunication
             // The short timeout applies to this single get; the previous value is put back
             // afterwards.
             this.manager.timeout = 30;
-            CalriLix.PAPoller2.Variable var = this.manager.get(ipAddress, OID);
+            CalriLix.PAPoller2.Variable reply = this.manager.get(ipAddress, OID);
             this.manager.timeout = timeout;
             // An invalid reply yields an empty string rather than null.
-            return (var.valid ? var.value : "");
+            return (reply.valid ? reply.value : "");
         }
 
         public void Stop()
