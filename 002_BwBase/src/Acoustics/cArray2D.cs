@@ -75,32 +75,32 @@ namespace BwBase.Acoustics
         /// <returns>Array containing the anwers for 21 frequencies</returns>
         public float[] CalcPressureAt(float x, float y)
         {
-            csComplexd[] tmpbuffer;
-            csComplexd[] tmpsum = new csComplexd[21];
+            csComplexd[] boxPressure;
+            csComplexd[] pressureSum = new csComplexd[21];
             int lFreq;
             for (lFreq = 0; lFreq < 21; lFreq++)
-                tmpsum[lFreq] = new csComplexd();
-            float[] ftmpret = new float[21];
+                pressureSum[lFreq] = new csComplexd();
+            float[] levels = new float[21];
 
             //Array2D-Calculation
             for (int lBoxIndex = 0; lBoxIndex < boxBuffer.Count; lBoxIndex++)
             {
                 BwBase.Acoustics.cBox lMyBox = (BwBase.Acoustics.cBox)boxBuffer[lBoxIndex];
 
-                tmpbuffer = lMyBox.CalcPressure(x, y, PIdouble_fSoundSpeed, isoAirLoss);
+                boxPressure = lMyBox.CalcPressure(x, y, PIdouble_fSoundSpeed, isoAirLoss);
 
                 for (lFreq = 0; lFreq < 21; lFreq++)
                 {
-                    tmpsum[lFreq].Add(tmpbuffer[lFreq]);
+                    pressureSum[lFreq].Add(boxPressure[lFreq]);
                 }
             }
 
 
             for (lFreq = 0; lFreq < 21; lFreq++)
             {
-                ftmpret[lFreq] = 20f * (float)Math.Log10(tmpsum[lFreq].Norm());
+                levels[lFreq] = 20f * (float)Math.Log10(pressureSum[lFreq].Norm());
             }
-            return ftmpret;
+            return levels;
         }
     }
 }
