@@ -1246,14 +1246,14 @@ namespace IconyxCommunication {
 
                 retList.Add(hardwareData);
 
-                List<byte> command2 = new List<byte>();
+                List<byte> dspCommand = new List<byte>();
 
-                command2.AddRange(Command.ReadDspPresetData);
-                command2.Add(preset);
-                command2.Add(0x05);
-                command2.Add(0x00);
+                dspCommand.AddRange(Command.ReadDspPresetData);
+                dspCommand.Add(preset);
+                dspCommand.Add(0x05);
+                dspCommand.Add(0x00);
 
-                Send(macAddress, column, command2.ToArray());
+                Send(macAddress, column, dspCommand.ToArray());
 
                 WaitForData(macAddress, 350);
 
@@ -1554,13 +1554,13 @@ namespace IconyxCommunication {
 
             WaitForData(macAddress, 500);
 
-            byte[] rawData2 = ReadPacket(macAddress, 133, true);
+            byte[] rawExtraData = ReadPacket(macAddress, 133, true);
 
             EnableADC(macAddress, column);
             hardwareData = new byte[128];
             hardwareExtraData = new byte[128];
             if ( rawData.Length != 133
-            || rawData2.Length != 133 )
+            || rawExtraData.Length != 133 )
                 return false;
 
             int byteIndex;
@@ -1571,7 +1571,7 @@ namespace IconyxCommunication {
 
             for( byteIndex = 0; byteIndex < hardwareExtraData.Length; byteIndex++ )
             {
-                hardwareExtraData[ byteIndex ] = rawData2[ 4 + byteIndex ];
+                hardwareExtraData[ byteIndex ] = rawExtraData[ 4 + byteIndex ];
             }
 
             return true;
