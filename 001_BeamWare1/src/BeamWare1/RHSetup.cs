@@ -129,25 +129,25 @@ namespace BeamWare1
                 throw new Exception("You need to Upgrade DALROTO to read this file!");
             }
 
-            // The low-cut block is optional. When the stream ends here, dada stays 0 and every
+            // The low-cut block is optional. When the stream ends here, lowCutMarker stays 0 and every
             // index keeps -1.
-            int dada=0;
+            int lowCutMarker=0;
             try
             {
-                dada = br.ReadInt32();
+                lowCutMarker = br.ReadInt32();
             }
             catch(EndOfStreamException){}
-            if(dada == 1)
+            if(lowCutMarker == 1)
             {
                 // One frequency per lobe, with 0 or less meaning no filter.
                 for(int i=0;i<lobes;i++)
                 {
-                    int teh = br.ReadInt32();
-                    if(teh > 0)
+                    int storedFrequency = br.ReadInt32();
+                    if(storedFrequency > 0)
                     {
                         for(int u=0;u<SBTools.Frequency.Length;u++)
                         {
-                            if(teh == SBTools.Frequency[u])
+                            if(storedFrequency == SBTools.Frequency[u])
                             {
                                 highPassFrequencyIndex[i]=u;
                                 break;
@@ -157,7 +157,7 @@ namespace BeamWare1
                             // index 0. A value above the last entry or below the first leaves -1.
                             if(u < SBTools.Frequency.Length - 1)
                             {
-                                if(teh > SBTools.Frequency[u] && teh < SBTools.Frequency[u+1])
+                                if(storedFrequency > SBTools.Frequency[u] && storedFrequency < SBTools.Frequency[u+1])
                                 {
                                     highPassFrequencyIndex[i]=u;
                                     break;
@@ -259,23 +259,23 @@ namespace BeamWare1
                     }
                 }
 
-                bool dada=false;
+                bool hasLowCut=false;
 
                 // The low-cut block is written only when some lobe has a filter, so files without
                 // filters keep the shorter layout.
-                foreach(int asd in highPassFrequencyIndex)
+                foreach(int frequencyIndex in highPassFrequencyIndex)
                 {
-                    if(asd>=0)
+                    if(frequencyIndex>=0)
                     {
-                        dada=true;
+                        hasLowCut=true;
                     }
                 }
 
-                if(dada)
+                if(hasLowCut)
                 {
                     // Marker that load tests for before reading one frequency per lobe.
-                    int gda = 1;
-                    bw.Write(gda);
+                    int lowCutMarker = 1;
+                    bw.Write(lowCutMarker);
 
                     for(int i=0;i<highPassFrequencyIndex.Length;i++)
                     {
