@@ -561,8 +561,7 @@ namespace BeamWare1
 
         /// <summary>
         /// Draws the last finished resolution level; each sample is power-summed over the chosen
-        /// frequency band and filled as a w-by-w block centred on its pixel. The loop variable y
-        /// walks the width and x the height.
+        /// frequency band and filled as a w-by-w block centred on its pixel.
         /// </summary>
         public Bitmap getPressureBitmap(int FrequencyIndex, int Averaging)
         {
@@ -594,30 +593,30 @@ namespace BeamWare1
                 {
                     int r = intervall[lastResolutionLevel];
                     int w = 2 * r + 1;
-                    int wx = w;
-                    int hy = w;
+                    int blockWidth = w;
+                    int blockHeight = w;
 
-                    for (int y = r; y < bitmapwidth; y += w)
+                    for (int x = r; x < bitmapwidth; x += w)
                     {
-                        float realX = (float)(realArea.X + (y + 0.5f) * scalingX);
+                        float realX = (float)(realArea.X + (x + 0.5f) * scalingX);
 
                         // The last block in a row or column is widened to reach the bitmap edge so
                         // no unpainted strip remains.
-                        if (y + w >= bitmapwidth && y + r < bitmapwidth)
+                        if (x + w >= bitmapwidth && x + r < bitmapwidth)
                         {
-                            wx = bitmapwidth - y + r;
+                            blockWidth = bitmapwidth - x + r;
                         }
-                        else wx = w;
-                        for (int x = r; x < bitmapheight; x += w)
+                        else blockWidth = w;
+                        for (int y = r; y < bitmapheight; y += w)
                         {
 
-                            if (x + w > bitmapheight && x + r < bitmapheight)
+                            if (y + w > bitmapheight && y + r < bitmapheight)
                             {
-                                hy = bitmapheight - x + r;
+                                blockHeight = bitmapheight - y + r;
                             }
-                            else hy = w;
+                            else blockHeight = w;
 
-                            float realY = (float)(realArea.Y + (x + 0.5f) * scalingY);
+                            float realY = (float)(realArea.Y + (y + 0.5f) * scalingY);
                             double sum = 0;
 
                             if (SBTools.SelectedMappingAveragingIndex < SBTools.MappingAveraging.Length)
@@ -627,7 +626,7 @@ namespace BeamWare1
                                     int fi = FrequencyIndex + i;
                                     if (fi >= 0 && fi < Box.nFrequencies)
                                     {
-                                        double pa = Acoustics.GetWeighted(mappingBitmapLevels[y, x, fi], fi, SBTools.AWeighted);
+                                        double pa = Acoustics.GetWeighted(mappingBitmapLevels[x, y, fi], fi, SBTools.AWeighted);
                                         sum += Math.Pow(10, (double)pa / 10.0);
                                     }
                                 }
@@ -639,7 +638,7 @@ namespace BeamWare1
                                     int fi = Math.Max(i, 0);
                                     if (fi >= 0 && fi < Box.nFrequencies)
                                     {
-                                        double pa = Acoustics.GetWeighted(mappingBitmapLevels[y, x, fi], fi, SBTools.AWeighted);
+                                        double pa = Acoustics.GetWeighted(mappingBitmapLevels[x, y, fi], fi, SBTools.AWeighted);
                                         sum += Math.Pow(10, pa / 10.0);
                                     }
                                 }
@@ -653,11 +652,11 @@ namespace BeamWare1
                             // 1x1 rectangles.
                             if (r == 0)
                             {
-                                pressureBitmap.SetPixel(y, x, col);
+                                pressureBitmap.SetPixel(x, y, col);
                             }
                             else
                             {
-                                g.FillRectangle(new SolidBrush(col), y - r, x - r, wx, hy);
+                                g.FillRectangle(new SolidBrush(col), x - r, y - r, blockWidth, blockHeight);
                             }
                         }
                     }
