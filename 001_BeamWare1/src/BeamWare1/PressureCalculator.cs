@@ -281,11 +281,11 @@ namespace BeamWare1
                 {
                     return null;
                 }
-                AudienceArea ara = theProject.GetAudienceArea(ai);
+                AudienceArea area = theProject.GetAudienceArea(ai);
                 // Step is at least 0.05 and otherwise length/400. The point count is rounded up to
                 // 2^p + 1: a 20 m area gives step 0.05, 400 intervals, p = 9, 513 points.
-                step = (float)Math.Max(0.05, ara.Length / 400.0);
-                int p = (int)Math.Ceiling(Math.Log(ara.Length / step) / Math.Log(2));
+                step = (float)Math.Max(0.05, area.Length / 400.0);
+                int p = (int)Math.Ceiling(Math.Log(area.Length / step) / Math.Log(2));
                 int n = (int)Math.Pow(2, p) + 1;
                 float[,] leveltable = new float[n, Box.nFrequencies];
                 for (int ei = 0; ei < n; ei++)
@@ -294,8 +294,8 @@ namespace BeamWare1
                     {
                         return null;
                     }
-                    float x = ara.P1.X + (ara.P2.X - ara.P1.X) * ei / (n - 1);
-                    float y = ara.P1.Y + (ara.P2.Y - ara.P1.Y) * ei / (n - 1) + ara.EarHeight;
+                    float x = area.P1.X + (area.P2.X - area.P1.X) * ei / (n - 1);
+                    float y = area.P1.Y + (area.P2.Y - area.P1.Y) * ei / (n - 1) + area.EarHeight;
                     float[] pegel = array2D.CalcPressureAt(x, y);
                     for (int fi = 0; fi < Box.nFrequencies; fi++)
                     {
@@ -877,14 +877,14 @@ namespace BeamWare1
                 }
                 for (int i = 0; i < resultLevels.Length; i++)
                 {
-                    double pwt = 0.0;
+                    double sum = 0.0;
                     for (int f = fi1; f <= fi2; f++)
                     {
                         double pe = Acoustics.GetWeighted(levelOnEarheightToCalc[i, f], f, aweighted);
-                        pwt += Math.Pow(10, (double)pe / 10.0);
+                        sum += Math.Pow(10, (double)pe / 10.0);
                     }
-                    pwt = 10 * Math.Log10(pwt);
-                    resultLevels[i] = (float)pwt;
+                    sum = 10 * Math.Log10(sum);
+                    resultLevels[i] = (float)sum;
                 }
                 if (!hasResult)
                 {
