@@ -627,7 +627,7 @@ namespace BeamWare1
                                     if (fi >= 0 && fi < Box.nFrequencies)
                                     {
                                         double pa = Acoustics.GetWeighted(mappingBitmapLevels[x, y, fi], fi, SBTools.AWeighted);
-                                        sum += Math.Pow(10, (double)pa / 10.0);
+                                        sum += Math.Pow(10, pa / 10.0);
                                     }
                                 }
                             }
@@ -881,7 +881,7 @@ namespace BeamWare1
                     for (int f = fi1; f <= fi2; f++)
                     {
                         double pe = Acoustics.GetWeighted(levelOnEarheightToCalc[i, f], f, aweighted);
-                        sum += Math.Pow(10, (double)pe / 10.0);
+                        sum += Math.Pow(10, pe / 10.0);
                     }
                     sum = 10 * Math.Log10(sum);
                     resultLevels[i] = (float)sum;
