@@ -995,8 +995,7 @@ namespace BeamWare1
 
                         if (this.textBoxAngleFixing.Text != string.Format("{0:F1}", this.myLineArray.CradleAngle))
                         {
-                            string teststr = this.textBoxAngleFixing.Text;
-                            this.myLineArray.SetCradleAngle(Double.Parse(teststr));
+                            this.myLineArray.SetCradleAngle(Double.Parse(this.textBoxAngleFixing.Text));
                         }
                     }
                     else if (sender.Equals(this.textBoxDegrees1))
