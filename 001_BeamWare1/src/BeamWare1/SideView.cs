@@ -962,8 +962,8 @@ namespace BeamWare1
 					// interpolated and a 10 pixel band around it counts.
 					if (clickPos.X >= pts[0].X && clickPos.X <= pts[1].X)
 					{
-						int lby = (int)(pts[0].Y + (clickPos.X - pts[0].X) * (pts[1].Y - pts[0].Y) / (pts[1].X - pts[0].X));
-						if (clickPos.Y >= lby - tolerance && clickPos.Y <= lby + tolerance)
+						int lineY = (int)(pts[0].Y + (clickPos.X - pts[0].X) * (pts[1].Y - pts[0].Y) / (pts[1].X - pts[0].X));
+						if (clickPos.Y >= lineY - tolerance && clickPos.Y <= lineY + tolerance)
 						{
 							return i;
 						}
