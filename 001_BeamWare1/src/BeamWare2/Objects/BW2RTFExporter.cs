@@ -914,8 +914,8 @@ namespace BeamWare2.Objects
 				if (1==Program.Settings.getValue("ShowHorizontalOpeningAngle", 1)){
 					// The focus point is an offset from the array position, so it is added to
 					// PosInBitmap before being mapped to pixels.
-					PointF Proteing = new PointF(a.PosInBitmap.X+a.FocusPointInBitmap.X, a.PosInBitmap.Y+a.FocusPointInBitmap.Y);
-					Point pt = real2pixel(transformation, Proteing);
+					PointF focusPoint = new PointF(a.PosInBitmap.X+a.FocusPointInBitmap.X, a.PosInBitmap.Y+a.FocusPointInBitmap.Y);
+					Point pt = real2pixel(transformation, focusPoint);
 					Point dp = new Point(pt.X-p.X, pt.Y-p.Y);
 
 					// The pie radius is the pixel distance from the array to its focus point, so
