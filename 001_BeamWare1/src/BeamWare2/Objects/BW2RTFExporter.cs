@@ -907,7 +907,6 @@ namespace BeamWare2.Objects
 
 			for (int i=0;i<project.ArrayCount;i++){
 				RHArray a = project.getArray(i);
-				PointF pp = a.PosInBitmap;
 				
 				Point p = real2pixel(transformation, a.PosInBitmap);
 				
