@@ -171,11 +171,11 @@ namespace BeamWare1 {
 			set {
 				if (Math.Round(Rear_Y,2) != Math.Round(value,2)) {
 					double length;
-					float dtemp;
+					float newY;
 					length = Length;
-					dtemp = SBTools.ConvertToMeter(value);
-					if (length * length > (dtemp - p1.Y) * (dtemp - p1.Y)) {
-						p2.Y = dtemp;
+					newY = SBTools.ConvertToMeter(value);
+					if (length * length > (newY - p1.Y) * (newY - p1.Y)) {
+						p2.Y = newY;
 						p2.X = p1.X + (float)Math.Sqrt(length * length - (p2.Y - p1.Y) * (p2.Y - p1.Y));
                        	RaiseSBPropertyChangedEvent("P2.Y", value);
 					}
@@ -189,9 +189,9 @@ namespace BeamWare1 {
 			get {return SBTools.ConvertLength(p1.X);}
 			set {
 				if (Math.Round(Front_X,2) != Math.Round(value,2)) {
-					float dtemp = SBTools.ConvertToMeter(value) - p1.X;
+					float deltaX = SBTools.ConvertToMeter(value) - p1.X;
 					p1.X = SBTools.ConvertToMeter(value);
-					p2.X += dtemp;
+					p2.X += deltaX;
 					RaiseSBPropertyChangedEvent("P1.X",value);
 				}
 			}
@@ -309,9 +309,9 @@ namespace BeamWare1 {
 
 			using (Pen line = new Pen(Color.Black, 0.5f / scale)) {
 				line.DashStyle = DashStyle.Dot;
-				float dtemp1 = (float)(Math.Sin(AngleRadiant) * EarHeight);
-				float dtemp2 = (float)(Math.Cos(AngleRadiant) * EarHeight);
-				canvas.DrawLine(line, 0 + dtemp1, dtemp2, (float)Length + dtemp1, dtemp2);
+				float earOffsetX = (float)(Math.Sin(AngleRadiant) * EarHeight);
+				float earOffsetY = (float)(Math.Cos(AngleRadiant) * EarHeight);
+				canvas.DrawLine(line, 0 + earOffsetX, earOffsetY, (float)Length + earOffsetX, earOffsetY);
 			}
 
 			// highlight
