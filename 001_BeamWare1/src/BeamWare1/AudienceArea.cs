@@ -135,8 +135,7 @@ namespace BeamWare1 {
 		 */
 		public double Length {
 			get {
-				double dtemp = Math.Sqrt((double)((p2.Y - p1.Y) * (p2.Y - p1.Y) + (p2.X - p1.X) * (p2.X - p1.X)));			//Pythagoras
-				return dtemp;
+				return Math.Sqrt((p2.Y - p1.Y) * (p2.Y - p1.Y) + (p2.X - p1.X) * (p2.X - p1.X));			//Pythagoras
 			}
 			set {
 				if (value!=Length) {
