@@ -584,13 +584,13 @@ namespace BeamWare2.Communication
                 // Lobes 0–3 and 4–7 use the same four 501-tap blocks starting at 0x40400. Only the
                 // "B2" or "B4" prefix tells the two halves apart.
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
-                for (int byteno = 0; byteno < 501; byteno++)
+                for (int tap = 0; tap < 501; tap++)
                 {
-                    tribyte tAddress = new tribyte(baseAddress + byteno);
+                    tribyte tAddress = new tribyte(baseAddress + tap);
                     string fullAddress = address + tAddress.ToString();
                     // The taps are scaled by 2^23 into 24-bit fixed point, so 0.5 becomes
                     // 4,194,304. Values at or beyond ±1 do not fit in the signed 24-bit range.
-                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe + (col.PosInArray - 1) * 8, byteno] * Math.Pow(2, 23)));
+                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe + (col.PosInArray - 1) * 8, tap] * Math.Pow(2, 23)));
 
                     orderedData.Add(fullValue.b1);
                     orderedData.Add(fullValue.b2);
@@ -783,19 +783,19 @@ namespace BeamWare2.Communication
                 if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                 string address = (lobe < 4) ? "B2" : "B4";
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
-                for (int byteno = 0; byteno < 501; byteno++)
+                for (int tap = 0; tap < 501; tap++)
                 {
-                    if (bw != null && byteno % 50 == 0)
+                    if (bw != null && tap % 50 == 0)
                     {
                         // Each lobe covers 12.5% of the bar, and the bar is updated every 50 taps.
                         // Lobe 2 at tap 250 reports about 31.
-                        bw.ReportProgress((int)Math.Round(12.5 * (lobe + byteno / 501f)), "Preparing Preset FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
+                        bw.ReportProgress((int)Math.Round(12.5 * (lobe + tap / 501f)), "Preparing Preset FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                     }
-                    tribyte tAddress = new tribyte(baseAddress + byteno);
+                    tribyte tAddress = new tribyte(baseAddress + tap);
                     string fullAddress = address + tAddress.ToString();
                     // Unlike WriteAllPresetData, this indexes rows by column position, so rows are
                     // used in blocks of eight per column.
-                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe + (col.PosInArray - 1) * 8, byteno] * Math.Pow(2, 23)));
+                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe + (col.PosInArray - 1) * 8, tap] * Math.Pow(2, 23)));
                     presetData.Enqueue(createFIRBuffer(fullAddress, fullValue.ToString()));
                 }
             }
@@ -827,17 +827,17 @@ namespace BeamWare2.Communication
                 if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                 string address = (lobe < 4) ? "B2" : "B4";
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
-                for (int byteno = 0; byteno < 501; byteno++)
+                for (int tap = 0; tap < 501; tap++)
                 {
-                    if (bw != null && byteno % 50 == 0)
+                    if (bw != null && tap % 50 == 0)
                     {
-                        bw.ReportProgress((int)Math.Round(12.5 * (lobe + byteno / 501f)), "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
+                        bw.ReportProgress((int)Math.Round(12.5 * (lobe + tap / 501f)), "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                     }
-                    tribyte tAddress = new tribyte(baseAddress + byteno);
+                    tribyte tAddress = new tribyte(baseAddress + tap);
                     string fullAddress = address + tAddress.ToString();
                     // Rows 0–7 go to the first slot and rows 8–15 go to the slot at presetNo + 10,
                     // so this needs at least 16 FIR rows.
-                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe, byteno] * Math.Pow(2, 23)));
+                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe, tap] * Math.Pow(2, 23)));
                     firstHalf.Enqueue(createFIRBuffer(fullAddress, fullValue.ToString()));
                 }
             }
@@ -846,15 +846,15 @@ namespace BeamWare2.Communication
                 if (bw != null) bw.ReportProgress(lobe * 100 / 8, "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                 string address = (lobe < 4) ? "B2" : "B4";
                 int baseAddress = 0x40400 + (lobe % 4) * 501;
-                for (int byteno = 0; byteno < 501; byteno++)
+                for (int tap = 0; tap < 501; tap++)
                 {
-                    if (bw != null && byteno % 50 == 0)
+                    if (bw != null && tap % 50 == 0)
                     {
-                        bw.ReportProgress((int)Math.Round(12.5 * (lobe + byteno / 501f)), "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
+                        bw.ReportProgress((int)Math.Round(12.5 * (lobe + tap / 501f)), "Preparing Preset FIR Data for Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]");
                     }
-                    tribyte tAddress = new tribyte(baseAddress + byteno);
+                    tribyte tAddress = new tribyte(baseAddress + tap);
                     string fullAddress = address + tAddress.ToString();
-                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe + 8, byteno] * Math.Pow(2, 23)));
+                    tribyte fullValue = new tribyte((int)Math.Round(fir[lobe + 8, tap] * Math.Pow(2, 23)));
                     secondHalf.Enqueue(createFIRBuffer(fullAddress, fullValue.ToString()));
                 }
             }
