@@ -604,7 +604,7 @@ namespace BeamWare2.Communication
         {
             object[] data = (object[])e.Argument;
             byte presetNo = (byte)data[0];
-            int testPreset = presetNo;
+            int shownPreset = presetNo;
             BackgroundWorker bw = null;
             if (sender != null)
             {
@@ -619,9 +619,9 @@ namespace BeamWare2.Communication
                 // The preset number shown to the user depends on the array type. For ICLiveHybrid,
                 // preset 23 shows as 3. For other ICL types, presets below 30 show 10 higher.
                 if (col.Array.ArrayTypeStr.Contains("ICLiveHybrid"))
-                    testPreset = presetNo % 10;
+                    shownPreset = presetNo % 10;
                 else if (col.Array.ArrayTypeStr.Contains("ICL") && presetNo < 30)
-                    testPreset = presetNo + 10;
+                    shownPreset = presetNo + 10;
 
                 SelectedIC = col.HardwareID;
                 byte colByte = ColumnByte(col.HardwareID);
@@ -652,18 +652,18 @@ namespace BeamWare2.Communication
                         for (byte repetition = 0; repetition < 3 && bad > 0; repetition++)
                         {
                             int timeout = com.WriteTimeout;
-                            if (bw != null) bw.ReportProgress(-1, "Writing Preset " + testPreset + " to \"" + col.Array.Description + "\" (" + selectedMAC + ")");
-                            if (bw != null) bw.ReportProgress(0, "Writing to Column " + colByte + ", Preset " + testPreset + Environment.NewLine + "[" + selectedMAC + "]");
+                            if (bw != null) bw.ReportProgress(-1, "Writing Preset " + shownPreset + " to \"" + col.Array.Description + "\" (" + selectedMAC + ")");
+                            if (bw != null) bw.ReportProgress(0, "Writing to Column " + colByte + ", Preset " + shownPreset + Environment.NewLine + "[" + selectedMAC + "]");
                             //purge programming in the pressets before writing
                             com.EraseFIRSector(selectedMAC, colByte, presetNo, true);
                             // Presets 10–29 also use a second slot 10 higher. That slot is erased,
                             // written and verified in the same pass as the first one.
                             if (presetNo >= 10 && presetNo < 30) com.EraseFIRSector(selectedMAC, colByte, (byte)(presetNo + 10), true);
-                            if (bw != null) bw.ReportProgress(10, "Writing to Column " + colByte + ", Preset " + testPreset + Environment.NewLine + "[" + selectedMAC + "]");
+                            if (bw != null) bw.ReportProgress(10, "Writing to Column " + colByte + ", Preset " + shownPreset + Environment.NewLine + "[" + selectedMAC + "]");
                             //write preset weights
                             com.WriteHardwareData(selectedMAC, colByte, presetNo, wholeData);
                             if (presetNo >= 10 && presetNo < 30) com.WriteHardwareData(selectedMAC, colByte, (byte)(presetNo + 10), wholeData);
-                            if (bw != null) bw.ReportProgress(20, "Writing to Column " + colByte + ", Preset " + testPreset + Environment.NewLine + "[" + selectedMAC + "]");
+                            if (bw != null) bw.ReportProgress(20, "Writing to Column " + colByte + ", Preset " + shownPreset + Environment.NewLine + "[" + selectedMAC + "]");
                             //extra bytes
                             com.WriteHardwareExtraData(selectedMAC, colByte, presetNo, extraData);
                             if (forAllLobes) com.WriteHardwareFPData(selectedMAC, colByte, presetNo, FPData);
@@ -678,7 +678,7 @@ namespace BeamWare2.Communication
                             byte[] readDataBuffer = null;
                             byte[] readExtraBuffer = null;
                             byte[] readFPBuffer = null;
-                            if (bw != null) bw.ReportProgress(90, "Verifying Data for Column " + colByte + ", Preset " + testPreset + Environment.NewLine + "[" + selectedMAC + "]");
+                            if (bw != null) bw.ReportProgress(90, "Verifying Data for Column " + colByte + ", Preset " + shownPreset + Environment.NewLine + "[" + selectedMAC + "]");
                             bool gotFPData = true;
                             if (forAllLobes) gotFPData = readPresetHardwareFPData(colByte, presetNo, out readFPBuffer);
                             if (readPresetHardwareData(colByte, presetNo, useBW3, out readDataBuffer) &&
