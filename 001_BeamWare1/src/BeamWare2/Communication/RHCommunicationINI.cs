@@ -504,7 +504,7 @@ namespace BeamWare2.Communication
                     String b = (i < 4) ? "B2" : "B4";
                     // Example: channel 5 starts at 263680 + 1 * 501 = 264181, so channels 1 and 5
                     // share offsets and differ only by prefix.
-                    int koofs = 263680 + ((i % 4) * 501);
+                    int baseAddress = 263680 + ((i % 4) * 501);
                     for (int j = 0; j < 501; j++)
                     {
                         if (myWorker != null && (j % 50) == 0)
@@ -515,7 +515,7 @@ namespace BeamWare2.Communication
                                 (int)Math.Round((double)(12.5f * (((float)i) + (((float)j) / 501.0f)))),
                                 "Writing FIR-Data to Column ICID " + selCol.IdentifierStr);
                         }
-                        tribyte tb0 = new tribyte(koofs + j);
+                        tribyte tb0 = new tribyte(baseAddress + j);
                         String address = b + tb0.ToString();
                         tribyte tb = new tribyte((int)Math.Round((double)(impResp[i + ((selCol.PosInArray - 1) * 8), j] * 8388608.0f)));
                         myIni.SetValue("HWID_" + selCol.HardwareID, address, tb);
