@@ -67,22 +67,22 @@ namespace BeamWare1 {
 
 		public void load() {
 			try {
-				Microsoft.Win32.RegistryKey hklm = Microsoft.Win32.Registry.CurrentUser;
-				hklm = hklm.OpenSubKey("Software");
-				hklm = hklm.OpenSubKey("ObveVan", true);
+				Microsoft.Win32.RegistryKey companyKey = Microsoft.Win32.Registry.CurrentUser;
+				companyKey = companyKey.OpenSubKey("Software");
+				companyKey = companyKey.OpenSubKey("ObveVan", true);
 
                 // The cast needs a DWORD value. A string value throws here and ends the load
                 // before anything below it is read.
-                WriteDebugLogFile = ((int)hklm.GetValue("Debug", 0) == 1);
+                WriteDebugLogFile = ((int)companyKey.GetValue("Debug", 0) == 1);
 
-                Microsoft.Win32.RegistryKey hkcu1 = hklm.OpenSubKey("RH BeamWare");
-				if (hkcu1 != null) {
-					AppPath = hkcu1.GetValue("AppPath", AppPath).ToString();
+                Microsoft.Win32.RegistryKey beamWareKey = companyKey.OpenSubKey("RH BeamWare");
+				if (beamWareKey != null) {
+					AppPath = beamWareKey.GetValue("AppPath", AppPath).ToString();
 				}
 				
-				Microsoft.Win32.RegistryKey hkcu = hklm.OpenSubKey("RH BeamWare II");
+				Microsoft.Win32.RegistryKey hkcu = companyKey.OpenSubKey("RH BeamWare II");
 				if (hkcu == null) {
-					hkcu = hklm.CreateSubKey("RH BeamWare II");
+					hkcu = companyKey.CreateSubKey("RH BeamWare II");
 				}
 
 				ProjectsDirectory = hkcu.GetValue("ProjectsDirectory", projectsDirectory).ToString();
