@@ -140,7 +140,7 @@ namespace BeamWare2.Objects
             
 
             byte _AudienceAreaCount = _data[0];
-            bool __Lines = true;
+            bool twentyByteLayout = true;
 
             // The float at offset 61 decides which of two layouts this block uses. In the 20-byte
             // layout (below) it holds the array Y position, so a finite value within ±1000 marks
@@ -148,12 +148,12 @@ namespace BeamWare2.Objects
             // tiny nonzero magnitude under 0.001 means the older 16-byte record layout.
             float _usualyFDlyOffset = BitConverter.ToSingle(_data, 61);
             if ((_usualyFDlyOffset < -1000) || (_usualyFDlyOffset > 1000) || (_usualyFDlyOffset > 0 && _usualyFDlyOffset < 0.001) || (_usualyFDlyOffset < 0 && _usualyFDlyOffset > -0.001) || (float.IsNaN(_usualyFDlyOffset)) || (float.IsInfinity(_usualyFDlyOffset)))
-                __Lines = false;
+                twentyByteLayout = false;
 
             // 20-byte layout, the same one EncodeExtra writes: count byte at 0, then per area
             // P1.X, P1.Y, P2.X, P2.Y and ear height as floats at 1 + 20*i. Three areas fill bytes
             // 1..60 exactly, e.g. area 2 starts at 41 and its ear height is at 57.
-            if (__Lines)
+            if (twentyByteLayout)
             {
                 if (_AudienceAreaCount > 0)
                 {
