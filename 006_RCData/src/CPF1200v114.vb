@@ -189,14 +189,14 @@ Public Class CPF1200v114
 
         ' User EQ bands use a stride of 6. Band k gets bandwidth 261+6k, frequency one above and
         ' gain two above. Band 0 uses 261/262/263 and band 7 uses 303/304/305.
-        Dim eqmathor As Integer = 261
+        Dim offset As Integer = 261
         For ueq As Integer = 0 To 7
-            Me._UserEqualizer(ueq).OffsetBandwidth = eqmathor
-            eqmathor += 1
-            Me._UserEqualizer(ueq).OffsetFrequency = eqmathor
-            eqmathor += 1
-            Me._UserEqualizer(ueq).OffsetGain = eqmathor
-            eqmathor += 4
+            Me._UserEqualizer(ueq).OffsetBandwidth = offset
+            offset += 1
+            Me._UserEqualizer(ueq).OffsetFrequency = offset
+            offset += 1
+            Me._UserEqualizer(ueq).OffsetGain = offset
+            offset += 4
         Next
 
         '// Gain Initializations
@@ -209,25 +209,25 @@ Public Class CPF1200v114
 
         ' All-pass filters use a stride of 4. Filter k gets A at 314+4k and B one above, so filter
         ' 4 ends at 330/331.
-        eqmathor = 314
+        offset = 314
         For apf As Integer = 0 To 4
-            Me._AllPassFilters(apf).OffsetA = eqmathor
-            eqmathor += 1
-            Me._AllPassFilters(apf).OffsetB = eqmathor
-            eqmathor += 3
+            Me._AllPassFilters(apf).OffsetA = offset
+            offset += 1
+            Me._AllPassFilters(apf).OffsetB = offset
+            offset += 3
         Next
         Me._AllPassSelect.OffsetOuts = System.Text.RegularExpressions.Regex.Split("334", " ")
         Me._LFHighPass.SetOffsets("340")
         Me._LFLowPass.SetOffsets("352")
         ' LF EQ bands use the same stride of 6, starting at 362. Band 3 uses 380/381/382.
-        eqmathor = 362
+        offset = 362
         For eq As Integer = 0 To 3
-            Me._LFEqualizer(eq).OffsetBandwidth = eqmathor
-            eqmathor += 1
-            Me._LFEqualizer(eq).OffsetFrequency = eqmathor
-            eqmathor += 1
-            Me._LFEqualizer(eq).OffsetGain = eqmathor
-            eqmathor += 4
+            Me._LFEqualizer(eq).OffsetBandwidth = offset
+            offset += 1
+            Me._LFEqualizer(eq).OffsetFrequency = offset
+            offset += 1
+            Me._LFEqualizer(eq).OffsetGain = offset
+            offset += 4
         Next
         Me._LFGain.OffsetGain = "387"
         Me._LFDelay.OffsetDelay = "390"
