@@ -340,17 +340,17 @@ Public Class CPF1500v114
         _UserLowShelf.OffsetGain = "254"
 
         '  User Equalizer
-        Dim gross As Integer = 261
+        Dim offset As Integer = 261
         ' Each band takes three consecutive offsets (bandwidth, frequency, gain), and the next
         ' band starts six higher. Band 1 uses 261, 262 and 263, band 2 starts at 267, and band 8
         ' ends at 305.
         For count = 0 To 7
-            _UserEqualizer(count).OffsetBandwidth = CStr(gross)
-            gross += 1
-            _UserEqualizer(count).OffsetFrequency = CStr(gross)
-            gross += 1
-            _UserEqualizer(count).OffsetGain = CStr(gross)
-            gross += 4
+            _UserEqualizer(count).OffsetBandwidth = CStr(offset)
+            offset += 1
+            _UserEqualizer(count).OffsetFrequency = CStr(offset)
+            offset += 1
+            _UserEqualizer(count).OffsetGain = CStr(offset)
+            offset += 4
         Next
 
         '  Delay Loop
@@ -369,14 +369,14 @@ Public Class CPF1500v114
         _DelayLoopSelect.OffsetOuts = Regex.Split("240", " ")
 
         'All-Pass Filters
-        gross = 314
+        offset = 314
         ' Each filter takes A and B at consecutive offsets, and the next filter starts four
         ' higher: 314/315, 318/319, up to 330/331 for the fifth, just below the select at 334.
         For count = 0 To 4
-            _AllPassFilters(count).OffsetA = CStr(gross)
-            gross += 1
-            _AllPassFilters(count).OffsetB = CStr(gross)
-            gross += 3
+            _AllPassFilters(count).OffsetA = CStr(offset)
+            offset += 1
+            _AllPassFilters(count).OffsetB = CStr(offset)
+            offset += 3
         Next
         'All-Pass Filter Output Select
         _AllPassSelect.OffsetOuts = Regex.Split("334", " ")
@@ -385,16 +385,16 @@ Public Class CPF1500v114
         _LFHighPass.SetOffsets("340")
         _LFLowPass.SetOffsets("352")
 
-        gross = 362
+        offset = 362
         ' Same six-step layout as the user bands, starting at 362: the four bands use 362 to 364,
         ' 368 to 370, 374 to 376 and 380 to 382.
         For count = 0 To 3
-            _LFEqualizer(count).OffsetBandwidth = CStr(gross)
-            gross += 1
-            _LFEqualizer(count).OffsetFrequency = CStr(gross)
-            gross += 1
-            _LFEqualizer(count).OffsetGain = CStr(gross)
-            gross += 4
+            _LFEqualizer(count).OffsetBandwidth = CStr(offset)
+            offset += 1
+            _LFEqualizer(count).OffsetFrequency = CStr(offset)
+            offset += 1
+            _LFEqualizer(count).OffsetGain = CStr(offset)
+            offset += 4
         Next
 
         'LFGain
