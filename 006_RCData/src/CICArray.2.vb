@@ -810,7 +810,7 @@ Public Class CICArray
         ' Byte 0 holds the audience-area count. The float at offset 61 tells the two layouts
         ' apart: a value outside ±1000, or a nonzero value smaller than 0.001 in magnitude,
         ' selects the old layout. Exactly 0 selects the new layout.
-        Dim batwing As Byte = data(0)
+        Dim audienceAreaCount As Byte = data(0)
         Dim newBWExtra As Boolean = True
         Dim liftSpace1 As Single
 
@@ -821,12 +821,12 @@ Public Class CICArray
         End If
 
         If newBWExtra Then
-            If batwing > 0 Then
-                RHArray.BeamWare1Properties.setValue("Szene.AudienceAreas.Count", CInt(batwing))
+            If audienceAreaCount > 0 Then
+                RHArray.BeamWare1Properties.setValue("Szene.AudienceAreas.Count", CInt(audienceAreaCount))
                 ' In the new layout each area takes 20 bytes from offset 1: P1.X, P1.Y, P2.X, P2.Y
                 ' and the ear height. Area 2 starts at byte 41, and three areas end at byte 60,
                 ' just before the position floats.
-                For i As Byte = 0 To batwing - 1
+                For i As Byte = 0 To audienceAreaCount - 1
                     Dim p1X As Single = BitConverter.ToSingle(data, i * 20 + 1)
                     Dim p1Y As Single = BitConverter.ToSingle(data, i * 20 + 5)
                     Dim p2X As Single = BitConverter.ToSingle(data, i * 20 + 9)
@@ -859,11 +859,11 @@ Public Class CICArray
             Next
             RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", comment)
         Else
-            If batwing > 0 Then    'Old robust AudienceAreas
-                RHArray.BeamWare1Properties.setValue("Szene.AudienceAreas.Count", CInt(batwing))
+            If audienceAreaCount > 0 Then    'Old robust AudienceAreas
+                RHArray.BeamWare1Properties.setValue("Szene.AudienceAreas.Count", CInt(audienceAreaCount))
                 ' In the old layout each area takes 16 bytes with no ear height of its own, so
                 ' three areas fill bytes 1 to 48. The global ear height is applied to every area.
-                For i As Byte = 0 To batwing - 1
+                For i As Byte = 0 To audienceAreaCount - 1
                     Dim p1X As Single = BitConverter.ToSingle(data, i * 16 + 1)
                     Dim p1Y As Single = BitConverter.ToSingle(data, i * 16 + 5)
                     Dim p2X As Single = BitConverter.ToSingle(data, i * 16 + 9)
