@@ -1486,13 +1486,13 @@ Public Class CICArray
         End While
 
         Dim currentPosition As Single
-        Dim crippled As Single
+        Dim liftSpace1Pos As Single
         Dim cradleAngle As Single
         currentPosition = CType(RHArray.BeamWare1Properties.getValue("Szene.LineArrays[0].Position.Y", 1.23), Single)
-        crippled = CType(RHArray.BeamWare1Properties.getValue("Szene.LineArrays[0].Position.Z", 1.23), Single)
+        liftSpace1Pos = CType(RHArray.BeamWare1Properties.getValue("Szene.LineArrays[0].Position.Z", 1.23), Single)
         cradleAngle = CType(RHArray.BeamWare1Properties.getValue("Szene.LineArrays[0].CradleAngle", 0.0), Single)
         values.AddRange(BitConverter.GetBytes(currentPosition))
-        values.AddRange(BitConverter.GetBytes(crippled))
+        values.AddRange(BitConverter.GetBytes(liftSpace1Pos))
         values.AddRange(BitConverter.GetBytes(cradleAngle))
 
         While values.Count < 64
