@@ -956,12 +956,12 @@ Public Class CICArray
     Public Function PresetOrderOK(presetNum As Byte) As Boolean
         ' Presets 0, 10, 20 and so on are always accepted without reading any amp.
         If Not presetNum Mod 10 = 0 Then 'Guard against first preset of every bank
-            Dim flipper As RHColumnData
+            Dim columnData As RHColumnData
             For i As Integer = 0 To ObjectCount - 1
-                flipper = New RHColumnData(CType(_Objects(i), IIconyx).HardwareData(0, presetNum))
+                columnData = New RHColumnData(CType(_Objects(i), IIconyx).HardwareData(0, presetNum))
                 ' The first amp must report PosInArray equal to the amp count and the last must
                 ' report 1. For example, three amps must report 3, 2, 1.
-                If flipper.PosInArray <> ObjectCount - i Then
+                If columnData.PosInArray <> ObjectCount - i Then
                     Return False
                 End If
             Next
@@ -1739,9 +1739,9 @@ Public Class CICArray
     ''' </summary>
     Private Function ArrayPositionInOrder(ByVal position As Integer) As Boolean
         If position >= 0 And position <= ObjectCount - 2 Then
-            Dim flipper1 As New RHColumnData(CType(_Objects(position), IIconyx).HardwareDataFromFile)
-            Dim flipper2 As New RHColumnData(CType(_Objects(position + 1), IIconyx).HardwareDataFromFile)
-            Return (flipper2.PosInArray <= flipper1.PosInArray)
+            Dim thisColumn As New RHColumnData(CType(_Objects(position), IIconyx).HardwareDataFromFile)
+            Dim nextColumn As New RHColumnData(CType(_Objects(position + 1), IIconyx).HardwareDataFromFile)
+            Return (nextColumn.PosInArray <= thisColumn.PosInArray)
         Else : Return True
         End If
     End Function
