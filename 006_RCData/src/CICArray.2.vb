@@ -528,17 +528,17 @@ Public Class CICArray
         For i As Integer = _Objects.Count - 1 To 0 Step -1
             Dim column As New List(Of RHColumn)
             column.Add(columns(_Objects.Count - 1 - i))
-            Dim iica As IIconyx = CType(_Objects(i), IIconyx)
+            Dim curAmp As IIconyx = CType(_Objects(i), IIconyx)
             Dim oldMC As Boolean = False
             Try
                 ' The flag is set when characters 1 to 4 of the microcontroller version, for
                 ' example "4.10" from "v4.10", parse to 4.0 or more. A version that cannot be
                 ' parsed leaves it False.
-                oldMC = (Utils.ParseDouble(CType(iica, IAmp).MicroCversion.Substring(1, 4)) >= 4.0)
+                oldMC = (Utils.ParseDouble(CType(curAmp, IAmp).MicroCversion.Substring(1, 4)) >= 4.0)
             Catch exc As Exception
 
             End Try
-            s.Add("[" + CType(iica, IAmp)(0) + "]:" + vbCrLf + iica.WriteData(sender, New System.ComponentModel.DoWorkEventArgs({column, a(1), False, oldMC})))
+            s.Add("[" + CType(curAmp, IAmp)(0) + "]:" + vbCrLf + curAmp.WriteData(sender, New System.ComponentModel.DoWorkEventArgs({column, a(1), False, oldMC})))
             If s(s.Count - 1).ToLower.Contains("success") Then
                 worker.ReportProgress(100, "Done." + Environment.NewLine + "[" + CType(_Objects(i), IAmp)(0) + "]")
             Else
@@ -576,8 +576,8 @@ Public Class CICArray
         For i As Integer = _Objects.Count - 1 To 0 Step -1
             Dim column As New List(Of RHColumn)
             column.Add(columns(_Objects.Count - 1 - i))
-            Dim iica As IIconyx = CType(_Objects(i), IIconyx)
-            s.Add("[" + CType(iica, IAmp)(0) + "]:" + vbCrLf + iica.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs({a(0), column, a(2), a(3)})))
+            Dim curAmp As IIconyx = CType(_Objects(i), IIconyx)
+            s.Add("[" + CType(curAmp, IAmp)(0) + "]:" + vbCrLf + curAmp.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs({a(0), column, a(2), a(3)})))
             If s(s.Count - 1).ToLower.Contains("success") Then
                 worker.ReportProgress(100, "Done." + Environment.NewLine + "[" + CType(_Objects(i), IAmp)(0) + "]")
             Else
@@ -605,10 +605,10 @@ Public Class CICArray
                 worker.ReportProgress(0, "Waiting..." + Environment.NewLine + "[" + CType(_Objects(j), IAmp)(0) + "]")
             Next
         End If
-        Dim iica As IIconyx
+        Dim curAmp As IIconyx
         For i As Integer = _Objects.Count - 1 To 0 Step -1
-            iica = CType(_Objects(i), IIconyx)
-            s.Add("[" + CType(iica, IAmp)(0) + "]:" + vbCrLf + iica.WriteDSPPreset(sender, e))
+            curAmp = CType(_Objects(i), IIconyx)
+            s.Add("[" + CType(curAmp, IAmp)(0) + "]:" + vbCrLf + curAmp.WriteDSPPreset(sender, e))
             If s(s.Count - 1).ToLower.Contains("success") Then
                 worker.ReportProgress(100, "Done." + Environment.NewLine + "[" + CType(_Objects(i), IAmp)(0) + "]")
             Else
