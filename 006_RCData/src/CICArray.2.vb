@@ -1713,9 +1713,9 @@ Public Class CICArray
     Private Sub BubbleSort()
         For i As Integer = 0 To ObjectCount - 2
             If Not ArrayPositionInOrder(i) Then
-                Dim jica As IAdjustable = _Objects(i)
-                DelFromGroup(jica)
-                Insert(i + 1, jica)
+                Dim misplaced As IAdjustable = _Objects(i)
+                DelFromGroup(misplaced)
+                Insert(i + 1, misplaced)
             End If
         Next
 
