@@ -307,22 +307,22 @@ Partial Public MustInherit Class CAmp
                 Case a = SerialProtocol.RecvAddressFetchPassword, a = SerialProtocol.RecvAddressFetchSerial
                     ' A 17-byte reply is a password in bytes 2 to 15. It ends at a 0 or 1 byte.
                     If bytes.Length = 17 Then
-                        Dim a1 As Object = 2                '{16} prev string length -> removed to switch to C# type dll compatable parser
+                        Dim byteIndex As Object = 2         '{16} prev string length -> removed to switch to C# type dll compatable parser
                         Dim str As String = ""
-                        While a1 < 16 And Not (bytes(a1) = 0) And Not (bytes(a1) = 1)
-                            str = str & ChrW(bytes(a1)).ToString
-                            a1 += 1
+                        While byteIndex < 16 And Not (bytes(byteIndex) = 0) And Not (bytes(byteIndex) = 1)
+                            str = str & ChrW(bytes(byteIndex)).ToString
+                            byteIndex += 1
                         End While
                         _Password = str
                         RaiseEvent GotPassword()
                     ElseIf bytes.Length = 13 Then
                         ' A 13-byte reply is a MAC in bytes 2 to 11. It ends at 0, 255 or 1, and
                         ' no event is raised.
-                        Dim a1 As Object = 2                '{11} prev string length
+                        Dim byteIndex As Object = 2         '{11} prev string length
                         Dim str As String = ""
-                        While a1 < 12 And Not (bytes(a1) = 0) And Not (bytes(a1) = 255) And Not (bytes(a1) = 1)
-                            str = str & ChrW(bytes(a1)).ToString
-                            a1 += 1
+                        While byteIndex < 12 And Not (bytes(byteIndex) = 0) And Not (bytes(byteIndex) = 255) And Not (bytes(byteIndex) = 1)
+                            str = str & ChrW(bytes(byteIndex)).ToString
+                            byteIndex += 1
                         End While
                         _FetchedMACAddress = str
                     End If
