@@ -4,7 +4,7 @@ Partial Public Class CIconyx
     Inherits CAmp
 
     Protected Sub FetchHardwareStatusSNMP()
-        Dim o As String() = _
+        Dim oids As String() = _
         {"1.3.6.1.4.1.2680.1.3.3.3.1.2.1", _
          "1.3.6.1.4.1.2680.1.3.3.3.1.2.2", _
          "1.3.6.1.4.1.2680.1.3.3.3.1.2.3", _
@@ -21,7 +21,7 @@ Partial Public Class CIconyx
 
         ' On failure nothing is updated and no events are raised. This includes the presence read
         ' at the end.
-        If Not getVarBulkReg(InfoArray, o) Then
+        If Not getVarBulkReg(InfoArray, oids) Then
             GoTo EndOfFetchHardwareStatus
         End If
 
