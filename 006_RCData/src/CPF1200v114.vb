@@ -88,8 +88,8 @@ Public Class CPF1200v114
         Me._UserHighShelf.Frequency = 8000
         Me._UserLowShelf = New CShelf(Me, False)
         Me._UserLowShelf.Frequency = 100
-        For totEq As Integer = 0 To 7
-            Me._UserEqualizer(totEq) = New CEqualizer(Me)
+        For ueq As Integer = 0 To 7
+            Me._UserEqualizer(ueq) = New CEqualizer(Me)
         Next
         Me._UserEqualizer(0).Frequency = 63
         Me._UserEqualizer(1).Frequency = 125
