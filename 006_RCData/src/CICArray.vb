@@ -676,7 +676,7 @@ Public Class CICArray
 			' The device's result text decides the outcome. "success" in any case counts as done,
 			' and anything else as an error.
 			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WriteData(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {chosenColumn, delimitedArgs(1), False, enableAppCompat})))
-			If CType(summary(summary.Count - 1), String).ToLower.Contains("success") Then
+			If summary(summary.Count - 1).ToLower.Contains("success") Then
 				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			Else
 				bwWorker.ReportProgress(100, "Error." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
@@ -719,7 +719,7 @@ Public Class CICArray
 			chosenColumn.Add(heightMap.Item(Me._Objects.Count - 1 - curIndex))
 			Dim curAmp As IIconyx = CType(Me._Objects.Item(curIndex), IIconyx)
 			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {delimitedArgs(0), chosenColumn, delimitedArgs(2), delimitedArgs(3)})))
-			If CType(summary(summary.Count - 1), String).ToLower.Contains("success") Then
+			If summary(summary.Count - 1).ToLower.Contains("success") Then
 				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 
 			Else
