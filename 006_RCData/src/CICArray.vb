@@ -667,7 +667,7 @@ Public Class CICArray
 				' Characters 1 to 4 of the micro version are parsed, so "v4.12" gives 4.12 and
 				' turns the option on. A version under five characters, or one that is not
 				' numeric, throws and leaves the option off.
-				Dim temp As Double = Utils.ParseDouble(CType(curAmp, IAmp).MicroCversion.Substring(1, 4))
+				Dim temp As Double = Utils.ParseDouble(curAmp.MicroCversion.Substring(1, 4))
 				enableAppCompat = (temp >= 4)
 			Catch ex As Exception
 				'--utter nonsense micro version
@@ -675,7 +675,7 @@ Public Class CICArray
 
 			' The device's result text decides the outcome. "success" in any case counts as done,
 			' and anything else as an error.
-			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WriteData(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {chosenColumn, delimitedArgs(1), False, enableAppCompat})))
+			summary.Add("[" & curAmp.MACAddress(0) & "]:" & vbCrLf & curAmp.WriteData(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {chosenColumn, delimitedArgs(1), False, enableAppCompat})))
 			If summary(summary.Count - 1).ToLower.Contains("success") Then
 				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 			Else
@@ -718,7 +718,7 @@ Public Class CICArray
 			chosenColumn = New List(Of RHColumn)
 			chosenColumn.Add(heightMap.Item(Me._Objects.Count - 1 - curIndex))
 			Dim curAmp As IIconyx = CType(Me._Objects.Item(curIndex), IIconyx)
-			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {delimitedArgs(0), chosenColumn, delimitedArgs(2), delimitedArgs(3)})))
+			summary.Add("[" & curAmp.MACAddress(0) & "]:" & vbCrLf & curAmp.WritePreset(sender, New System.ComponentModel.DoWorkEventArgs(New Object() {delimitedArgs(0), chosenColumn, delimitedArgs(2), delimitedArgs(3)})))
 			If summary(summary.Count - 1).ToLower.Contains("success") Then
 				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 
@@ -755,7 +755,7 @@ Public Class CICArray
 		For curIndex As Integer = Me._Objects.Count - 1 To 0 Step -1
 			Dim curAmp As IIconyx = CType(Me._Objects.Item(curIndex), IIconyx)
 			' Every device receives the same event arguments object that this method was given.
-			summary.Add("[" & CType(curAmp, IAmp).MACAddress(0) & "]:" & vbCrLf & curAmp.WriteDSPPreset(sender, e))
+			summary.Add("[" & curAmp.MACAddress(0) & "]:" & vbCrLf & curAmp.WriteDSPPreset(sender, e))
 			If summary.Item(summary.Count - 1).ToLower.Contains("success") Then
 				bwWorker.ReportProgress(100, "Done." & Environment.NewLine & "[" & CType(Me._Objects.Item(curIndex), IAmp).MACAddress(0) & "]")
 
