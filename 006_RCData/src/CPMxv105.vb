@@ -184,7 +184,7 @@ Public Class CPMxv105
     ''' </summary>
     ''' <remarks></remarks>
     Public Overrides Sub setOffsets()
-        Dim CR As Integer
+        Dim offset As Integer
         _Prefix = "1.3.6.1.4.1.2680.1.4.2.23.35.43.17.52.4.2.1.2."
         _PrefixRO = "1.3.6.1.4.1.2680.1.4.2.23.35.43.17.52.4.4.1.2."
         'Presence
@@ -227,40 +227,40 @@ Public Class CPMxv105
         ' Each EQ band uses three consecutive offsets (bandwidth, frequency, gain), and the next
         ' band starts six further on. User bands run 171/172/173, 177/178/179 and so on up to
         ' 213/214/215.
-        CR = 171
+        offset = 171
         For i As Integer = 0 To 7
-            _UserEqualizer(i).OffsetBandwidth = CStr(CR)
-            CR += 1
-            _UserEqualizer(i).OffsetFrequency = CStr(CR)
-            CR += 1
-            _UserEqualizer(i).OffsetGain = CStr(CR)
-            CR += 4
+            _UserEqualizer(i).OffsetBandwidth = CStr(offset)
+            offset += 1
+            _UserEqualizer(i).OffsetFrequency = CStr(offset)
+            offset += 1
+            _UserEqualizer(i).OffsetGain = CStr(offset)
+            offset += 4
         Next
         'Bypass Filter
         _BypassFilterSelect.OffsetOuts = Split("219", " ")
         _PostBypassGain.OffsetGain = "221"
         ' Each all-pass takes A and B at consecutive offsets with a stride of four: 224/225,
         ' 228/229, 232/233 and 236/237.
-        CR = 224
+        offset = 224
         For i As Integer = 0 To 3
-            _AllPassFilters(i).OffsetA = CStr(CR)
-            CR += 1
-            _AllPassFilters(i).OffsetB = CStr(CR)
-            CR += 3
+            _AllPassFilters(i).OffsetA = CStr(offset)
+            offset += 1
+            _AllPassFilters(i).OffsetB = CStr(offset)
+            offset += 3
         Next
         _AllPassSelect.OffsetOuts = Split("240", " ")
         'LF Filter
         _LFHighPass.SetOffsets("328")
         _LFLowPass.SetOffsets("340")
         ' LF bands use the same six-step layout, starting at 350, 356, 362 and 368.
-        CR = 350
+        offset = 350
         For i As Integer = 0 To 3
-            _LFEqualizer(i).OffsetBandwidth = CStr(CR)
-            CR += 1
-            _LFEqualizer(i).OffsetFrequency = CStr(CR)
-            CR += 1
-            _LFEqualizer(i).OffsetGain = CStr(CR)
-            CR += 4
+            _LFEqualizer(i).OffsetBandwidth = CStr(offset)
+            offset += 1
+            _LFEqualizer(i).OffsetFrequency = CStr(offset)
+            offset += 1
+            _LFEqualizer(i).OffsetGain = CStr(offset)
+            offset += 4
         Next
         _LFGain.OffsetGain = "375"
         _LFDelay.OffsetDelay = "432"
@@ -268,28 +268,28 @@ Public Class CPMxv105
         _MFHighPass.SetOffsets("280")
         _MFLowPass.SetOffsets("292")
         ' MF bands start at 302, 308, 314 and 320.
-        CR = 302
+        offset = 302
         For i As Integer = 0 To 3
-            _MFEqualizer(i).OffsetBandwidth = CStr(CR)
-            CR += 1
-            _MFEqualizer(i).OffsetFrequency = CStr(CR)
-            CR += 1
-            _MFEqualizer(i).OffsetGain = CStr(CR)
-            CR += 4
+            _MFEqualizer(i).OffsetBandwidth = CStr(offset)
+            offset += 1
+            _MFEqualizer(i).OffsetFrequency = CStr(offset)
+            offset += 1
+            _MFEqualizer(i).OffsetGain = CStr(offset)
+            offset += 4
         Next
         _MFGain.OffsetGain = "376"
         _MFDelay.OffsetDelay = "406"
         'HF Filter
         _HFHighPass.SetOffsets("244")
         ' HF bands start at 254, 260, 266 and 272.
-        CR = 254
+        offset = 254
         For i As Integer = 0 To 3
-            _HFEqualizer(i).OffsetBandwidth = CStr(CR)
-            CR += 1
-            _HFEqualizer(i).OffsetFrequency = CStr(CR)
-            CR += 1
-            _HFEqualizer(i).OffsetGain = CStr(CR)
-            CR += 4
+            _HFEqualizer(i).OffsetBandwidth = CStr(offset)
+            offset += 1
+            _HFEqualizer(i).OffsetFrequency = CStr(offset)
+            offset += 1
+            _HFEqualizer(i).OffsetGain = CStr(offset)
+            offset += 4
         Next
         _HFGain.OffsetGain = "377"
         _HFDelay.OffsetDelay = "380"
