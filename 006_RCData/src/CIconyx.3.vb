@@ -128,7 +128,7 @@ Partial Public Class CIconyx
         Dim NewGain As Double = (GenIWVal(1) >> 16 And 255)
         ' The gain byte is bits 16-23, read in half-dB steps around 200. A raw value of 200 gives
         ' 0, 0 gives -100, and 255 gives 27.5.
-        NewGain = CDbl(0.5) * (NewGain - 200)
+        NewGain = 0.5 * (NewGain - 200)
         ' A raw value of 2 would give -99, so it is reported as -100, the same as raw 0.
         If NewGain = -99 Then NewGain = -100
         If NewGain <> _UserGain.Value Then
@@ -345,9 +345,9 @@ Partial Public Class CIconyx
                 ' The 16-bit raw value is scaled as ((raw*2.4/1024)*1000+500)/10. Raw 512 gives
                 ' 170 and raw 0 gives 50. Readings of 370 or more are dropped and the previous
                 ' value is kept.
-                NewTemperature = CInt(((TempA * CDbl(2.4) / 1024) * 1000 + 500) / 10)
+                NewTemperature = CInt(((TempA * 2.4 / 1024) * 1000 + 500) / 10)
                 SupplyTempVal = CUShort(lineVoltageInfo And 65535)
-                NewSupplyTemp = CInt(((SupplyTempVal * CDbl(2.4) / 1024) * 1000 + 500) / 10)
+                NewSupplyTemp = CInt(((SupplyTempVal * 2.4 / 1024) * 1000 + 500) / 10)
 
 
                 If NewTemperature < 370 Then
