@@ -256,7 +256,7 @@ Public Class CICArray
 		Get
 			' An empty array reports 0.
 			If Me._Objects.Count = 0 Then
-				Temperature = CInt(0)
+				Temperature = 0
 				Exit Property
 			End If
 
@@ -1459,11 +1459,11 @@ Public Class CICArray
 					Me._Objects.Count > 0 Then
 				Dim commBundle As Integer = CType(Me._Objects(0), IAmp).RxBundles.BundleNum(rxNum)
 				For curObject As Integer = 1 To Me._Objects.Count - 1
-					If commBundle <> CType(Me._Objects(curObject), IAmp).RxBundles.BundleNum(rxNum) Then Return CInt(0)
+					If commBundle <> CType(Me._Objects(curObject), IAmp).RxBundles.BundleNum(rxNum) Then Return 0
 				Next
-				Return CInt(commBundle)
+				Return commBundle
 			Else
-				Return CInt(0)
+				Return 0
 			End If
 		End Get
 		Set(ByVal value As Integer)
@@ -1976,11 +1976,11 @@ Public Class CICArray
 			If Me._Objects.Count > 0 Then
 				Dim commVal As Integer = CType(Me._Objects.Item(0), CIconyx).MaxBlown
 				For Each curBox As CIconyx In Me._Objects
-					If commVal <> curBox.MaxBlown Then Return CInt(0)
+					If commVal <> curBox.MaxBlown Then Return 0
 				Next
 				Return commVal
 			Else
-				Return CInt(0)
+				Return 0
 			End If
 		End Get
 		Set(ByVal value As Integer)
