@@ -266,8 +266,8 @@ Public Class CSpeakerTreeNode
                 tmp &= "Name: " & _Amp.Name & vbCrLf
                 tmp &= "Location: " & _Amp.Location & vbCrLf
                 If Me.Parent.Name <> "Network" Then 'Don't put MAC address or drivers for an Iconyx on the network... yet.
-                    tmp &= "Columns in Array: " & NotifierThing.Drivers / 8 & vbCrLf 'DALROTO-446
-                    tmp &= "MAC Address:" & vbCrLf 'DALROTO-137
+                    tmp &= "Columns in Array: " & NotifierThing.Drivers / 8 & vbCrLf
+                    tmp &= "MAC Address:" & vbCrLf
                     For i As Integer = 0 To (NotifierThing.Drivers / 8) - 1
                         tmp &= "   " & i.ToString & ": "
                         If NotifierThing.MACAddress(CByte(i)) <> "" Then
@@ -284,7 +284,7 @@ Public Class CSpeakerTreeNode
                 tmp &= "Speaker Model: " & _Amp.SpeakerModel & vbCrLf
                 tmp &= "Amp Model: " & _Amp.AmpModel & vbCrLf
                 If Me.Parent.Name <> "Network" Then 'Don't put MAC address or drivers for an Iconyx on the network... yet.
-                    tmp &= "Assembly:" & vbCrLf 'DALROTO-449
+                    tmp &= "Assembly:" & vbCrLf
                     For i As Integer = 0 To (NotifierThing.Drivers / 8) - 1
                         tmp &= "   " & i.ToString & ": "
                         If NotifierThing.HWVersion(CByte(i)) <> "" Then
@@ -297,7 +297,7 @@ Public Class CSpeakerTreeNode
                         End If
                     Next
                     tmp &= vbCrLf & "Serial Number:" & vbCrLf
-                    For i As Integer = 0 To (NotifierThing.Drivers / 8) - 1 'DALROTO-450
+                    For i As Integer = 0 To (NotifierThing.Drivers / 8) - 1
                         tmp &= "   " & i.ToString & ": "
                         If NotifierThing.SerialNumber(CByte(i)) <> "" Then
                             tmp &= NotifierThing.SerialNumber(CByte(i))

@@ -1746,7 +1746,7 @@ Partial Public Class Group
             End If
 
             'Now update all the members' delays
-            PushDelay(CInt(actualDiff)) 'CCN-100
+            PushDelay(CInt(actualDiff))
 
         End If
 
@@ -2002,9 +2002,9 @@ Partial Public Class Group
     Private Sub ChangeTheTemp(ByVal newTemp As Integer)
 
         ' Thresholds are in Fahrenheit, the unit newTemp arrives in.
-        Dim tempYellowThreshold As Integer = 190 'CCN-105
-        Dim tempGreenThreshold As Integer = 180  'CCN-105
-        Dim tempBlueThreshold As Integer = 150  'CCN-105
+        Dim tempYellowThreshold As Integer = 190
+        Dim tempGreenThreshold As Integer = 180
+        Dim tempBlueThreshold As Integer = 150
 
         Dim tempUnits As String = "F"
         If MainPreferences.Measurement = Prefs.MeausurementSystem.Metric Then
@@ -2040,26 +2040,26 @@ Partial Public Class Group
             ' made in the displayed units.
             If MainPreferences.Measurement = Prefs.MeausurementSystem.Metric Then
                 newDisplayTemp = CType(FahrenheitToCentigrade(newTemp), Integer)
-                tempYellowThreshold = CType(FahrenheitToCentigrade(tempYellowThreshold), Integer) 'CCN-105
-                tempGreenThreshold = CType(FahrenheitToCentigrade(tempGreenThreshold), Integer)   'CCN-105
+                tempYellowThreshold = CType(FahrenheitToCentigrade(tempYellowThreshold), Integer)
+                tempGreenThreshold = CType(FahrenheitToCentigrade(tempGreenThreshold), Integer)
             End If
 
             BigPanel.Temperature.Text = newDisplayTemp
 
             ' In Fahrenheit, 195 shows HOT and 185 shows OK. Below the green threshold the label
             ' looks the same as between the two thresholds.
-            If newDisplayTemp >= tempYellowThreshold Then 'CCN-105
+            If newDisplayTemp >= tempYellowThreshold Then
                 BigPanel.LabelTempDeg.BackColor = System.Drawing.Color.Red
                 BigPanel.LabelTempDeg.Text = "HOT"
-            ElseIf (newDisplayTemp >= tempGreenThreshold And newDisplayTemp < tempYellowThreshold) Then 'CCN-105
+            ElseIf (newDisplayTemp >= tempGreenThreshold And newDisplayTemp < tempYellowThreshold) Then
                 BigPanel.LabelTempDeg.BackColor = System.Drawing.Color.Transparent
                 BigPanel.LabelTempDeg.Text = "OK"
-            Else 'CCN-105
+            Else
                 BigPanel.LabelTempDeg.BackColor = System.Drawing.Color.Transparent
                 BigPanel.LabelTempDeg.Text = "OK"
-            End If 'CCN-105
+            End If
 
-        End If 'CCN-105
+        End If
 
     End Sub
 
