@@ -47,15 +47,15 @@ Partial Public Class SupervisePanelIC
 
   Private Sub ErrorsDetected_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ErrorsDetected.Click
 
-    Dim fliz As String = Path.Combine(Application.StartupPath, "CalriLix Error Codes.pdf")
+    Dim errorCodesPdf As String = Path.Combine(Application.StartupPath, "CalriLix Error Codes.pdf")
 
     ' Checked first so that a missing document shows its path in a message.
-    If File.Exists(fliz) Then
+    If File.Exists(errorCodesPdf) Then
 
-      Process.Start(fliz)
+      Process.Start(errorCodesPdf)
 
     Else
-      MsgBox("Unable to open file." & vbCrLf & "File does not exist: " & fliz)
+      MsgBox("Unable to open file." & vbCrLf & "File does not exist: " & errorCodesPdf)
 
     End If
   End Sub
