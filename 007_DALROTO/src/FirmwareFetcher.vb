@@ -174,10 +174,10 @@ Public Class FirmwareFetcher
     End Sub
 
     Private Sub CompareLists()
-        For Each zisFile As String In dspList
+        For Each firmwareFile As String In dspList
             Dim i As Integer = 0
             While i < dspFetchList.Count
-                If dspFetchList(i).Contains(zisFile) Then
+                If dspFetchList(i).Contains(firmwareFile) Then
                     dspFetchList.RemoveAt(i)
                 Else
                     i += 1
@@ -185,10 +185,10 @@ Public Class FirmwareFetcher
             End While
         Next
 
-        For Each zisFile As String In microList
+        For Each firmwareFile As String In microList
             Dim i As Integer = 0
             While i < microFetchList.Count
-                If microFetchList(i).Contains(zisFile) Then
+                If microFetchList(i).Contains(firmwareFile) Then
                     microFetchList.RemoveAt(i)
                 Else
                     i += 1
@@ -201,16 +201,16 @@ Public Class FirmwareFetcher
         Dim total As Double = dspFetchList.Count + microFetchList.Count
         Dim count As Double = 0
 
-        For Each zisFile As String In dspFetchList
+        For Each firmwareFile As String In dspFetchList
             worker.ReportProgress(CInt((count / total) * 100))
             count += 1
-            Download(Application.StartupPath & "\DSP_Firmware", zisFile)
+            Download(Application.StartupPath & "\DSP_Firmware", firmwareFile)
         Next
 
-        For Each zisFile As String In microFetchList
+        For Each firmwareFile As String In microFetchList
             worker.ReportProgress(CInt((count / total) * 100))
             count += 1
-            Download(Application.StartupPath & "\MicroC_Firmware", zisFile)
+            Download(Application.StartupPath & "\MicroC_Firmware", firmwareFile)
         Next
     End Sub
 
