@@ -1932,19 +1932,19 @@ Partial Public Class Group
 
             'Only unfold into beamware form if it's been done fresh
             If arrayGroup.HWDataMatch And Not (DirectCast(arrayGroup.Item(0), IIconyx)).HardwareData(0).All(Function(e) e = 0) Then
-                Dim bam As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareData(0)
-                Dim bamExtra As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareExtraData(0)
+                Dim HWData As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareData(0)
+                Dim HWExtraData As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareExtraData(0)
                 Dim FPData As Byte() = DirectCast(arrayGroup.Item(0), IIconyx).HardwareFPData(0)
                 ' The low five bits of byte 6 are read as the array type.
-                Dim BarfType As RHArrayType = (bam(6) And &H1F)
-                Dim colData As New BeamWare2.Communication.RHColumnData(bam)
+                Dim HWArrayType As RHArrayType = (HWData(6) And &H1F)
+                Dim colData As New BeamWare2.Communication.RHColumnData(HWData)
                 ' A type of 0 with bytes 29 and 126 equal is taken as the array's current type, so
                 ' it passes the mismatch check.
-                If BarfType = 0 And bam(29) = bam(126) Then BarfType = arrayGroup.RHArray.ArrayType
+                If HWArrayType = 0 And HWData(29) = HWData(126) Then HWArrayType = arrayGroup.RHArray.ArrayType
                 ' A type mismatch on a live array that already holds lobes only warns, and nothing
                 ' is loaded. Arrays that are offline or have no lobes load the hardware data even
                 ' on a mismatch.
-                If BarfType <> arrayGroup.RHArray.ArrayType And arrayGroup.Alive And colData.lobes.Count > 0 Then
+                If HWArrayType <> arrayGroup.RHArray.ArrayType And arrayGroup.Alive And colData.lobes.Count > 0 Then
                     Dim DAMsg As String = "Your master device was previously set up as a different type of array. Writing to your device will erase these settings"
                     MsgBox(DAMsg, MsgBoxStyle.MsgBoxSetForeground)
                 Else
@@ -1958,8 +1958,8 @@ Partial Public Class Group
                         colData.ArrayType = arrayGroup.RHArray.ArrayType
                     End If
                     arrayGroup.RHArray.UpdateFromHardware(colData)
-                    If Not bamExtra.All(Function(e) e = 0) Then
-                        arrayGroup.ApplyBW1ExtraData(bamExtra) 'ATK,RNG,RESO Variables
+                    If Not HWExtraData.All(Function(e) e = 0) Then
+                        arrayGroup.ApplyBW1ExtraData(HWExtraData) 'ATK,RNG,RESO Variables
                     End If
                 End If
             End If
