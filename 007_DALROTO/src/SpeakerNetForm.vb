@@ -476,8 +476,8 @@ Partial Public Class SpeakerNetForm
         If My.Application.CommandLineArgs.Count > 0 Then
             ' Only the first argument is checked. For "-attach=1234", "1234" is passed on.
             If My.Application.CommandLineArgs.Item(0).StartsWith(Arg_Attach) Then
-                Dim HandletStr As String = My.Application.CommandLineArgs.Item(0).Remove(0, Arg_Attach.Length)
-                AttachSysTune(HandletStr)
+                Dim HandleStr As String = My.Application.CommandLineArgs.Item(0).Remove(0, Arg_Attach.Length)
+                AttachSysTune(HandleStr)
             End If
         End If
     End Sub
