@@ -1824,7 +1824,6 @@ Partial Public Class SpeakerNetForm
                 Dim tmpBOOL As Boolean
                 For Each tmpRCDEVICE As RCData.CNDevice In NetworkDevices
                     tmpBOOL = False
-                    Dim tmp2Bool As Boolean = False
 
                     ' Every child of "Network" is cast to IAmp here. A child that is not an IAmp
                     ' throws and ends the whole update through the outer Catch.
