@@ -1821,20 +1821,20 @@ Partial Public Class SpeakerNetForm
 
                 Dim tmpNAN As CSpeakerTreeNode
                 Dim tmpAMP As RCData.IAmp
-                Dim tmpBOOL As Boolean
+                Dim alreadyListed As Boolean
                 For Each tmpRCDEVICE As RCData.CNDevice In NetworkDevices
-                    tmpBOOL = False
+                    alreadyListed = False
 
                     ' Every child of "Network" is cast to IAmp here. A child that is not an IAmp
                     ' throws and ends the whole update through the outer Catch.
                     For Each tmpNAN In networkTreeNodes.Nodes
                         If CType(tmpNAN.MyObject, IAmp).MACAddress(0) = tmpRCDEVICE.MAC Then
-                            tmpBOOL = True
+                            alreadyListed = True
                             Exit For
                         End If
                     Next
 
-                    If tmpBOOL = False Then
+                    If alreadyListed = False Then
                         ' The sysDescr text decides below whether the unit is shown as a speaker
                         ' or as a source.
                         Logic.CommController.GetSNMPString(tmpRCDEVICE.IP, "1.3.6.1.2.1.1.1.0", aString)
@@ -1969,15 +1969,15 @@ Partial Public Class SpeakerNetForm
                     Dim tmpCSpeakerTreeNode2 As CSpeakerTreeNode = SystemView.Nodes("Network").Nodes(tmpCounter)
                     If TypeOf tmpCSpeakerTreeNode2.MyObject Is RCData.IAmp Then
                         Dim tmpRCDataObj As RCData.IAmp = tmpCSpeakerTreeNode2.MyObject
-                        Dim tmpBool2 As Boolean = False
+                        Dim stillOnNetwork As Boolean = False
                         For Each tmpCNDevice In NetworkDevices
                             ' A Network node is kept only if its first MAC is in NetworkDevices.
                             If tmpCNDevice.MAC = tmpRCDataObj.MACAddress(0) Then
-                                tmpBool2 = True
+                                stillOnNetwork = True
                                 Exit For
                             End If
                         Next
-                        If tmpBool2 Then
+                        If stillOnNetwork Then
                             'Amplifier is still here.
                             tmpCounter += 1
                         Else
