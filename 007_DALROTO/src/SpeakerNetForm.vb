@@ -3062,12 +3062,12 @@ Partial Public Class SpeakerNetForm
         SystemGrouping.ItemTop = 0
         SystemGrouping.ItemLeft = 180
 
-        Dim TotalStuff As Integer = Me.Logic.SpeakerSystem.GetTotalObjects + Me.Logic.Sources.Count
+        Dim TotalObjects As Integer = Me.Logic.SpeakerSystem.GetTotalObjects + Me.Logic.Sources.Count
 
         ' Progress is counted over all speaker objects plus sources. It is not set up when there
         ' are none.
-        If TotalStuff <> 0 And Not IsNothing(OpenProgress) Then
-            OpenProgress.ObjectProgress.Maximum = TotalStuff
+        If TotalObjects <> 0 And Not IsNothing(OpenProgress) Then
+            OpenProgress.ObjectProgress.Maximum = TotalObjects
             OpenProgress.ObjectProgress.Value = 0
         End If
 
