@@ -278,7 +278,7 @@ Partial Public Class ConnectPanel
             InputTitleLabel.Text = "ASSIGN AMPLIFIER INPUT"
         End If
         If TypeOf amp Is RCData.IIconyx Then
-            Dim uCversion As Double = CDbl(0)
+            Dim uCversion As Double = 0
             If Not amp.MicroCversion Is Nothing And amp.MicroCversion <> "" Then
                 uCversion = GlobalFunctions.ParseDouble(amp.MicroCversion.Substring(1, 4))
             End If
