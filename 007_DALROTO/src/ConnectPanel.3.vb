@@ -369,7 +369,6 @@ Partial Public Class ConnectPanel
         Catch ex As Exception
             Me.ResumeLayout()
             ' The exception is discarded, so a failed sync shows no error.
-            Dim bleh As String = ex.Message
         End Try
     End Sub
 
