@@ -1630,7 +1630,7 @@ Public Class FilterGraph
         g.ResetTransform()
 
         ' Grid work
-        Dim Locaterer As Integer = 2
+        Dim StepsPerLabel As Integer = 2
         Dim Offset As Size
         Dim TopLeft2 As Point
 
@@ -1642,19 +1642,19 @@ Public Class FilterGraph
         TopLeft2 = New Point(Chart.Location.X - 1, Chart.Location.Y - (_MarkerFont.Height / 2))
         ' The offset starts one label spacing above the top, so the first pass through the loop
         ' lands at 0.
-        Offset = New Size(0, (0 - Locaterer) * CellH) 'starts at start - 1
+        Offset = New Size(0, (0 - StepsPerLabel) * CellH) 'starts at start - 1
 
         While CurrVal >= (0 - Chart.DBrange)
 
-            ' Labels are right-aligned to the chart's left edge, Locaterer steps apart: 24, 16, 8,
+            ' Labels are right-aligned to the chart's left edge, StepsPerLabel steps apart: 24, 16, 8,
             ' 0, -8, -16, -24 with the defaults.
-            Offset = New Size(-g.MeasureString(CurrVal.ToString, _MarkerFont).Width, Offset.Height + CellH * Locaterer)
+            Offset = New Size(-g.MeasureString(CurrVal.ToString, _MarkerFont).Width, Offset.Height + CellH * StepsPerLabel)
             ' The top and bottom labels are nudged 2 px inward so they stay beside the chart.
             If CurrVal = Chart.DBrange Then Offset.Height += 2
             If CurrVal = (0 - Chart.DBrange) Then Offset.Height -= 2
             g.DrawString(CurrVal.ToString, _MarkerFont, backBrush, TopLeft2 + Offset)
 
-            CurrVal -= (Chart.DBstep * Locaterer)
+            CurrVal -= (Chart.DBstep * StepsPerLabel)
 
         End While
 
