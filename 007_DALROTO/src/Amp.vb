@@ -2611,7 +2611,7 @@ Partial Public Class Amp
     ''' <summary>
     ''' The window's message and argument are dropped, and only the bare event is raised.
     ''' </summary>
-    Private Sub RaiseShowIconyxOptions(ByVal msg As String, ByVal somethingelse As Object)
+    Private Sub RaiseShowIconyxOptions(ByVal msg As String, ByVal e As Object)
         RaiseEvent ShowIconyxOptions()
     End Sub
 

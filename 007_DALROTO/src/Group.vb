@@ -1990,7 +1990,7 @@ Partial Public Class Group
     ''' Adapts the window's two-argument ShowOptions event to ShowIconyxOptions; both arguments are
     ''' dropped.
     ''' </summary>
-    Private Sub RaiseShowIconyxOptions(ByVal msg As String, ByVal somethingelse As Object)
+    Private Sub RaiseShowIconyxOptions(ByVal msg As String, ByVal e As Object)
 
         RaiseEvent ShowIconyxOptions()
 
