@@ -15,10 +15,6 @@ namespace BwBase
             int regionsCount = x1.Length;
             double[] regionsize = new double[regionsCount];
             double[] sortedRegionsize = new double[regionsCount];
-            for (int i = 0; i < regionsCount; i++)
-            {
-                sortedRegionsize[i] = -10000;
-            }
             double sumregiongesamt = 0;
             int[] regionsizeIndex = new int[regionsCount];
             for (int i = 0; i < regionsCount; i++)
