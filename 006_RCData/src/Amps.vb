@@ -760,8 +760,9 @@ Public Class AmpFactory
     ''' </summary>
     Private Shared Sub Wait(ByVal theTimeOut As Integer) 'Basically a way of doing a Thread.Sleep
         If theTimeOut > 0 Then
-            Dim are As New Threading.AutoResetEvent(False)
-            are.WaitOne(theTimeOut, False)
+            Using are As New Threading.AutoResetEvent(False)
+                are.WaitOne(theTimeOut, False)
+            End Using
         End If
     End Sub
 
