@@ -189,6 +189,10 @@ Public Class CAllPass : Implements IAllPass
 
 
     Public Sub ReadAllValues() Implements IAllPass.ReadAllValues
+        If _Parent Is Nothing Then
+            Exit Sub
+        End If
+
         Dim tmp() As String = {_OffsetA, OffsetB}
 
         Dim NewValues()() As Object = Nothing
