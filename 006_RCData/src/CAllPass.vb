@@ -148,6 +148,7 @@ Public Class CAllPass
     End Sub
 
     Public Sub ReadAllValues()
+        If _Parent Is Nothing Then Exit Sub
         Dim OffSetArr() As String = {_OffsetA, OffsetB}, Results As Object()()
         Results = Nothing
         ' Each result is a pair with the value at index 1, in the order the offsets were sent.
