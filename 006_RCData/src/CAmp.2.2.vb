@@ -72,7 +72,7 @@ Partial Public MustInherit Class CAmp
                 tftpClient.Put(dspPartNums(jj + 2), tempPath & dspPartNums(jj) & ".bin")
             Next
         ElseIf Not primaryWritten And backupWritten Then
-            For jj As Integer = 0 To 3
+            For jj As Integer = 0 To 1
                 tftpClient.Put(dspPartNums(jj), tempPath & dspPartNums(jj + 2) & ".bin")
             Next
         Else
@@ -84,14 +84,19 @@ Partial Public MustInherit Class CAmp
         ' sent for the first pair on the unit.
         primaryWritten = False
         backupWritten = False
-        ' s16 and s18 must hold at least 32 bytes here, because there is no length check.
         For ii = 0 To 31
+            If s16Bytes.Length < 32 Then
+                Exit For
+            End If
             If s16Bytes(ii) <> 255 Then
                 primaryWritten = True
                 Exit For
             End If
         Next
         For ii = 0 To 31
+            If s18Bytes.Length < 32 Then
+                Exit For
+            End If
             If s18Bytes(ii) <> 255 Then
                 backupWritten = True
                 Exit For
@@ -394,6 +399,7 @@ Partial Public MustInherit Class CAmp
     ''' </summary>
     Public Function TestMF() As Boolean Implements IAmp.TestMF
         Dim vMF_I_GainBefore As Double = Me.MFFeedbackGainI.Value
+        Dim vLF_I_GainBefore As Double = Me.LFFeedbackGainI.Value
         Dim iSineToneSrcBefore As Integer = Me.SineTone.Frequency
         Dim iSineToneGainBefore As Double = Me.SineTone.Gain
         Dim iAllPassSelectBefore As Integer = Me.AllPassSelect(1)
@@ -449,7 +455,7 @@ Partial Public MustInherit Class CAmp
             Me.MFFeedbackGainI.Value = vMF_I_GainBefore
             Me.MFFeedbackGainI.WriteGain()
         Else
-            Me.LFFeedbackGainI.Value = vMF_I_GainBefore
+            Me.LFFeedbackGainI.Value = vLF_I_GainBefore
             Me.LFFeedbackGainI.WriteGain()
         End If
         Me.SineTone.Frequency = iSineToneSrcBefore
