@@ -285,10 +285,11 @@ Partial Public MustInherit Class CAmp
         _GotBootloaderVersion = False
 
         While Not HexDownLoader.CancellationPending
-            ' The timeout applies only while waiting (status 0), and TimeStart is reset after each
+            ' The timeout applies only while waiting (status 0, or 2 while writing flash), and
+            ' TimeStart is reset after each
             ' send. After at least 6 whole seconds of silence it turns into status 1, so the
             ' current step is resent.
-            If DateTime.Now.Subtract(TimeStart).Seconds > 5 And Me.BootLoaderStatus = 0 Then
+            If DateTime.Now.Subtract(TimeStart).Seconds > 5 And (Me.BootLoaderStatus = 0 Or (BootLoaderMode = BootLoaderMode.WritingFlash And Me.BootLoaderStatus = 2)) Then
                 ' if 5 seconds have passed with no response then failaway
                 Me.BootLoaderStatus = 1
             End If
@@ -315,6 +316,8 @@ Partial Public MustInherit Class CAmp
                             ' gives up.
                             If j < MaxRepeats Then
                                 ' try again 
+                                '' set status back to CS to repeat the command
+                                Me.BootLoaderStatus = 0
                                 While Me.SendForceBootLoader() = 0
                                     Fails = Fails + 1
                                     If Fails >= MaxRepeats Then
@@ -329,8 +332,6 @@ Partial Public MustInherit Class CAmp
                                     Exit While
                                 Else
                                     TimeStart = DateTime.Now
-                                    '' set status back to CS to repeat the command
-                                    Me.BootLoaderStatus = 0
                                 End If
                             Else
                                 'many fails on this command time to fail out of this worker
@@ -424,6 +425,7 @@ Partial Public MustInherit Class CAmp
                                 portion = 1
                                 ' report on status 
                                 HexDownLoader.ReportProgress((MeterFastTime * portion) / TotalCommands, "Erasing Flash...")
+                                BootLoaderStatus = 0
 
                                 'erasing flash 
                                 While Me.SendBootLoaderErase(EraseData) = 0
@@ -444,7 +446,6 @@ Partial Public MustInherit Class CAmp
 
                                 ' set next mode and next state 
                                 BootLoaderMode = BootLoaderMode.EraseFlash
-                                BootLoaderStatus = 0
 
                                 Fails = 0
                                 TimeStart = DateTime.Now
@@ -461,6 +462,8 @@ Partial Public MustInherit Class CAmp
                             j = j + 1
                             If j < MaxRepeats Then
                                 ' try again 
+                                ' set status back to CS to repeat the command
+                                Me.BootLoaderStatus = 0
                                 While Me.SendBootLoaderErase(EraseData) = 0
                                     Fails = Fails + 1
                                     If Fails >= MaxRepeats Then
@@ -477,8 +480,6 @@ Partial Public MustInherit Class CAmp
                                     Exit While
                                 End If
 
-                                ' set status back to CS to repeat the command
-                                Me.BootLoaderStatus = 0
                                 TimeStart = DateTime.Now
 
                             Else
@@ -508,6 +509,8 @@ Partial Public MustInherit Class CAmp
                             ' try again 
                             j = j + 1
                             If j < MaxRepeats Then
+                                ' set status back to CS to repeat the command
+                                Me.BootLoaderStatus = 0
                                 While Me.SendSerialCommand(HexFileWriteCmds(i)) = 0
                                     Fails = Fails + 1
                                     If Fails >= MaxRepeats Then
@@ -524,8 +527,6 @@ Partial Public MustInherit Class CAmp
                                 End If
 
                                 TimeStart = DateTime.Now
-                                ' set status back to CS to repeat the command
-                                Me.BootLoaderStatus = 0
                             Else
                                 e.Result = "CommandFails -- Sending Hex Command" + i.ToString
                                 Exit While
@@ -613,6 +614,8 @@ Partial Public MustInherit Class CAmp
                             j = j + 1
                             If j < MaxRepeats Then
                                 ' try again 
+                                ' set status back to CS to repeat the command
+                                Me.BootLoaderStatus = 0
                                 While Me.SendBootLoaderJumpToCode() = 0
                                     Fails = Fails + 1
                                     If Fails >= MaxRepeats Then
@@ -629,8 +632,6 @@ Partial Public MustInherit Class CAmp
                                 End If
 
                                 TimeStart = DateTime.Now
-                                ' set status back to CS to repeat the command
-                                Me.BootLoaderStatus = 0
                             Else
                                 'many fails on this command time to fail out of this worker
                                 ' ** have the Amp send datarx on SerialData event and output failed 
@@ -665,6 +666,8 @@ Partial Public MustInherit Class CAmp
                 End If
             End While
             HexDownLoader.ReportProgress(MeterFastTime, "Failed!")
+        ElseIf HexDownLoader.CancellationPending Then
+            e.Cancel = True
         Else
             ' "Success" is what BootLoaderFinished passes on. The state request follows the jump
             ' back to application code.
@@ -855,7 +858,7 @@ Partial Public MustInherit Class CAmp
         msb = &HFF00
 
         ' The loop stops at the BL_EOF line; that line and anything after it produce no frame.
-        While Not lines(i).Equals(BL_EOF) And i < lines.Length
+        While i < lines.Length AndAlso Not lines(i).Equals(BL_EOF)
             line = lines(i)
 
             reclen = Convert.ToByte(line.Substring(1, 2), 16)
@@ -1007,6 +1010,7 @@ Partial Public MustInherit Class CAmp
         Me.MainInputSelect(2) = srcAmp.MainInputSelect(2)
         Me.MainInputSelect.WriteRouter()
 
+        Return True
     End Function
 
 End Class
