@@ -49,7 +49,7 @@ Partial Public MustInherit Class CAmp
                             Dim tfbV As Double = 0
                             ' The first character of the version is skipped and the next four
                             ' are parsed. Any value of 2 or more switches the scale to 2.4.
-                            If Utils.TryParseDouble(MicroCversion.Substring(1, 4), tfbV) And tfbV >= 2 Then BaseTemp = 2.4
+                            If Utils.TryParseDouble(MicroCversion.Substring(1, Math.Min(4, MicroCversion.Length - 1)), tfbV) And tfbV >= 2 Then BaseTemp = 2.4
                         End If
 
                         ' The reading is scaled by BaseTemp / 1024, converted to millivolts,
