@@ -35,10 +35,10 @@ Partial Public MustInherit Class CAmp
                         'if using the new CPMe V1.40 model adjust the VRef of the ADC
                         If TypeOf Me Is CPMxv140 And MicroCversion.Length > 1 Then
                             Dim cVal As Double = 0
-                            If Utils.TryParseDouble(MicroCversion.Substring(1, 4), cVal) Then
+                            If Utils.TryParseDouble(MicroCversion.Substring(1, Math.Min(4, MicroCversion.Length - 1)), cVal) Then
                                 ' A microC version of 2.0 or higher switches the ADC reference
                                 ' from 3.3 to 2.4. The version text is read from the second
-                                ' character onward, four characters long.
+                                ' character onward, at most four characters long.
                                 If cVal >= 2.0 Then div = 2.4
                             End If
                         End If
@@ -609,6 +609,7 @@ Partial Public MustInherit Class CAmp
             msg(98 + a) = Convert.ToByte(_Groups(4)(a))
         Next
         msg(130) = SerialProtocol.Footer
+        Return SendSerialCommand(msg)
     End Function
 
     Public Function SendDACvol() As Integer
