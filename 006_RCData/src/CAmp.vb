@@ -58,6 +58,9 @@ Partial Public MustInherit Class CAmp
         ' A bank counts as written when any of its first 32 bytes differs from FF. Exactly one of
         ' the two banks must be written. Both or neither aborts without writing the output file.
         For i = 0 To 31
+            If s12.Length < 32 Then
+                Exit For
+            End If
             If s12(i) <> &HFF Then
                 Check1 = True
                 Exit For
@@ -65,6 +68,9 @@ Partial Public MustInherit Class CAmp
         Next
 
         For i = 0 To 31
+            If s14.Length < 32 Then
+                Exit For
+            End If
             If s14(i) <> &HFF Then
                 Check2 = True
                 Exit For
@@ -85,6 +91,9 @@ Partial Public MustInherit Class CAmp
         Check1 = False
         Check2 = False
         For i = 0 To 31
+            If s16.Length < 32 Then
+                Exit For
+            End If
             If s16(i) <> &HFF Then
                 Check1 = True
                 Exit For
@@ -92,6 +101,9 @@ Partial Public MustInherit Class CAmp
         Next
 
         For i = 0 To 31
+            If s18.Length < 32 Then
+                Exit For
+            End If
             If s18(i) <> &HFF Then
                 Check2 = True
                 Exit For
@@ -195,6 +207,9 @@ Partial Public MustInherit Class CAmp
         Check1 = False
         Check2 = False
         For i = 0 To 31
+            If s16.Length < 32 Then
+                Exit For
+            End If
             If s16(i) <> &HFF Then
                 Check1 = True
                 Exit For
@@ -202,6 +217,9 @@ Partial Public MustInherit Class CAmp
         Next
 
         For i = 0 To 31
+            If s18.Length < 32 Then
+                Exit For
+            End If
             If s18(i) <> &HFF Then
                 Check2 = True
                 Exit For
@@ -502,6 +520,7 @@ Partial Public MustInherit Class CAmp
     Public Function TestMF() As Boolean Implements IAmp.TestMF
         'load up the values
         Dim temp As Double = MFFeedbackGainI.Value
+        Dim tempLF As Double = LFFeedbackGainI.Value
         Dim tempsinefreq As Integer = SineTone.Frequency
         Dim tempSineGain As Double = SineTone.Gain
         Dim temprouter As Integer = AllPassSelect(1)
@@ -561,7 +580,7 @@ Partial Public MustInherit Class CAmp
             MFFeedbackGainI.Value = temp
             MFFeedbackGainI.WriteGain()
         Else
-            LFFeedbackGainI.Value = temp
+            LFFeedbackGainI.Value = tempLF
             LFFeedbackGainI.WriteGain()
         End If
 
