@@ -297,13 +297,14 @@ Public MustInherit Class CBundles
         ' With arrays sized (4,8) and (4), this is 45 / 5 - 1 = 8. The division is only exact if
         ' both share the first dimension.
         ChanCount = _ChannelAssignments.Length / _BundleNum.Length - 1
+        If _IOAssignments(IONum) IsNot Nothing Then _IOAssignments(IONum).Clear()
         For i As Integer = 1 To Transceivers
             For j As Integer = 1 To ChanCount
                 If _ChannelAssignments(i, j) = IONum + _OutputOffset Then
                     OutputStruct = New IBundles.Assignment
                     OutputStruct.Transceiver = i
                     OutputStruct.Channel = j
-                    ' Entries are appended; the list is not cleared here.
+                    ' Entries are appended to the list, which is cleared before the scan.
                     _IOAssignments(IONum).Add(OutputStruct)
                 End If
             Next
