@@ -253,6 +253,7 @@ Public Class CCompressor
         End If
     End Sub
     Public Sub WriteBypass()
+        If _Parent Is Nothing Then Exit Sub
         Select Case _Bypass
             Case True
                 _Parent.setVar(_OffsetBypass, "1")
@@ -455,8 +456,8 @@ Public Class CCompressor
         End Try
     End Sub
     ''' <summary>
-    ''' Element names must match the ones Read_Stats looks for. Exceptions are swallowed, so a
-    ''' failed write leaves a partial file with no message.
+    ''' Element names must match the ones Read_Stats looks for. Exceptions are passed on to the
+    ''' caller, so a failed write is not mistaken for a complete file.
     ''' </summary>
     Public Sub Write_Stats(ByRef outfile As System.Xml.XmlWriter)
         Try
@@ -467,7 +468,7 @@ Public Class CCompressor
             outfile.WriteElementString("softknee", CStr(SoftKnee))
             outfile.WriteElementString("threshold", CStr(Threshold))
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -512,6 +513,8 @@ Public Class CCompressor
     'All values
     '
     Public Sub ReadAllValues()
+        If _Parent Is Nothing Then Exit Sub
+
         ' retArr is read by position, so this order must match the indexes used below. Element (1)
         ' of each entry holds the value.
         Dim dataArr() As String = New String() {_OffsetAttackTime, _OffsetBypass, _OffsetRatio, _OffsetReleaseTime, _OffsetSoft, _OffsetThresh}
