@@ -352,8 +352,7 @@ Public Class CCompressor
     End Sub
     ''' <summary>
     ''' Values become text through implicit conversion in the current culture, with Bypass as True
-    ''' or False, matching the parsing in Read_Stats. Any exception is swallowed, leaving only the
-    ''' elements written so far.
+    ''' or False, matching the parsing in Read_Stats. Any exception is passed on to the caller.
     ''' </summary>
     Public Sub Write_Stats(ByRef outfile As System.xml.XmlWriter)
         Try
@@ -364,7 +363,7 @@ Public Class CCompressor
             outfile.WriteElementString("softknee", SoftKnee)
             outfile.WriteElementString("threshold", Threshold)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -426,6 +425,7 @@ Public Class CCompressor
     ''' Sends "1" when bypassed and "0" otherwise. BypassCalc reads any non-zero reply as bypassed.
     ''' </summary>
     Public Sub WriteBypass()
+        If _Parent Is Nothing Then Exit Sub
         Select Case _Bypass
             Case True : _Parent.setVar(_OffsetBypass, "1")
             Case False : _Parent.setVar(_OffsetBypass, "0")
@@ -482,6 +482,7 @@ Public Class CCompressor
 
 #Region "Simplifiers Bulk"
     Public Sub ReadAllValues()
+        If _Parent Is Nothing Then Exit Sub
         ' Each offset's position in cmd decides which conversion its reply goes to below, so this
         ' array and the Vals indexes must change together. Only element 1 of each reply is used as
         ' the value.
