@@ -86,7 +86,7 @@ Public Class CDelay
         ' Example: 10 ms at 48000 Hz with scaleDelay 100 is 480 samples.
         CalcValue *= (_Parent.SampleRate * 0.001) * (scaleDelay / 100.0)
         CalcValue += 0.5
-        CalcValue = Math.Round(CalcValue, 0)
+        CalcValue = Math.Floor(CalcValue)
         _Parent.setVar(_OffsetDelay, CalcValue)
     End Sub
 
