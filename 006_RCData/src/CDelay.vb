@@ -96,9 +96,9 @@ Public Class CDelay
     Public Sub WriteDelay()
         If _Parent Is Nothing Then Exit Sub
         Dim tmpval As Double = _Value                   'Msec
-        ' For 10 ms at 48000 Hz: 10 * 48 * 1 + 0.5 = 480.5, and Math.Round takes halves to even,
+        ' For 10 ms at 48000 Hz: 10 * 48 * 1 = 480, and Math.Round takes it to the nearest sample,
         ' giving 480.
-        tmpval = tmpval * (_Parent.SampleRate * 0.001) * (scaleDelay / 100.0#) + 0.5         'number of samples
+        tmpval = tmpval * (_Parent.SampleRate * 0.001) * (scaleDelay / 100.0#)         'number of samples
 
         tmpval = Math.Round(tmpval, 0)
 
