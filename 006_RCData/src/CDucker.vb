@@ -304,7 +304,7 @@ Public Class CDucker
     '''</summary>
     '''<param name="outfile">An xml writer attached to the output file</param>
     Public Sub Write_Stats(ByRef outfile As System.Xml.XmlWriter)
-        ' Any exception is discarded, so a failed write can leave only some elements in the file.
+        ' Any exception is passed on to the caller, since a failed write can leave only some elements in the file.
         Try
 
             ' Depth is not part of the XML, so loading a file never changes it.
@@ -315,7 +315,7 @@ Public Class CDucker
             outfile.WriteElementString("bypass", _Bypass.ToString)
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
