@@ -28,7 +28,9 @@ Public Class CICArray
 
     Public Sub New()
         MyBase.New()
-        For x As Integer = 0 To _InUseTable.Keys.Count
+        Dim keys(_InUseTable.Keys.Count - 1) As String
+        _InUseTable.Keys.CopyTo(keys, 0)
+        For Each x As String In keys
             _EnabledTable(x) = True
             _InUseTable(x) = True
         Next
@@ -721,6 +723,7 @@ Public Class CICArray
                         ' An amp counts as a mismatch only when both its FIR metadata and its DSP
                         ' data differ from the first amp's. A difference in just one of them still
                         ' passes.
+                        If presetMetaDataJ Is Nothing Or presetDSPDataJ Is Nothing Then Return False
                         If Not System.Linq.Enumerable.SequenceEqual(presetMetaData0, presetMetaDataJ) And _
                           (Not System.Linq.Enumerable.SequenceEqual(presetDSPData0, presetDSPDataJ)) Then Return False
                     Next
@@ -1461,7 +1464,7 @@ Public Class CICArray
     Public Function EncodeBW1ExtraData() As Byte()
         ' Always writes the old layout. Byte 0 holds the count and 16-byte areas follow from
         ' offset 1. Bytes are padded with 255 up to 49, the three floats go at 49, 53 and 57,
-        ' padding continues up to 64, and the UTF-8 comment starts at 64. Padding fills the rest
+        ' and the UTF-8 comment starts at 61. Padding fills the rest
         ' up to 128.
         Dim values As New List(Of Byte)
 
@@ -1495,12 +1498,12 @@ Public Class CICArray
         values.AddRange(BitConverter.GetBytes(liftSpace1Pos))
         values.AddRange(BitConverter.GetBytes(cradleAngle))
 
-        While values.Count < 64
+        While values.Count < 61
             values.Add(255)
         End While
 
         Dim comment As String = RHArray.BeamWare1Properties.getValue("Szene.ProjectComment", "")
-        ' The comment is capped at 63 characters so that plain ASCII text ends by byte 126.
+        ' The comment is capped at 63 characters so that plain ASCII text ends by byte 123.
         If comment.Length > 63 Then
             comment = comment.Substring(0, 63)
         End If
