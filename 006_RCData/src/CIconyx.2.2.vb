@@ -47,7 +47,7 @@ Partial Public Class CIconyx
             For i = 0 To (_Password).Length - 1
                 ' The password occupies the second half of the 64-byte block, from byte 32.
                 data(32 + i) = Convert.ToByte((_Password).Chars(i))
-                If i > 31 Then
+                If i >= 31 Then
                     Exit For
                 End If
             Next
@@ -184,6 +184,10 @@ Partial Public Class CIconyx
     End Function
 
     Public Overrides Function SwitchAESEBU(ByVal AESEBUOn As Boolean) As Boolean
+        If _CommController Is Nothing Then
+            _aesOn = AESEBUOn
+            Return True
+        End If
 
         ' Added a restart if not a new board for stability and performance issues.
         EnableSevenSegmentDots()
