@@ -429,8 +429,11 @@ EndOfFetchHardwareStatus:
         ChipRightTick = CType(_DelayChipRight * (SampleRate / 1000), UInt16)
 
         WaitOne()
-        result = _CommController.IconyxComm.SendDelay(MacAddress, 0, ChipLeftTick, ChipRightTick)
-        Release()
+        Try
+            result = _CommController.IconyxComm.SendDelay(MacAddress, 0, ChipLeftTick, ChipRightTick)
+        Finally
+            Release()
+        End Try
 
         Return result
     End Function
@@ -487,8 +490,8 @@ EndOfFetchHardwareStatus:
         End If
         If _Password.Length > 0 Then
             For i = 0 To _Password.Length - 1
-                SendingBytes(32 + i) = Convert.ToByte(_Password.Chars(i))
                 If i > 31 Then Exit For
+                SendingBytes(32 + i) = Convert.ToByte(_Password.Chars(i))
             Next
         End If
 
@@ -588,6 +591,10 @@ EndOfFetchHardwareStatus:
     End Function
 
     Public Overrides Function SwitchAESEBU(ByVal AESEBUOn As Boolean) As Boolean
+        If _CommController Is Nothing Then
+            _aesOn = AESEBUOn
+            Return True
+        End If
         EnableSevenSegmentDots()
         ' Older boards have restarts ignored by a worker while the switch takes place, and the
         ' call blocks for 6 s.
