@@ -306,7 +306,7 @@ Partial Public Class CIconyx
                 Next
                 Release()
                 Steering = False
-                If Not retSendStat.Equals("Error") Then
+                If Not retSendStat.Contains("Error") Then
                     ' Refreshes DSP blocks 0-4 of the first cached entry at this memory location
                     ' from column 0.
                     For Each presetData In _presetsRawMetadata
@@ -462,6 +462,8 @@ Partial Public Class CIconyx
                     ' numbers for this pass are skipped.
                     If errorCount.Equals(3) Then
                         retStatus = "Error writing to column " & currentColumn.ToString
+                        pColumn += 1
+                        errorCount = 0
                         Exit For
                     End If
                 Next pasteNum
