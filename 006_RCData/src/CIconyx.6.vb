@@ -23,8 +23,12 @@ Partial Public Class CIconyx
                     ' The reply has fixed fields: version text at bytes 2 to 6, hardware text from
                     ' byte 7 up to a 255 terminator, then the serial number. The password is read
                     ' from byte 39.
-                    Dim ver As Byte() = _CommController.IconyxComm.FetchMicroC_AssemblyRev(MACAddress, d)
-                    Release()
+                    Dim ver As Byte() = Nothing
+                    Try
+                        ver = _CommController.IconyxComm.FetchMicroC_AssemblyRev(MACAddress, d)
+                    Finally
+                        Release()
+                    End Try
 
                     If (ver Is Nothing) Then Exit Sub
 
@@ -258,7 +262,7 @@ Partial Public Class CIconyx
 
         ' Builds one 128-byte block. Byte 0 is the area count, followed by 16 bytes per area from
         ' byte 1. Line-array Y, Z and cradle angle sit at 49, 53 and 57, and the comment starts at
-        ' 64. All gaps are filled with 255.
+        ' 61. All gaps are filled with 255.
         Dim bytes As New List(Of Byte)
 
         ' number of audience areas
@@ -266,7 +270,7 @@ Partial Public Class CIconyx
         bytes.Add(numAAs)
 
         ' Audience Areas
-        For a As Byte = 0 To numAAs - 1
+        For a As Integer = 0 To numAAs - 1
 
             Dim P1X As Single = RHArray.BeamWare1Properties.getValue("Szene.AudienceArea[" & a.ToString() & "].P1.X", 0)
             Dim P1Y As Single = RHArray.BeamWare1Properties.getValue("Szene.AudienceArea[" & a.ToString() & "].P1.Y", 0)
@@ -296,7 +300,7 @@ Partial Public Class CIconyx
         bytes.AddRange(BitConverter.GetBytes(leZ))
         bytes.AddRange(BitConverter.GetBytes(ca))
 
-        While (bytes.Count < 64)
+        While (bytes.Count < 61)
             bytes.Add(255)
         End While
 
@@ -309,6 +313,9 @@ Partial Public Class CIconyx
         End If
 
         Dim enc As New System.Text.UTF8Encoding()
+        While (enc.GetByteCount(projComment) > 63)
+            projComment = projComment.Substring(0, projComment.Length - 1)
+        End While
         bytes.AddRange(enc.GetBytes(projComment))
 
         While (bytes.Count < 128)
@@ -442,10 +449,12 @@ Partial Public Class CIconyx
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", ca)
 
             Dim projComment As String = ""
+            Dim commentBytes As New List(Of Byte)
             For b As Integer = 61 To 123
                 If (data(b) = 255) Then Exit For
-                projComment &= ChrW(data(b)).ToString()
+                commentBytes.Add(data(b))
             Next
+            projComment = System.Text.Encoding.UTF8.GetString(commentBytes.ToArray())
             RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", projComment)
 
 
@@ -500,6 +509,7 @@ Partial Public Class CIconyx
     Public Sub EnableSevenSegmentDisplay() Implements IIconyx.EnableSevenSegmentDisplay
 
         WaitOne()
+        Try
 
         ' Eight drivers per column, so 16 drivers address columns 0 and 1. The lock is held across
         ' all columns.
@@ -509,7 +519,9 @@ Partial Public Class CIconyx
             _CommController.IconyxComm.EnableSevenSegmentDisplay(MACAddress, c)
         Next
 
-        Release()
+        Finally
+            Release()
+        End Try
 
     End Sub
     Public Sub DisableSevenSegmentDisplay() Implements IIconyx.DisableSevenSegmentDisplay
