@@ -306,9 +306,7 @@ Partial Public Class CIconyx
         _UserCompressor.ReadAllValues()
 
         ' The comm lock is held only for the status fetch; the decoding below runs after Release.
-        WaitOne()
-        Dim statusData = _CommController.IconyxComm.FetchHardwareStatus(MACAddress(0), 0)
-        Release()
+        Dim statusData = WithCommLock(Function() _CommController.IconyxComm.FetchHardwareStatus(MACAddress(0), 0))
         ' Bit 7 of status byte 17 carries polarity: (b And 128) >> 7 is 1 when set, 0 otherwise.
         ' An empty status array leaves polarity and gain untouched.
         If statusData.Length > 0 Then _UserGain.PolarityInverted = (statusData(17) And 128) >> 7
@@ -537,5 +535,14 @@ Partial Public Class CIconyx
         FetchHardwareStatus()
         RaiseSyncEnd()
     End Sub
+
+    Private Function WithCommLock(Of T)(ByVal fetch As Func(Of T)) As T
+        WaitOne()
+        Try
+            Return fetch()
+        Finally
+            Release()
+        End Try
+    End Function
 
 End Class
