@@ -558,6 +558,7 @@ Public Class CPF2500v160
         _MFThermal.ReadAllValues()
         _HFPeak.ReadAllValues()
         _HFThermal.ReadAllValues()
+        _HFExcursion.ReadAllValues()
         _LFLimitLowPass.ReadAllValues()
         _MFLimitHighPass.ReadAllValues()
         _AnalogOverrideMixer.ReadAllValues()
