@@ -68,7 +68,7 @@ Public Class CPFPNv300
         _AudioTestSelect(1) = 1
 
         _InputMeters = New CMeters(2, Me)
-        _OutputMeters = New CMeters(1, Me)
+        _OutputMeters = New CMeters(2, Me)
 
         'test tones
         _SineTone = New CSineTone(Me)
