@@ -160,7 +160,7 @@ Public Class CPMxv140
         ' The four characters after the first are parsed as the version. For example, "x2.10"
         ' gives 2.1. A value of 2 or more uses the direct input-mode commands. A lower value, or
         ' one that cannot be parsed, goes to the base implementation.
-        If MicroCversion.Length > 1 AndAlso Utils.TryParseDouble(MicroCversion.Substring(1, 4), ver) AndAlso ver >= 2 Then
+        If MicroCversion.Length > 4 AndAlso Utils.TryParseDouble(MicroCversion.Substring(1, 4), ver) AndAlso ver >= 2 Then
             ' The flag is raised before the mode command is sent, so it is already in effect when
             ' the device reacts to the switch.
             _ignoreRestarts = True
@@ -184,7 +184,7 @@ Public Class CPMxv140
         Dim ver As Double = 0
         ' This uses the same version test as SwitchAESEBU, so both methods agree on which path a
         ' device takes.
-        If MicroCversion.Length > 1 AndAlso Utils.TryParseDouble(MicroCversion.Substring(1, 4), ver) AndAlso ver >= 2 Then
+        If MicroCversion.Length > 4 AndAlso Utils.TryParseDouble(MicroCversion.Substring(1, 4), ver) AndAlso ver >= 2 Then
             Dim s As String = ""
             ' If the read fails, the result is False, which is the same answer an analog-mode
             ' device gives.
@@ -319,8 +319,8 @@ Public Class CPMxv200
         _VoltMeters.OffsetsPeak = Regex.Split("16 24 32", " ")
         _CurrentMeters.OffsetsRMS = Regex.Split("19 27 35", " ")
         _CurrentMeters.OffsetsPeak = Regex.Split("20 28 36", " ")
-        _OutputMeters.OffsetsRMS = Regex.Split("128 132 136 ", " ")
-        _OutputMeters.OffsetsPeak = Regex.Split("129 133 137 ", " ")
+        _OutputMeters.OffsetsRMS = Regex.Split("128 132 136", " ")
+        _OutputMeters.OffsetsPeak = Regex.Split("129 133 137", " ")
         _LFPeak.SetOffsets("438", "126")
         _LFThermal.SetOffsets("424", "122")
         _MFPeak.SetOffsets("412", "118")
@@ -459,8 +459,8 @@ Public Class CPMxv300
         _VoltMeters.OffsetsPeak = Regex.Split("16 24 32", " ")
         _CurrentMeters.OffsetsRMS = Regex.Split("19 27 35", " ")
         _CurrentMeters.OffsetsPeak = Regex.Split("20 28 36", " ")
-        _OutputMeters.OffsetsRMS = Regex.Split("128 132 136 ", " ")
-        _OutputMeters.OffsetsPeak = Regex.Split("129 133 137 ", " ")
+        _OutputMeters.OffsetsRMS = Regex.Split("128 132 136", " ")
+        _OutputMeters.OffsetsPeak = Regex.Split("129 133 137", " ")
         _LFPeak.SetOffsets("478", "126")
         _LFThermal.SetOffsets("464", "122")
         _MFPeak.SetOffsets("452", "118")
