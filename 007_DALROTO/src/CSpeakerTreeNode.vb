@@ -158,7 +158,8 @@ Public Class CSpeakerTreeNode
             End Try
         ElseIf NewTemp >= 200 Then
             BackColor = hotColor
-        ElseIf NewTemp >= 175 And NewTemp < 187 Then
+        ElseIf NewTemp >= 175 And NewTemp < 200 Then
+            BackColor = warmColor
         ElseIf BackColor = hotColor Or BackColor = warmColor Then
             BackColor = okColor
         End If
@@ -318,7 +319,7 @@ Public Class CSpeakerTreeNode
                 tmp &= "Amp Model: " & _Amp.AmpModel & vbCrLf
                 tmp &= "Assembly: "
                 If _Amp.HWversion <> "" Then
-                    tmp &= _Amp.HWversion & vbCrLf
+                    tmp &= _Amp.HWversion
                 Else
                     tmp &= "Unknown"
                 End If
@@ -455,10 +456,11 @@ Public Class CSpeakerTreeNode
                         If DirectCast(MyNode.MyObject, RCData.IAmp).MACAddress(0).Equals(MAC) Then
                             MyNode.Remove()
                             Return True
-                        ElseIf MyNode.Nodes.Count > 0 Then
-                            If MyNode.HasMACInTree(MAC) Then
-                                Return MyNode.RemoveNodeByMAC(MAC)
-                            End If
+                        End If
+                    End If
+                    If MyNode.Nodes.Count > 0 Then
+                        If MyNode.HasMACInTree(MAC) Then
+                            Return MyNode.RemoveNodeByMAC(MAC)
                         End If
                     End If
                 Next
