@@ -46,7 +46,7 @@ Partial Public Class CSpeakerTreeView
 
 #Region "Public Methods"
     ''' <summary>
-    ''' This adds the same keys as the constructor except "ICArray".
+    ''' This adds the same keys as the constructor.
     ''' </summary>
     Public Sub LoadImages()
         Me.ImageList.Images.Add("Logo", My.Resources.rh_ball_bgrd)
@@ -55,6 +55,7 @@ Partial Public Class CSpeakerTreeView
         Me.ImageList.Images.Add("Group", My.Resources.SpeakerGroup_bgrd)
         Me.ImageList.Images.Add("NoSpeaker", My.Resources.speaker_muted_bgrd)
         Me.ImageList.Images.Add("rj45", My.Resources.rj45_jack)
+        Me.ImageList.Images.Add("ICArray", My.Resources.ICArrayGroup)
     End Sub
 
     Public Sub LoadRootNodes()
@@ -411,7 +412,11 @@ Partial Public Class CSpeakerTreeView
                     End If
 
                     ' Lets also over write the dragndrop logic here to stop you from being able to put a group into itself. Major bugs ahead this should stop.
-                    If (tnTheNodeIveBeenDraggedOver.FullPath.Contains(DraggedNode.Name)) Then
+                    Dim AncestorNode As CSpeakerTreeNode = tnTheNodeIveBeenDraggedOver
+                    Do Until (AncestorNode Is Nothing) OrElse (AncestorNode Is DraggedNode)
+                        AncestorNode = AncestorNode.Parent
+                    Loop
+                    If Not AncestorNode Is Nothing Then
                         e.Effect = DragDropEffects.None
                         Exit Sub
                     End If
