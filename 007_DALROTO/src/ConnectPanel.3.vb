@@ -322,9 +322,9 @@ Partial Public Class ConnectPanel
                 If amp.RxBundles.IOAssignments(InpIdx).Count > 0 Then
                     Xceiv = amp.RxBundles.IOAssignments(InpIdx).Item(0).Transceiver
                     Chanl = amp.RxBundles.IOAssignments(InpIdx).Item(0).Channel
-                    ' Assignments with a transceiver outside 1 to 4 or a channel outside 1 to 8
-                    ' are skipped.
-                    If Xceiv > 0 And Xceiv <= 4 And (Chanl > 0 And Chanl <= 8) Then
+                    ' Assignments with a transceiver outside 1 to 4, a channel outside 1 to 8,
+                    ' or no matching control on the panel are skipped.
+                    If Xceiv > 0 And Xceiv <= 4 And (Chanl > 0 And Chanl <= 8) AndAlso CNRoutingPanel.Controls("CNRx" & Xceiv & "Ch" & Chanl) IsNot Nothing Then
                         CNRoutingPanel.Controls("CNRx" & Xceiv & "Ch" & Chanl).BackColor = Color.Blue
                         CNIOCanvas.Connections.Add(New CNIOConnection(CNRoutingPanel.Controls("CNRx" & Xceiv & "Ch" & Chanl), _
                                                     CNRoutingPanel.Controls("CNIn" & InpIdx.ToString)))
@@ -336,7 +336,7 @@ Partial Public Class ConnectPanel
                 For Each lgi As RCData.IBundles.Assignment In amp.TxBundles.IOAssignments(OutpIdx)
                     Xceiv = lgi.Transceiver
                     Chanl = lgi.Channel
-                    If Xceiv > 0 And Xceiv <= 4 And (Chanl > 0 And Chanl <= 8) Then
+                    If Xceiv > 0 And Xceiv <= 4 And (Chanl > 0 And Chanl <= 8) AndAlso CNRoutingPanel.Controls("CNTx" & Xceiv & "Ch" & Chanl) IsNot Nothing Then
                         CNRoutingPanel.Controls("CNTx" & Xceiv & "Ch" & Chanl).BackColor = Color.Green
                         CNIOCanvas.Connections.Add(New CNIOConnection(CNRoutingPanel.Controls("CNOut" & OutpIdx.ToString), _
                                                     CNRoutingPanel.Controls("CNTx" & Xceiv & "Ch" & Chanl)))
