@@ -390,6 +390,10 @@ Partial Public Class ConnectPanel
                 PadButton.BackgroundImage = My.Resources.volts_watts_on
                 PadButton.ForeColor = Color.Lime
                 ICArrayLabel.Visible = True
+            Else
+                PadButton.BackgroundImage = My.Resources.volts_watts_off1
+                PadButton.ForeColor = Color.White
+                ICArrayLabel.Visible = False
             End If
             PresenceAnalog1Panel.Visible = True
             PresenceAnalog2Panel.Visible = True
