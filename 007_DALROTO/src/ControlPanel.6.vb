@@ -168,6 +168,7 @@ Partial Public Class ControlPanel
 		DuckerHoldUpDown.Enabled = True
 		DuckerReleaseUpDown.Enabled = True
 		DuckerThresholdUpDown.Enabled = True
+		DuckerOnOff.Enabled = True
 
 		For i As Integer = 1 To 8
 
