@@ -21,6 +21,7 @@ Public Class DALROTO_Service
         Public EventWaitHandle As EventWaitHandle = Nothing
         Public EventHandler As [Delegate] = Nothing
         Public InvokeWorker As BackgroundWorker = Nothing
+        Public InvokeFailed As Boolean = False
 
         Public Sub New(ByRef _Form As Form)
             Me.Form = _Form
@@ -115,6 +116,7 @@ Public Class DALROTO_Service
 
         Try
             _ServiceHost.Close()
+            _ServiceHost = Nothing
 
         Catch ex As CommunicationException
             _ServiceHost.Abort()
@@ -196,7 +198,7 @@ Public Class DALROTO_Service
                 If Not String.IsNullOrEmpty(_ObjectNameStringArrayIndex) Then _ReturnObject = _ReturnObject(Convert.ToInt32(_ObjectNameStringArrayIndex))
             Else
                 _ReturnObject = _FieldInfo.GetValue(_ReturnObject)
-                If Not String.IsNullOrEmpty(_ObjectNameStringArrayIndex) Then _ReturnObject = _ReturnObject(_ObjectNameStringArrayIndex)
+                If Not String.IsNullOrEmpty(_ObjectNameStringArrayIndex) Then _ReturnObject = If(IsNumeric(_ObjectNameStringArrayIndex), _ReturnObject(Convert.ToInt32(_ObjectNameStringArrayIndex)), _ReturnObject(_ObjectNameStringArrayIndex))
             End If
         Next
 
@@ -219,6 +221,7 @@ Public Class DALROTO_Service
         _FormRegistryItem.EventInfo = _FormRegistryItem.Component.GetType.GetEvent(_EventName)
         If _FormRegistryItem.EventInfo Is Nothing Then Return False
 
+        If Not _FormRegistryItem.EventWaitHandle Is Nothing Then _FormRegistryItem.EventWaitHandle.Close()
         _FormRegistryItem.EventWaitHandle = New EventWaitHandle(False, EventResetMode.ManualReset)
         _FormRegistryItem.NewEventHandler()
         _FormRegistryItem.EventInfo.AddEventHandler(_FormRegistryItem.Component, _FormRegistryItem.EventHandler)
@@ -232,11 +235,17 @@ Public Class DALROTO_Service
                 _FormRegistryItem.InvokeWorker = Nothing
             End If
 
+            _FormRegistryItem.InvokeFailed = False
             _FormRegistryItem.InvokeWorker = New BackgroundWorker
             AddHandler _FormRegistryItem.InvokeWorker.DoWork, Sub()
-                                                                  _FormRegistryItem.Form.Invoke(Sub()
-                                                                                                    _MethodInfo.Invoke(_FormRegistryItem.Component, New Object() {New System.EventArgs})
-                                                                                                End Sub)
+                                                                  Try
+                                                                      _FormRegistryItem.Form.Invoke(Sub()
+                                                                                                        _MethodInfo.Invoke(_FormRegistryItem.Component, New Object() {New System.EventArgs})
+                                                                                                    End Sub)
+                                                                  Catch ex As Exception
+                                                                      _FormRegistryItem.InvokeFailed = True
+                                                                      _FormRegistryItem.EventWaitHandle.Set()
+                                                                  End Try
                                                               End Sub
             _FormRegistryItem.InvokeWorker.RunWorkerAsync()
         End If
@@ -248,13 +257,14 @@ Public Class DALROTO_Service
     Public Function operation_WaitForComponentEvent(ByVal _ComponentName As String) As Boolean Implements IRHAON_ServiceContract.operation_WaitForComponentEvent
         Dim _ObjectNameStrings() As String = _ComponentName.Split(".")
         Dim _FormRegistryItem As FormRegistryItem = DirectCast(_FormRegistry(Convert.ToInt32(_ObjectNameStrings(0))), FormRegistryItem)
-        If _FormRegistryItem Is Nothing Then Return False
+        If _FormRegistryItem Is Nothing OrElse _FormRegistryItem.EventWaitHandle Is Nothing OrElse _FormRegistryItem.EventInfo Is Nothing Then Return False
 
-        Dim _Result As Boolean = _FormRegistryItem.EventWaitHandle.WaitOne
+        Dim _Result As Boolean = _FormRegistryItem.EventWaitHandle.WaitOne AndAlso Not _FormRegistryItem.InvokeFailed
 
         If (Not _FormRegistryItem Is Nothing) AndAlso (Not _FormRegistryItem.Form Is Nothing) Then SetAccessibleNames(_FormRegistryItem.Form)
         _FormRegistryItem.EventInfo.RemoveEventHandler(_FormRegistryItem.Component, _FormRegistryItem.EventHandler)
         _FormRegistryItem.EventInfo = Nothing
+        _FormRegistryItem.EventWaitHandle.Close()
         _FormRegistryItem.EventWaitHandle = Nothing
         _FormRegistryItem.EventHandler = Nothing
 
