@@ -57,7 +57,7 @@ Public Class DownUpProgress
     End Sub
 
     Private Sub worker_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles worker.RunWorkerCompleted
-        workerResult = e.Result
+        If e.Error Is Nothing AndAlso Not e.Cancelled Then workerResult = e.Result
         Me.Close()
     End Sub
 
