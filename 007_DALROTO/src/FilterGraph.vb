@@ -99,7 +99,7 @@ Public Class FilterGraph
             Pass = 4
         End Enum
         Private _Display As DisplayMode = DisplayMode.PEQ
-        <System.ComponentModel.DefaultValue(GetType(DisplayMode), "DisplayMode.All")> _
+        <System.ComponentModel.DefaultValue(GetType(DisplayMode), "PEQ")> _
         Public Property Display() As DisplayMode
             Get
                 Return _Display
@@ -503,6 +503,7 @@ Public Class FilterGraph
                     ' rounds to the even 230.
                     If value > 0 And value <= 100 Then
                         _Transparency = value
+                        If Not _brush Is Nothing Then _brush.Dispose()
                         _brush = New SolidBrush(Color.FromArgb(CInt((_Transparency / 100) * 255), _Color.R, _Color.G, _Color.B))
                         ' The control only repaints once a path exists; before the first
                         ' RefreshPath there is nothing to fill.
@@ -528,6 +529,7 @@ Public Class FilterGraph
             End Sub
 
             Public Overrides Sub RefreshPath()
+                If Not _graphPath Is Nothing Then _graphPath.Dispose()
                 _graphPath = New Drawing2D.GraphicsPath
 
                 Dim curResponse As Double
@@ -921,6 +923,7 @@ Public Class FilterGraph
                 Me.SetStyle(ControlStyles.UserPaint, True)
                 Me.SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
                 Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+                _pen = New Pen(_Color, 3)
             End Sub
 
             Private _Color As Color = Color.Pink
@@ -1213,6 +1216,7 @@ Public Class FilterGraph
                 Me.SetStyle(ControlStyles.UserPaint, True)
                 Me.SetStyle(ControlStyles.OptimizedDoubleBuffer, True)
                 Me.SetStyle(ControlStyles.SupportsTransparentBackColor, True)
+                _pen = New Pen(_Color, 3)
             End Sub
 
             Private _Color As Color = Color.Pink
@@ -1458,7 +1462,7 @@ Public Class FilterGraph
                 Dim Afreq As Double
 
                 Afreq = (curFreq / centerFreq)
-                Return 20 * Math.Log10(135135 * Afreq ^ 7 / (Math.Sqrt((1 - 375 * Afreq ^ 2 + 17325 * Afreq ^ 4 - 135135 * Afreq ^ 6) ^ 2 + (28 * Afreq - 3150 * Afreq ^ 3 + 62370 * Afreq ^ 5 - 135135 * Afreq ^ 7) ^ 2)))
+                Return 20 * Math.Log10(135135 * Afreq ^ 7 / (Math.Sqrt((1 - 378 * Afreq ^ 2 + 17325 * Afreq ^ 4 - 135135 * Afreq ^ 6) ^ 2 + (28 * Afreq - 3150 * Afreq ^ 3 + 62370 * Afreq ^ 5 - 135135 * Afreq ^ 7) ^ 2)))
       End Function
 
             Private Function CalculateEighthOrderBesselResponse(ByVal curFreq As Double, ByVal centerFreq As Double) As Double
@@ -1681,6 +1685,7 @@ Public Class FilterGraph
 
         FreqPoint = New Point(Chart.Location.X + Chart.Width - (g.MeasureString("20k", _MarkerFont).Width / 2) - 5, Chart.Location.Y + Chart.Height)
         g.DrawString("20k", _MarkerFont, backBrush, FreqPoint)
+        backBrush.Dispose()
 
     End Sub
 
