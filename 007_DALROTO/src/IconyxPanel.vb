@@ -162,7 +162,7 @@ Public Class IconyxPanel
                 Dim valToSet As Integer = .CurrentSevenSegmentDigit
                 'Only add the amp's offset of channels if the unit model contains ICL
                 'and is NOT a hybrid amp; Hybrids will have more switching channels
-                If amp.AmpModel.Contains("ICL") And Not .RHArray.ArrayTypeStr.Contains("Hybrid") Then
+                If amp.UnitModel.Contains("ICL") And Not .RHArray.ArrayTypeStr.Contains("Hybrid") Then
                     valToSet = .CurrentSevenSegmentDigit + (10 * .Drivers / 8)
                 End If
                 ' NumericUpDown throws ArgumentOutOfRangeException for a Value outside
@@ -316,7 +316,7 @@ Public Class IconyxPanel
         If CICArray.PresetDataMatch Then
 
             Me.Enabled = Not CICArray.RHArray.ArrayTypeStr.Equals("ICLLM8")
-            Me.Enabled = BeamWare2.Objects.RHArray.getColumnCount(CICArray.RHArray.ArrayType).Equals(group.ObjectCount)
+            Me.Enabled = Me.Enabled AndAlso BeamWare2.Objects.RHArray.getColumnCount(CICArray.RHArray.ArrayType).Equals(group.ObjectCount)
 
             'Only add the amp's offset of channels if the unit model contains ICL
             'and is NOT a hybrid amp; Hybrids will have more switching channels
@@ -389,7 +389,7 @@ Public Class IconyxPanel
 
                 'Only add the amp's offset of channels if the unit model contains ICL
                 'and is NOT a hybrid amp; Hybrids will have more switching channels
-                If CICArray.ICType.StartsWith("ICL") And selectedIndex < 100 Then
+                If CICArray.ICType.StartsWith("ICL") And Not CICArray.RHArray.ArrayTypeStr.Contains("Hybrid") And selectedIndex < 100 Then
                     selectedIndex += 10 * CICArray.Drivers / 8
                 End If
 
