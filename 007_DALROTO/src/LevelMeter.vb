@@ -39,9 +39,9 @@ Partial Public Class LevelMeter
     Private _MinimumValue As Integer = -60
     Private _MaximumValue As Integer = 12
 
-    Private _MeterType As MeterTypes
+    Private _MeterType As MeterTypes = MeterTypes.StopLight
 
-    Private _Orientation As OrientationTypes
+    Private _Orientation As OrientationTypes = OrientationTypes.Vertical
 
 
     Private _ColorStopPoints As New StopPoints
@@ -76,7 +76,7 @@ Public Property ColorStopPointO() As Integer
         End Set
     End Property
 
-    Private _Level As Integer
+    Private _Level As Integer = 30
     <System.ComponentModel.DefaultValue(GetType(Integer), "30")> _
     Public Property Level() As Integer
         Get
@@ -90,7 +90,7 @@ Public Property ColorStopPointO() As Integer
         End Set
     End Property
 
-    Private _Peak As Integer
+    Private _Peak As Integer = 30
     <System.ComponentModel.DefaultValue(GetType(Integer), "30")> _
     Public Property Peak() As Integer
         Get
@@ -109,7 +109,9 @@ Public Property ColorStopPointO() As Integer
         End Get
         Set(ByVal Value As Integer)
             _DisabledTransparency = Value
+            Dim oldBrush As Brush = _TranspBrush
             _TranspBrush = New SolidBrush(Color.FromArgb(_DisabledTransparency / 100 * 255, 0, 0, 0))
+            If oldBrush IsNot Nothing Then oldBrush.Dispose()
             If Me.DesignMode Then Invalidate()
         End Set
     End Property
@@ -159,7 +161,7 @@ Public Property ColorStopPointO() As Integer
         Set(ByVal Value As MeterTypes)
             _MeterType = Value
             ' Dropping the bitmap makes the next paint rebuild it in the new style.
-            If Me.DesignMode Then Me._OffscrBM = Nothing
+            ReleaseBitmap()
             If Me.DesignMode Then Invalidate()
         End Set
     End Property
@@ -171,15 +173,13 @@ Public Property ColorStopPointO() As Integer
         End Get
         Set(ByVal Value As OrientationTypes)
             _Orientation = Value
-            If Me.DesignMode Then Me._OffscrBM = Nothing
+            ReleaseBitmap()
             If Me.DesignMode Then Invalidate()
         End Set
     End Property
 
     Private Sub SizeChange(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.SizeChanged
-        If DesignMode Then
-            Me._OffscrBM = Nothing
-        End If
+        ReleaseBitmap()
 
         ' Reassigning BulbSize runs ResizeForBulbs, which snaps the length back to the value
         ' range. The Size change this causes raises SizeChanged once more, but then the size is
@@ -190,6 +190,19 @@ Public Property ColorStopPointO() As Integer
 
     Private _OffscrBM As Bitmap
     Private _TranspBrush As Brush
+
+    Private Sub ReleaseBitmap()
+        If _OffscrBM IsNot Nothing Then
+            _OffscrBM.Dispose()
+            _OffscrBM = Nothing
+        End If
+    End Sub
+
+    Private Sub LevelMeterDisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        ReleaseBitmap()
+        If _TranspBrush IsNot Nothing Then _TranspBrush.Dispose()
+    End Sub
+
     Private Sub DrawBitmap()
         _OffscrBM = New Bitmap(Me.Width, Me.Height)
         Dim g As Graphics = Graphics.FromImage(_OffscrBM)
