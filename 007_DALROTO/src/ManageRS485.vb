@@ -27,7 +27,7 @@ Public Class ManageRS485
             MACoct5.KeyPress, MACoct4.KeyPress
 
         Dim eventTextBox As TextBox = CType(sender, TextBox)
-        ' Every character up to '/' passes as a control key, including Backspace and space.
+        ' Control characters such as Backspace pass as control keys.
         If (Not (IsKeyPressHex(e.KeyChar) Or IsKeyPressControl(e.KeyChar))) Then
             e.Handled = True
         Else
@@ -54,7 +54,7 @@ Public Class ManageRS485
     End Function
 
     Private Function IsKeyPressControl(ByVal key As Char) As Boolean
-        Return (key <= "/"c)  ' Any control through '/' character
+        Return Char.IsControl(key)  ' Control characters only
     End Function
 
     Private Sub ScanButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScanButton.Click
@@ -65,7 +65,7 @@ Public Class ManageRS485
             ' This OID is the SNMP sysDescr. Only its first and fourth words are checked.
             logic.CommController.GetSNMPString(tNode.IP, "1.3.6.1.2.1.1.1.0", tString)
             Dim tSplit As String() = tString.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-            If tSplit.Length > 4 Then
+            If tSplit.Length >= 4 Then
                 If tSplit(0) = "RH" And (tSplit(3).Contains("ICL") Or tSplit(3).Contains("Iconyx") Or tSplit(3).Contains("ICSq")) Then
                     ' The item reads "MAC - IP - model". Both selection handlers take the first
                     ' space-separated token as the MAC and expect six colon-separated octets.
@@ -94,9 +94,11 @@ Public Class ManageRS485
             Dim macSplit As String() = mac.Split(":".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
             ' Only the last three octets are editable. The first three boxes are fixed and
             ' disabled.
-            MACoct4.Text = macSplit(3).ToUpper
-            MACoct5.Text = macSplit(4).ToUpper
-            MACoct6.Text = macSplit(5).ToUpper
+            If macSplit.Length >= 6 Then
+                MACoct4.Text = macSplit(3).ToUpper
+                MACoct5.Text = macSplit(4).ToUpper
+                MACoct6.Text = macSplit(5).ToUpper
+            End If
         End If
     End Sub
 
