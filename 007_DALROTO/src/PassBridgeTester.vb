@@ -11,7 +11,8 @@ Public Class PassBridgeTester
         logic = MainLogic
 
         ' The device list is loaded on a pool thread so the constructor returns without waiting
-        ' for it.
+        ' for it. The window handle is created first so that thread can marshal back to this form.
+        Dim FormHandle As IntPtr = Me.Handle
         ThreadPool.UnsafeQueueUserWorkItem(AddressOf Me.RefreshDevices, Nothing)
     End Sub
 
