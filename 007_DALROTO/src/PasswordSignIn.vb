@@ -18,9 +18,9 @@ Public Class PasswordSignIn
     Public Sub New(ByRef ParentMain As SpeakerNetForm)
         InitializeComponent()
         MainForm = ParentMain
-        DesignerHash = CStr(My.Computer.Registry.GetValue(DALROTORegLoc, "Designer", ""))
-        OperatorHash = CStr(My.Computer.Registry.GetValue(DALROTORegLoc, "Operator", ""))
-        SupervisorHash = CStr(My.Computer.Registry.GetValue(DALROTORegLoc, "Supervisor", ""))
+        DesignerHash = If(CStr(My.Computer.Registry.GetValue(DALROTORegLoc, "Designer", "")), "")
+        OperatorHash = If(CStr(My.Computer.Registry.GetValue(DALROTORegLoc, "Operator", "")), "")
+        SupervisorHash = If(CStr(My.Computer.Registry.GetValue(DALROTORegLoc, "Supervisor", "")), "")
         PasswordText.Select()
         PasswordText.Focus()
     End Sub
