@@ -292,9 +292,8 @@ Public Class PasteSelectMenu
         End If
 
         'Steering Specific Section
-        If CheckCurrentSteering.Checked = True Then
-            ' srcAmp.myAmp must implement RCData.IIconyx whenever Current Steering is checked,
-            ' otherwise this CType fails.
+        If CheckCurrentSteering.Checked = True AndAlso TypeOf srcAmp.myAmp Is RCData.IIconyx AndAlso TypeOf dstAmp.myAmp Is RCData.IIconyx Then
+            ' Current steering is copied only when both srcAmp.myAmp and dstAmp.myAmp implement RCData.IIconyx.
             dstAmp.CopySteeringFromDevice(CType(srcAmp.myAmp, RCData.IIconyx).HardwareData(0), CType(srcAmp.myAmp, RCData.IIconyx).HardwareExtraData(0), CType(srcAmp.myAmp, RCData.IIconyx).HardwareFPData(0))
         End If
 
@@ -304,7 +303,7 @@ Public Class PasteSelectMenu
         ' list, so checking Preset 0 copies nothing here.
         Dim allChecks As CheckBox() = New CheckBox() {CheckPreset1, CheckPreset2, CheckPreset3, CheckPreset4, CheckPreset5, CheckPreset6, CheckPreset7, CheckPreset8, CheckPreset9, CheckPreset11, CheckPreset12, CheckPreset13, CheckPreset14, CheckPreset15, CheckPreset16, CheckPreset17, CheckPreset18, CheckPreset19, CheckPreset31, CheckPreset32, CheckPreset33, CheckPreset34, CheckPreset35, CheckPreset36, CheckPreset37, CheckPreset38, CheckPreset39}
         For Each chk As CheckBox In allChecks
-            If chk.Checked Then
+            If chk.Checked AndAlso TypeOf srcAmp.myAmp Is RCData.IIconyx AndAlso TypeOf dstAmp.myAmp Is RCData.IIconyx Then
                 ' The preset number comes from the control Name, never from its Text.
                 ' "CheckPreset" is 11 characters long, so "CheckPreset35" yields "35", which
                 ' converts to Byte 35. CheckPreset11 is labelled "Preset 21" but sends 11. After
