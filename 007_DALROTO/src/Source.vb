@@ -318,7 +318,7 @@ Public Class Source
 
     Private Sub RoutingSource_LocationChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LocationChanged
         If Not DesignMode Then
-            myAmp.FormLocation = Me.Location
+            Location_Changed(sender, e)
         End If
     End Sub
 
