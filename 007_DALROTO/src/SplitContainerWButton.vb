@@ -107,12 +107,12 @@ Public Class SplitContainerWButton
             ' The current distance is saved before zeroing so expanding can restore it. Distance 0
             ' is allowed only because Panel1MinSize is 0.
             If value = True Then
-                _ExpandedWidth = Me.SplitterDistance
+                If Not _Collapsed Then _ExpandedWidth = Me.SplitterDistance
                 Me.SplitterDistance = 0
                 ' A collapsed splitter stays fixed so Panel1 cannot be dragged open by hand.
                 Me.IsSplitterFixed = True
             Else
-                Me.SplitterDistance = _ExpandedWidth
+                If _Collapsed Then Me.SplitterDistance = _ExpandedWidth
                 ' Fixity goes back to SplitterAlwaysFixed, not to whatever it was before
                 ' collapsing.
                 Me.IsSplitterFixed = _SplitterAlwaysFixed
