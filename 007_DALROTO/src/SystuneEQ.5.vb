@@ -111,8 +111,8 @@ Partial Public Class SysTuneEQ
                 ' NumericUpDowns. Any other type throws and ends the refresh.
                 DirectCast(EQPanel.Controls.Item("EQ" & j.ToString & "Check"), CheckBox).Checked = group.isAttributeInUse("EQ" & j.ToString)
                 ' NumericUpDown.Value throws if the value is outside the control's Minimum and
-                ' Maximum. Any such throw skips every later section of this method, leaving those
-                ' controls and chart entries as they were.
+                ' Maximum. Any such throw skips every later section of this method, and the Catch
+                ' below then puts every filter frame into its idle state.
                 DirectCast(EQPanel.Controls.Item("BndwPEQ" & j.ToString), NumericUpDown).Value = CDec(group.UserEqualizer(j - 1).Bandwidth)
                 DirectCast(EQPanel.Controls.Item("FreqPEQ" & j.ToString), NumericUpDown).Value = CDec(group.UserEqualizer(j - 1).Frequency)
                 DirectCast(EQPanel.Controls.Item("GainPEQ" & j.ToString), NumericUpDown).Value = CDec(group.UserEqualizer(j - 1).Gain)
@@ -197,6 +197,7 @@ Partial Public Class SysTuneEQ
 
             Me.ResumeLayout()
         Catch ex As Exception
+            ResetEQPanel()
             Me.ResumeLayout()
             Dim msg As String = ex.Message
         End Try
