@@ -117,7 +117,7 @@ Public Class UpdateDSPFirmware
             Dim curFile As String = filenames(curIndex)
             ' A null entry becomes "" so the Contains calls in isCompatible do not throw.
             If Object.Equals(curFile, Nothing) Then curFile = ""
-            If isCompatible(curFile, curModel, ismic) Then
+            If isCompatible(curFile, curModel, ismic) AndAlso Not NameFromFile(curFile).Equals("") Then
                 FirmwareBox.Items.Add(NameFromFile(curFile))
                 versionNums.Add(curIndex)
             End If
@@ -444,6 +444,7 @@ Public Class UpdateDSPFirmware
                     result = amp.CommController.IconyxComm.ReadPresetDSPData(amp.IPAddress, mtxAvailable, ParseDouble(amp.DSPversion.Substring(1, 4)))
                     If result Then Exit For
                 Next
+                mtxAvailable.Dispose()
                 If Not result Then
                     MsgBox("Could not retrieve DSP default values! Default presets cannot be written. Please try updating your DSP firmware again.")
                     Me.Cursor = Cursors.Default
