@@ -181,7 +181,9 @@ Public Class UpdateMicroFirmware
         Else
             Dim filename As String = Application.StartupPath & "\MicroC_Firmware\" & Me.FirmwareBox.SelectedItem.ToString.Replace(" ", "") & ".hex"
             'Check for File Existence And Show Warning
-            If File.Exists(filename) And Me.OKToDownload(Me.FirmwareBox.SelectedItem.ToString) Then
+            If Not File.Exists(filename) Then
+                MsgBox("The selected firmware file could not be found.")
+            ElseIf Me.OKToDownload(Me.FirmwareBox.SelectedItem.ToString) Then
                 Me.Cursor = Cursors.WaitCursor
                 ' Re-enabled only by FinishProcess for "Success", "Fail" or "Invalid File"
                 ' results.
@@ -339,9 +341,10 @@ Public Class UpdateMicroFirmware
             msg.TaskLabel.Text = "Restarting your array..."
             msg.Show(Me)
 
-            For i As Integer = 1 To 10
-                Me.Wait(1000)
-                msg.ProgressBar.Value = i * 10
+            For i As Integer = 1 To 100
+                Me.Wait(100)
+                msg.ProgressBar.Value = i
+                Application.DoEvents()
             Next
             msg.Close()
         End If
