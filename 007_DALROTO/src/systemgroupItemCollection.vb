@@ -44,9 +44,9 @@ Public Class systemgroupItemCollection
         End Get
 
         Set(ByVal Value As SystemGroupItem)
-            ' When no item's Key matches, nothing is stored and no error is raised.
+            ' When no item's Name matches, nothing is stored and no error is raised.
             For i As Integer = 0 To Me.Count - 1
-                If CType(Me.List.Item(i), SystemGroupItem).Key = key Then
+                If CType(Me.List.Item(i), SystemGroupItem).Name = key Then
                     Me.List.Item(i) = Value
                     Exit Property
                 End If
