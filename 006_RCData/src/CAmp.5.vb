@@ -259,10 +259,10 @@ Partial Public MustInherit Class CAmp
         _GotBootloaderVersion = False
 
         While Not BWI.CancellationPending
-            ' The timeout is only applied while waiting (status 0). It turns the wait into status
-            ' 1, so the current state resends its command.
+            ' The timeout is applied while waiting (status 0, or 2 while writing flash). It turns
+            ' the wait into status 1, so the current state resends its command.
             If (Date.Now.Subtract(LastFlash).Seconds > 5) And _
-                BootLoaderStatus = 0 Then
+                (BootLoaderStatus = 0 Or (BootLoaderMode = IAmp.BootLoaderMode.WritingFlash And BootLoaderStatus = 2)) Then
                 BootLoaderStatus = 1
             End If
 
@@ -275,6 +275,7 @@ Partial Public MustInherit Class CAmp
                             ' fail
                             statusCntr += 1
                             If statusCntr < 3 Then
+                                BootLoaderStatus = 0
                                 ' A return of 0 from the send is treated as a send failure. Three
                                 ' failed sends in a row end the run with a "SendFails" result.
                                 While SendForceBootLoader() = 0
@@ -288,7 +289,6 @@ Partial Public MustInherit Class CAmp
                                     GoTo TheEnd
                                 End If
                                 LastFlash = Date.Now
-                                BootLoaderStatus = 0
                             Else
                                 e.Result = "CommandFails -- Force Boot Loader"
                                 GoTo TheEnd
@@ -362,6 +362,7 @@ Partial Public MustInherit Class CAmp
                                 statusCntr = 0
                                 REALEVENT = 1
                                 BWI.ReportProgress((MeterFastTime * REALEVENT) / TOTALS, "Erasing Flash...")
+                                BootLoaderStatus = 0
                                 While SendBootLoaderErase(EraseData) = 0
                                     MaxCount += 1
                                     If MaxCount >= 3 Then
@@ -378,7 +379,6 @@ Partial Public MustInherit Class CAmp
 
 
                                 BootLoaderMode = IAmp.BootLoaderMode.EraseFlash
-                                BootLoaderStatus = 0
                                 MaxCount = 0
                                 LastFlash = Date.Now
                             End If
@@ -391,6 +391,7 @@ Partial Public MustInherit Class CAmp
                             ' wait for flash to erase then send code stop
                             statusCntr += 1
                             If statusCntr < 3 Then
+                                BootLoaderStatus = 0
                                 While SendBootLoaderErase(EraseData) = 0
                                     MaxCount += 1
                                     If MaxCount >= 3 Then
@@ -404,7 +405,6 @@ Partial Public MustInherit Class CAmp
                                 If Not e.Result = "" Then
                                     GoTo TheEnd
                                 End If
-                                BootLoaderStatus = 0
                                 LastFlash = Date.Now
                             Else
                                 e.Result = "CommandFails -- Erase Code"
@@ -431,6 +431,7 @@ Partial Public MustInherit Class CAmp
                         Case 1
                             statusCntr += 1
                             If statusCntr < 3 Then
+                                BootLoaderStatus = 0
 
 
                                 ' After a timeout, the record at LASTEVENT, the one last sent, is
@@ -447,7 +448,6 @@ Partial Public MustInherit Class CAmp
                                     GoTo TheEnd
                                 End If
                                 LastFlash = Date.Now
-                                BootLoaderStatus = 0
                             Else
                                 e.Result = "CommandFails -- Sending Hex Command" & LASTEVENT.ToString
                                 GoTo TheEnd
@@ -538,6 +538,7 @@ Partial Public MustInherit Class CAmp
                             ' fail
                             statusCntr += 1
                             If statusCntr < 3 Then
+                                BootLoaderStatus = 0
                                 While SendBootLoaderJumpToCode() = 0
                                     MaxCount += 1
                                     If MaxCount >= 3 Then
@@ -550,7 +551,6 @@ Partial Public MustInherit Class CAmp
                                     GoTo TheEnd
                                 End If
                                 LastFlash = Date.Now
-                                BootLoaderStatus = 0
                             Else
                                 e.Result = "CommandFails -- Jump To Code"
                                 GoTo TheEnd
@@ -580,6 +580,8 @@ TheEnd:
             End While
 
             BWI.ReportProgress(MeterFastTime, "Failed!")
+        ElseIf BWI.CancellationPending Then
+            e.Cancel = True
         Else
             e.Result = "Success"
             REALEVENT += 1
@@ -841,6 +843,7 @@ TheEnd:
         Me.MainInputSelect(2) = srcAmp.MainInputSelect(2)
         Me.MainInputSelect.WriteRouter()
 
+        Return True
     End Function
 
     ''' <summary>
