@@ -222,6 +222,22 @@ Public Class ModelTests
         Assert.Equal("1", Register(amp, "74"))
     End Sub
 
+    ''' <summary>
+    ''' A single-channel unit measures its MF driver through the LF current gain, and gets it back.
+    ''' </summary>
+    <Fact>
+    Public Sub TheMFDriverTestGivesASingleChannelUnitItsLFCurrentGainBack()
+        Dim amp As CAmp = CType(F.Amp(PF), CAmp)
+        amp.LFFeedbackGainI.Value = -6
+        amp.LFFeedbackGainI.WriteGain()
+        amp.MFFeedbackGainI.Value = -12
+        amp.MFFeedbackGainI.WriteGain()
+        amp.TestMF()
+        Settle()
+        amp.LFFeedbackGainI.ReadGain()
+        Assert.Equal(-6.0, amp.LFFeedbackGainI.Value)
+    End Sub
+
     <Fact>
     Public Sub TestTonesAreSwitchedIn()
         Dim amp As IAmp = F.Amp(PF)
