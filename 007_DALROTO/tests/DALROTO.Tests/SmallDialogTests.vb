@@ -64,8 +64,17 @@ Public Class SmallDialogTests
                                                Threading.Thread.Sleep(300)
                                                e.Result = "done"
                                            End Sub
-        ' The program starts the work on its window's thread, whose context brings the worker's
-        ' events back to it; a test thread may hold another context.
+        RunInWindowContext(progress)
+        Assert.Equal("done", progress.Result)
+        ' The window shows what the work last reported (the context may hand the reports to another thread first).
+        Assert.Equal("Fetching/Half way/50", progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
+    End Sub
+
+    ''' <summary>
+    ''' The program starts the work on its window's thread, whose context brings the worker's
+    ''' events back to it; a test thread may hold another context.
+    ''' </summary>
+    Private Sub RunInWindowContext(progress As DownUpProgress)
         Dim context As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
         Try
@@ -75,9 +84,20 @@ Public Class SmallDialogTests
         Finally
             Threading.SynchronizationContext.SetSynchronizationContext(context)
         End Try
-        Assert.Equal("done", progress.Result)
-        ' The window shows what the work last reported (the context may hand the reports to another thread first).
-        Assert.Equal("Fetching/Half way/50", progress.Text & "/" & progress.TaskLabel.Text & "/" & progress.ProgressBar.Value)
+    End Sub
+
+    ''' <summary>
+    ''' Work that fails (here the firmware folder cannot be written) closes the window too, with no result.
+    ''' </summary>
+    <Fact>
+    Public Sub ProgressClosesWhenItsWorkFails()
+        Dim progress As New DownUpProgress
+        AddHandler progress.worker.DoWork, Sub(sender, e)
+                                               Threading.Thread.Sleep(300)
+                                               Throw New IO.IOException("The firmware folder cannot be written.")
+                                           End Sub
+        RunInWindowContext(progress)
+        Assert.Null(progress.Result)
     End Sub
 
     ''' <summary>
