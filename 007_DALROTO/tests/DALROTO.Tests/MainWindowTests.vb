@@ -448,6 +448,21 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub TreeDrag_PutsAGroupIntoAGroupWhoseNameHoldsItsName()
+        Dim before As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().ToList())
+        App.Ui(Sub() Form.AddGroupButton.PerformClick())
+        App.Ui(Sub() Form.AddGroupButton.PerformClick())
+        Dim groups As List(Of Group) = App.Ui(Function() Form.SystemGrouping.Controls.OfType(Of Group)().Except(before).ToList())
+        Dim hall As CSpeakerTreeNode = App.Ui(Function() CType(Form.SystemView.Nodes("Speaker System").Nodes(groups(0).Name), CSpeakerTreeNode))
+        Dim mainHall As CSpeakerTreeNode = App.Ui(Function() CType(Form.SystemView.Nodes("Speaker System").Nodes(groups(1).Name), CSpeakerTreeNode))
+        App.Ui(Sub() MainWindowFixture.Member(Form.SystemView, "OnAfterLabelEdit", New NodeLabelEditEventArgs(hall, "Hall")))
+        App.Ui(Sub() MainWindowFixture.Member(Form.SystemView, "OnAfterLabelEdit", New NodeLabelEditEventArgs(mainHall, "Main Hall")))
+        TreeDrag(hall, hall, mainHall)
+        Assert.Equal("Main Hall", App.Ui(Function() hall.Parent.Name))
+        Assert.True(App.Ui(Function() groups(1).myGroup.HasName("Hall")))
+    End Sub
+
+    <Fact>
     Public Sub CtrlAltP_OpensThePasswordDialog()
         Dim key As Message = App.Ui(Function() Message.Create(Form.SystemView.Handle, &H104, New IntPtr(Keys.P), IntPtr.Zero))
         App.BeginUi(Sub() MainWindowFixture.Member(Form, "ProcessCmdKey", key, Keys.Control Or Keys.Alt Or Keys.P))
