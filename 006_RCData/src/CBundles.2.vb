@@ -309,6 +309,7 @@ Partial Public MustInherit Class CBundles : Implements IBundles
         ' Channels per transceiver from the array sizes: with _ChannelAssignments(8, 8) that is 81
         ' / 9 - 1 = 8. This relies on the first dimension matching _BundleNum.
         counter = CInt((_ChannelAssignments.Length / _BundleNum.Length) - 1)
+        _IOAssignments(IONum).Clear()
         For i As Integer = 1 To Transceivers
             For j As Integer = 1 To counter
                 ' Assignments store the I/O number plus _OutputOffset.
@@ -317,7 +318,7 @@ Partial Public MustInherit Class CBundles : Implements IBundles
                     Dim tmpAssignment As New IBundles.Assignment
                     tmpAssignment.Transceiver = i
                     tmpAssignment.Channel = j
-                    ' Appends to the existing list; earlier entries are kept.
+                    ' Appends to the list, which is cleared before the scan.
                     _IOAssignments(IONum).Add(tmpAssignment)
                 End If
             Next
