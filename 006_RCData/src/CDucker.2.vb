@@ -129,6 +129,7 @@ Public Class CDucker
             outfile.WriteElementString("threshold", _Threshold.ToString)
             outfile.WriteElementString("bypass", _Bypass.ToString)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
