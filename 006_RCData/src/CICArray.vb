@@ -870,6 +870,7 @@ Public Class CICArray
 						Next
 						' A device is rejected only when both its hardware and its DSP data differ
 						' from device 0. A difference in just one still passes.
+						If curHardwareData Is Nothing Or curDSPData Is Nothing Then Return False
 						If Not myHardwareData.SequenceEqual(curHardwareData) And Not myDSPData.SequenceEqual(curDSPData) Then
 							'--Vast mismatch... abort entire process.
 							Return False
@@ -1719,8 +1720,8 @@ Public Class CICArray
 		'--First insert AA data.
 		Dim audienceAreaCount As Byte = CType(Me.RHArray.BeamWare1Properties.getValue("Szene.AudienceAreas.Count", 1), Byte)
 		' Layout written here: the count at byte 0, then 16 bytes per area from byte 1 (P1 X, P1
-		' Y, P2 X, P2 Y), 255 padding to 49 bytes, Y, Z and tilt floats at 49, 53 and 57, padding
-		' to 64, the comment from 64, and padding to 128.
+		' Y, P2 X, P2 Y), 255 padding to 49 bytes, Y, Z and tilt floats at 49, 53 and 57, the
+		' comment from 61, and padding to 128.
 		localDataList.Add(audienceAreaCount)
 		' The fixed offsets that follow hold only while the count is three or less (1 + 3 * 16 =
 		' 49).
@@ -1747,8 +1748,8 @@ Public Class CICArray
 		localDataList.AddRange(BitConverter.GetBytes(distFromWall))
 		localDataList.AddRange(BitConverter.GetBytes(tiltAngle))
 
-		'--Pad data to byte 64.
-		While localDataList.Count < 64
+		'--Pad data to byte 61.
+		While localDataList.Count < 61
 			localDataList.Add(CType(255, Byte))
 		End While
 
