@@ -468,6 +468,25 @@ Public Class ModelTests
         Settle()
         Assert.Equal("0", Sim(PF).Snmp(Rx & "2.1.2.1.3").ToString)
     End Sub
+
+    ''' <summary>
+    ''' A refresh reads the routing again: each link is listed once, not once per read.
+    ''' </summary>
+    <Fact>
+    Public Sub ARoutingReadAgainListsEachLinkOnce()
+        Dim amp As IAmp = F.Amp(PF)
+        Assert.True(amp.RxBundles.SetIOAssignment(2, 1, 3))
+        Settle()
+        Try
+            Dim again As IAmp = F.Amp(PF)
+            again.RxBundles.ReadAllValues()
+            again.RxBundles.ReadAllValues()
+            Assert.Single(again.RxBundles.IOAssignments(2))
+        Finally
+            amp.RxBundles.SetIOAssignment(2, 0, 0)
+            Settle()
+        End Try
+    End Sub
 #End Region
 
 #Region "Rules"
