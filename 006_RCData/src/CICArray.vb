@@ -1725,7 +1725,7 @@ Public Class CICArray
 		localDataList.Add(audienceAreaCount)
 		' The fixed offsets that follow hold only while the count is three or less (1 + 3 * 16 =
 		' 49).
-		For curAA As Byte = 0 To audienceAreaCount - 1
+		For curAA As Integer = 0 To audienceAreaCount - 1
 			Dim curP1X As Single = CType(Me.RHArray.BeamWare1Properties.getValue("Szene.AudienceArea[" & curAA.ToString & "].P1.X", 0), Single)
 			Dim curP1Y As Single = CType(Me.RHArray.BeamWare1Properties.getValue("Szene.AudienceArea[" & curAA.ToString & "].P1.Y", 0), Single)
 			Dim curP2X As Single = CType(Me.RHArray.BeamWare1Properties.getValue("Szene.AudienceArea[" & curAA.ToString & "].P2.X", 0), Single)
