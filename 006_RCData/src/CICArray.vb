@@ -1066,11 +1066,12 @@ Public Class CICArray
 			RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].Position.Z", zPos)
 			RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", tiltAng)
 
-			Dim commStr As String = ""
+			Dim commBytes As New List(Of Byte)
 			For curByteI As Integer = 48 + 13 To 48 + 75
 				If data(curByteI) = 255 Then Exit For
-				commStr &= ChrW(data(curByteI)).ToString
+				commBytes.Add(data(curByteI))
 			Next
+			Dim commStr As String = System.Text.Encoding.UTF8.GetString(commBytes.ToArray())
 			RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", commStr)
 		End If
 
@@ -1760,6 +1761,9 @@ Public Class CICArray
 
 		'--Add comment.
 		Dim asciiEncoder As New System.Text.UTF8Encoding()
+		While asciiEncoder.GetByteCount(commStr) > 63
+			commStr = commStr.Substring(0, commStr.Length - 1)
+		End While
 		localDataList.AddRange(asciiEncoder.GetBytes(commStr))
 
 		'--Pad out the rest of this block to byte 128.
