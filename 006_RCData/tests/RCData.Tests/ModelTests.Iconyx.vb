@@ -143,4 +143,23 @@ Public Class IconyxTests
         arr.AddToGroup(other)
         Assert.Equal(BeamWare2.Objects.RHArrayType.ICLive8, arr.RHArray.ArrayType)
     End Sub
+
+    <Fact>
+    Public Sub AnOfflineColumnSwitchesItsInputMode()
+        Dim unit As IAmp = AmpFactory.CreateUnit("Iconyx", "v2.60")
+        Assert.True(unit.SwitchAESEBU(True))
+        Assert.True(unit.AESEBU())
+    End Sub
+
+    <Fact>
+    Public Sub ASceneWithoutAudienceAreasIsEncodedAndAppliedBack()
+        Dim unit As IIconyx = CType(AmpFactory.CreateUnit("Iconyx", "v2.60"), IIconyx)
+        unit.RHArray.BeamWare1Properties.setValue("Szene.AudienceAreas.Count", 0)
+        unit.RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", "Lectern")
+        Dim data() As Byte = unit.EncodeBW1ExtraData()
+        Assert.Equal(128, data.Length)
+        Dim other As IIconyx = CType(AmpFactory.CreateUnit("Iconyx", "v2.60"), IIconyx)
+        other.ApplyBW1ExtraData(data)
+        Assert.Equal("Lectern", CStr(other.RHArray.BeamWare1Properties.getValue("Szene.ProjectComment", "")))
+    End Sub
 End Class
