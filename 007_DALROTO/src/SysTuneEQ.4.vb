@@ -422,6 +422,7 @@ Partial Public Class SysTuneEQ
 
             Me.ResumeLayout()
         Catch ex As Exception
+            ResetEQPanel()
             Me.ResumeLayout()
             Dim error_message As String = ex.Message
         End Try
