@@ -171,4 +171,20 @@ Public Class SourceTests
                    End Using
                End Sub, ExpectDialogs:=True)
     End Sub
+    <Fact>
+    Public Sub ASourceMovedOnAScrolledCanvasStoresItsPlaceInTheCanvas()
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}
+                       Dim tile As Source = SourceOnCanvas(host)
+                       Dim canvas As SystemGroupCustomContainerControl = CType(tile.Parent, SystemGroupCustomContainerControl)
+                       canvas.AutoScroll = True
+                       canvas.Controls.Add(New Panel With {.Location = New Point(0, 2000), .Size = New Size(10, 10)})
+                       canvas.AutoScrollPosition = New Point(0, 200)
+                       Application.DoEvents()
+                       Assert.Equal(New Point(0, -200), canvas.AutoScrollPosition)
+                       tile.Location = New Point(100, 50)
+                       Assert.Equal(New Point(100, 250), tile.myAmp.FormLocation)
+                   End Using
+               End Sub)
+    End Sub
 End Class
