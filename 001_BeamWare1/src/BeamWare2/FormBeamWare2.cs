@@ -1520,7 +1520,7 @@ namespace BeamWare2
 				LineArrayApplication.Settings.save();
 				saveLayoutToRegistry();
 
-				Program.Settings.saveToRegistry("Software\\ObveVan\\RH BeamWare II\\Settings");
+				Program.Settings.saveToRegistry(Program.SettingsKey);
 			}
 		}
 
