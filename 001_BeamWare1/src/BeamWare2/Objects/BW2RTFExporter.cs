@@ -118,7 +118,7 @@ namespace BeamWare2.Objects
 
 			// The bitmap is one pixel per 10 twips of the text width, so a later picture of 10
 			// times its pixel size spans the full width.
-			Size sz = SaveLayoutBitmap(filename, project, (int)(width/10));
+			Size sz = SaveLayoutBitmap(filename, project, width/10);
 
 			// **************** HEADER
 			ret = RcgBeginHdrFtr(docid, RCG_HDR);
@@ -130,8 +130,8 @@ namespace BeamWare2.Objects
 
 			// Two equal header cells that together span the text width, each with only a bottom
 			// border.
-			ret = RcgNextCellInfo(docid, (int)width/2, 0, 0, 0xFFFFFF, 0,0,0,1, 0);
-			ret = RcgNextCellInfo(docid, (int)width/2, 0, 0, 0xFFFFFF, 0,0,0,1, 0);
+			ret = RcgNextCellInfo(docid, width/2, 0, 0, 0xFFFFFF, 0,0,0,1, 0);
+			ret = RcgNextCellInfo(docid, width/2, 0, 0, 0xFFFFFF, 0,0,0,1, 0);
 
 			// DateTime
 			ret = RcgBeginCellText(docid);
@@ -455,9 +455,9 @@ namespace BeamWare2.Objects
 				ret = RcgTextFont(docid, "Times New Roman", 12,0,1);
 				ret = RcgTextColor(docid, 0, 0);
 
-				A1 = String.Format("{0:F2}", SBTools.ConvertLength((float)ARR.X));
-				A2 = String.Format("{0:F2}", SBTools.ConvertLength((float)ARR.Y));
-				A3 = String.Format("{0:F2}", SBTools.ConvertLength((float)ARR.Z));
+				A1 = String.Format("{0:F2}", SBTools.ConvertLength(ARR.X));
+				A2 = String.Format("{0:F2}", SBTools.ConvertLength(ARR.Y));
+				A3 = String.Format("{0:F2}", SBTools.ConvertLength(ARR.Z));
 				ret = RcgInsertText(docid, "X="+A1+" "+SBTools.GetUnitOfLength()+
 					Environment.NewLine+"Y="+A2+" "+SBTools.GetUnitOfLength()+
 					Environment.NewLine+"Z="+A3+" "+SBTools.GetUnitOfLength());
