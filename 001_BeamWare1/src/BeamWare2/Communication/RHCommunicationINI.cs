@@ -452,7 +452,7 @@ namespace BeamWare2.Communication
                                             float val = impResp[j + ((col.PosInArray - 1) * 8), RHColumnData.FIRTestRegisters[j]];
                                             // 8388608 is 2^23, scaling a float in [-1, 1) to a
                                             // 24-bit signed integer.
-                                            int fir = (int)Math.Round((double)(val * 8388608.0f));
+                                            int fir = (int)Math.Round(val * 8388608.0f);
                                             SBTools.Log2File("i=" + j + ", fir=" + fir);
                                         }
                                         SBTools.Log2File("End of Writing Column " + col.IdentifierStr);
@@ -496,7 +496,7 @@ namespace BeamWare2.Communication
                     if (myWorker != null)
                     {
                         myWorker.ReportProgress(
-                            (int)Math.Round((double)((float)i * 12.5f)),
+                            (int)Math.Round(i * 12.5f),
                             "Writing FIR-Data to Column ICID " + selCol.IdentifierStr);
                     }
                     // Channels 0 to 3 use prefix B2 and 4 to 7 use B4, each channel taking 501
@@ -512,12 +512,12 @@ namespace BeamWare2.Communication
                             // Progress is reported every 50 taps, 12.5 percent per channel, so
                             // eight channels span 0 to 100.
                             myWorker.ReportProgress(
-                                (int)Math.Round((double)(12.5f * (((float)i) + (((float)j) / 501.0f)))),
+                                (int)Math.Round(12.5f * (i + (j / 501.0f))),
                                 "Writing FIR-Data to Column ICID " + selCol.IdentifierStr);
                         }
                         tribyte tb0 = new tribyte(baseAddress + j);
                         String address = b + tb0.ToString();
-                        tribyte tb = new tribyte((int)Math.Round((double)(impResp[i + ((selCol.PosInArray - 1) * 8), j] * 8388608.0f)));
+                        tribyte tb = new tribyte((int)Math.Round(impResp[i + ((selCol.PosInArray - 1) * 8), j] * 8388608.0f));
                         myIni.SetValue("HWID_" + selCol.HardwareID, address, tb);
                         if (withSleep)
                         {
