@@ -673,7 +673,7 @@ namespace BeamWare1 {
 					Front_Y = float.Parse(refTextBox.Text);
 				} else if (sender.Equals(textBox_X2)) {
 					refTextBox.Text = SBTools.correctDecimalSeparator(refTextBox.Text);
-					float f = (float)Math.Abs(float.Parse(refTextBox.Text));
+					float f = Math.Abs(float.Parse(refTextBox.Text));
 					if (f > 0.1f) {
 						Length = SBTools.ConvertToMeter(f);
 					}
