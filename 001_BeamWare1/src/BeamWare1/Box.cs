@@ -161,7 +161,7 @@ namespace BeamWare1
             // This scales the level by 1/N so N lobes adding in phase reach the level of one lobe.
             // Example: 4 lobes give -12.04 dB. A LobeCount of 0 gives +Infinity here, but the lobe
             // loop then adds nothing.
-            double totalCorrectionLevel = -20 * Math.Log10((double)myArray.LobeParameter.LobeCount);
+            double totalCorrectionLevel = -20 * Math.Log10(myArray.LobeParameter.LobeCount);
             
             Point3D ABoxPosition = GetTransformedToAbsolute(boxType.getSourcePosition(0));
 
@@ -265,7 +265,7 @@ namespace BeamWare1
                     // A negative index means this lobe has no high-pass filter.
                     if (myArray.LobeParameter.Lobes[lobe].HighPassFrequencyIndex >= 0)
                     {
-                        Acoustics.CalculateTransferFunction((float)SBTools.Frequency[myArray.LobeParameter.Lobes[lobe].HighPassFrequencyIndex], out levelHPF, out phaseHPF);
+                        Acoustics.CalculateTransferFunction(SBTools.Frequency[myArray.LobeParameter.Lobes[lobe].HighPassFrequencyIndex], out levelHPF, out phaseHPF);
                     }
 
                     for (int Frequency = 0; Frequency < nFrequencies; Frequency++)
