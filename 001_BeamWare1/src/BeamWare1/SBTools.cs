@@ -81,7 +81,7 @@ namespace BeamWare1
                 {
                     if (FrequencySimple[SelectedFrequencyIndex] == 0)
                     {
-                        selectedFrequencyIndex = (int)Math.Floor((double)SelectedFrequencyIndex / 3.0) * 3 + 1;
+                        selectedFrequencyIndex = (int)Math.Floor(SelectedFrequencyIndex / 3.0) * 3 + 1;
                     }
 
                     return FrequencySimple[SelectedFrequencyIndex];
@@ -146,7 +146,7 @@ namespace BeamWare1
 
                     if (FrequencySimple[SelectedFrequencyIndex] == 0)
                     {
-                        SelectedFrequencyIndex = (int)Math.Floor((double)SelectedFrequencyIndex / 3.0) * 3 + 1;
+                        SelectedFrequencyIndex = (int)Math.Floor(SelectedFrequencyIndex / 3.0) * 3 + 1;
                     }
                 }
             }
