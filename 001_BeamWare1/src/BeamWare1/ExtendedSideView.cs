@@ -302,7 +302,7 @@ namespace BeamWare1
             }
             else
             {
-                this.BackgroundImage = (Image)null;
+                this.BackgroundImage = null;
                 this.BackColor = Color.White;
             }
         }
