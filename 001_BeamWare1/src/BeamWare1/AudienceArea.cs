@@ -111,8 +111,7 @@ namespace BeamWare1 {
 
 		public double Angle {
 			get {
-				double radianValue = AngleRadiant * 180 / Math.PI;
-				return radianValue;
+				return AngleRadiant * 180 / Math.PI;
 			}
 			set {
 			    double newValue;
