@@ -109,8 +109,7 @@ namespace BeamWare1
             // shape is shared by every box of that type.
             System.Drawing.Drawing2D.GraphicsPath rotatedShape = (System.Drawing.Drawing2D.GraphicsPath)boxType.Shape.Clone();
             rotatedShape.Transform(matrix);
-            System.Drawing.RectangleF r = rotatedShape.GetBounds();
-            return r;
+            return rotatedShape.GetBounds();
         }
 
         #endregion
