@@ -187,8 +187,7 @@ namespace BeamWare1
 		public static Box CreateBox(int typeIndex)
 		{
 			BoxType myBoxType = boxTypes[typeIndex];
-			Box box = new Box(myBoxType);
-			return box;
+			return new Box(myBoxType);
 		}
 		#endregion
 
