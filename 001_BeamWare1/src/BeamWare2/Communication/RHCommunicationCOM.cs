@@ -211,8 +211,7 @@ namespace BeamWare2.Communication
             // Maps 0 dB to 2^23 full scale and negates the result; -6 dB gives 10^(-0.3) ≈ 0.501,
             // so 2^23 × 0.501 ≈ 4,204,000, which is stored as -4,204,000.
             int decVal = -(int)Math.Round(Math.Pow(2, 23) * Math.Pow(10, loudness / 20.0));
-            tribyte output = new tribyte(decVal);
-            return output;
+            return new tribyte(decVal);
         }
 
         private tribyte GetCodedFrequency(float frequency)
@@ -224,8 +223,7 @@ namespace BeamWare2.Communication
             // A 1 kHz tone codes to 174763, and the value scales linearly with frequency, so 20
             // kHz codes to 3,495,260.
             int decVal = (int)Math.Round(174763f * frequency / 1000.0);
-            tribyte output = new tribyte(decVal);
-            return output;
+            return new tribyte(decVal);
         }
 
         private void StartTestToneForIC(int hardwareID, float frequency, float loudness)
