@@ -663,13 +663,11 @@ namespace BeamWare2.Communication
         /// </summary>
         private bool columnExists()
         {
-            byte[] result = new byte[3];
             if (withSleep)
             {
                 Thread.Sleep(70);
             }
-            bool val = myIni.HasSection("HWID_" + SelectedIC);
-            return val;
+            return myIni.HasSection("HWID_" + SelectedIC);
         }
 
         private bool readHardwareData(out RHColumnData result)
