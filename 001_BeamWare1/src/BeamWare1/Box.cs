@@ -77,10 +77,8 @@ namespace BeamWare1
         /// </summary>
         public Point3D GetTransformedToAbsolute(Point3D relativePosition)
         {
-            // Despite its name, sin holds the angle in radians.
-            double sin = Angle * Math.PI / 180;
-            Point3D position2 = new Point3D(position.X, position.Y + relativePosition.Y * Math.Cos(sin) - relativePosition.Z * Math.Sin(sin), position.Z + relativePosition.Y * Math.Sin(sin) + relativePosition.Z * Math.Cos(sin));
-            return position2;
+            double radians = Angle * Math.PI / 180;
+            return new Point3D(position.X, position.Y + relativePosition.Y * Math.Cos(radians) - relativePosition.Z * Math.Sin(radians), position.Z + relativePosition.Y * Math.Sin(radians) + relativePosition.Z * Math.Cos(radians));
         }
 
         #region ISideView Member
