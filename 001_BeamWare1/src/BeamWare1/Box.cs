@@ -187,7 +187,7 @@ namespace BeamWare1
                 #endregion
 
                 int lobe = 0;
-                double distance, x, filterTime, anglePhase, mag, phae;
+                double distance, x, filterTime, anglePhase, mag, phase;
                 Point3D currentLobePointA, currentLobePointB, currentLobePoint;
                 double[] levelHPF, phaseHPF;
                 double pa, ph, p, pr, pi;
@@ -298,37 +298,37 @@ namespace BeamWare1
                 for (int f = 0; f < nFrequencies; f++)
                 {
                     mag = Math.Sqrt(resultR[f] * resultR[f] + resultI[f] * resultI[f]);
-                    phae = 0d;
+                    phase = 0d;
                     // This is a quadrant correction of Atan, keeping the phase within ±π. A zero
                     // sum gives π/2 here and -Infinity dB below.
                     if (resultR[f] == 0)
                     {
                         if (resultI[f] < 0)
                         {
-                            phae = -Math.PI / 2;
+                            phase = -Math.PI / 2;
                         }
                         else
                         {
-                            phae = Math.PI / 2;
+                            phase = Math.PI / 2;
                         }
                     }
                     else
                     {
-                        phae = Math.Atan(resultI[f] / resultR[f]);
+                        phase = Math.Atan(resultI[f] / resultR[f]);
                         if (resultR[f] < 0)
                         {
                             if (resultI[f] > 0)
                             {
-                                phae += Math.PI;
+                                phase += Math.PI;
                             }
                             else
                             {
-                                phae -= Math.PI;
+                                phase -= Math.PI;
                             }
                         }
                     }
                     resultDB[f] = (float)(20 * Math.Log10(mag));
-                    resultPhase[f] = (float)(phae * 180 / Math.PI);
+                    resultPhase[f] = (float)(phase * 180 / Math.PI);
                 }
 
                 //Calculate maxspl
