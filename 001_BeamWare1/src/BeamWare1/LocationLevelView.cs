@@ -243,8 +243,8 @@ namespace BeamWare1
 
                 // Pixels per metre and per dB inside the grid clip. The x values stay in internal
                 // length units, while only the grid labels are converted.
-                float scale_X = (float)(clip.Width / (XMAX - XMIN));
-                float scale_Y = (float)(clip.Height / (YMAX - YMIN));
+                float scale_X = clip.Width / (XMAX - XMIN);
+                float scale_Y = clip.Height / (YMAX - YMIN);
 
                 for (int i = 0; i < myProject.AudienceAreaCount; i++)
                 {
@@ -262,10 +262,10 @@ namespace BeamWare1
                         {
                             // Samples are spread evenly from P1 to P2. n samples give n-1
                             // segments, so sample p sits at fraction p/(n-1).
-                            x1 = (aa.P1.X + (float)((aa.P2.X - aa.P1.X) * (p - 1) / (data.Length - 1)));
+                            x1 = (aa.P1.X + ((aa.P2.X - aa.P1.X) * (p - 1) / (data.Length - 1)));
                             x1 = (x1 - XMIN) * scale_X + clip.X;
 
-                            x2 = (aa.P1.X + (float)((aa.P2.X - aa.P1.X) * p / (data.Length - 1)));
+                            x2 = (aa.P1.X + ((aa.P2.X - aa.P1.X) * p / (data.Length - 1)));
                             x2 = (x2 - XMIN) * scale_X + clip.X;
 
                             y1 = (data[p-1] - YMIN) * scale_Y + clip.Y;
@@ -287,11 +287,11 @@ namespace BeamWare1
                         // Dots mark the first and last sample at the area's end points.
                         y1 = ((data[0] - YMIN) * scale_Y + clip.Y);
                         int s = 3;
-                        graphics.FillEllipse(Brushes.Black, (float)(x1-s), (float)(y1-s), 2 * s, 2 * s);
+                        graphics.FillEllipse(Brushes.Black, x1-s, y1-s, 2 * s, 2 * s);
 
                         x2 = ((aa.P2.X - XMIN) * scale_X + clip.X);
                         y2 = ((data[data.Length - 1] - YMIN) * scale_Y + clip.Y);
-                        graphics.FillEllipse(Brushes.Black, (float)(x2-s), (float)(y2-s), 2 * s, 2 * s);
+                        graphics.FillEllipse(Brushes.Black, x2-s, y2-s, 2 * s, 2 * s);
                     }
                 }
 
