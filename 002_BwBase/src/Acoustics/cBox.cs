@@ -61,7 +61,7 @@ namespace BwBase.Acoustics
                 gain = -20f * (float)Math.Log10(fmydist);
             }
 
-            csComplexd[] ftmpbuffer = new csComplexd[21];
+            csComplexd[] pressures = new csComplexd[21];
             float phasePerHertz = fmydist * PIdouble_fSoundSpeed;
 
             for (int lFreq = 0; lFreq < 21; lFreq++)
@@ -86,9 +86,9 @@ namespace BwBase.Acoustics
                 {
                     sinphi = -sinphi;
                 }
-                ftmpbuffer[lFreq] = new csComplexd(amplitude * cosphi, amplitude * sinphi);
+                pressures[lFreq] = new csComplexd(amplitude * cosphi, amplitude * sinphi);
             }
-            return ftmpbuffer;
+            return pressures;
         }
     }
 
