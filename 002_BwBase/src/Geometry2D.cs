@@ -75,14 +75,14 @@ namespace BwBase
             } while (!ok);
             int[] tickCount = new int[regionsCount];
             double[] rest = new double[regionsCount];
-            int countys = 0;
+            int assignedTicks = 0;
             for (int i2 = 0; i2 < regionsCount; i2++)
             {
                 tickCount[i2] = (int)Math.Floor(lobeCount * regionsize[i2] / sumregiongesamt);// unterer Wert
                 rest[i2] = lobeCount * regionsize[i2] / sumregiongesamt - ((double)tickCount[i2]);
-                countys = countys + tickCount[i2];
+                assignedTicks = assignedTicks + tickCount[i2];
             }
-            while (!(countys >= lobeCount))
+            while (!(assignedTicks >= lobeCount))
             {
                 double maxrest = 0;
                 int maxrestpos = 0;
@@ -95,7 +95,7 @@ namespace BwBase
                     }
                 }
                 tickCount[maxrestpos] = tickCount[maxrestpos] + 1;
-                countys = countys + 1;
+                assignedTicks = assignedTicks + 1;
                 rest[maxrestpos] = 0;
             }
 
