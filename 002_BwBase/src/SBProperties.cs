@@ -133,8 +133,7 @@ namespace BwBase
             byte[] result = ms.ToArray(); //hole die Werte aus dem memory stream
             ms.Close();
 
-            string retVal = Convert.ToBase64String(result);
-            return retVal;
+            return Convert.ToBase64String(result);
         }
 
         /// <summary>
@@ -256,8 +255,7 @@ namespace BwBase
             byte[] result = ms.ToArray(); //hole die Werte aus dem memory stream
             ms.Close();
 
-            string retVal = Convert.ToBase64String(result);
-            return retVal;
+            return Convert.ToBase64String(result);
         }
 
         public static Bitmap String2Bitmap(string encodedBitmap)
