@@ -1432,7 +1432,6 @@ namespace IconyxCommunication {
         /// </summary>
         public bool ReadFirPresetData(string macAddress, byte column, byte preset, byte address, out byte[] firData, bool adcDisable, bool adcEnable) {
             bool cobraType = cobraBus || macAddress == "00000000";
-            int dataLength = cobraType ? 261 : 263;
             if (adcDisable) {
                 DisableADC(macAddress, column);
                 Wait(100);
@@ -1452,8 +1451,8 @@ namespace IconyxCommunication {
             WaitForData(macAddress, 1000);
 
             // command length plus value length
-            int dataLength2 = cobraType ? 259 : 261;
-            byte[] rawData = ReadPacket(macAddress, dataLength2, true);
+            int dataLength = cobraType ? 259 : 261;
+            byte[] rawData = ReadPacket(macAddress, dataLength, true);
 
             if (adcEnable) {
                 EnableADC(macAddress, column);
@@ -1461,7 +1460,7 @@ namespace IconyxCommunication {
 
             firData = new byte[252];
 
-            if (rawData.Length != dataLength2) {
+            if (rawData.Length != dataLength) {
                 return false;
             }
 
