@@ -1679,7 +1679,6 @@ namespace IconyxCommunication {
                     byte[] dataWritten = ReadPacket(macAddress, 6, true);
                     if (dataWritten.Length != 0)
                     {
-                        double elapsedSeconds = (DateTime.Now - startTime).TotalSeconds;
                         worker.ReportProgress( 100, "Writing FIR Data to Column " + column.ToString() + Environment.NewLine + "[" + macAddress + "]" );
                         System.Windows.Forms.Application.DoEvents();
                         attemptNum = 3;
