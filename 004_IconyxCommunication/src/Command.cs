@@ -77,7 +77,7 @@ namespace IconyxCommunication
         public static byte[] SwitchRS485ToEthernet = new byte[] { 2, 0x10 };
         public static byte[] SwitchEthernetToRS485NoSave = new byte[] { 2, 0xab }; //171
         public static byte[] SwitchRS485ToEthernetNoSave = new byte[] { 2, 0xac }; //172
-        public static byte[] SwithToBootloader = new byte[] { 2, 0xdd }; //221
+        public static byte[] SwitchToBootloader = new byte[] { 2, 0xdd }; //221
         public static byte[] ToggleInputPad = new byte[] { 2, 0x17 }; //23
         public static byte[] ToggleMute = new byte[] { 2, 0x16 }; //22
         public static byte[] ToggleRelay = new byte[] { 2, 6 };

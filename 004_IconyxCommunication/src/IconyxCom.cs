@@ -163,7 +163,7 @@ namespace IconyxCommunication {
         }
 
         public void SwitchToBootLoader(string macAddress, byte column) {
-            Send(macAddress, column, Command.SwithToBootloader);
+            Send(macAddress, column, Command.SwitchToBootloader);
         }
 
         public void WriteBootLoaderData(string macAddress, byte column, byte[] data) {
