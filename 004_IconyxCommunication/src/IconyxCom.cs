@@ -779,7 +779,7 @@ namespace IconyxCommunication {
         /// <summary>
         /// The low 16 bits of HardwareID, most significant byte first.
         /// </summary>
-        private byte[] GetHardwardIDBytes() {
+        private byte[] GetHardwareIDBytes() {
             byte[] hardwareID = BitConverter.GetBytes(HardwareID);
             return new byte[] { hardwareID[1], hardwareID[0] };
         }
