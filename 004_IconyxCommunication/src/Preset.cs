@@ -162,10 +162,10 @@ namespace IconyxCommunication {
         bytesList.CopyTo(startRange, blockToStore, 0, 256);
 
 
-        List<byte> p2272Message = SendBlock(macAddress, column, presetNumber, startRange, blockToStore);
+        List<byte> sentMessage = SendBlock(macAddress, column, presetNumber, startRange, blockToStore);
 
         var BytesInMessage = new StringBuilder();
-        foreach(var b in p2272Message) {
+        foreach(var b in sentMessage) {
           BytesInMessage.Append(b.ToString("X2")).Append(",");
         }
         BytesInMessage.Length -= 1;
