@@ -29,7 +29,6 @@ namespace IconyxCommunication {
       coeffList.Clear();
 
       List<Coeff> tempList = new List<Coeff>();
-      string Indent = "  ";
 
       var xdoc = XDocument.Load(filename);
 
@@ -46,10 +45,6 @@ namespace IconyxCommunication {
           string name = coeff.Attribute("name").Value;
           int offset = Convert.ToInt32(coeff.Attribute("offset").Value);
           string oid = coeff.Attribute("oid").Value;
-          StringBuilder msg = new StringBuilder(Indent + name);
-          msg.Append(", ");
-          msg.Append(oid).Append(", ");
-          msg.Append(mode);
           // Only RW coefficients are kept. The other modes are read from the file but not stored
           // or sent.
           if(mode == "RW") {
@@ -95,8 +90,7 @@ namespace IconyxCommunication {
                 firstPassValues.Add((int)values[j][1]);
               }
               Wait(25);
-            } catch(Exception ex) {
-              string msg = ex.Message;
+            } catch(Exception) {
             }
             try {
               object[][] values = snmp.GetBulk(oidList.ToArray(), true);
@@ -105,8 +99,7 @@ namespace IconyxCommunication {
               }
               oidList.Clear();
               Wait(25);
-            } catch(Exception ex) {
-              string msg = ex.Message;
+            } catch(Exception) {
             }
           }
         }
@@ -118,8 +111,6 @@ namespace IconyxCommunication {
           }
           snmpSema.Release();
           return true;
-        } else {
-          string msg = "found something!";
         }
       }
       snmpSema.Release();
@@ -221,8 +212,6 @@ namespace IconyxCommunication {
       byte highByte = Convert.ToByte(blockNumber >> 16);
       byte midByte = Convert.ToByte(blockNumber >> 8);
       byte lowByte = Convert.ToByte(blockNumber & 0xff);
-
-      string msg = string.Format("Send block addresses: {0:X2}, {1:X2}, {2:X2}", highByte, midByte, lowByte);
 
       // A byte at 255 would wrap to 0 here.
       if(presetNumber >= 32) {
