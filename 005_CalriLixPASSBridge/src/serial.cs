@@ -22,8 +22,7 @@ namespace CalriLix.PASSBridge
             }
             get
             {
-                int ret = serial != null ? Module1.serial_get_baud_rate(serial) : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_baud_rate(serial) : 0;
             }
         }
 
@@ -32,8 +31,7 @@ namespace CalriLix.PASSBridge
             get
             {
                 // Without a link this reports 50 rather than 0, unlike every other getter.
-                int ret = serial != null ? Module1.serial_get_tx_delay(serial) : 50;
-                return ret;
+                return serial != null ? Module1.serial_get_tx_delay(serial) : 50;
             }
             set
             {
@@ -48,8 +46,7 @@ namespace CalriLix.PASSBridge
             {
                 // The native size is twice the value exposed here: a native 1024 reads as 512, and
                 // an odd 1025 also reads as 512.
-                int ret = serial != null ? Module1.serial_get_tx_buffer_size(serial) / 2 : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_tx_buffer_size(serial) / 2 : 0;
             }
             set
             {
@@ -64,8 +61,7 @@ namespace CalriLix.PASSBridge
         {
             get
             {
-                int ret = serial != null ? Module1.serial_get_rx_buffer_size(serial) / 2 : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_rx_buffer_size(serial) / 2 : 0;
             }
             set
             {
@@ -79,8 +75,7 @@ namespace CalriLix.PASSBridge
         {
             get
             {
-                int ret = serial != null ? Module1.serial_get_rx_queue_depth(serial) : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_rx_queue_depth(serial) : 0;
             }
         }
 
@@ -88,8 +83,7 @@ namespace CalriLix.PASSBridge
         {
             get
             {
-                int ret = serial != null ? Module1.serial_get_rx_dropped(serial) : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_rx_dropped(serial) : 0;
             }
         }
 
@@ -102,8 +96,7 @@ namespace CalriLix.PASSBridge
             }
             get
             {
-                int ret = serial != null ? Module1.serial_get_read_interval_timeout(serial) : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_read_interval_timeout(serial) : 0;
             }
         }
 
@@ -116,8 +109,7 @@ namespace CalriLix.PASSBridge
             }
             get
             {
-                int ret = serial != null ? Module1.serial_get_read_total_timeout_multiplier(serial) : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_read_total_timeout_multiplier(serial) : 0;
             }
         }
 
@@ -130,8 +122,7 @@ namespace CalriLix.PASSBridge
             }
             get
             {
-                int ret = serial != null ? Module1.serial_get_read_total_timeout_constant(serial) : 0;
-                return ret;
+                return serial != null ? Module1.serial_get_read_total_timeout_constant(serial) : 0;
             }
         }
 
