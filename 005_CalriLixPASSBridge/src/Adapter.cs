@@ -27,9 +27,9 @@ namespace CalriLix.PASSBridge
             }
         }
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
                 removeMarshalable();
         }
 

@@ -152,9 +152,9 @@ namespace CalriLix.PASSBridge
             }
         }
 
-        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool b)
+        protected virtual void Dispose([MarshalAs(UnmanagedType.U1)] bool disposing)
         {
-            if (b)
+            if (disposing)
                 removeMarshalable();
         }
 
