@@ -84,8 +84,7 @@ namespace BwBase
         /// </summary>
         public double Y(double x)
         {
-            double y = (p-x * Math.Cos(alpha)) / Math.Sin(alpha);
-            return y;
+            return (p-x * Math.Cos(alpha)) / Math.Sin(alpha);
         }
     }
 }
