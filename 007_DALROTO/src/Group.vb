@@ -3605,18 +3605,18 @@ Partial Public Class Group
             Dim AoA As RCData.CICArray = myGroup
             AoA.Steering = True
             Dim root As XmlNode = Nothing
-            Dim filecph As String = String.Empty
+            Dim fileModel As String = String.Empty
             Dim filedriver As Integer = 0
             Dim fileDSPVersion As Double = 0
             If Not importDoc Is Nothing Then
                 root = importDoc("presets")
-                filecph = FetchAttribute(root, "model")
+                fileModel = FetchAttribute(root, "model")
                 filedriver = FetchAttribute(root, "drivers")
                 ' A missing dsp or drivers attribute gives an empty string. It fails conversion to
                 ' a number and ends the import in the outer Catch with no message.
                 fileDSPVersion = FetchAttribute(root, "dsp")
             Else
-                filecph = AoA.ICType
+                fileModel = AoA.ICType
                 filedriver = AoA.Drivers
                 ' With no document, the device's own model, drivers and DSP version are used, so
                 ' the checks below always pass and its own presets are rewritten.
@@ -3624,7 +3624,7 @@ Partial Public Class Group
                 AoA.ReadModel()
             End If
 
-            If Not AoA.ICType = filecph Then
+            If Not AoA.ICType = fileModel Then
                 MsgBox("This file was not created for this model of amplifier.")
                 Exit Sub
             ElseIf Not filedriver = AoA.Drivers And Not AoA.ICType.Contains("ICL") Then
