@@ -3487,7 +3487,7 @@ Partial Public Class Group
             Me.Cursor = Cursors.WaitCursor
             Me.Enabled = False
             With myGroup
-                Dim AoA As RCData.CICArray = myGroup
+                Dim myIC As RCData.CICArray = myGroup
                 Dim aProgress As New DownUpProgress
 
                 aProgress.Text = "Resetting your device..."
@@ -3495,7 +3495,7 @@ Partial Public Class Group
 
                 SyncingStart()
 
-                AoA.EraseSavedData(0)
+                myIC.EraseSavedData(0)
 
                 Wait(100) 'Small delay between commands.
 
@@ -3521,7 +3521,7 @@ Partial Public Class Group
                 On Error GoTo 0
                 SyncingStart()
 
-                AoA.LoadPreset(0)
+                myIC.LoadPreset(0)
 
                 Wait(100) 'Small delay between commands.
 
@@ -3537,16 +3537,16 @@ Partial Public Class Group
                     System.Windows.Forms.Application.DoEvents()
                 Next I
                 aBootProgress.Close()
-                AoA.LastPresetLoaded = 0
+                myIC.LastPresetLoaded = 0
 
                 ' The display is returned to the array's default state after the reset.
-                If AoA.SevenSegDisplayDefaultOn Then
-                    AoA.EnableSevenSegmentDisplay()
+                If myIC.SevenSegDisplayDefaultOn Then
+                    myIC.EnableSevenSegmentDisplay()
                 Else
-                    AoA.DisableSevenSegmentDisplay()
+                    myIC.DisableSevenSegmentDisplay()
                 End If
                 ' Only a panel that exists and is visible is synced.
-                If Not BigPanel._IconyxPanel Is Nothing Then If BigPanel._IconyxPanel.Visible = True Then BigPanel._IconyxPanel.SyncToGroup(AoA)
+                If Not BigPanel._IconyxPanel Is Nothing Then If BigPanel._IconyxPanel.Visible = True Then BigPanel._IconyxPanel.SyncToGroup(myIC)
                 Me.Cursor = Cursors.Default
                 ' Undoes the disable done at the start of the reset. It is only reached when the
                 ' user chooses Yes.
@@ -3602,8 +3602,8 @@ Partial Public Class Group
     Public Sub ImportPresets(ByRef importDoc As XmlDocument)
         Dim CommProgress As New DownUpProgress()
         Try
-            Dim AoA As RCData.CICArray = myGroup
-            AoA.Steering = True
+            Dim myIC As RCData.CICArray = myGroup
+            myIC.Steering = True
             Dim root As XmlNode = Nothing
             Dim fileModel As String = String.Empty
             Dim filedriver As Integer = 0
@@ -3616,23 +3616,23 @@ Partial Public Class Group
                 ' a number and ends the import in the outer Catch with no message.
                 fileDSPVersion = FetchAttribute(root, "dsp")
             Else
-                fileModel = AoA.ICType
-                filedriver = AoA.Drivers
+                fileModel = myIC.ICType
+                filedriver = myIC.Drivers
                 ' With no document, the device's own model, drivers and DSP version are used, so
                 ' the checks below always pass and its own presets are rewritten.
-                fileDSPVersion = AoA.DSPVersion.Substring(1, 4)
-                AoA.ReadModel()
+                fileDSPVersion = myIC.DSPVersion.Substring(1, 4)
+                myIC.ReadModel()
             End If
 
-            If Not AoA.ICType = fileModel Then
+            If Not myIC.ICType = fileModel Then
                 MsgBox("This file was not created for this model of amplifier.")
                 Exit Sub
-            ElseIf Not filedriver = AoA.Drivers And Not AoA.ICType.Contains("ICL") Then
+            ElseIf Not filedriver = myIC.Drivers And Not myIC.ICType.Contains("ICL") Then
                 MsgBox("This file was created for a different size of array.")
                 Exit Sub
             End If
 
-            Dim deviceDSP As Double = AoA.DSPVersion.Substring(1, 4)
+            Dim deviceDSP As Double = myIC.DSPVersion.Substring(1, 4)
             Dim isCompatible As Boolean = True
 
             ' File and device must be on the same side of DSP 2.0. For example, a device at 1.9
@@ -3644,14 +3644,14 @@ Partial Public Class Group
             ' Select Case True applies only the first matching case, so an ICL type is never
             ' checked against the ICR/16-8 rule.
             Select Case True
-                Case AoA.ICType.Contains("ICL")
+                Case myIC.ICType.Contains("ICL")
                     ' ICL models must also agree across 2.3 and 2.4.
                     If (deviceDSP < 2.3 And fileDSPVersion >= 2.3) Or (deviceDSP >= 2.3 And fileDSPVersion < 2.3) Then
                         isCompatible = False
                     ElseIf (deviceDSP < 2.4 And fileDSPVersion >= 2.4) Or (deviceDSP >= 2.4 And fileDSPVersion < 2.4) Then
                         isCompatible = False
                     End If
-                Case AoA.ICType.StartsWith("ICR") Or AoA.ICType.Contains("16/8")
+                Case myIC.ICType.StartsWith("ICR") Or myIC.ICType.Contains("16/8")
                     If (deviceDSP < 2.4 And fileDSPVersion >= 2.4) Or (deviceDSP >= 2.4 And fileDSPVersion < 2.4) Then
                         isCompatible = False
                     End If
@@ -3706,7 +3706,7 @@ Partial Public Class Group
                 Next aPresetNode
             Else
                 ' Get the presets
-                Constants = AoA.PresetsRawMetadata
+                Constants = myIC.PresetsRawMetadata
             End If
 
             ' Each preset has its own Try, so a failed preset is skipped and the rest are still
@@ -3794,28 +3794,28 @@ Partial Public Class Group
                         ' The argument array passed to RunWorkerAsync must stay in the order
                         ' WritePreset reads it: location, columns, the version flag, then the 48
                         ' kHz flag.
-                        AddHandler WriteProgress.worker.DoWork, AddressOf AoA.WritePreset
+                        AddHandler WriteProgress.worker.DoWork, AddressOf myIC.WritePreset
 
                         Dim columnDesc As New BeamWare2.Communication.RHColumnData(thePresetData.FIRMetaData(0))
-                        columnDesc.ArrayLabel = CType(AoA, RCData.CGroup).Name
+                        columnDesc.ArrayLabel = CType(myIC, RCData.CGroup).Name
                         ' The third FIR block is decoded only when it exists and has a nonzero
                         ' byte.
                         If thePresetData.FIRMetaData.Count > 2 AndAlso Not (thePresetData.FIRMetaData(2).All(Function(b) b = 0)) Then
                             columnDesc.DecodeFP(thePresetData.FIRMetaData(2))
                         End If
-                        AoA.RHArray.UpdateFromHardware(columnDesc)
+                        myIC.RHArray.UpdateFromHardware(columnDesc)
 
-                        AoA.ApplyBW1ExtraData(thePresetData.FIRMetaData(1))
-                        AoA.RHArray.Description = CType(AoA, RCData.CGroup).Name
-                        AoA.EncodeBW1ExtraData()
+                        myIC.ApplyBW1ExtraData(thePresetData.FIRMetaData(1))
+                        myIC.RHArray.Description = CType(myIC, RCData.CGroup).Name
+                        myIC.EncodeBW1ExtraData()
 
                         Dim columns As New List(Of BeamWare2.Objects.RHColumn)
                         ' One column per 8 drivers, numbered from 1. For example, 24 drivers give
                         ' columns 1 to 3.
-                        For column As Integer = 1 To AoA.Drivers / 8
+                        For column As Integer = 1 To myIC.Drivers / 8
                             Dim col1 As New BeamWare2.Objects.RHColumn(New BeamWare2.Objects.RHProject)
                             With col1
-                                .Array = AoA.RHArray
+                                .Array = myIC.RHArray
                                 .HardwareID = 0
                                 .PosInArray = column
                             End With
@@ -3826,7 +3826,7 @@ Partial Public Class Group
 
                         Try
                             ' Stays False if the version string cannot be parsed.
-                            aBoolean = GlobalFunctions.ParseDouble(AoA.MicroCversion.Substring(1, 4)) > 2.49
+                            aBoolean = GlobalFunctions.ParseDouble(myIC.MicroCversion.Substring(1, 4)) > 2.49
                         Catch ex As Exception
 
                         End Try
@@ -3857,7 +3857,7 @@ Partial Public Class Group
                 End Try
             Next
             ' Steering is turned back off only when the import runs to the end.
-            AoA.Steering = False
+            myIC.Steering = False
         Catch ex As Exception
 
         End Try
@@ -3899,9 +3899,9 @@ Partial Public Class Group
         Return bytewrapper.ToArray
     End Function
     Private Sub BigPanel_ExportPresetsToFileClicked() Handles BigPanel.ExportPresetsToFileClicked
-        Dim AoA As RCData.CICArray = myGroup
+        Dim myIC As RCData.CICArray = myGroup
         Dim PasteSelect As New PasteSelectMenu
-        PasteSelect.SetForExport(AoA.ICType.Contains("ICL"))
+        PasteSelect.SetForExport(myIC.ICType.Contains("ICL"))
         PasteSelect.ShowDialog()
         If PasteSelect.DialogResult = DialogResult.OK Then
             Dim Export As New SaveFileDialog
@@ -3923,7 +3923,7 @@ Partial Public Class Group
                     For Each CB As CheckBox In CheckBoxesList
                         If CB.Checked Then
                             Dim FileExists As Boolean = False
-                            For Each presetout As RCData.IIconyx.PresetData In AoA.PresetsRawMetadata
+                            For Each presetout As RCData.IIconyx.PresetData In myIC.PresetsRawMetadata
                                 If CInt(CB.Name.Substring(11)) = presetout.MemoryLocation Then
                                     FileExists = True
                                     Exit For
@@ -3945,19 +3945,19 @@ Partial Public Class Group
                         CheckMetadataProgressForm.ProgressBar.Visible = False
                         Me.Cursor = Cursors.WaitCursor
                         CheckMetadataProgressForm.Show(Me)
-                        AoA.RefreshPresetsRawMetaData()
+                        myIC.RefreshPresetsRawMetaData()
                         CheckMetadataProgressForm.Close()
                         Me.Cursor = Cursors.Default
                     End If
 
                     For Each CB As CheckBox In CheckBoxesList
                         If CB.Checked Then
-                            For Each presetout As RCData.IIconyx.PresetData In AoA.PresetsRawMetadata
+                            For Each presetout As RCData.IIconyx.PresetData In myIC.PresetsRawMetadata
                                 If CInt(CB.Name.Substring(11)) = presetout.MemoryLocation Then
                                     ' Only presets whose first FIR block has low 5 bits of byte 6
                                     ' equal to the current array type are exported. For example,
                                     ' &H23 And &H1F = 3.
-                                    If (presetout.FIRMetaData(0)(6) And &H1F) = AoA.RHArray.ArrayType Then
+                                    If (presetout.FIRMetaData(0)(6) And &H1F) = myIC.RHArray.ArrayType Then
                                         DataToExport.Add(presetout)
                                     Else
                                         MsgBox("Preset " + CB.Name.Substring(11) + " cannot be exported. It is for a different-sized array than you currently have set up.")
@@ -3968,7 +3968,7 @@ Partial Public Class Group
                         End If
                     Next
 
-                    AoA.ExportPresets(ProjectFile, DataToExport.ToArray)
+                    myIC.ExportPresets(ProjectFile, DataToExport.ToArray)
 
                     ProjectFile.Close()
                 Catch exception As Exception
@@ -3978,7 +3978,7 @@ Partial Public Class Group
         End If
     End Sub
     Public Sub CopyPresetToDevice(ByRef device As RCData.CICArray, ByVal preset As Byte)
-        Dim AoA As RCData.CICArray = myGroup
+        Dim myIC As RCData.CICArray = myGroup
         Dim theDownload As New DownUpProgress
 
         Dim theMACAddresses As New List(Of String)
@@ -3990,16 +3990,16 @@ Partial Public Class Group
         ' The title shows the preset Mod 10, as the import titles do.
         theDownload.Text = "Copying Preset " & (preset Mod 10).ToString
         theDownload.Text &= " to Array..."
-        AddHandler theDownload.worker.DoWork, AddressOf AoA.CopyPreset
+        AddHandler theDownload.worker.DoWork, AddressOf myIC.CopyPreset
 
         Me.Cursor = Cursors.WaitCursor
-        AoA.EnableSevenSegmentDisplay()
-        AoA.ChangeSevenSegmentDigit(preset)
+        myIC.EnableSevenSegmentDisplay()
+        myIC.ChangeSevenSegmentDigit(preset)
         ' The argument order must stay as CopyPreset reads it: preset, then target device.
         theDownload.worker.RunWorkerAsync(New Object() {preset, device})
         theDownload.ShowDialog(Me)
         ' The handler is removed once the dialog closes, before the form is disposed.
-        RemoveHandler theDownload.worker.DoWork, AddressOf AoA.CopyPreset
+        RemoveHandler theDownload.worker.DoWork, AddressOf myIC.CopyPreset
         theDownload.Dispose()
         theDownload = Nothing
 
