@@ -3093,11 +3093,11 @@ Partial Public Class Group
 
             Wait(100)
             Dim ProgBar As New DownUpProgress
-            Dim wavpreset As Integer = Preset
+            Dim shownPreset As Integer = Preset
             ' The shown number differs from the slot for ICL below 30. For example, slot 3 is
             ' shown as 13 and slot 13 as 23.
-            If (myIC.ICType.StartsWith("ICL")) And wavpreset < 30 Then wavpreset += 10
-            ProgBar.Text = "Loading Preset " & wavpreset.ToString & "..."
+            If (myIC.ICType.StartsWith("ICL")) And shownPreset < 30 Then shownPreset += 10
+            ProgBar.Text = "Loading Preset " & shownPreset.ToString & "..."
             ProgBar.ProgressBar.Value = 0
             ProgBar.Show()
             ' The bar always takes 100 steps of 250 ms, so about 25 seconds, however fast the
@@ -3407,12 +3407,12 @@ Partial Public Class Group
             End If
             myIC.EnableADC()
 
-            Dim wavpreset As Integer = thePreset
-            If (myIC.ICType.StartsWith("ICL")) And wavpreset < 30 Then wavpreset = wavpreset + 10
-            MsgBox("Preset " & wavpreset.ToString & " has been deleted.")
+            Dim shownPreset As Integer = thePreset
+            If (myIC.ICType.StartsWith("ICL")) And shownPreset < 30 Then shownPreset = shownPreset + 10
+            MsgBox("Preset " & shownPreset.ToString & " has been deleted.")
 
             BigPanel._IconyxPanel.PresetsView.Items.Remove(BigPanel._IconyxPanel.PresetsView.SelectedItems(0))
-            Dim theLVI As New System.Windows.Forms.ListViewItem(New String() {wavpreset, "", "No Data.", "N"})
+            Dim theLVI As New System.Windows.Forms.ListViewItem(New String() {shownPreset, "", "No Data.", "N"})
             ' The replacement row goes back at index thePreset Mod 10, which relies on table rows
             ' being ordered by digit from 0.
             BigPanel._IconyxPanel.PresetsView.Items.Insert(thePreset Mod 10, theLVI)
