@@ -4749,12 +4749,12 @@ Partial Public Class Group
             Return
         End If
         Me.Cursor = Cursors.WaitCursor
-        Dim thePreset2 As New List(Of Byte)
-        thePreset2.AddRange(thePreset.FIRMetaData(1))
-        Dim OldLength As Integer = thePreset2.Count
+        Dim newMetaData As New List(Of Byte)
+        newMetaData.AddRange(thePreset.FIRMetaData(1))
+        Dim OldLength As Integer = newMetaData.Count
         ' Drops bytes 73 to 127: the 51-byte name field (73 to 123) and the bytes after it up to
         ' 127. The data must hold at least 128 bytes or RemoveRange throws.
-        thePreset2.RemoveRange(73, 55)
+        newMetaData.RemoveRange(73, 55)
         Dim UTF As New System.Text.UTF8Encoding
         Dim newString As New List(Of Byte)
         newString.AddRange(UTF.GetBytes(newDescription))
@@ -4764,10 +4764,10 @@ Partial Public Class Group
         Do While newString.Count < 51
             newString.Add(255)
         Loop
-        thePreset2.InsertRange(73, newString)
+        newMetaData.InsertRange(73, newString)
         ' The checksum covers bytes 0 to 123, which hold the header plus the new name. It goes
         ' back in at 124, where the removed bytes used to start.
-        thePreset2.InsertRange(124, RHColumnData.getChecksum(thePreset2.ToArray, 0, 124))
+        newMetaData.InsertRange(124, RHColumnData.getChecksum(newMetaData.ToArray, 0, 124))
         Dim j As Integer
         For j = 0 To myGroup.ObjectCount - 1
             Dim MyAmp As IAmp = CType(myGroup.Item(j), IAmp)
@@ -4779,7 +4779,7 @@ Partial Public Class Group
             ' data and the FP data.
             MyAmp.CommController.IconyxComm.EraseFIRSector(MyAmp.MACAddress(0), 0, PresetNum, True)
             MyAmp.CommController.IconyxComm.WriteHardwareData(MyAmp.MACAddress(0), 0, PresetNum, b)
-            MyAmp.CommController.IconyxComm.WriteHardwareExtraData(MyAmp.MACAddress(0), 0, PresetNum, thePreset2.ToArray)
+            MyAmp.CommController.IconyxComm.WriteHardwareExtraData(MyAmp.MACAddress(0), 0, PresetNum, newMetaData.ToArray)
             MyAmp.CommController.IconyxComm.WriteHardwareFPData(MyAmp.MACAddress(0), 0, PresetNum, b3)
             ' Presets 10 to 29 are also written at PresetNum + 10 with the same new name data.
             If PresetNum > 9 And PresetNum < 30 Then
@@ -4787,7 +4787,7 @@ Partial Public Class Group
                 Dim b4() As Byte = DirectCast(MyAmp, IIconyx).HardwareFPData(0, CType(PresetNum + 10, Byte))
                 MyAmp.CommController.IconyxComm.EraseFIRSector(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), True)
                 MyAmp.CommController.IconyxComm.WriteHardwareData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), b)
-                MyAmp.CommController.IconyxComm.WriteHardwareExtraData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), thePreset2.ToArray)
+                MyAmp.CommController.IconyxComm.WriteHardwareExtraData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), newMetaData.ToArray)
                 MyAmp.CommController.IconyxComm.WriteHardwareFPData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), b3)
             End If
             ' Each amplifier rereads its own preset metadata after its writes.
@@ -4807,7 +4807,7 @@ Partial Public Class Group
 
         ' Puts the same bytes and text into the group's cached metadata so it matches what was
         ' written.
-        CType(myGroup, CICArray).PresetsRawMetadata(thePresetNum).FIRMetaData(1) = thePreset2.ToArray
+        CType(myGroup, CICArray).PresetsRawMetadata(thePresetNum).FIRMetaData(1) = newMetaData.ToArray
         CType(myGroup, CICArray).PresetsMetadata(thePresetNum)(1) = newDescription
         Me.Cursor = Cursors.Default
     End Sub
