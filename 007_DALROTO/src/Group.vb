@@ -4751,7 +4751,6 @@ Partial Public Class Group
         Me.Cursor = Cursors.WaitCursor
         Dim newMetaData As New List(Of Byte)
         newMetaData.AddRange(thePreset.FIRMetaData(1))
-        Dim OldLength As Integer = newMetaData.Count
         ' Drops bytes 73 to 127: the 51-byte name field (73 to 123) and the bytes after it up to
         ' 127. The data must hold at least 128 bytes or RemoveRange throws.
         newMetaData.RemoveRange(73, 55)
