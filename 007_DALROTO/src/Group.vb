@@ -4772,22 +4772,22 @@ Partial Public Class Group
             Dim MyAmp As IAmp = CType(myGroup.Item(j), IAmp)
             ' Reads the existing main and FP data before the erase, because the erase wipes them
             ' from the sector.
-            Dim b() As Byte = DirectCast(MyAmp, IIconyx).HardwareData(0, PresetNum)
-            Dim b3() As Byte = DirectCast(MyAmp, IIconyx).HardwareFPData(0, PresetNum)
+            Dim myHardwareData() As Byte = DirectCast(MyAmp, IIconyx).HardwareData(0, PresetNum)
+            Dim myFPData() As Byte = DirectCast(MyAmp, IIconyx).HardwareFPData(0, PresetNum)
             ' Order matters: erase the sector, then write back the main data, the renamed extra
             ' data and the FP data.
             MyAmp.CommController.IconyxComm.EraseFIRSector(MyAmp.MACAddress(0), 0, PresetNum, True)
-            MyAmp.CommController.IconyxComm.WriteHardwareData(MyAmp.MACAddress(0), 0, PresetNum, b)
+            MyAmp.CommController.IconyxComm.WriteHardwareData(MyAmp.MACAddress(0), 0, PresetNum, myHardwareData)
             MyAmp.CommController.IconyxComm.WriteHardwareExtraData(MyAmp.MACAddress(0), 0, PresetNum, newMetaData.ToArray)
-            MyAmp.CommController.IconyxComm.WriteHardwareFPData(MyAmp.MACAddress(0), 0, PresetNum, b3)
+            MyAmp.CommController.IconyxComm.WriteHardwareFPData(MyAmp.MACAddress(0), 0, PresetNum, myFPData)
             ' Presets 10 to 29 are also written at PresetNum + 10 with the same new name data.
             If PresetNum > 9 And PresetNum < 30 Then
-                Dim b2() As Byte = DirectCast(MyAmp, IIconyx).HardwareData(0, CType(PresetNum + 10, Byte))
-                Dim b4() As Byte = DirectCast(MyAmp, IIconyx).HardwareFPData(0, CType(PresetNum + 10, Byte))
+                Dim myHardwareDataNL() As Byte = DirectCast(MyAmp, IIconyx).HardwareData(0, CType(PresetNum + 10, Byte))
+                Dim myFPDataNL() As Byte = DirectCast(MyAmp, IIconyx).HardwareFPData(0, CType(PresetNum + 10, Byte))
                 MyAmp.CommController.IconyxComm.EraseFIRSector(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), True)
-                MyAmp.CommController.IconyxComm.WriteHardwareData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), b)
+                MyAmp.CommController.IconyxComm.WriteHardwareData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), myHardwareData)
                 MyAmp.CommController.IconyxComm.WriteHardwareExtraData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), newMetaData.ToArray)
-                MyAmp.CommController.IconyxComm.WriteHardwareFPData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), b3)
+                MyAmp.CommController.IconyxComm.WriteHardwareFPData(MyAmp.MACAddress(0), 0, CType(PresetNum + 10, Byte), myFPData)
             End If
             ' Each amplifier rereads its own preset metadata after its writes.
             DirectCast(MyAmp, IIconyx).RefreshPresetsRawMetaData(False)
