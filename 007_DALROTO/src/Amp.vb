@@ -5622,20 +5622,20 @@ Partial Public Class Amp
         For i As Byte = 0 To myIC.Drivers / 8 - 1
             ' Hardware and FP data are fetched before the sector erase so they can be written back
             ' beside the new metadata.
-            Dim myHarewareData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum)
+            Dim myHardwareData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum)
             Dim myFPData() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(i, PresetNum)
             myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(), i, PresetNum, True)
-            myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum, myHarewareData)
+            myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum, myHardwareData)
             myAmp.CommController.IconyxComm.WriteHardwareExtraData(myAmp.MACAddress(), i, PresetNum, newMetaData.ToArray)
             myAmp.CommController.IconyxComm.WriteHardwareFPData(myAmp.MACAddress(), i, PresetNum, myFPData)
 
             ' Locations 10 through 29 have a companion 10 higher that is rewritten with the same
             ' new metadata.
             If PresetNum > 9 And PresetNum < 30 Then
-                Dim myHarewareDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum + 10)
+                Dim myHardwareDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareData(i, PresetNum + 10)
                 Dim myFPDataNL() As Byte = DirectCast(myAmp, RCData.IIconyx).HardwareFPData(i, PresetNum + 10)
                 myAmp.CommController.IconyxComm.EraseFIRSector(myAmp.MACAddress(), i, PresetNum + 10, True)
-                myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum + 10, myHarewareDataNL)
+                myAmp.CommController.IconyxComm.WriteHardwareData(myAmp.MACAddress(), i, PresetNum + 10, myHardwareDataNL)
                 myAmp.CommController.IconyxComm.WriteHardwareExtraData(myAmp.MACAddress(), i, PresetNum + 10, newMetaData.ToArray)
                 myAmp.CommController.IconyxComm.WriteHardwareFPData(myAmp.MACAddress(), i, PresetNum + 10, myFPDataNL)
             End If
