@@ -5602,7 +5602,6 @@ Partial Public Class Amp
         Cursor = Cursors.WaitCursor
         Dim newMetaData As List(Of Byte) = New List(Of Byte)
         newMetaData.AddRange(presetData.FIRMetaData(1))
-        Dim beforeCount As Integer = newMetaData.Count
         ' Bytes 73 to 127 are dropped. A 51-byte name field goes back at 73 (bytes 73-123), and
         ' the checksum over bytes 0-123 is inserted right after it at 124. FIRMetaData(1) needs at
         ' least 128 bytes or RemoveRange throws.
