@@ -2843,7 +2843,6 @@ Partial Public Class BigAmpPanel
 
         ' Nothing is logged when either argument is empty.
         If WhatToLog = "" Or LogValue = "" Then
-            Dim foo As String = "bar"   'used for debugging
         Else
             GlobalFunctions.Log("Set " & Dad(0) & " '" & Dad(1) & "'" & Dad(2) & " to have a " & WhatToLog & " of " & LogValue)
         End If
@@ -2854,7 +2853,6 @@ Partial Public Class BigAmpPanel
 
         ' As in SetLog, an empty argument means no log entry is written.
         If WhatToLog = "" Or LogValue = "" Then
-            Dim foo As String = "bar"   'used for debugging
         Else
             GlobalFunctions.Log("Failed to set " & Dad(0) & " '" & Dad(1) & "'" & Dad(2) & " to have a " & WhatToLog & " of " & LogValue)
         End If
