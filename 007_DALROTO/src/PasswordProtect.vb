@@ -198,8 +198,8 @@ Public Class PasswordProtect
                 System.IO.File.Copy(DefaultProjectFilename.Text, Application.StartupPath + "\default.rhx.new", True)
                 Dim newvalues As New XmlDocument()
                 newvalues.Load(Application.StartupPath + "\default.rhx.new")
-                Dim Dcount As XmlNode = newvalues.DocumentElement.FirstChild
-                If Dcount.Name.ToString.Equals("Group") Then
+                Dim childNode As XmlNode = newvalues.DocumentElement.FirstChild
+                If childNode.Name.ToString.Equals("Group") Then
                     Dim LevelList As XmlElement = newvalues.CreateElement("Level")
                     If DefDesignerRadio.Checked Then
                         LevelList.InnerText = "Designer"
@@ -210,16 +210,16 @@ Public Class PasswordProtect
                     End If
                     newvalues.DocumentElement.InsertBefore(LevelList, newvalues.DocumentElement.FirstChild)
                 Else
-                    While Not Dcount.Name.ToString.Equals("Level")
-                        Dcount = Dcount.NextSibling
+                    While Not childNode.Name.ToString.Equals("Level")
+                        childNode = childNode.NextSibling
                     End While
-                    If Dcount.Name.ToString.Equals("Level") Then
+                    If childNode.Name.ToString.Equals("Level") Then
                         If DefDesignerRadio.Checked Then
-                            Dcount.InnerText = "Designer"
+                            childNode.InnerText = "Designer"
                         ElseIf DefOperatorRadio.Checked Then
-                            Dcount.InnerText = "Operator"
+                            childNode.InnerText = "Operator"
                         ElseIf DefSupervisorRadio.Checked Then
-                            Dcount.InnerText = "Supervisor"
+                            childNode.InnerText = "Supervisor"
                         End If
                     End If
                 End If
