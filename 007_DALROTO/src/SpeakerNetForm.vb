@@ -1819,7 +1819,7 @@ Partial Public Class SpeakerNetForm
                 Dim aString As String = ""
                 Dim newNodes As List(Of CSpeakerTreeNode) = New List(Of CSpeakerTreeNode)
 
-                Dim tmpNAN As CSpeakerTreeNode
+                Dim networkNode As CSpeakerTreeNode
                 Dim tmpAMP As RCData.IAmp
                 Dim alreadyListed As Boolean
                 For Each tmpRCDEVICE As RCData.CNDevice In NetworkDevices
@@ -1827,8 +1827,8 @@ Partial Public Class SpeakerNetForm
 
                     ' Every child of "Network" is cast to IAmp here. A child that is not an IAmp
                     ' throws and ends the whole update through the outer Catch.
-                    For Each tmpNAN In networkTreeNodes.Nodes
-                        If CType(tmpNAN.MyObject, IAmp).MACAddress(0) = tmpRCDEVICE.MAC Then
+                    For Each networkNode In networkTreeNodes.Nodes
+                        If CType(networkNode.MyObject, IAmp).MACAddress(0) = tmpRCDEVICE.MAC Then
                             alreadyListed = True
                             Exit For
                         End If
