@@ -4485,15 +4485,15 @@ Partial Public Class Group
                         End If
                 End Select
 
-                Dim bun2 As Integer
+                Dim channel As Integer
                 For j = 1 To 2
-                    For bun2 = 1 To 8
+                    For channel = 1 To 8
 
-                        StatColor = MyAmp.RxBundles.Status(j, bun2)
+                        StatColor = MyAmp.RxBundles.Status(j, channel)
                         ' Controls are found by name, e.g. "CNRx2" then "CNDataRx2Ch8". A missing
                         ' name gives Nothing, and the resulting exception is caught below, which
                         ' stops every LED and bundle update still left in this block.
-                        Dim z As Control = BigPanel._ConnectPanel.CNRoutingPanel.Controls("CNRx" & j).Controls("CNDataRx" & j & "Ch" & bun2)
+                        Dim z As Control = BigPanel._ConnectPanel.CNRoutingPanel.Controls("CNRx" & j).Controls("CNDataRx" & j & "Ch" & channel)
                         If z.Text <> StatColor.SubFormatString Then
                             z.Text = StatColor.SubFormatString
                             z.Refresh()
@@ -4508,10 +4508,10 @@ Partial Public Class Group
                     Next
                 Next
                 For j = 1 To 2
-                    For bun2 = 1 To 2
+                    For channel = 1 To 2
 
-                        StatColor = MyAmp.TxBundles.Status(j, bun2)
-                        Dim z As Control = BigPanel._ConnectPanel.CNRoutingPanel.Controls("CNTx" & j).Controls("CNDataTx" & j & "Ch" & bun2)
+                        StatColor = MyAmp.TxBundles.Status(j, channel)
+                        Dim z As Control = BigPanel._ConnectPanel.CNRoutingPanel.Controls("CNTx" & j).Controls("CNDataTx" & j & "Ch" & channel)
 
                         ' An empty Tx status string leaves the last text in place. Rx text is
                         ' always overwritten.
