@@ -2926,7 +2926,7 @@ Partial Public Class Group
             ' back to a Byte. For example, 16 drivers and digit 3 give 3 + 20 = 23, which must
             ' match a row Name taken from PresetMetadata(0). 8 drivers add 10, 24 add 30, and 32
             ' add 40.
-            If myIC.RHArray.ArrayTypeStr.StartsWith("ICL") Then Preset = Preset + (CDbl(10 * myIC.Drivers) / CDbl(8))
+            If myIC.RHArray.ArrayTypeStr.StartsWith("ICL") Then Preset = Preset + (10 * myIC.Drivers / 8)
             If BigPanel._IconyxPanel.PresetsView.Items.ContainsKey(Preset.ToString) Then
                 BigPanel._IconyxPanel.PresetsView.Items.Item(Preset.ToString).BackColor = Drawing.Color.Lime
             End If
