@@ -414,7 +414,6 @@ Partial Public Class Amp
             Me.ResumeLayout()
         Catch ex As Exception
             Me.ResumeLayout()
-            Dim msg As String = ex.Message
             MsgBox("Error Syncing Amp Data to Control" & ControlChars.CrLf & _
                    "Amp: " & CType(myAmp, RCData.IAdjustable).Name, MsgBoxStyle.MsgBoxSetForeground)
         End Try
@@ -3110,7 +3109,6 @@ Partial Public Class Amp
             Catch ex As Exception
                 ' A file that cannot be read or parsed ends here with no message, and nothing is
                 ' written to the device.
-                Dim msg As String = ex.Message
             End Try
         End If
     End Sub
@@ -3468,7 +3466,6 @@ Partial Public Class Amp
                     ' Close flushes the XML to the file.
                     xTW.Close()
                 Catch ex As Exception
-                    Dim msg As String = ex.Message
                 End Try
             End If
         End If
