@@ -3592,7 +3592,6 @@ Partial Public Class Group
                 ProjectDocument.Load(ProjectReader)
                 ImportPresets(ProjectDocument)
             Catch exception As Exception
-                Dim msg As String = exception.Message
             End Try
         End If
     End Sub
@@ -3972,7 +3971,6 @@ Partial Public Class Group
 
                     ProjectFile.Close()
                 Catch exception As Exception
-                    Dim msg As String = exception.Message
                 End Try
             End If
         End If
@@ -4095,7 +4093,6 @@ Partial Public Class Group
                     pMultiProgress.ShowDialog(Me)
                 End If
             Catch ex As Exception
-                Dim st As String = ex.Message
             End Try
             ' This runs after the dialog closes and after any exception caught above.
             DirectCast(myGroup, RCData.CICArray).Steering = False
