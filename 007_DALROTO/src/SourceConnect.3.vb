@@ -80,7 +80,6 @@ Partial Public Class SourceConnect
             ResumeLayout()
             ' The error is dropped, so the caller gets no sign that the sync stopped partway.
             ' Steps already done stay applied.
-            Dim test As String = ex.Message
         End Try
     End Sub
 
