@@ -424,7 +424,6 @@ Partial Public Class SysTuneEQ
         Catch ex As Exception
             ResetEQPanel()
             Me.ResumeLayout()
-            Dim error_message As String = ex.Message
         End Try
     End Sub
 
