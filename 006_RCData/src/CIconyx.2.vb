@@ -201,14 +201,13 @@ Partial Public Class CIconyx
     End Function
 
     Protected Sub FetchHardwareStatus()
-        Dim status() As Byte, x As Byte, muteState As Boolean, padState As Boolean, mutes As Byte, power As Boolean
-        Dim currGain As Double, currVersion As Single, currPNum As Byte, cont As Boolean, delay As Double, delay2 As Double, currSwap As Boolean
-        Dim sevenSegDisp As Byte, faults As Byte, supTemp As Integer, channelTemp As Integer, chan As Byte, courier As String, tempMax As Integer
-        Dim fault5v As Boolean, fault12v As Boolean, fault18v As Boolean, faultNeg12v As Boolean, fault33v As Boolean
-        Dim nIndex As Integer, smallValue As Int16, smallValue2 As Int16, tempRaw As Byte, buttonLock As Boolean
+        Dim status() As Byte, x As Byte, power As Boolean
+        Dim currGain As Double, delay As Double, delay2 As Double
+        Dim faults As Byte, supTemp As Integer, channelTemp As Integer, chan As Byte, tempMax As Integer
+        Dim nIndex As Integer, smallValue As Int16, smallValue2 As Int16, tempRaw As Byte
         Dim clockValue As Byte, tempValue As Byte, tempBoolVal As Boolean, defGainVal As Boolean
         Dim pbs As Byte, cb As Boolean, masterSln As Boolean
-        Dim shortval As Short, i As Integer
+        Dim i As Integer
 
 
         ' Only one poll runs at a time. The event is set again at the end of the Try or in the
