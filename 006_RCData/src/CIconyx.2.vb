@@ -206,7 +206,7 @@ Partial Public Class CIconyx
         Dim faults As Byte, supTemp As Integer, channelTemp As Integer, chan As Byte, tempMax As Integer
         Dim nIndex As Integer, smallValue As Int16, smallValue2 As Int16, tempRaw As Byte
         Dim clockValue As Byte, tempValue As Byte, tempBoolVal As Boolean, defGainVal As Boolean
-        Dim pbs As Byte, cb As Boolean, masterSln As Boolean
+        Dim statusByte As Byte, bitValue As Boolean, masterSln As Boolean
         Dim i As Integer
 
 
@@ -227,37 +227,37 @@ Partial Public Class CIconyx
 
                 If isValidHardwareStatus(status) Then
 
-                    cb = False
+                    bitValue = False
                     If x = 0 Then
-                        pbs = status(4)
+                        statusByte = status(4)
                         ' Bits of byte 4 are: 0 mute, 1 pad, 2 power, 3 fault, 4 column LED, 5
                         ' alarm high, 6 alarm not connected, 7 button lock.
-                        cb = (pbs And &H1) >> 0
-                        If cb <> _Mutes(0) Then
-                            _Mutes(0) = cb
+                        bitValue = (statusByte And &H1) >> 0
+                        If bitValue <> _Mutes(0) Then
+                            _Mutes(0) = bitValue
                             ' All three mute entries follow the single mute-all bit.
-                            _Mutes(1) = cb
-                            _Mutes(2) = cb
+                            _Mutes(1) = bitValue
+                            _Mutes(2) = bitValue
                             RaiseMuteAllSwitch(_Mutes(0))
                         End If
-                        cb = (pbs And &H2) >> 1
-                        If cb <> _Pad Then
-                            _Pad = cb
+                        bitValue = (statusByte And &H2) >> 1
+                        If bitValue <> _Pad Then
+                            _Pad = bitValue
                             RaisePadSwitch(_Pad)
                         End If
-                        cb = (pbs And &H4) >> 2
-                        If _Power <> cb Then
-                            _Power = cb
+                        bitValue = (statusByte And &H4) >> 2
+                        If _Power <> bitValue Then
+                            _Power = bitValue
                             RaisePowerSwitch(_Power)
                         End If
-                        cb = (pbs And &H8) >> 3
-                        If _FaultOn <> cb Then _FaultOn = cb
+                        bitValue = (statusByte And &H8) >> 3
+                        If _FaultOn <> bitValue Then _FaultOn = bitValue
                         ' Bit 6 overrides bit 5. While it is set, the alarm reads NotConnected
                         ' whatever bit 5 holds.
-                        cb = (pbs And &H40) >> 6
-                        If Not cb Then
-                            cb = (pbs And &H20) >> 5
-                            If cb Then
+                        bitValue = (statusByte And &H40) >> 6
+                        If Not bitValue Then
+                            bitValue = (statusByte And &H20) >> 5
+                            If bitValue Then
                                 If _AlarmStatus <> IAmp.AlarmStatus.High Then
                                     _AlarmStatus = IAmp.AlarmStatus.High
                                     RaiseAlarmStatus(_AlarmStatus)
@@ -274,8 +274,8 @@ Partial Public Class CIconyx
                                 RaiseAlarmStatus(_AlarmStatus)
                             End If
                         End If
-                        cb = (pbs And &H80) >> 7
-                        If _buttonLock <> cb Then _buttonLock = cb
+                        bitValue = (statusByte And &H80) >> 7
+                        If _buttonLock <> bitValue Then _buttonLock = bitValue
 
                         ' Only the last decimal digit of byte 22 is shown on the seven-segment
                         ' display.
@@ -285,8 +285,8 @@ Partial Public Class CIconyx
                             RaiseEvent SevenSegNumChanged(_sevenSegDisplayNum)
                         End If
 
-                        cb = (status(17) And &H80) >> 7
-                        If _UserGain.PolarityInverted <> cb Then _UserGain.PolarityInverted = cb
+                        bitValue = (status(17) And &H80) >> 7
+                        If _UserGain.PolarityInverted <> bitValue Then _UserGain.PolarityInverted = bitValue
 
                         ' Gain is in 0.5 dB steps with 200 as 0 dB, so 180 gives -10 dB and 255
                         ' gives +27.5 dB. A raw 2 (-99 dB) is shown as -100 so that it matches a
@@ -303,10 +303,10 @@ Partial Public Class CIconyx
                         ' column 0's signal-present bit.
                         sigPres = (status(17) And &H20) >> 5
 
-                        cb = (status(17) And &H4) >> 2
-                        pbs = status(17)
-                        If _aesOn <> cb Then
-                            _aesOn = cb
+                        bitValue = (status(17) And &H4) >> 2
+                        statusByte = status(17)
+                        If _aesOn <> bitValue Then
+                            _aesOn = bitValue
                             ' A change in the AES bit starts a pull of the unit's settings unless
                             ' a sync is already running.
                             If Not Syncing Then StartPullThread()
@@ -343,12 +343,12 @@ Partial Public Class CIconyx
                             End If
                         End If
 
-                        cb = (status(17) And &H10) >> 4
-                        If _DefaultFaultOn <> cb Then _DefaultFaultOn = cb
+                        bitValue = (status(17) And &H10) >> 4
+                        If _DefaultFaultOn <> bitValue Then _DefaultFaultOn = bitValue
 
-                        cb = (status(17) And &H1) >> 0
-                        If _rotaryConnected <> cb Then
-                            _rotaryConnected = cb
+                        bitValue = (status(17) And &H1) >> 0
+                        If _rotaryConnected <> bitValue Then
+                            _rotaryConnected = bitValue
                             RaiseRotaryChanged()
                         End If
 
@@ -360,13 +360,13 @@ Partial Public Class CIconyx
                                 _lastPresetLoaded = clockValue
                             End If
                             faults = status(41)
-                            cb = (faults And &H2) >> 1
-                            If cb <> _sevenSegDisplayOn Then
-                                _sevenSegDisplayOn = cb
+                            bitValue = (faults And &H2) >> 1
+                            If bitValue <> _sevenSegDisplayOn Then
+                                _sevenSegDisplayOn = bitValue
                             End If
-                            cb = (faults And &H4) >> 2
-                            If cb <> _sevenSegDotsOn Then
-                                _sevenSegDotsOn = cb
+                            bitValue = (faults And &H4) >> 2
+                            If bitValue <> _sevenSegDotsOn Then
+                                _sevenSegDotsOn = bitValue
                                 If Not _sevenSegDotsOn And Not Syncing Then StartPullThread()
                             End If
                         End If
@@ -397,31 +397,31 @@ Partial Public Class CIconyx
                         ' Mute and pad are unit-wide and are taken from column 0 only. On any
                         ' other column a set mute or pad bit is toggled, which drives that board
                         ' back toward column 0's switch state.
-                        pbs = status(4)
-                        cb = (pbs And &H1) >> 0
-                        If cb Then
+                        statusByte = status(4)
+                        bitValue = (statusByte And &H1) >> 0
+                        If bitValue Then
                             WaitOne()
                             _CommController.IconyxComm.ToggleMute(MACAddress(0), x)
                             Release()
                         End If
-                        cb = (pbs And &H2) >> 1
-                        If cb Then
+                        bitValue = (statusByte And &H2) >> 1
+                        If bitValue Then
                             WaitOne()
                             _CommController.IconyxComm.ToggleInputPad(MACAddress(0), x)
                             Release()
                         End If
                     End If
 
-                    cb = (status(4) And &H10) >> 4
-                    If _LEDs(x) <> cb Then _LEDs(x) = cb
+                    bitValue = (status(4) And &H10) >> 4
+                    If _LEDs(x) <> bitValue Then _LEDs(x) = bitValue
 
                     If sigPres Then
-                        pbs = status(23)
-                        _fiveVoltBad(x) = (pbs And &H1)
-                        _plusTwelveVoltBad(x) = (pbs And &H2) >> 1
-                        _plusOneEightVoltBad(x) = (pbs And &H4) >> 2
-                        _minusTwelveBad(x) = (pbs And &H8) >> 3
-                        _plusThreePointThreeBad(x) = (pbs And &H10) >> 4
+                        statusByte = status(23)
+                        _fiveVoltBad(x) = (statusByte And &H1)
+                        _plusTwelveVoltBad(x) = (statusByte And &H2) >> 1
+                        _plusOneEightVoltBad(x) = (statusByte And &H4) >> 2
+                        _minusTwelveBad(x) = (statusByte And &H8) >> 3
+                        _plusThreePointThreeBad(x) = (statusByte And &H10) >> 4
                     End If
 
                     _nError(x) = (status(23) And &H80) >> 7
@@ -441,7 +441,7 @@ Partial Public Class CIconyx
 
                     ' Byte 16 holds one open-coil bit per driver on this column: bit chan maps to
                     ' driver x * 8 + chan.
-                    pbs = status(16)
+                    statusByte = status(16)
                     For chan = 0 To 7
 
                         If Not TrustOpenCoil Then
@@ -461,7 +461,7 @@ Partial Public Class CIconyx
                             ' _careOpenCoilHigh, except on ICSquared models where all are updated.
                             ' When the condition fails, the previous flag is kept.
                             If tempBoolVal AndAlso ((chan < 5 And _careOpenCoilLow) Or (chan > 4 And _careOpenCoilHigh) Or AmpModel.StartsWith("ICSquared")) Then
-                                _driverOpenStatus(x * 8 + chan) = ((pbs >> (chan And 7) And 1) <> 0)
+                                _driverOpenStatus(x * 8 + chan) = ((statusByte >> (chan And 7) And 1) <> 0)
                             End If
                         End If
                     Next
