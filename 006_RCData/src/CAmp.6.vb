@@ -69,7 +69,6 @@ Partial Public MustInherit Class CAmp
     Public Function setVar(ByVal offset As String, ByVal value As String) As Boolean Implements IAmp.setVar
         If amIAlive And Not wasIKilled Then
             Dim bSet As Boolean = True
-            Dim timer As New Stopwatch
             Dim number As Double
             If Utils.TryParseDouble(value, number) Then
                 ' offset is a string. Adding 1 converts it to a number, so offset "3" addresses
@@ -100,7 +99,6 @@ Partial Public MustInherit Class CAmp
 
     Public Function setVarBulkReg(ByVal values As Object()()) As Boolean Implements IAmp.setVarBulkReg
         If amIAlive And Not wasIKilled Then
-            Dim timer As New Stopwatch
             Dim success As Boolean = True
             success = CommController.SetSNMPBulk(Me.IPAddress, values)
             Return success
@@ -188,7 +186,6 @@ Partial Public MustInherit Class CAmp
                     If prog.StatusCode = 1 Then
                         Exit For
                     Else
-                        Dim s As String = "bar"
                     End If
                 Next
 
