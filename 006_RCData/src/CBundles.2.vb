@@ -100,7 +100,6 @@ Partial Public MustInherit Class CBundles : Implements IBundles
     End Function
 
     Public Function GetChannelAssignments(ByVal TransceiverNum As Integer) As Boolean Implements IBundles.GetChannelAssignments
-        Dim tmpTxRx As Integer = TransceiverNum + _OutputOffset
         Dim tmpVal()() As Object
         Dim i As Integer, flgBulkSucc As Boolean = True
         Dim tmpList As New List(Of String)
