@@ -638,7 +638,6 @@ Public Class CICArray
 		' device. Item 1 is passed to each device unchanged.
 		Dim delimitedArgs As Object() = CType(e.Argument, Object())
 		Dim heightMap As List(Of RHColumn) = CType(delimitedArgs(0), List(Of RHColumn))
-		Dim outputStr As String = ""
 		Dim summary As New List(Of String)
 
 		'--Modify the worker.
@@ -702,7 +701,6 @@ Public Class CICArray
 		Dim delimitedArgs As Object() = CType(e.Argument, Object())
 		Dim presetNum As Byte = CType(delimitedArgs(0), Byte)
 		Dim heightMap As List(Of RHColumn) = CType(delimitedArgs(1), List(Of RHColumn))
-		Dim outputStr As String = ""
 		Dim summary As New List(Of String)
 
 		'--Modify the worker.
@@ -741,7 +739,6 @@ Public Class CICArray
 	''' Writes out DSP data to devices in the array.
 	''' </summary>
 	Public Sub WriteDSPPreset(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
-		Dim outputStr As String = ""
 		Dim summary As New List(Of String)
 
 		'--Modify the worker.
@@ -1529,10 +1526,7 @@ Public Class CICArray
 
 			Dim bwWorker As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
-			Dim originDSPData As Byte() = Nothing
-			Dim copyDSPData As Byte() = Nothing
 			Dim preloadedDSPData As New Queue(Of Byte())
-			Dim originHWData As Byte() = Nothing
 			Dim workingArray As CICArray = Nothing
 
 			'--Acquire the origin preset from the first device.
