@@ -1697,7 +1697,6 @@ Partial Public Class Group
             SyncGroupControlData()
         Else
             Dim maxSubDiff As Double
-            Dim minSubDiff As Double
             Dim maxAllowedToMax As Double
             Dim minAllowedToMin As Double
             Dim actualDiff As Double
@@ -2004,7 +2003,6 @@ Partial Public Class Group
         ' Thresholds are in Fahrenheit, the unit newTemp arrives in.
         Dim tempYellowThreshold As Integer = 190
         Dim tempGreenThreshold As Integer = 180
-        Dim tempBlueThreshold As Integer = 150
 
         Dim tempUnits As String = "F"
         If MainPreferences.Measurement = Prefs.MeausurementSystem.Metric Then
