@@ -232,7 +232,6 @@ Public Class FirmwareFetcher
         Dim response As FtpWebResponse = request.GetResponse()
         Dim reader As Stream = response.GetResponseStream()
 
-        Dim fileSize As Long = response.ContentLength
         Dim bufferSize As Integer = 2048
         Dim buffer(bufferSize) As Byte
         Dim readCount As Integer
