@@ -428,12 +428,7 @@ EndOfFetchHardwareStatus:
         ChipLeftTick = CType(_DelayChipLeft * (SampleRate / 1000), UInt16)
         ChipRightTick = CType(_DelayChipRight * (SampleRate / 1000), UInt16)
 
-        WaitOne()
-        Try
-            result = _CommController.IconyxComm.SendDelay(MacAddress, 0, ChipLeftTick, ChipRightTick)
-        Finally
-            Release()
-        End Try
+        result = WithCommLock(Function() _CommController.IconyxComm.SendDelay(MacAddress, 0, ChipLeftTick, ChipRightTick))
 
         Return result
     End Function

@@ -19,16 +19,10 @@ Partial Public Class CIconyx
 
                     Dim revCode As Double = 0
 
-                    WaitOne()
                     ' The reply has fixed fields: version text at bytes 2 to 6, hardware text from
                     ' byte 7 up to a 255 terminator, then the serial number. The password is read
                     ' from byte 39.
-                    Dim ver As Byte() = Nothing
-                    Try
-                        ver = _CommController.IconyxComm.FetchMicroC_AssemblyRev(MACAddress, d)
-                    Finally
-                        Release()
-                    End Try
+                    Dim ver As Byte() = WithCommLock(Function() _CommController.IconyxComm.FetchMicroC_AssemblyRev(MACAddress, d))
 
                     If (ver Is Nothing) Then Exit Sub
 
