@@ -171,6 +171,7 @@ Public Class SourceTests
                    End Using
                End Sub, ExpectDialogs:=True)
     End Sub
+
     <Fact>
     Public Sub ASourceMovedOnAScrolledCanvasStoresItsPlaceInTheCanvas()
         F.OnUI(Sub()
