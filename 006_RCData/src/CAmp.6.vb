@@ -438,7 +438,7 @@ Partial Public MustInherit Class CAmp
                 While Me.CommController.DeviceAge(MACAddress(0)) > waitTime
                     Wait(500)
                     tempAge = Date.Now.Subtract(startTime)
-                    If tempAge.Seconds > 60 Then
+                    If tempAge.TotalSeconds > 60 Then
                         MsgBox("Connection to the DSP has timed out. Please reconnect before proceeding.", _
                                MsgBoxStyle.MsgBoxSetForeground)
                         _SavingToDSP = False

@@ -532,4 +532,33 @@ Public Class ModelTests
     End Sub
 #End Region
 
+    ''' <summary>
+    ''' A mode change that resets the DSP waits for the device to be heard from again; when it is
+    ''' not, it gives up after a minute with the box that asks to reconnect, and reports failure.
+    ''' </summary>
+    <Fact>
+    Public Sub AModeChangeGivesUpOnADeviceThatDoesNotComeBack()
+        Dim amp As IAmp = F.Amp(PF)
+        Dim cc As CommController = F.Logic.CommController
+        cc.CreateSerialObject(PF)
+        Dim result As Boolean = True
+        Dim change As New Threading.Thread(Sub() result = amp.SetModeRate(True))
+        change.IsBackground = True
+        F.Sim.Stop()
+        Try
+            change.Start()
+            Dim box As Windows.Forms.Form = Nothing
+            SimulatorFixture.WaitFor(Function()
+                                         box = Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).FirstOrDefault(Function(f) f.GetType.Name.StartsWith("MessageBox"))
+                                         Return box IsNot Nothing
+                                     End Function, 120)
+            Assert.True(box IsNot Nothing, "No box after two minutes.")
+            box.BeginInvoke(New Action(Sub() box.DialogResult = Windows.Forms.DialogResult.OK))
+            Assert.True(change.Join(TimeSpan.FromSeconds(10)))
+            Assert.False(result)
+        Finally
+            F.Sim.Start()
+            cc.DestroySerialObject(PF)
+        End Try
+    End Sub
 End Class
