@@ -210,11 +210,11 @@ Partial Public Class CIconyx
         Dim i As Integer
 
 
-        ' Only one poll runs at a time. The event is set again at the end of the Try or in the
-        ' Catch.
+        ' Only one poll runs at a time. The event is set again on the early exit below, at the end
+        ' of the Try or in the Catch.
         Try : AutoResetEvent.WaitOne() : Catch : End Try
 
-        If Equals(_CommController, Nothing) Then Exit Sub
+        If Equals(_CommController, Nothing) Then AutoResetEvent.Set() : Exit Sub
 
         Try
             ' One status block is read per 8-driver column board; for example, Drivers = 16 polls

@@ -162,4 +162,18 @@ Public Class IconyxTests
         other.ApplyBW1ExtraData(data)
         Assert.Equal("Lectern", CStr(other.RHArray.BeamWare1Properties.getValue("Szene.ProjectComment", "")))
     End Sub
+
+    ''' <summary>
+    ''' The serial poll of a column that is not connected (a project's offline unit) ends at once,
+    ''' the second time as the first.
+    ''' </summary>
+    <Fact>
+    Public Sub AnOfflineColumnIsPolledAgainAndAgain()
+        Dim unit As IAmp = AmpFactory.CreateUnit("Iconyx", "v2.60")
+        Dim polls As Task = Task.Run(Sub()
+                                         unit.CheckSerial()
+                                         unit.CheckSerial()
+                                     End Sub)
+        Assert.True(polls.Wait(TimeSpan.FromSeconds(10)), "The second poll did not end.")
+    End Sub
 End Class
