@@ -1619,7 +1619,7 @@ Public Class CICArray
 
 						'--Verify that the data matches our internal structures.
 						dataWritten = workingArray.PresetDSPData(curPreset, address)
-						Verified = dataToWrite.SequenceEqual(dataWritten)
+						If Not dataToWrite.SequenceEqual(dataWritten) Then Verified = False
 
 						'--Update progress bar.
 						If bwWorker IsNot Nothing Then bwWorker.ReportProgress((address + 1) * 20)
