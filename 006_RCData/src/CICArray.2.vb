@@ -1400,15 +1400,15 @@ Public Class CICArray
                         Wait(250)
                     End If
 
-                    ' Counts consecutive failed presets, and a success resets the count. Three
-                    ' failures in a row stop the loop.
+                    ' Counts consecutive failed presets, and a success resets the count. A failed
+                    ' preset stops the loop with the error (the list holds at most two presets).
                     If Not writeOK Then
                         badWriteCount += 1
                     Else
                         badWriteCount = 0
                     End If
 
-                    If badWriteCount.Equals(3) Then
+                    If badWriteCount > 0 Then
                         errString = "Error writing to array."
                         Exit For
                     End If

@@ -1634,15 +1634,15 @@ Public Class CICArray
 					Me.Wait(250)
 				End If
 
-				' Three unverified passes in a row end the copy with an error box. A verified pass
-				' resets the count.
+				' An unverified pass ends the copy with an error box (the list holds at most two
+				' passes). A verified pass resets the count.
 				If Verified = False Then
 					mismatch += 1
 				Else
 					mismatch = 0
 				End If
 
-				If mismatch.Equals(3) Then
+				If mismatch > 0 Then
 					errorStr = "Error writing to array."
 					Exit For
 				End If
