@@ -161,8 +161,14 @@ namespace ExternalComms
             byte[] buffer = new byte[1024];
             try
             {
-                // Waits for the request and reads what has arrived, up to 1024 bytes.
+                // Waits for the request and reads all that has arrived, the buffer growing past
+                // 1024 bytes for a longer request.
                 int receivedBytes = thisSocket.Receive(buffer, 0, buffer.Length, SocketFlags.None);
+                while (thisSocket.Available > 0)
+                {
+                    Array.Resize(ref buffer, receivedBytes + thisSocket.Available);
+                    receivedBytes += thisSocket.Receive(buffer, receivedBytes, buffer.Length - receivedBytes, SocketFlags.None);
+                }
                 // ASCII decoding turns any byte above 127 into '?'.
                 string requestString = System.Text.Encoding.ASCII.GetString(buffer, 0, receivedBytes);
 

@@ -154,4 +154,24 @@ public class RemoteControlServerTests
             Directory.Delete(dir, true);
         }
     }
+
+    [Fact]
+    public void TcpRequestLongerThan1024BytesIsAnswered()
+    {
+        int port = FreePort();
+        ExternalCommController controller = StartTcp(port);
+        try
+        {
+            StringBuilder request = new StringBuilder("<DALROTORemoteRequest>");
+            for (int i = 0; i < 40; i++)
+                request.Append("<GroupDataRequest groupName=\"Group " + i + "\"/>");
+            request.Append("</DALROTORemoteRequest>");
+            Assert.True(request.Length > 1024);
+            Assert.Equal("<R>DALROTORemoteRequest</R>", Ask(port, request.ToString()));
+        }
+        finally
+        {
+            controller.StopComm();
+        }
+    }
 }
