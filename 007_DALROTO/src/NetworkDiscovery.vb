@@ -47,13 +47,14 @@ Public Class NetworkDiscovery
         'restart the timer after the thing refreshes
         RefreshTimer.Stop()
         ' The timer stays stopped while the fetch runs on a pool thread. Only the end of
-        ' UpdatePage starts it again, so timer ticks never start a second fetch while one is
-        ' pending.
+        ' UpdatePage, or of a failed fetch, starts it again, so timer ticks never start a second
+        ' fetch while one is pending.
         ThreadPool.UnsafeQueueUserWorkItem(AddressOf FetchData, Nothing)
     End Sub
     ''' <summary>
     ''' Runs on a pool thread. It reads every device into deviceData and deviceErrors, then hands
-    ''' off to UpdatePage. Any exception is swallowed.
+    ''' off to UpdatePage. Any exception is swallowed, and the cursor and timer come back as after
+    ''' a good fetch.
     ''' </summary>
     Private Sub FetchData()
         Try
@@ -116,7 +117,14 @@ Public Class NetworkDiscovery
 
             UpdatePage()
         Catch
-
+            Try
+                Me.Invoke(New MethodInvoker(Sub()
+                                                Me.Cursor = Cursors.Default
+                                                RefreshTimer.Start()
+                                            End Sub))
+            Catch
+                ' The window is closed: nothing to refresh.
+            End Try
         End Try
     End Sub
     Private Sub UpdatePage()

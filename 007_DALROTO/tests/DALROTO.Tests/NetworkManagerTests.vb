@@ -68,4 +68,31 @@ Public Class NetworkManagerTests
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub FailedRefreshEndsAsAGoodOne()
+        Using boxes As New MessageBoxes
+            Dim device = F.Sim.Device(MAC)
+            device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
+            Dim manager As New NetworkDiscovery(F.Logic)
+            manager.Show()
+            Try
+                Dim row As Func(Of ListViewItem) = Function() If(manager.DevicesView.Items.ContainsKey(MAC), manager.DevicesView.Items(MAC), Nothing)
+                TileFixture.Pump(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
+                ' An error count that is no number fails the update of its row.
+                device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Text("n/a")
+                manager.ResetAllStaticItem.PerformClick()
+                Assert.Equal(Cursors.WaitCursor, manager.Cursor)
+                TileFixture.Pump(Function() manager.Cursor = Cursors.Default)
+                Assert.Equal(Cursors.Default, manager.Cursor)
+                device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(4)
+                TileFixture.Pump(Function() row().SubItems(7).Text = "4")
+                Assert.Equal("4", row().SubItems(7).Text)
+            Finally
+                manager.Close()
+                device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
+            End Try
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
 End Class
