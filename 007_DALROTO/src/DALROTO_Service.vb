@@ -55,7 +55,9 @@ Public Class DALROTO_Service
 
     Public Function OpenServiceHost() As Boolean
         Dim _BaseAddress(0) As Uri
-        _BaseAddress(0) = New Uri("net.tcp://localhost:8002/DALROTOService")
+        ' The loopback address, so that the service (no security, as its clients connect) listens on
+        ' this machine only; clients name it localhost.
+        _BaseAddress(0) = New Uri("net.tcp://127.0.0.1:8002/DALROTOService")
 
         If _ServiceHost Is Nothing Then
             'Create a ServiceHost for the DALROTO_Service type and provide the base address.

@@ -535,6 +535,13 @@ Public Class MainWindowTests
         Assert.True(service.operation_GetObjectValue_bool("0.Visible"))
         factory.Close()
     End Sub
+
+    <Fact>
+    Public Sub AutomationService_ListensOnThisMachineOnly()
+        Dim listeners As Net.IPEndPoint() = Net.NetworkInformation.IPGlobalProperties.GetIPGlobalProperties().GetActiveTcpListeners().Where(Function(l) l.Port = 8002).ToArray()
+        Assert.NotEmpty(listeners)
+        Assert.All(listeners, Sub(l) Assert.True(Net.IPAddress.IsLoopback(l.Address), l.ToString()))
+    End Sub
     <Fact>
     Public Sub SaveAsNewAndOpen_RestoreTheProjectAfterThePushPullChoice()
         Dim tile As Amp = DropOnCanvas(NetworkNode("ICLive"))
