@@ -89,9 +89,24 @@ Public Class CNConnectionCollection
         Me.List.Remove(simValue)
     End Sub
 
+    ''' <summary>
+    ''' Removes every connection from or to a button of the amp's tile.
+    ''' </summary>
     Public Sub Remove(ByVal Amp As IAmp)
-        Me.List.Remove(Item(CInt(Amp.MACAddress(0))))
+        For i As Integer = Me.Count - 1 To 0 Step -1
+            If TileAmp(Item(i).Transmitter) Is Amp OrElse TileAmp(Item(i).Receiver) Is Amp Then Me.RemoveAt(i)
+        Next
     End Sub
+
+    ''' <summary>
+    ''' The device of the tile whose routing panel holds the button.
+    ''' </summary>
+    Private Shared Function TileAmp(ByVal Button As Button) As IAmp
+        Dim tile As Control = Button.Parent?.Parent
+        If TypeOf tile Is DALROTO.Amp Then Return DirectCast(tile, DALROTO.Amp).myAmp
+        If TypeOf tile Is Source Then Return DirectCast(tile, Source).myAmp
+        Return Nothing
+    End Function
 
 
 #Region "Enumerator Class"

@@ -188,4 +188,35 @@ Public Class SourceTests
                    End Using
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ACanvasLineIsRemovedWithTheDeviceOfEitherEnd()
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+                       Dim tile As Source = SourceOnCanvas(host)
+                       Dim canvas As SystemGroupCustomContainerControl = CType(tile.Parent, SystemGroupCustomContainerControl)
+                       Dim listener As New Amp(RCData.AmpFactory.CreateUnit(AmpMAC, F.Logic.CommController))
+                       canvas.Controls.Add(listener)
+                       Try
+                           Dim panel As RoutingSource = tile.RoutingPanel
+                           listener.myAmp.RxBundles.SetBundle(1, 302)
+                           PressEnter(panel.TxContextMenuStrip2.NewBundleItem, "302")
+                           ClickOn(panel.Tx2)
+                           Assert.Equal(1, canvas.CNCanvas.Connections.Count)
+                           ' A device on no line leaves the line; the listening amp takes it away.
+                           canvas.CNCanvas.Connections.Remove(RCData.AmpFactory.CreateUnit("001BDE0A1002", F.Logic.CommController))
+                           Assert.Equal(1, canvas.CNCanvas.Connections.Count)
+                           canvas.CNCanvas.Connections.Remove(listener.myAmp)
+                           Assert.Equal(0, canvas.CNCanvas.Connections.Count)
+                           canvas.DrawLines(panel.Tx2, 302)
+                           Assert.Equal(1, canvas.CNCanvas.Connections.Count)
+                           canvas.CNCanvas.Connections.Remove(tile.myAmp)
+                           Assert.Equal(0, canvas.CNCanvas.Connections.Count)
+                           Assert.Empty(boxes.Texts)
+                       Finally
+                           listener.myAmp.RxBundles.SetBundle(1, 0)
+                       End Try
+                   End Using
+               End Sub, ExpectDialogs:=True)
+    End Sub
 End Class
