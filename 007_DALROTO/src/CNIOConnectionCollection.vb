@@ -97,9 +97,26 @@ Public Class CNIOConnectionCollection
     List.Remove(simValue)
   End Sub
 
+  ''' <summary>
+  ''' Removes every connection of the amp's routing matrix, whose controls lie inside the amp's tile.
+  ''' </summary>
   Public Sub Remove(ByVal Amp As RCData.IAmp)
-    List.Remove(Me.Item(Amp.MACAddress))
+    For i As Integer = Count - 1 To 0 Step -1
+      If TileAmp(Item(i).Transmitter) Is Amp OrElse TileAmp(Item(i).Receiver) Is Amp Then RemoveAt(i)
+    Next
   End Sub
+
+  ''' <summary>
+  ''' The device of the tile that holds the control, Nothing outside a tile.
+  ''' </summary>
+  Private Shared Function TileAmp(ByVal Control As System.Windows.Forms.Control) As RCData.IAmp
+    Do Until Control Is Nothing OrElse TypeOf Control Is DALROTO.Amp OrElse TypeOf Control Is Source
+      Control = Control.Parent
+    Loop
+    If TypeOf Control Is DALROTO.Amp Then Return DirectCast(Control, DALROTO.Amp).myAmp
+    If TypeOf Control Is Source Then Return DirectCast(Control, Source).myAmp
+    Return Nothing
+  End Function
 
   Public Class CNIOConnectionEnumerator
     Implements IEnumerator

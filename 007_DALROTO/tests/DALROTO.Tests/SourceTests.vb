@@ -212,6 +212,13 @@ Public Class SourceTests
                            Assert.Equal(1, canvas.CNCanvas.Connections.Count)
                            canvas.CNCanvas.Connections.Remove(tile.myAmp)
                            Assert.Equal(0, canvas.CNCanvas.Connections.Count)
+                           ' A link of the source's routing matrix goes with the source only.
+                           Dim matrix As SourceConnect = tile.BigPanel
+                           matrix.CNOutCanvas.Connections.Add(New CNIOConnection(matrix.CNOut4, matrix.CNTx2Ch3))
+                           matrix.CNOutCanvas.Connections.Remove(listener.myAmp)
+                           Assert.Equal(1, matrix.CNOutCanvas.Connections.Count)
+                           matrix.CNOutCanvas.Connections.Remove(tile.myAmp)
+                           Assert.Equal(0, matrix.CNOutCanvas.Connections.Count)
                            Assert.Empty(boxes.Texts)
                        Finally
                            listener.myAmp.RxBundles.SetBundle(1, 0)
