@@ -151,6 +151,28 @@ namespace BeamWare2.Tests
             });
         }
 
+        [Fact]
+        public void AnArrayRestoredFromTheNetworkShowsItsPositionUnderItsHeaders()
+        {
+            ui.Run(() =>
+            {
+                FormBeamWare2 window = OpenOnIni();
+                RHProject project = Window.Project(window);
+                ui.Scan(window, "radioButtonNewProject");
+                RHArray array = project.getArray(0);
+                ListView list = project.ListViewArrays;
+                Func<string, string> cell = header => array.ListOfArrayItem.SubItems[list.Columns.Cast<ColumnHeader>().First(h => h.Text == header).Index].Text;
+                // The column's record places the array; the list shows each coordinate under its header.
+                RHColumnData record = new RHColumnData(array.getColumns()[0]);
+                record.X = 12.5f;
+                record.Y = 3.25f;
+                record.Z = 7.75f;
+                array.UpdateFromHardware(record);
+                Assert.Equal(new[] { "no", String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(12.5f)), String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(3.25f)), String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(7.75f)) },
+                    new[] { "Pre-EQ", "X", "Y", "Z" }.Select(cell));
+            });
+        }
+
         private static ColumnListView Columns(FormBeamWare2 window)
         {
             return Window.Find<ColumnListView>(window);

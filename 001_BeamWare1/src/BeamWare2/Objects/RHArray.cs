@@ -1373,7 +1373,7 @@ namespace BeamWare2.Objects
                 if (x != value)
                 {
                     x = value;
-                    ListOfArrayItem.SubItems[4].Text = String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(x));
+                    ListOfArrayItem.SubItems[5].Text = String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(x));
                     RaiseHardwareDataChanged("X");
                     RaiseSBPropertyChangedEvent("X");
                 }
@@ -1391,7 +1391,7 @@ namespace BeamWare2.Objects
                 if (y != value)
                 {
                     y = value;
-                    ListOfArrayItem.SubItems[5].Text = String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(y));
+                    ListOfArrayItem.SubItems[6].Text = String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(y));
                     RaiseHardwareDataChanged("Y");
                     RaiseSBPropertyChangedEvent("Y");
                 }
@@ -1409,7 +1409,7 @@ namespace BeamWare2.Objects
                 if (z != value)
                 {
                     z = value;
-                    ListOfArrayItem.SubItems[6].Text = String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(z));
+                    ListOfArrayItem.SubItems[7].Text = String.Format("{0:F1}", BeamWare1.SBTools.ConvertLength(z));
                     RaiseHardwareDataChanged("Z");
                     RaiseSBPropertyChangedEvent("Z");
                 }
