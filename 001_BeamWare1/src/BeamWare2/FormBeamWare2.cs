@@ -1062,9 +1062,9 @@ namespace BeamWare2
         /// <summary>
         /// Writes the project as one length-prefixed string through BinaryWriter. loadProject reads
         /// it back with ReadString, so both sides must keep this format. On success, the filename
-        /// and the saved snapshot are updated together.
+        /// and the saved snapshot are updated together. Returns false when the write failed.
         /// </summary>
-        public void saveProject(string filename)
+        public bool saveProject(string filename)
         {
             try
             {
@@ -1075,15 +1075,17 @@ namespace BeamWare2
                 writer.Close();
                 project.Filename = filename;
                 project.SavedProjectData = props;
+                return true;
             }
             catch (Exception ex)
             {
                 MessageBox.Show(this, "Error saving project. Message: " + ex.Message, PROGRAMMNAMEVERSION, MessageBoxButtons.OK, MessageBoxIcon.Error);
+                return false;
             }
         }
 
         /// <summary>
-        /// Returns true if the user clicked Cancel.
+        /// Returns true if the user clicked Cancel, or the project could not be saved.
         /// </summary>
         public bool canceledSaveProjectQuestion()
         {
@@ -1119,7 +1121,7 @@ namespace BeamWare2
                             return true;
                         }
                     }
-                    this.saveProject(project.Filename);
+                    return !this.saveProject(project.Filename);
                 }
             }
             return false;

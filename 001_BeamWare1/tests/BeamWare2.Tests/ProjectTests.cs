@@ -99,6 +99,41 @@ namespace BeamWare2.Tests
         }
 
         [Fact]
+        public void AChangedProjectThatCannotBeSavedIsKept()
+        {
+            string file = Path.Combine(folder, "project" + Guid.NewGuid().ToString("N") + ".bw2");
+            ui.Run(() =>
+            {
+                using (FormBeamWare2 window = Window.Open())
+                {
+                    RHProject project = Window.Project(window);
+                    Window.Click(window, "Project", "Add Array", "IC8");
+                    ui.ExpectFile(file);
+                    Window.Click(window, "File", "Save Project");
+                    // A folder takes the file's place, so the next save of the project fails.
+                    File.Delete(file);
+                    Directory.CreateDirectory(file);
+                    Window.Click(window, "Project", "Add Array", "IC16");
+                    List<string> messages = new List<string>();
+                    ui.ExpectMessage(DialogResult.Yes, messages);
+                    ui.ExpectMessage(DialogResult.OK, messages);
+                    Window.Click(window, "File", "New Project");
+                    Assert.Contains("Error saving project", messages[1]);
+                    Assert.Equal(2, project.ArrayCount);
+
+                    ui.ExpectMessage(DialogResult.Yes);
+                    ui.ExpectMessage(DialogResult.OK);
+                    window.Close();
+                    Assert.True(window.Visible);
+                    Assert.Equal(2, project.ArrayCount);
+                    ui.ExpectMessage(DialogResult.No);
+                    window.Close();
+                }
+                Directory.Delete(file);
+            });
+        }
+
+        [Fact]
         public void PrintVersionIsAnRtfWithTheLayoutAndTheArrays()
         {
             string rtf = Path.Combine(folder, "print" + Guid.NewGuid().ToString("N") + ".rtf");
