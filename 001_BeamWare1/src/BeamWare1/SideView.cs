@@ -24,6 +24,8 @@ namespace BeamWare1
 		private bool drawProjectTitle = false;
 
 		private RectangleF realArea2 = new RectangleF(0, 0, 10, 10);
+		// The area as set or fitted, before updateAreas widens realArea2 to the draw area's aspect.
+		private RectangleF realArea = new RectangleF(0, 0, 10, 10);
 
 		private Rectangle drawArea;
 		private Rectangle drawAreaReal;
@@ -108,7 +110,7 @@ namespace BeamWare1
 		public RectangleF RealArea
 		{
 			get { return realArea2; }
-			set { realArea2 = value; }
+			set { realArea2 = value; realArea = value; }
 		}
 		public Rectangle DrawAreaReal { get { return this.drawAreaReal; } }
 
@@ -350,10 +352,11 @@ namespace BeamWare1
 			if (Width <= 0 || Height <= 0) return;
 			if (autofit)
 			{
-				realArea2 = getRealAreaToShow();
+				realArea = getRealAreaToShow();
 
 				//calculate new Real Area based on objects to draw...
 			}
+			realArea2 = realArea;
 
 			myGrid.SetRect(realArea2);
 

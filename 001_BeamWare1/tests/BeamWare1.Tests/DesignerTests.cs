@@ -152,6 +152,23 @@ namespace BeamWare1.Tests
         }
 
         [Fact]
+        public void WithoutAutoFitTheSideViewKeepsItsAreaWhenResized()
+        {
+            LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
+            SideView view = app.panelMainView.SideView;
+            view.AutoFit = false;
+            RectangleF area = view.RealArea;
+            // Resized to other shapes and back, the view shows the same area again.
+            app.Size = new Size(600, 900);
+            app.Size = new Size(1200, 400);
+            app.Size = new Size(996, 699);
+            Assert.Equal(area.X, view.RealArea.X, 3);
+            Assert.Equal(area.Y, view.RealArea.Y, 3);
+            Assert.Equal(area.Width, view.RealArea.Width, 3);
+            Assert.Equal(area.Height, view.RealArea.Height, 3);
+        }
+
+        [Fact]
         public void AutoFocusSpreadsTheBeamsOverTheAudienceArea()
         {
             LineArrayApplication app = Designer(ColumnRecordTests.Scene(2));
