@@ -142,9 +142,8 @@ Partial Public Class EngineeringPanel
     ''' <summary>
     ''' Handles the setting of a new LF peak limit
     ''' </summary>
-    Private Sub LFPeakLimitSetNewButton_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LFPeakSetNewButton.Click, MFPeakSetNewButton.Click, HFPeakSetNewButton.Click
-        ' There is no focus test and no value. The request is raised on every click of a button
-        ' listed in the Handles clause.
+    Private Sub LFPeakLimitSetNewButton_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LFPeakSetNewButton.Click
+        ' There is no focus test and no value. The request is raised on every click of the button.
         RaiseEvent LFPeakSetNewLimit()
     End Sub
 
