@@ -353,13 +353,12 @@ Partial Public Class EngineeringPanel
 #Region "Peak Limit Properties and Functions"
 
     ''' <summary>
-    ''' Raised with no arguments whenever a button in the Handles clause of
-    ''' MFPeakLimitSetNewButton_Clicked is clicked.
+    ''' Raised with no arguments when MFPeakSetNewButton is clicked.
     ''' </summary>
     Public Event MFPeakSetNewLimit As MFPeakSetNewLimitEventHandler
 
 
-    Private Sub MFPeakLimitSetNewButton_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MFPeakSetNewButton.Click, HFPeakSetNewButton.Click
+    Private Sub MFPeakLimitSetNewButton_Clicked(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MFPeakSetNewButton.Click
         RaiseEvent MFPeakSetNewLimit()
     End Sub
 
