@@ -170,25 +170,25 @@ Partial Class SupervisePanelIC
         ' Dip1 is hidden for a single 8-driver stick.
         Dip1.Visible = (stick.Drivers > 8)
         If (stick.DIPOrder.Length > 0) Then
-            ' Value is set before Maximum, so each DIPOrder entry must already fit the dip's
-            ' current range. Maximum then becomes the last index, e.g. 4 entries allow 0 to 3.
-            Dip1.Value = CInt(stick.DIPOrder(0))
+            ' Maximum becomes the last index, e.g. 4 entries allow 0 to 3, before Value is set,
+            ' as for columns 5 to 12 below.
             Dip1.Maximum = stick.DIPOrder.Length - 1
+            Dip1.Value = CInt(stick.DIPOrder(0))
         End If
         Dip2.Visible = True 'always show dip 2
         If (stick.DIPOrder.Length > 1) Then
-            Dip2.Value = CInt(stick.DIPOrder(1))
             Dip2.Maximum = stick.DIPOrder.Length - 1
+            Dip2.Value = CInt(stick.DIPOrder(1))
         End If
         Dip3.Visible = True 'always show dip 3
         If (stick.DIPOrder.Length > 2) Then
-            Dip3.Value = CInt(stick.DIPOrder(2))
             Dip3.Maximum = stick.DIPOrder.Length - 1
+            Dip3.Value = CInt(stick.DIPOrder(2))
         End If
         Dip4.Visible = True 'always show dip 4
         If (stick.DIPOrder.Length > 3) Then
-            Dip4.Value = CInt(stick.DIPOrder(3))
             Dip4.Maximum = stick.DIPOrder.Length - 1
+            Dip4.Value = CInt(stick.DIPOrder(3))
         End If
         ' Columns 5 to 12 of the larger sticks take their dips the same way.
         For n As Integer = 5 To Math.Min(12, stick.DIPOrder.Length)
