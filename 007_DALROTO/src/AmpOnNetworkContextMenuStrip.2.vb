@@ -56,7 +56,7 @@ Partial Public Class AmpOnNetworkContextMenuStrip
         RaiseEvent RenameClicked()
     End Sub
     Private Sub ControlInSysTuneItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlInSysTuneItem.Click
-        ControlInSysTuneItem.Checked = Not ControlInSysTuneItem.Checked
+        ' CheckOnClick has already flipped Checked before Click fires, so this passes the new state.
         RaiseEvent ControlInSysTuneClicked(ControlInSysTuneItem.Checked)
     End Sub
     Private Sub UpdateMicroItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateMicroItem.Click
