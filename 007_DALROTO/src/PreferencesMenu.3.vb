@@ -118,7 +118,9 @@ Partial Class PreferencesMenu
         AuthUser.Text = MainPreferences.AuthUser
         AuthPass.Text = MainPreferences.AuthPass
         ' The list index must match the index in MainPreferences.Notifications. Selecting,
-        ' removing, editing and test mail all look up the entry by that index.
+        ' removing, editing and test mail all look up the entry by that index, so the list is
+        ' emptied first when Cancel reloads it.
+        Notifiees.Items.Clear()
         For Each nNotifiee As RCData.Prefs.NotifyMe In MainPreferences.Notifications
             Notifiees.Items.Add(nNotifiee.Name)
         Next

@@ -83,4 +83,35 @@ Public Class PreferencesTests
             MainPreferences.Notifications.AddRange(kept)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Cancel with a start address that ends in .0: the message keeps the dialog open, and Cancel's
+    ''' reload lists each notifiee once, at the index of its entry.
+    ''' </summary>
+    <Fact>
+    Public Sub CancelListsEachNotifieeOnce()
+        Dim kept As New List(Of RCData.Prefs.NotifyMe)(MainPreferences.Notifications)
+        Try
+            Using boxes As New MessageBoxes
+                Dim dlg As New PreferencesMenu(F.Logic.CommController)
+                Dim listed As String() = Nothing
+                ShowDriven(dlg, Sub()
+                                    dlg.PrefsTabs.SelectedTab = dlg.ErrorNotifTab
+                                    dlg.NewNotifName.Text = "Desk"
+                                    dlg.NewNotifEmail.Text = "desk@example.com"
+                                    dlg.AddNotifButton.PerformClick()
+                                    dlg.CheckRHAONDHCP.Checked = False
+                                    dlg.IPstart.Text = "192.168.1.0"
+                                    dlg.Cancel_Button.PerformClick()
+                                    listed = dlg.Notifiees.Items.Cast(Of String).ToArray()
+                                    dlg.Cancel_Button.PerformClick()
+                                End Sub)
+                Assert.Contains("IP Addresses ending with .0 are invalid. Please start with .1 or above.", boxes.Texts)
+                Assert.Equal(MainPreferences.Notifications.Select(Function(n) n.Name).ToArray(), listed)
+            End Using
+        Finally
+            MainPreferences.Notifications.Clear()
+            MainPreferences.Notifications.AddRange(kept)
+        End Try
+    End Sub
 End Class
