@@ -94,19 +94,9 @@ Public Class CNConnectionCollection
     ''' </summary>
     Public Sub Remove(ByVal Amp As IAmp)
         For i As Integer = Me.Count - 1 To 0 Step -1
-            If TileAmp(Item(i).Transmitter) Is Amp OrElse TileAmp(Item(i).Receiver) Is Amp Then Me.RemoveAt(i)
+            If CNIOConnectionCollection.TileAmp(Item(i).Transmitter) Is Amp OrElse CNIOConnectionCollection.TileAmp(Item(i).Receiver) Is Amp Then Me.RemoveAt(i)
         Next
     End Sub
-
-    ''' <summary>
-    ''' The device of the tile whose routing panel holds the button.
-    ''' </summary>
-    Private Shared Function TileAmp(ByVal Button As Button) As IAmp
-        Dim tile As Control = Button.Parent?.Parent
-        If TypeOf tile Is DALROTO.Amp Then Return DirectCast(tile, DALROTO.Amp).myAmp
-        If TypeOf tile Is Source Then Return DirectCast(tile, Source).myAmp
-        Return Nothing
-    End Function
 
 
 #Region "Enumerator Class"

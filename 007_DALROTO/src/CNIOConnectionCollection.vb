@@ -109,7 +109,7 @@ Public Class CNIOConnectionCollection
   ''' <summary>
   ''' The device of the tile that holds the control, Nothing outside a tile.
   ''' </summary>
-  Private Shared Function TileAmp(ByVal Control As System.Windows.Forms.Control) As RCData.IAmp
+  Friend Shared Function TileAmp(ByVal Control As System.Windows.Forms.Control) As RCData.IAmp
     Do Until Control Is Nothing OrElse TypeOf Control Is DALROTO.Amp OrElse TypeOf Control Is Source
       Control = Control.Parent
     Loop
