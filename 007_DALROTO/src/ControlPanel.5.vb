@@ -488,8 +488,9 @@ Partial Public Class ControlPanel
     End Sub
 
     ''' <summary>
-    ''' There is no Try here, so an out-of-range compressor, make-up gain or delay value throws to
-    ''' the caller of SyncToGroup. Unlike the single-amp path, make-up gain is not limited to 0..12.
+    ''' There is no Try here, so an out-of-range compressor or delay value throws to the caller of
+    ''' SyncToGroup. As on the single-amp path, a make-up gain outside 0..12 leaves both make-up
+    ''' gain controls unchanged.
     ''' </summary>
     Private Sub SyncGroupControls(group As IGroup)
         ' Sync Compressor
@@ -498,8 +499,10 @@ Partial Public Class ControlPanel
         ReleaseUpDown.Value = group.Compressor.ReleaseTime
         SoftUpDown.Value = group.Compressor.SoftKnee
         ThresholdUpDown.Value = group.Compressor.Threshold
-        MakeUpGainSlider.Value = group.MakeUpGain
-        MakeUpGainUpDown.Value = group.MakeUpGain
+        If group.MakeUpGain >= 0 And group.MakeUpGain <= 12 Then
+            MakeUpGainSlider.Value = group.MakeUpGain
+            MakeUpGainUpDown.Value = group.MakeUpGain
+        End If
 
         If group.Compressor.Bypass Then
             BypassCompressorButton.BackgroundImage = My.Resources.bypass_compress_on

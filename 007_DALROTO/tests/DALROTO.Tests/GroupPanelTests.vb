@@ -64,4 +64,17 @@ Public Class GroupPanelTests
                    End Using
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub FiltersOfAGroupShowItsDelayWhenItsProjectMakeUpGainIsOutOfRange()
+        F.OnUI(Sub()
+                   Dim Tile As Group = StageGroup()
+                   ' The group's project element holds a make-up gain above the controls' 12 dB.
+                   Dim Project As Xml.XmlReader = Xml.XmlReader.Create(New IO.StringReader("<Group name=""Stage""><delay>2</delay><makeupgain>15</makeupgain></Group>"))
+                   Project.ReadStartElement("Group")
+                   Tile.myGroup.ReadProjectStats(Project)
+                   Tile.BigPanel.TriggerTabSelect()
+                   Assert.Equal(2D, Tile.BigPanel._ControlPanel.DelayUpDown.Value)
+               End Sub)
+    End Sub
 End Class
