@@ -24,7 +24,14 @@ Partial Public Class SourceConnect
             CNTx4Bundle.Value = amp.TxBundles.BundleNum(4)
 
             ' Both canvases are cleared before the rebuild, so a repeated sync does not duplicate
-            ' connections.
+            ' connections, and their linked channels go back to White, so a link the amp no longer
+            ' has does not stay Blue or Green.
+            For Each link As CNIOConnection In CNInCanvas.Connections
+                link.Transmitter.BackColor = Color.White
+            Next
+            For Each link As CNIOConnection In CNOutCanvas.Connections
+                link.Receiver.BackColor = Color.White
+            Next
             CNInCanvas.Connections.Clear()
             CNOutCanvas.Connections.Clear()
             For RxNum As Integer = 1 To 8

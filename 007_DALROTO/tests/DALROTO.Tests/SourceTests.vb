@@ -173,6 +173,35 @@ Public Class SourceTests
     End Sub
 
     <Fact>
+    Public Sub TheRoutingMatrixSyncedAgainShowsTheLinksTheSourceDroppedAsUnlinked()
+        F.OnUI(Sub()
+                   Using host As New Form With {.Size = New Size(900, 800)}, boxes As New MessageBoxes
+                       Dim tile As Source = SourceOnCanvas(host)
+                       DoubleClickOn(tile.RoutingPanel)
+                       Dim matrix As SourceConnect = tile.BigPanel
+                       ClickWhereShown(matrix.CNRx2Ch6)
+                       ClickWhereShown(matrix.CNIn7)
+                       ClickOnTab(matrix, matrix.TabOutput)
+                       ClickWhereShown(matrix.CNTx4Ch1)
+                       ClickWhereShown(matrix.CNOut2)
+                       Assert.Equal(Color.Blue, matrix.CNRx2Ch6.BackColor)
+                       Assert.Equal(Color.Green, matrix.CNTx4Ch1.BackColor)
+                       ' The source drops both links (through another connection); the matrix is synced again from it.
+                       Device().RxBundles.SetIOAssignment(7, 0, 0)
+                       Device().TxBundles.SetIOAssignment(2, 0, 0)
+                       Dim source As RCData.IAmp = Device()
+                       Assert.Empty(source.RxBundles.IOAssignments(7))
+                       Assert.Empty(source.TxBundles.IOAssignments(2))
+                       matrix.SyncToAmp(source)
+                       Assert.False(matrix.CNInCanvas.HasConnectionWithTx(matrix.CNRx2Ch6))
+                       Assert.Equal(Color.White, matrix.CNRx2Ch6.BackColor)
+                       Assert.Equal(Color.White, matrix.CNTx4Ch1.BackColor)
+                       Assert.Empty(boxes.Texts)
+                   End Using
+               End Sub, ExpectDialogs:=True)
+    End Sub
+
+    <Fact>
     Public Sub ASourceMovedOnAScrolledCanvasStoresItsPlaceInTheCanvas()
         F.OnUI(Sub()
                    Using host As New Form With {.Size = New Size(900, 800)}
