@@ -477,6 +477,8 @@ Public Class NetworkDiscovery
 
     Private Sub ResetIPsItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetIPsItem.Click
         Me.Cursor = Cursors.WaitCursor
+        ' A stopped timer means a fetch is still running; its UpdatePage starts the timer again.
+        Dim fetchRunning As Boolean = Not RefreshTimer.Enabled
         RefreshTimer.Stop()
 
         Try
@@ -488,13 +490,15 @@ Public Class NetworkDiscovery
             MsgBox("There was an error resetting all IPs.")
         End Try
 
-        ' Calling the tick handler queues a fetch at once. UpdatePage restores the cursor and
-        ' restarts the timer.
-        RefreshTimer_Tick(Nothing, Nothing)
+        ' Calling the tick handler queues a fetch at once, unless one is still running, so two
+        ' fetches never write deviceData together. UpdatePage restores the cursor and restarts
+        ' the timer.
+        If Not fetchRunning Then RefreshTimer_Tick(Nothing, Nothing)
     End Sub
 
     Private Sub SetAllStaticItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetAllStaticItem.Click
         Me.Cursor = Cursors.WaitCursor
+        Dim fetchRunning As Boolean = Not RefreshTimer.Enabled
         RefreshTimer.Stop()
 
         'For Now we are setting Static IP in CNControl as any static IP on the Net
@@ -507,11 +511,12 @@ Public Class NetworkDiscovery
             MsgBox("There was an error setting all IPs static.")
         End Try
 
-        RefreshTimer_Tick(Nothing, Nothing)
+        If Not fetchRunning Then RefreshTimer_Tick(Nothing, Nothing)
     End Sub
 
     Private Sub ResetAllStaticItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetAllStaticItem.Click
         Me.Cursor = Cursors.WaitCursor
+        Dim fetchRunning As Boolean = Not RefreshTimer.Enabled
         RefreshTimer.Stop()
 
         Try
@@ -522,7 +527,7 @@ Public Class NetworkDiscovery
             MsgBox("There was an error resetting all startup IPs.")
         End Try
 
-        RefreshTimer_Tick(Nothing, Nothing)
+        If Not fetchRunning Then RefreshTimer_Tick(Nothing, Nothing)
     End Sub
 
 End Class

@@ -95,4 +95,33 @@ Public Class NetworkManagerTests
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub ACommandPickedDuringARefreshStartsNoSecondRefresh()
+        Using boxes As New MessageBoxes
+            Dim device = F.Sim.Device(MAC)
+            device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
+            Dim manager As New NetworkDiscovery(F.Logic)
+            manager.Show()
+            Try
+                Dim row As Func(Of ListViewItem) = Function() If(manager.DevicesView.Items.ContainsKey(MAC), manager.DevicesView.Items(MAC), Nothing)
+                TileFixture.Pump(Function() row() IsNot Nothing AndAlso row().SubItems(4).Text <> "Timeout")
+                ' After an error count the device did not give, the Errors column shows "0" on the next
+                ' refresh and the count on the one after, so it tells how many refreshes ran.
+                device.Snmp(ErrorCountOID) = New DeviceSimulator.SnmpValue(DeviceSimulator.SnmpValue.Null, New Byte() {})
+                TileFixture.Pump(Function() row().SubItems(7).Text = "Timeout")
+                device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(5)
+                TileFixture.Pump(Function() Not manager.RefreshTimer.Enabled)
+                ' A command picked while that refresh runs; the window is busy until both would have read.
+                manager.ResetAllStaticItem.PerformClick()
+                Threading.Thread.Sleep(3000)
+                TileFixture.Pump(Function() manager.RefreshTimer.Enabled)
+                Assert.Equal("0", row().SubItems(7).Text)
+            Finally
+                manager.Close()
+                device.Snmp(ErrorCountOID) = DeviceSimulator.SnmpValue.Int(0)
+            End Try
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
 End Class
