@@ -178,8 +178,7 @@ namespace ExternalComms
 
         public void ProcessThread()
         {
-            // Buffer sized to the driver's read buffer, which bounds how many bytes one read can
-            // need.
+            // Buffer sized to the driver's read buffer, grown when a request is longer.
             byte[] data = new byte[port.ReadBufferSize];
             int readBytes;
             string request;
@@ -191,9 +190,17 @@ namespace ExternalComms
                     while (port.BytesToRead == 0)
                         Wait(25);
 
-                    // A request is whatever bytes have arrived at this moment, so a message split
-                    // across reads is handled as separate requests.
-                    readBytes = port.Read(data, 0, port.BytesToRead);
+                    // A request is all the bytes that arrive until the line has been quiet for
+                    // 100 ms, so a message that comes in several chunks is one request.
+                    readBytes = 0;
+                    do
+                    {
+                        int waiting = port.BytesToRead;
+                        if (readBytes + waiting > data.Length)
+                            Array.Resize(ref data, readBytes + waiting);
+                        readBytes += port.Read(data, readBytes, waiting);
+                        Wait(100);
+                    } while (port.BytesToRead > 0);
                     request = System.Text.Encoding.ASCII.GetString(data, 0, readBytes);   
                     ProcessRequest(request);
                 }

@@ -174,4 +174,67 @@ public class RemoteControlServerTests
             controller.StopComm();
         }
     }
+
+    /// <summary>
+    /// A request that reaches the serial port in two chunks, 50 ms apart, is answered as one
+    /// request (each chunk alone is no XML document and gets no reply).
+    /// </summary>
+    [Fact]
+    public void SerialRequestArrivingInTwoChunksIsAnswered()
+    {
+        string preload = Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "";
+        if (!File.Exists("/usr/bin/socat") || !preload.Contains("pty"))
+        {
+            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): serial test not run");
+            return;
+        }
+        string dir = Path.Combine(Path.GetTempPath(), "extcomm-" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(dir);
+        string serverEnd = Path.Combine(dir, "server"), clientEnd = Path.Combine(dir, "client");
+        Process socat = Process.Start(new ProcessStartInfo("socat",
+            "pty,raw,echo=0,link=" + serverEnd + " pty,raw,echo=0,link=" + clientEnd) { UseShellExecute = false });
+        ExternalCommController controller = new ExternalCommController();
+        try
+        {
+            for (int i = 0; i < 50 && !(File.Exists(serverEnd) && File.Exists(clientEnd)); i++)
+                Thread.Sleep(100);
+            controller.processXMLRequest = Handler;
+            controller.InitSerialPortServer(serverEnd, 115200, Parity.None, 8, StopBits.One);
+            controller.SerialPortServerOn = true;
+            controller.StartComm();
+
+            using (FileStream client = new FileStream(clientEnd, FileMode.Open, FileAccess.ReadWrite))
+            {
+                foreach (string chunk in new[] { "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ", "ampName=\"A\"/></DALROTORemoteRequest>" })
+                {
+                    byte[] part = Encoding.ASCII.GetBytes(chunk);
+                    client.Write(part, 0, part.Length);
+                    client.Flush();
+                    Thread.Sleep(50);
+                }
+                string expected = "<R>DALROTORemoteRequest</R>";
+                byte[] buffer = new byte[expected.Length];
+                int got = 0;
+                Thread reader = new Thread(() =>
+                {
+                    while (got < buffer.Length)
+                    {
+                        int n = client.Read(buffer, got, buffer.Length - got);
+                        if (n <= 0) break;
+                        got += n;
+                    }
+                });
+                reader.IsBackground = true;
+                reader.Start();
+                reader.Join(5000);
+                Assert.Equal(expected, Encoding.ASCII.GetString(buffer, 0, got));
+            }
+        }
+        finally
+        {
+            controller.StopComm();
+            socat.Kill();
+            Directory.Delete(dir, true);
+        }
+    }
 }
