@@ -533,7 +533,7 @@ Partial Public MustInherit Class CAmp
         ' Autosave requires all of these: the amp is dirty past MaxTime seconds, the router entry
         ' is 1, and no save or mode change is running.
         If _Dirty And _
-           (Date.Now - _DirtyTime).Seconds > MaxTime And _
+           (Date.Now - _DirtyTime).TotalSeconds > MaxTime And _
            Not AudioTestSelect Is Nothing AndAlso _
            AudioTestSelect(1) = 1 And _
            Not _SavingToDSP Then

@@ -276,6 +276,23 @@ Public Class ModelTests
         Assert.False(amp.Dirty)
     End Sub
 
+    ''' <summary>
+    ''' The program asks every minute for the amps that have been dirty for more than 60 seconds:
+    ''' one left dirty for a minute and a half is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAmpDirtyForMoreThanAMinuteIsSavedAutomatically()
+        Dim amp As IAmp = F.Amp(PF)
+        Dim saves As Integer
+        AddHandler amp.SaveComplete, Sub(p, e) saves += 1
+        amp.SetDirty()
+        GetType(CAmp).GetField("_DirtyTime", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(amp, Date.Now.AddSeconds(-90))
+        amp.CheckDirty(60)
+        SimulatorFixture.WaitFor(Function() saves = 1)
+        Assert.Equal(1, saves)
+        Assert.False(amp.Dirty)
+    End Sub
+
     <Fact>
     Public Sub LatencyAndSampleRateAreSetAndRead()
         Dim amp As IAmp = F.Amp(PN)
