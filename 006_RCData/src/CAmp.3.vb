@@ -456,7 +456,9 @@ Partial Public MustInherit Class CAmp
                         Case 0
                             ' ignor everything until respons from CS
                             ' as part of this should send the EraseCmd 
-                        Case 1
+                        ' A failed checksum ack (1, or 9 with the flash ack) or a failed erase (flag
+                        ' 4) sends the erase again.
+                        Case 1, 4, 5, 6, 9
                             ' try again 
                             ' need to track how many times have been fail to currentcommand 
                             j = j + 1
@@ -505,7 +507,9 @@ Partial Public MustInherit Class CAmp
                         Case 0
                             ' ignor everything until respons from CS
                             ' should send the first command after erasing flash 
-                        Case 1
+                        ' A timeout or a failed checksum ack (9 when the flash ack passed) sends
+                        ' the record again.
+                        Case 1, 9
                             ' try again 
                             j = j + 1
                             If j < MaxRepeats Then
@@ -531,10 +535,10 @@ Partial Public MustInherit Class CAmp
                                 e.Result = "CommandFails -- Sending Hex Command" + i.ToString
                                 Exit While
                             End If
-                        ' The flash-failed bit is set (4 alone, or 2 Or 4). Restarting from Start
-                        ' with status 2 fetches the version again, erases, and rewrites every
+                        ' The flash-failed bit is set (4 alone, 2 Or 4, or 1 Or 4). Restarting from
+                        ' Start with status 2 fetches the version again, erases, and rewrites every
                         ' record from the first.
-                        Case 4, 6
+                        Case 4, 5, 6
                             portion = 1
                             HexDownLoader.ReportProgress((MeterFastTime * portion) / TotalCommands, "Starting...")
                             BootLoaderMode = BootLoaderMode.Start
@@ -707,14 +711,13 @@ Partial Public MustInherit Class CAmp
 
     'Cleared for Amp to Send Algorithm Max
     Public Sub BootLoaderCSAck(ByVal passed As Boolean)
-        ' BootLoaderCSAck overwrites BootLoaderStatus with 2 or 1, while BootLoaderFlashAck only
-        ' ORs in bit 8 or bit 4. A flash reply therefore only survives if it comes after the
-        ' command-sent reply: 2 Or 8 gives 10 (record written) and 2 Or 4 gives 6 (flash failed),
-        ' the values HexDown switches on.
+        ' BootLoaderCSAck sets 2 or 1 and keeps the flash bits 8 and 4, which BootLoaderFlashAck
+        ' ORs in, so the replies count in either order: 2 Or 8 gives 10 (record written) and 2 Or
+        ' 4 gives 6 (flash failed), the values HexDown switches on.
         If passed Then
-            BootLoaderStatus = 2    'Clear Command Sent
+            BootLoaderStatus = (BootLoaderStatus And 12) Or 2    'Clear Command Sent
         Else
-            BootLoaderStatus = 1    'Failed to Send
+            BootLoaderStatus = (BootLoaderStatus And 12) Or 1    'Failed to Send
         End If
     End Sub
 

@@ -387,7 +387,9 @@ Partial Public MustInherit Class CAmp
                     Select Case BootLoaderStatus
                         Case 0
                             ' waiting
-                        Case 1
+                        ' A failed checksum ack (1, or 9 with the flash ack) or a failed erase (flag
+                        ' 4) sends the erase again.
+                        Case 1, 4, 5, 6, 9
                             ' wait for flash to erase then send code stop
                             statusCntr += 1
                             If statusCntr < 3 Then
@@ -421,21 +423,21 @@ Partial Public MustInherit Class CAmp
                             LASTEVENT = -1
                             BootLoaderMode = IAmp.BootLoaderMode.WritingFlash
                             BootLoaderStatus = 10
-                        Case 2, 3, 4, 5, 6, 7, 9
+                        Case 2, 3, 7
 
                     End Select
                 Case IAmp.BootLoaderMode.WritingFlash
                     Select Case BootLoaderStatus
                         Case 0
                             ' waiting
-                        Case 1
+                        Case 1, 9
                             statusCntr += 1
                             If statusCntr < 3 Then
                                 BootLoaderStatus = 0
 
 
-                                ' After a timeout, the record at LASTEVENT, the one last sent, is
-                                ' sent again.
+                                ' After a timeout or a failed checksum ack (9 when the flash ack
+                                ' passed), the record at LASTEVENT, the one last sent, is sent again.
                                 While SendSerialCommand(HexFileWriteCmds(LASTEVENT)) = 0
                                     MaxCount += 1
                                     If MaxCount >= 3 Then
@@ -452,23 +454,22 @@ Partial Public MustInherit Class CAmp
                                 e.Result = "CommandFails -- Sending Hex Command" & LASTEVENT.ToString
                                 GoTo TheEnd
                             End If
-                        ' Flag 4 means the flash ack failed, alone or together with the 2 from a
-                        ' checksum ack. The whole sequence restarts from Start with status 2, so
+                        ' Flag 4 means the flash ack failed, alone or together with the 2 or 1 from
+                        ' a checksum ack. The whole sequence restarts from Start with status 2, so
                         ' the version is fetched again and the flash erased again. LASTEVENT is
                         ' set back to -1 when that erase is acknowledged.
-                        Case 4, 6
+                        Case 4, 5, 6
                             'failed
 
                             REALEVENT = 1
                             BWI.ReportProgress((MeterFastTime * REALEVENT) / TOTALS, "Starting...")
                             BootLoaderMode = IAmp.BootLoaderMode.Start
                             BootLoaderStatus = 2
-                        Case 2, 3, 5, 7, 8, 9
+                        Case 2, 3, 7, 8
 
                         ' Status 10 is the pass flag 8 from BootLoaderFlashAck ORed onto the 2 set
                         ' by BootLoaderCSAck. A record counts as written only when both acks have
-                        ' arrived. BootLoaderCSAck assigns rather than ORs, so its ack must come
-                        ' before the flash ack or the 8 is lost.
+                        ' arrived, in either order.
                         Case 10
                             '10 = success
 
@@ -612,19 +613,19 @@ TheEnd:
     End Sub
 
     ''' <summary>
-    ''' This assigns the status outright and drops any flash flags already set. BootLoaderFlashAck
-    ''' ORs its flags in instead.
+    ''' Sets 2 or 1 and keeps the flash flags 4 and 8 already set, so a flash ack that came first
+    ''' still counts.
     ''' </summary>
     Public Sub BootLoaderCSAck(ByVal passed As Boolean)
         If passed Then
-            BootLoaderStatus = 2
+            BootLoaderStatus = (BootLoaderStatus And 12) Or 2
         Else
-            BootLoaderStatus = 1
+            BootLoaderStatus = (BootLoaderStatus And 12) Or 1
         End If
     End Sub
     ''' <summary>
-    ''' Pass sets 8 and fail sets 4. A 2 already present is kept, which gives the 10 and 6 that
-    ''' HexDown tests for.
+    ''' Pass sets 8 and fail sets 4. A 2 or 1 already present is kept, which gives the 10, 6, 9
+    ''' and 5 that HexDown tests for.
     ''' </summary>
     Public Sub BootLoaderFlashAck(ByVal passed As Boolean)
         If passed Then

@@ -448,6 +448,18 @@ Public Class ModelTests
         Assert.Equal("Invalid File", result)
     End Sub
 
+    ''' <summary>
+    ''' A unit that acknowledges a written record's flash before its checksum: both acks count, as
+    ''' in the other order, so the record is taken as written (status 10) and the next one is sent.
+    ''' </summary>
+    <Fact>
+    Public Sub AFlashAckBeforeTheChecksumAckCountsTheRecordWritten()
+        Dim amp As CAmp = CType(AmpFactory.CreateUnit("PM2R", "v2.10"), CAmp)
+        amp.BootLoaderFlashAck(True)
+        amp.BootLoaderCSAck(True)
+        Assert.Equal(10, CInt(GetType(CAmp).GetField("BootLoaderStatus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(amp)))
+    End Sub
+
     Private Shared Function HexRecord(ByVal Address As Integer, ByVal Data() As Byte) As String
         Dim bytes As New List(Of Byte) From {CByte(Data.Length), CByte(Address >> 8), CByte(Address And 255), 0}
         bytes.AddRange(Data)
