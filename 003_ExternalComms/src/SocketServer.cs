@@ -161,10 +161,10 @@ namespace ExternalComms
             byte[] buffer = new byte[1024];
             try
             {
-                // Waits for the request and reads all that has arrived, the buffer growing past
-                // 1024 bytes for a longer request.
+                // Waits for the request and reads all that arrives until the connection has been
+                // quiet for 100 ms, the buffer growing past 1024 bytes for a longer request.
                 int receivedBytes = thisSocket.Receive(buffer, 0, buffer.Length, SocketFlags.None);
-                while (thisSocket.Available > 0)
+                while (thisSocket.Poll(100000, SelectMode.SelectRead) && thisSocket.Available > 0)
                 {
                     Array.Resize(ref buffer, receivedBytes + thisSocket.Available);
                     receivedBytes += thisSocket.Receive(buffer, receivedBytes, buffer.Length - receivedBytes, SocketFlags.None);

@@ -175,6 +175,35 @@ public class RemoteControlServerTests
         }
     }
 
+    [Fact]
+    public void TcpRequestArrivingInTwoChunksIsAnswered()
+    {
+        int port = FreePort();
+        ExternalCommController controller = StartTcp(port);
+        try
+        {
+            using (TcpClient client = new TcpClient())
+            {
+                client.Connect(IPAddress.Loopback, port);
+                client.ReceiveTimeout = 5000;
+                NetworkStream stream = client.GetStream();
+                foreach (string chunk in new[] { "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ", "ampName=\"A\"/></DALROTORemoteRequest>" })
+                {
+                    byte[] part = Encoding.ASCII.GetBytes(chunk);
+                    stream.Write(part, 0, part.Length);
+                    Thread.Sleep(50);
+                }
+                MemoryStream reply = new MemoryStream();
+                stream.CopyTo(reply);
+                Assert.Equal("<R>DALROTORemoteRequest</R>", Encoding.ASCII.GetString(reply.ToArray()));
+            }
+        }
+        finally
+        {
+            controller.StopComm();
+        }
+    }
+
     /// <summary>
     /// A request that reaches the serial port in two chunks, 50 ms apart, is answered as one
     /// request (each chunk alone is no XML document and gets no reply).
