@@ -276,6 +276,23 @@ Public Class ModelTests
         Assert.False(amp.Dirty)
     End Sub
 
+    ''' <summary>
+    ''' The program asks every minute for the amps that have been dirty for more than 60 seconds:
+    ''' one left dirty for a minute and a half is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub AnAmpDirtyForMoreThanAMinuteIsSavedAutomatically()
+        Dim amp As IAmp = F.Amp(PF)
+        Dim saves As Integer
+        AddHandler amp.SaveComplete, Sub(p, e) saves += 1
+        amp.SetDirty()
+        GetType(CAmp).GetField("_DirtyTime", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(amp, Date.Now.AddSeconds(-90))
+        amp.CheckDirty(60)
+        SimulatorFixture.WaitFor(Function() saves = 1)
+        Assert.Equal(1, saves)
+        Assert.False(amp.Dirty)
+    End Sub
+
     <Fact>
     Public Sub LatencyAndSampleRateAreSetAndRead()
         Dim amp As IAmp = F.Amp(PN)
@@ -429,6 +446,18 @@ Public Class ModelTests
         result = Nothing
         amp.DownloadHexFile(file, False)
         Assert.Equal("Invalid File", result)
+    End Sub
+
+    ''' <summary>
+    ''' A unit that acknowledges a written record's flash before its checksum: both acks count, as
+    ''' in the other order, so the record is taken as written (status 10) and the next one is sent.
+    ''' </summary>
+    <Fact>
+    Public Sub AFlashAckBeforeTheChecksumAckCountsTheRecordWritten()
+        Dim amp As CAmp = CType(AmpFactory.CreateUnit("PM2R", "v2.10"), CAmp)
+        amp.BootLoaderFlashAck(True)
+        amp.BootLoaderCSAck(True)
+        Assert.Equal(10, CInt(GetType(CAmp).GetField("BootLoaderStatus", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(amp)))
     End Sub
 
     Private Shared Function HexRecord(ByVal Address As Integer, ByVal Data() As Byte) As String
