@@ -1037,12 +1037,12 @@ Public Class CICArray
                     s.Add(i.ToString)
                 End If
 
-                ' A blob made entirely of 255 bytes or entirely of 0 bytes counts as no data. FIR
-                ' metadata entry 1 must be present whenever entry 0 is, because All is evaluated
-                ' on both.
-                If Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 255) And _
-                    Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 0) And _
-                    Not System.Linq.Enumerable.All(presetFPData0, Function(curByte) curByte = 255) And _
+                ' A blob made entirely of 255 bytes or entirely of 0 bytes counts as no data, as
+                ' does a missing FIR metadata entry 1.
+                If Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 255) AndAlso _
+                    Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 0) AndAlso _
+                    presetFPData0 IsNot Nothing AndAlso _
+                    Not System.Linq.Enumerable.All(presetFPData0, Function(curByte) curByte = 255) AndAlso _
                     Not System.Linq.Enumerable.All(presetFPData0, Function(curByte) curByte = 0) Then
 
                     Dim prevName As String = ""

@@ -1219,11 +1219,13 @@ Public Class CICArray
 				Else
 					dataItem.Add(curIndex.ToString)
 				End If
-				' Hardware or front-panel data that is all 255 or all 0 counts as empty. The row
-				' then holds an empty comment and "No Data." in place of the lobes.
-				If Not hwData.All(Function(curByte As Byte) curByte = 255) And _
-						Not hwData.All(Function(curByte As Byte) curByte = 0) And _
-						Not fpData.All(Function(curByte As Byte) curByte = 255) And _
+				' Hardware or front-panel data that is all 255 or all 0 counts as empty, as does a
+				' record without front-panel data. The row then holds an empty comment and "No
+				' Data." in place of the lobes.
+				If Not hwData.All(Function(curByte As Byte) curByte = 255) AndAlso _
+						Not hwData.All(Function(curByte As Byte) curByte = 0) AndAlso _
+						Not fpData Is Nothing AndAlso _
+						Not fpData.All(Function(curByte As Byte) curByte = 255) AndAlso _
 						Not fpData.All(Function(curByte As Byte) curByte = 0) Then
 					Dim commStr As String = ""
 					' The comment comes from front-panel bytes 61 to 123 and ends at the first

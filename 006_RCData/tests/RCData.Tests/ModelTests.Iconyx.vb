@@ -164,6 +164,21 @@ Public Class IconyxTests
     End Sub
 
     ''' <summary>
+    ''' A project's preset that holds hardware data but no front-panel data is listed as empty.
+    ''' </summary>
+    <Fact>
+    Public Sub AProjectPresetWithoutFrontPanelDataIsListedAsEmpty()
+        Dim unit As IIconyx = CType(AmpFactory.CreateUnit("Iconyx", "v2.60"), IIconyx)
+        Dim hw As String = String.Concat(Enumerable.Range(0, 128).Select(Function(i) i.ToString("X2")))
+        Using r As XmlReader = XmlReader.Create(New StringReader("<Amp><presets><preset><location>2</location><hwdata1>" & hw & "</hwdata1></preset></presets></Amp>"))
+            r.ReadToFollowing("Amp")
+            Assert.True(unit.ReadProjectStats(r))
+        End Using
+        unit.RefreshPresetsMetadata()
+        Assert.Equal(New String() {"2", "", "No Data.", "N"}, unit.PresetsMetadata.Single(Function(row) row(0) = "2"))
+    End Sub
+
+    ''' <summary>
     ''' The serial poll of a column that is not connected (a project's offline unit) ends at once,
     ''' the second time as the first.
     ''' </summary>
