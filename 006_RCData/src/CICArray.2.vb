@@ -1593,9 +1593,9 @@ Public Class CICArray
         outfile.WriteStartElement("presets")
         outfile.WriteAttributeString("model", ICType)
         outfile.WriteAttributeString("drivers", Drivers.ToString)
-        ' DSPVersion must be the same on every amp and be at least five characters long. The "v0"
-        ' mismatch value makes Substring throw.
-        outfile.WriteAttributeString("dsp", DSPVersion.Substring(1, 4))
+        ' Characters 1 to 4 of DSPVersion: "v1.23" gives "1.23", and the "v0" mismatch value
+        ' gives "0".
+        outfile.WriteAttributeString("dsp", Mid(DSPVersion, 2, 4))
         For Each preset As IIconyx.PresetData In presets
             outfile.WriteStartElement("preset")
             outfile.WriteElementString("location", preset.MemoryLocation.ToString)

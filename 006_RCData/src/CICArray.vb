@@ -1843,9 +1843,9 @@ Public Class CICArray
 		outfile.WriteStartElement("presets")
 		outfile.WriteAttributeString("model", ICType)
 		outfile.WriteAttributeString("drivers", Drivers.ToString)
-		' The dsp attribute is characters 1 to 4 of the DSP version, so "v1.23" gives "1.23". A
-		' version under five characters, such as the mixed-array "v0", throws.
-		outfile.WriteAttributeString("dsp", DSPVersion.Substring(1, 4))
+		' The dsp attribute is characters 1 to 4 of the DSP version, so "v1.23" gives "1.23" and
+		' the mixed-array "v0" gives "0".
+		outfile.WriteAttributeString("dsp", Mid(DSPVersion, 2, 4))
 		For Each curPreset As IIconyx.PresetData In presets
 			outfile.WriteStartElement("preset")
 			outfile.WriteElementString("location", curPreset.MemoryLocation.ToString)

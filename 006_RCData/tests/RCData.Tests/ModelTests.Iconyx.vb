@@ -164,6 +164,30 @@ Public Class IconyxTests
     End Sub
 
     ''' <summary>
+    ''' An array whose units run different DSP versions exports its presets file, and steering is
+    ''' off again afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub AnArrayOfMixedDSPVersionsExportsItsPresets()
+        Dim arr As New CICArray("Array")
+        Dim units() As IAmp = {AmpFactory.CreateUnit("Iconyx", "v2.60"), AmpFactory.CreateUnit("Iconyx", "v2.20")}
+        units(0).DSPversion = "v2.60"
+        units(1).DSPversion = "v2.20"
+        Dim unit As IAdjustable = units(0)
+        Dim other As IAdjustable = units(1)
+        arr.AddToGroup(unit)
+        arr.AddToGroup(other)
+        Dim xml As New StringWriter
+        Using w As XmlWriter = XmlWriter.Create(xml)
+            arr.ExportPresets(w, New IIconyx.PresetData() {})
+        End Using
+        Dim doc As New XmlDocument
+        doc.LoadXml(xml.ToString)
+        Assert.Equal("0", doc.DocumentElement.GetAttribute("dsp"))
+        Assert.False(arr.Steering)
+    End Sub
+
+    ''' <summary>
     ''' A project's preset that holds hardware data but no front-panel data is listed as empty.
     ''' </summary>
     <Fact>
