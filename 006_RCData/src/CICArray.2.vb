@@ -889,11 +889,12 @@ Public Class CICArray
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].Position.Z", liftSpace1Pos)
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", cradleAngle)
 
-            Dim comment As String = ""
+            Dim commentBytes As New List(Of Byte)
             For j As Integer = 61 To 123
                 If data(j) = 255 Then Exit For
-                comment = comment + ChrW(data(j)).ToString
+                commentBytes.Add(data(j))
             Next
+            Dim comment As String = System.Text.Encoding.UTF8.GetString(commentBytes.ToArray())
             RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", comment)
         End If
 
@@ -1503,12 +1504,16 @@ Public Class CICArray
         End While
 
         Dim comment As String = RHArray.BeamWare1Properties.getValue("Szene.ProjectComment", "")
-        ' The comment is capped at 63 characters so that plain ASCII text ends by byte 123.
+        ' The comment is capped at 63 characters, and then at 63 UTF-8 bytes, so that it ends by
+        ' byte 123.
         If comment.Length > 63 Then
             comment = comment.Substring(0, 63)
         End If
 
         Dim enc = New System.Text.UTF8Encoding()
+        While enc.GetByteCount(comment) > 63
+            comment = comment.Substring(0, comment.Length - 1)
+        End While
         values.AddRange(enc.GetBytes(comment))
 
         While values.Count < 128
