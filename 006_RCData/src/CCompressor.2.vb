@@ -320,13 +320,13 @@ Public Class CCompressor
         End If
     End Sub
     ''' <summary>
-    ''' Same log form as AttackCalc but without the 1000 factor. The seconds value is rounded to 3
-    ''' places, multiplied by 1000, then clamped to 10..30000.
+    ''' Inverse of ReleaseDSPCalc, in the same log form as AttackCalc. The time is rounded to 3
+    ''' places, then clamped to 10..30000.
     ''' </summary>
     Private Sub ReleaseCalc(ByVal val As Integer)
         Dim fc As Integer = _Parent.SampleRate / _Parent.BlockSize
-        Dim temp As Double = val / c_2_31
-        _ReleaseTime = Math.Round(-1.0 / (fc * Math.Log(1.0 - temp)), 3) * 1000.0
+        Dim temp As Double = val / 1000.0 / c_2_31
+        _ReleaseTime = Math.Round(-1.0 / (fc * Math.Log(1.0 - temp)), 3)
         If _ReleaseTime < 10.0 Then _ReleaseTime = 10.0
         If _ReleaseTime > 30000 Then _ReleaseTime = 30000
     End Sub

@@ -264,11 +264,11 @@ Public Class CCompressor
         'release_time = -1 / (ln(x/2147483648)* frames_per_sec)
         'x as a percentage
         Dim rval As Integer = _Parent.SampleRate / _Parent.BlockSize 'how many frames in a second
-        ' rval is already rounded to whole frames per second.
-        Dim conval As Double = val / 2147483648.0#
-        ' Seconds are rounded to 3 places before scaling, so the result has millisecond
-        ' resolution.
-        ReleaseTime = (Math.Round(-1.0# / (rval * Math.Log(1.0# - conval)), 3)) * 1000.0#      'msec
+        ' rval is already rounded to whole frames per second. This undoes ReleaseDSPCalc, as
+        ' AttackCalc undoes AttackDSPCalc: dividing by 1000 and by 2^31 gives 1 - exp(-1/(t*N)).
+        Dim conval As Double = val / 1000.0# / 2147483648.0#
+        ' The time is rounded to 3 places.
+        ReleaseTime = Math.Round(-1.0# / (rval * Math.Log(1.0# - conval)), 3)      'msec
         ' A raw 0 gives -Infinity and negative raws give negative times. The 10 ms floor catches
         ' both.
         If ReleaseTime < 10.0# Then ReleaseTime = 10.0#

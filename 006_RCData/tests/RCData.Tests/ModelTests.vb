@@ -107,6 +107,21 @@ Public Class ModelTests
         Assert.Equal(440, again.SineTone.Frequency)
     End Sub
 
+    ''' <summary>
+    ''' A limiter's release time set to hundredths of a millisecond, as the Engineering panel takes
+    ''' it, is read back from the device as written.
+    ''' </summary>
+    <Fact>
+    Public Sub AReleaseTimeIsReadBackAsWritten()
+        Dim amp As IAmp = F.Amp(PF)
+        amp.LFPeak.ReleaseTime = 12.5
+        amp.LFPeak.WriteRelease()
+        Settle()
+        amp.LFPeak.ReleaseTime = 10
+        amp.LFPeak.ReadRelease()
+        Assert.Equal(12.5, amp.LFPeak.ReleaseTime)
+    End Sub
+
     <Fact>
     Public Sub AProjectElementIsSavedAndReadBack()
         Dim amp As IAmp = F.Amp(PF)
