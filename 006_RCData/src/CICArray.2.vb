@@ -889,11 +889,12 @@ Public Class CICArray
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].Position.Z", liftSpace1Pos)
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", cradleAngle)
 
-            Dim comment As String = ""
+            Dim commentBytes As New List(Of Byte)
             For j As Integer = 61 To 123
                 If data(j) = 255 Then Exit For
-                comment = comment + ChrW(data(j)).ToString
+                commentBytes.Add(data(j))
             Next
+            Dim comment As String = System.Text.Encoding.UTF8.GetString(commentBytes.ToArray())
             RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", comment)
         End If
 
@@ -1037,12 +1038,12 @@ Public Class CICArray
                     s.Add(i.ToString)
                 End If
 
-                ' A blob made entirely of 255 bytes or entirely of 0 bytes counts as no data. FIR
-                ' metadata entry 1 must be present whenever entry 0 is, because All is evaluated
-                ' on both.
-                If Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 255) And _
-                    Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 0) And _
-                    Not System.Linq.Enumerable.All(presetFPData0, Function(curByte) curByte = 255) And _
+                ' A blob made entirely of 255 bytes or entirely of 0 bytes counts as no data, as
+                ' does a missing FIR metadata entry 1.
+                If Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 255) AndAlso _
+                    Not System.Linq.Enumerable.All(presetHWData0, Function(curByte) curByte = 0) AndAlso _
+                    presetFPData0 IsNot Nothing AndAlso _
+                    Not System.Linq.Enumerable.All(presetFPData0, Function(curByte) curByte = 255) AndAlso _
                     Not System.Linq.Enumerable.All(presetFPData0, Function(curByte) curByte = 0) Then
 
                     Dim prevName As String = ""
@@ -1503,12 +1504,16 @@ Public Class CICArray
         End While
 
         Dim comment As String = RHArray.BeamWare1Properties.getValue("Szene.ProjectComment", "")
-        ' The comment is capped at 63 characters so that plain ASCII text ends by byte 123.
+        ' The comment is capped at 63 characters, and then at 63 UTF-8 bytes, so that it ends by
+        ' byte 123.
         If comment.Length > 63 Then
             comment = comment.Substring(0, 63)
         End If
 
         Dim enc = New System.Text.UTF8Encoding()
+        While enc.GetByteCount(comment) > 63
+            comment = comment.Substring(0, comment.Length - 1)
+        End While
         values.AddRange(enc.GetBytes(comment))
 
         While values.Count < 128
@@ -1593,9 +1598,9 @@ Public Class CICArray
         outfile.WriteStartElement("presets")
         outfile.WriteAttributeString("model", ICType)
         outfile.WriteAttributeString("drivers", Drivers.ToString)
-        ' DSPVersion must be the same on every amp and be at least five characters long. The "v0"
-        ' mismatch value makes Substring throw.
-        outfile.WriteAttributeString("dsp", DSPVersion.Substring(1, 4))
+        ' Characters 1 to 4 of DSPVersion: "v1.23" gives "1.23", and the "v0" mismatch value
+        ' gives "0".
+        outfile.WriteAttributeString("dsp", Mid(DSPVersion, 2, 4))
         For Each preset As IIconyx.PresetData In presets
             outfile.WriteStartElement("preset")
             outfile.WriteElementString("location", preset.MemoryLocation.ToString)

@@ -1219,11 +1219,13 @@ Public Class CICArray
 				Else
 					dataItem.Add(curIndex.ToString)
 				End If
-				' Hardware or front-panel data that is all 255 or all 0 counts as empty. The row
-				' then holds an empty comment and "No Data." in place of the lobes.
-				If Not hwData.All(Function(curByte As Byte) curByte = 255) And _
-						Not hwData.All(Function(curByte As Byte) curByte = 0) And _
-						Not fpData.All(Function(curByte As Byte) curByte = 255) And _
+				' Hardware or front-panel data that is all 255 or all 0 counts as empty, as does a
+				' record without front-panel data. The row then holds an empty comment and "No
+				' Data." in place of the lobes.
+				If Not hwData.All(Function(curByte As Byte) curByte = 255) AndAlso _
+						Not hwData.All(Function(curByte As Byte) curByte = 0) AndAlso _
+						Not fpData Is Nothing AndAlso _
+						Not fpData.All(Function(curByte As Byte) curByte = 255) AndAlso _
 						Not fpData.All(Function(curByte As Byte) curByte = 0) Then
 					Dim commStr As String = ""
 					' The comment comes from front-panel bytes 61 to 123 and ends at the first
@@ -1841,9 +1843,9 @@ Public Class CICArray
 		outfile.WriteStartElement("presets")
 		outfile.WriteAttributeString("model", ICType)
 		outfile.WriteAttributeString("drivers", Drivers.ToString)
-		' The dsp attribute is characters 1 to 4 of the DSP version, so "v1.23" gives "1.23". A
-		' version under five characters, such as the mixed-array "v0", throws.
-		outfile.WriteAttributeString("dsp", DSPVersion.Substring(1, 4))
+		' The dsp attribute is characters 1 to 4 of the DSP version, so "v1.23" gives "1.23" and
+		' the mixed-array "v0" gives "0".
+		outfile.WriteAttributeString("dsp", Mid(DSPVersion, 2, 4))
 		For Each curPreset As IIconyx.PresetData In presets
 			outfile.WriteStartElement("preset")
 			outfile.WriteElementString("location", curPreset.MemoryLocation.ToString)
