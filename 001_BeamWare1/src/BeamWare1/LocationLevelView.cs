@@ -296,8 +296,11 @@ namespace BeamWare1
                 }
 
 	            // The bitmap is kept only if drawing finished. After an exception, the old one
-	            // stays.
+	            // stays; once replaced, the old one is released.
+	            graphics.Dispose();
+	            Bitmap oldPaintBitmap = paintBitmap;
 	            paintBitmap = bitmap;
+	            if (oldPaintBitmap != null) oldPaintBitmap.Dispose();
             }
             catch(Exception ex) {SBTools.Log2File("[LocationLevelView.OnPaint] Exception: "+ex.Message);}
 

@@ -152,6 +152,25 @@ namespace BeamWare1.Tests
         }
 
         [Fact]
+        public void TheLevelViewReleasesTheBitmapOfItsLastPaint()
+        {
+            LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
+            int results = 0;
+            app.Project.AreaPressureCalculator.PressureCalculatorEvent += delegate { results++; };
+            WaitFor(() => results == 1);
+            LocationLevelView view = new LocationLevelView(app.Project);
+            view.Size = new Size(300, 160);
+            Bitmap first = view.PaintBitmap;
+            Assert.NotNull(first);
+            using (Bitmap b = new Bitmap(300, 160))
+            using (Graphics g = Graphics.FromImage(b))
+                typeof(Control).GetMethod("OnPaint", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(view, new object[] { new PaintEventArgs(g, new Rectangle(0, 0, 300, 160)) });
+            Assert.NotSame(first, view.PaintBitmap);
+            // A disposed bitmap has no size left to read.
+            Assert.Throws<ArgumentException>(() => first.Width);
+        }
+
+        [Fact]
         public void WithoutAutoFitTheSideViewKeepsItsAreaWhenResized()
         {
             LineArrayApplication app = Designer(ColumnRecordTests.Scene(1));
