@@ -93,6 +93,23 @@ namespace BeamWare1.Tests
         }
 
         [Fact]
+        public void WritesSteeringToTheUnitNamedForTheWriteAndReadsItBackThere()
+        {
+            RHColumn column = Column(20);
+            sim.Column.HardwareData.Remove(0x20);
+            Array.Clear(sim.Column.Fir, 0, sim.Column.Fir.Length);
+            // Another unit is the selected one; the write names the simulated column's.
+            RHCommunicationCOM other = new RHCommunicationCOM(sim.Com.icCom) { icMAC = "001BDE004343" };
+            DoWorkEventArgs e = new DoWorkEventArgs(new object[] { column, true, SimulatedColumn.Mac, true });
+            other.WriteColumn(Worker(), e);
+
+            Assert.True((bool)e.Result);
+            RHColumnData stored = new RHColumnData(sim.Column.HardwareData[0x20].Take(256).ToArray());
+            Assert.Equal(20f, stored.lobes[0].Degrees, 1);
+            Assert.Contains(sim.Column.Fir, b => b != 0);
+        }
+
+        [Fact]
         public void WritesSteeringToAPresetAndReadsItBack()
         {
             RHColumn column = Column(-10);

@@ -331,7 +331,7 @@ namespace BeamWare2.Communication
                     if (columnExists())
                     {
                         byte[] result;
-                        if (readHardwareData(0, false, out result))
+                        if (readHardwareData(icMAC, 0, false, out result))
                         {
                             RHColumnData columnData = new RHColumnData();
                             columnData.IsCompatible = true;
@@ -454,9 +454,9 @@ namespace BeamWare2.Communication
                             byte[] readFPBuffer = null;
                             if (bw != null) bw.ReportProgress(90, "Verifying Data for Column " + colByte + Environment.NewLine + "[" + destinationMAC + "]");
                             bool gotFPData = true;
-                            if (forAllLobes) gotFPData = readHardwareFPData(colByte, out readFPBuffer);
-                            if (readHardwareData(colByte, useBW3, out readDataBuffer) &&
-                                readHardwareExtraData(colByte, useBW3, out readExtraBuffer) && gotFPData)
+                            if (forAllLobes) gotFPData = readHardwareFPData(destinationMAC, colByte, out readFPBuffer);
+                            if (readHardwareData(destinationMAC, colByte, useBW3, out readDataBuffer) &&
+                                readHardwareExtraData(destinationMAC, colByte, useBW3, out readExtraBuffer) && gotFPData)
                             {
                                 if (bw != null) bw.ReportProgress(95, "Verifying Data for Column " + colByte + Environment.NewLine + "[" + destinationMAC + "]");
                                 bad = 0;
@@ -498,7 +498,7 @@ namespace BeamWare2.Communication
                                             Close();
                                             return;
                                         }
-                                        DoWorkEventArgs firData = new DoWorkEventArgs(new object[] { fir, col });
+                                        DoWorkEventArgs firData = new DoWorkEventArgs(new object[] { fir, col, destinationMAC });
                                         result = WriteFIRData(sender, firData);
                                         DoWorkEventArgs sendNow = new DoWorkEventArgs(col);
                                     }
@@ -566,6 +566,8 @@ namespace BeamWare2.Communication
         {
             float[,] fir = (float[,])((object[])e.Argument)[0];
             BeamWare2.Objects.RHColumn col = (BeamWare2.Objects.RHColumn)((object[])e.Argument)[1];
+            // An optional third argument names the unit to write to; without it the selected unit is written.
+            string mac = ((object[])e.Argument).Length > 2 ? (string)((object[])e.Argument)[2] : selectedMAC;
             BackgroundWorker bw = null;
             if (sender != null)
             {
@@ -577,7 +579,7 @@ namespace BeamWare2.Communication
             // bytes are sent in lobe order.
             for (int lobe = 0; lobe < 8; lobe++)
             {
-                if (bw != null) { bw.ReportProgress(lobe * 100 / 8, "Writing FIR Data to Column " + colByte + Environment.NewLine + "[" + selectedMAC + "]"); }
+                if (bw != null) { bw.ReportProgress(lobe * 100 / 8, "Writing FIR Data to Column " + colByte + Environment.NewLine + "[" + mac + "]"); }
                 string address = (lobe < 4) ? "B2" : "B4";
                 // Lobes 0–3 and 4–7 use the same four 501-tap blocks starting at 0x40400. Only the
                 // "B2" or "B4" prefix tells the two halves apart.
@@ -595,7 +597,7 @@ namespace BeamWare2.Communication
                     orderedData.Add(fullValue.b3);
                 }
             }
-            return com.WriteFIRData(selectedMAC, colByte, orderedData.ToArray(), bw);
+            return com.WriteFIRData(mac, colByte, orderedData.ToArray(), bw);
         }
 
         public override void WriteColumnPreset(object sender, DoWorkEventArgs e)
@@ -963,34 +965,34 @@ namespace BeamWare2.Communication
         {
             return !byDiscovery || com.ColumnExists();
         }
-        private bool readHardwareData(byte column, bool useBW3, out byte[] result)
+        private bool readHardwareData(string mac, byte column, bool useBW3, out byte[] result)
         {
             result = new byte[128];
             if (!Connect()) return false;
             // The return value of the port read is ignored. This always reports true once
             // connected, so verification depends on comparing bytes.
-            bool answer = com.ReadHardwareData(icMAC, column, useBW3, out result);
+            bool answer = com.ReadHardwareData(mac, column, useBW3, out result);
             // An empty reply is replaced with 128 zero bytes, so the index comparisons in the
             // write loops do not go out of range on that buffer.
             if (result.Length == 0) result = new byte[128];
             return true;
         }
-        private bool readHardwareFPData(byte column, out byte[] result)
+        private bool readHardwareFPData(string mac, byte column, out byte[] result)
         {
             // FP buffers are 256 bytes and the other hardware data buffers are 128 bytes. These
             // sizes only apply when the reply comes back empty.
             result = new byte[256];
             if (!Connect()) return false;
-            bool answer = com.ReadHardwareFPData(icMAC, column, out result);
+            bool answer = com.ReadHardwareFPData(mac, column, out result);
             if (result.Length == 0) result = new byte[256];
             return true;
         }
 
-        private bool readHardwareExtraData(byte column, bool useBW3, out byte[] result)
+        private bool readHardwareExtraData(string mac, byte column, bool useBW3, out byte[] result)
         {
             result = new byte[128];
             if (!Connect()) return false;
-            bool answer = com.ReadHardwareExtraData(icMAC, column, useBW3, out result);
+            bool answer = com.ReadHardwareExtraData(mac, column, useBW3, out result);
             if (result.Length == 0) result = new byte[128];
             return true;
         }
