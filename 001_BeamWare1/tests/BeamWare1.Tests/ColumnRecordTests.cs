@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using BeamWare1;
 using BeamWare2.Communication;
 using BeamWare2.Objects;
@@ -66,6 +67,21 @@ namespace BeamWare1.Tests
             RHArray restored = new RHArray(new RHProject(), RHArrayType.IC16);
             restored.UpdateFromHardwareExtraData(extra);
             Assert.Equal(20f, restored.BeamWare1Properties.getValue("Szene.AudienceArea[0].P2.X", 0f));
+        }
+
+        [Fact]
+        public void ACommentWithAccentsStaysInsideTheExtraRecord()
+        {
+            SBProperties scene = Scene(1);
+            scene.setValue("Szene.ProjectComment", "Scène côté jardin, balcon près de la régie: été 24");
+            scene.setValue("Szene.LineArrays[0].Position.Y", 3.5f);
+            byte[] extra = Column(scene).Array.EncodeExtra(false);
+
+            Assert.Equal(128, extra.Length);
+            Assert.Equal(RHColumnData.getChecksum(extra, 0, 124), extra.Skip(124).ToArray());
+            RHArray restored = new RHArray(new RHProject(), RHArrayType.IC16);
+            restored.UpdateFromHardwareExtraData(extra);
+            Assert.Equal(3.5f, restored.BeamWare1Properties.getValue("Szene.LineArrays[0].Position.Y", 0f));
         }
 
         [Fact]

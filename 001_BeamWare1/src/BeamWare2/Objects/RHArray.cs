@@ -1565,12 +1565,17 @@ namespace BeamWare2.Objects
             values.AddRange(BitConverter.GetBytes(_z));
             values.AddRange(BitConverter.GetBytes(_v));
             string _comm = BeamWare1Properties.getValue("Szene.ProjectComment", "");
-            // The comment is cut to 51 characters to fit bytes 73..123.
+            // The comment is cut to 51 characters, and then to whole characters whose UTF-8 bytes
+            // fit bytes 73..123.
             if (_comm.Length > 51)
             {
                 _comm = _comm.Substring(0, 51);
             }
             UTF8Encoding encode = new UTF8Encoding();
+            while (encode.GetByteCount(_comm) > 51)
+            {
+                _comm = _comm.Substring(0, _comm.Length - 1);
+            }
             values.AddRange(encode.GetBytes(_comm));
             while (values.Count < 124) values.Add(0xFF);
             values.AddRange(RHColumnData.getChecksum(values.ToArray(), 0, 124));
