@@ -854,12 +854,13 @@ Public Class CICArray
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].Position.Z", liftSpace1Pos)
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", cradleAngle)
 
-            Dim comment As String = ""
-            ' Each byte becomes one character code. A 255 byte ends the comment early.
+            Dim commentBytes As New List(Of Byte)
+            ' The bytes are UTF-8, as BeamWare II writes them. A 255 byte ends the comment early.
             For j As Integer = 73 To 123
                 If data(j) = 255 Then Exit For
-                comment = comment + ChrW(data(j)).ToString
+                commentBytes.Add(data(j))
             Next
+            Dim comment As String = System.Text.Encoding.UTF8.GetString(commentBytes.ToArray())
             RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", comment)
         Else
             If audienceAreaCount > 0 Then    'Old robust AudienceAreas

@@ -1025,13 +1025,14 @@ Public Class CICArray
 			RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].Position.Z", zPos)
 			RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", tiltAng)
 
-			Dim commStr As String = ""
-			' Comment bytes run from offset 73 to 123 and stop at the first 255. Each byte becomes
-			' one character code.
+			Dim commBytes As New List(Of Byte)
+			' Comment bytes run from offset 73 to 123 and stop at the first 255. They are UTF-8,
+			' as BeamWare II writes them.
 			For curByteI As Integer = 73 To 123
 				If data(curByteI) = 255 Then Exit For
-				commStr &= ChrW(data(curByteI)).ToString
+				commBytes.Add(data(curByteI))
 			Next
+			Dim commStr As String = System.Text.Encoding.UTF8.GetString(commBytes.ToArray())
 			RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", commStr)
 		Else
 			'--old beamware 1 style written data...

@@ -392,12 +392,14 @@ Partial Public Class CIconyx
             RHArray.BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", ca)
 
             Dim projComment As String = ""
-            ' The comment ends at the first 255 or at byte 123, and each byte becomes one
-            ' character.
+            ' The comment ends at the first 255 or at byte 123, and is read as the UTF-8 that
+            ' BeamWare II writes.
+            Dim commentBytes As New List(Of Byte)
             For b As Integer = 73 To 123
                 If (data(b) = 255) Then Exit For
-                projComment &= ChrW(data(b)).ToString()
+                commentBytes.Add(data(b))
             Next
+            projComment = System.Text.Encoding.UTF8.GetString(commentBytes.ToArray())
             RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", projComment)
 
 

@@ -82,6 +82,7 @@ namespace BeamWare1.Tests
             RHArray restored = new RHArray(new RHProject(), RHArrayType.IC16);
             restored.UpdateFromHardwareExtraData(extra);
             Assert.Equal(3.5f, restored.BeamWare1Properties.getValue("Szene.LineArrays[0].Position.Y", 0f));
+            Assert.StartsWith("Scène côté jardin", restored.BeamWare1Properties.getValue("Szene.ProjectComment", ""));
         }
 
         [Fact]

@@ -164,6 +164,18 @@ Public Class IconyxTests
     End Sub
 
     ''' <summary>
+    ''' A column record that BeamWare II wrote gives back its comment, accents and all.
+    ''' </summary>
+    <Fact>
+    Public Sub ACommentWrittenByBeamWareIIIsReadBackAsWritten()
+        Dim unit As IIconyx = CType(AmpFactory.CreateUnit("Iconyx", "v2.60"), IIconyx)
+        unit.RHArray.BeamWare1Properties.setValue("Szene.ProjectComment", "Régie côté cour")
+        Dim other As IIconyx = CType(AmpFactory.CreateUnit("Iconyx", "v2.60"), IIconyx)
+        other.ApplyBW1ExtraData(unit.RHArray.EncodeExtra(False))
+        Assert.Equal("Régie côté cour", CStr(other.RHArray.BeamWare1Properties.getValue("Szene.ProjectComment", "")))
+    End Sub
+
+    ''' <summary>
     ''' An array whose units run different DSP versions exports its presets file, and steering is
     ''' off again afterwards.
     ''' </summary>

@@ -204,15 +204,16 @@ namespace BeamWare2.Objects
                 BeamWare1Properties.setValue("Szene.LineArrays[0].Position.Z", _z);
                 BeamWare1Properties.setValue("Szene.LineArrays[0].CradleAngle", _v);
                 // The comment occupies bytes 73..123 (51 bytes, the same limit EncodeExtra
-                // applies). It ends at the first 0xFF padding byte. Each byte becomes one char, so
-                // only single-byte text survives the round trip unchanged.
-                string _comm = "";
+                // applies). It ends at the first 0xFF padding byte and is read as the UTF-8 that
+                // EncodeExtra writes.
+                List<byte> _commBytes = new List<byte>();
                 for (int i = 73; i < 124; i++)
                 {
                     if (_data[i] == 0xff)
                         break;
-                    _comm += Convert.ToChar(_data[i]);
+                    _commBytes.Add(_data[i]);
                 }
+                string _comm = Encoding.UTF8.GetString(_commBytes.ToArray());
                 BeamWare1Properties.setValue("Szene.ProjectComment", _comm);
             }
             else
