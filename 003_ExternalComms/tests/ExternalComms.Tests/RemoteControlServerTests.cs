@@ -48,17 +48,90 @@ public class RemoteControlServerTests
     /// <summary>Sends one request on a new connection and returns all the server sent before closing.</summary>
     private static string Ask(int port, string request, int delayBeforeSendMs = 0)
     {
+        return AskInChunks(port, delayBeforeSendMs, request);
+    }
+
+    /// <summary>As Ask, the request sent in the chunks given, 50 ms apart.</summary>
+    private static string AskInChunks(int port, int delayBeforeSendMs, params string[] chunks)
+    {
         using (TcpClient client = new TcpClient())
         {
             client.Connect(IPAddress.Loopback, port);
             client.ReceiveTimeout = 5000;
             NetworkStream stream = client.GetStream();
             Thread.Sleep(delayBeforeSendMs);
-            byte[] bytes = Encoding.ASCII.GetBytes(request);
-            stream.Write(bytes, 0, bytes.Length);
+            for (int i = 0; i < chunks.Length; i++)
+            {
+                if (i > 0) Thread.Sleep(50);
+                byte[] bytes = Encoding.ASCII.GetBytes(chunks[i]);
+                stream.Write(bytes, 0, bytes.Length);
+            }
             MemoryStream reply = new MemoryStream();
             stream.CopyTo(reply);
             return Encoding.ASCII.GetString(reply.ToArray());
+        }
+    }
+
+    /// <summary>
+    /// Over a pty pair made by socat: sends the request in the chunks given, 50 ms apart, to a
+    /// serial server and returns the first replyLength bytes of its reply, or null where the
+    /// machine gives no serial port. Mono opens a pty as a serial port only with the pty shim
+    /// (stubs/) preloaded (LD_PRELOAD); without socat or the shim the test has nothing to run on.
+    /// </summary>
+    private static string AskSerial(int replyLength, params string[] chunks)
+    {
+        string preload = Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "";
+        if (!File.Exists("/usr/bin/socat") || !preload.Contains("pty"))
+        {
+            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): serial test not run");
+            return null;
+        }
+        string dir = Path.Combine(Path.GetTempPath(), "extcomm-" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(dir);
+        string serverEnd = Path.Combine(dir, "server"), clientEnd = Path.Combine(dir, "client");
+        Process socat = Process.Start(new ProcessStartInfo("socat",
+            "pty,raw,echo=0,link=" + serverEnd + " pty,raw,echo=0,link=" + clientEnd) { UseShellExecute = false });
+        ExternalCommController controller = new ExternalCommController();
+        try
+        {
+            for (int i = 0; i < 50 && !(File.Exists(serverEnd) && File.Exists(clientEnd)); i++)
+                Thread.Sleep(100);
+            controller.processXMLRequest = Handler;
+            controller.InitSerialPortServer(serverEnd, 115200, Parity.None, 8, StopBits.One);
+            controller.SerialPortServerOn = true;
+            controller.StartComm();
+
+            using (FileStream client = new FileStream(clientEnd, FileMode.Open, FileAccess.ReadWrite))
+            {
+                for (int i = 0; i < chunks.Length; i++)
+                {
+                    if (i > 0) Thread.Sleep(50);
+                    byte[] part = Encoding.ASCII.GetBytes(chunks[i]);
+                    client.Write(part, 0, part.Length);
+                    client.Flush();
+                }
+                byte[] buffer = new byte[replyLength];
+                int got = 0;
+                Thread reader = new Thread(() =>
+                {
+                    while (got < buffer.Length)
+                    {
+                        int n = client.Read(buffer, got, buffer.Length - got);
+                        if (n <= 0) break;
+                        got += n;
+                    }
+                });
+                reader.IsBackground = true;
+                reader.Start();
+                reader.Join(5000);
+                return Encoding.ASCII.GetString(buffer, 0, got);
+            }
+        }
+        finally
+        {
+            controller.StopComm();
+            socat.Kill();
+            Directory.Delete(dir, true);
         }
     }
 
@@ -95,64 +168,13 @@ public class RemoteControlServerTests
         }
     }
 
-    /// <summary>
-    /// Over a pty pair made by socat. Mono opens a pty as a serial port only with the pty shim
-    /// (stubs/) preloaded (LD_PRELOAD); without socat or the shim the machine gives no serial port
-    /// and the test has nothing to run on.
-    /// </summary>
     [Fact]
     public void SerialRequestIsAnsweredWithTheHandlersReply()
     {
-        string preload = Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "";
-        if (!File.Exists("/usr/bin/socat") || !preload.Contains("pty"))
-        {
-            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): serial test not run");
-            return;
-        }
-        string dir = Path.Combine(Path.GetTempPath(), "extcomm-" + Guid.NewGuid().ToString("N"));
-        Directory.CreateDirectory(dir);
-        string serverEnd = Path.Combine(dir, "server"), clientEnd = Path.Combine(dir, "client");
-        Process socat = Process.Start(new ProcessStartInfo("socat",
-            "pty,raw,echo=0,link=" + serverEnd + " pty,raw,echo=0,link=" + clientEnd) { UseShellExecute = false });
-        ExternalCommController controller = new ExternalCommController();
-        try
-        {
-            for (int i = 0; i < 50 && !(File.Exists(serverEnd) && File.Exists(clientEnd)); i++)
-                Thread.Sleep(100);
-            controller.processXMLRequest = Handler;
-            controller.InitSerialPortServer(serverEnd, 115200, Parity.None, 8, StopBits.One);
-            controller.SerialPortServerOn = true;
-            controller.StartComm();
-
-            using (FileStream client = new FileStream(clientEnd, FileMode.Open, FileAccess.ReadWrite))
-            {
-                byte[] request = Encoding.ASCII.GetBytes("<DALROTORemoteRequest/>");
-                client.Write(request, 0, request.Length);
-                client.Flush();
-                string expected = "<R>DALROTORemoteRequest</R>";
-                byte[] buffer = new byte[expected.Length];
-                int got = 0;
-                Thread reader = new Thread(() =>
-                {
-                    while (got < buffer.Length)
-                    {
-                        int n = client.Read(buffer, got, buffer.Length - got);
-                        if (n <= 0) break;
-                        got += n;
-                    }
-                });
-                reader.IsBackground = true;
-                reader.Start();
-                reader.Join(5000);
-                Assert.Equal(expected, Encoding.ASCII.GetString(buffer, 0, got));
-            }
-        }
-        finally
-        {
-            controller.StopComm();
-            socat.Kill();
-            Directory.Delete(dir, true);
-        }
+        string expected = "<R>DALROTORemoteRequest</R>";
+        string reply = AskSerial(expected.Length, "<DALROTORemoteRequest/>");
+        if (reply != null)
+            Assert.Equal(expected, reply);
     }
 
     [Fact]
@@ -182,21 +204,7 @@ public class RemoteControlServerTests
         ExternalCommController controller = StartTcp(port);
         try
         {
-            using (TcpClient client = new TcpClient())
-            {
-                client.Connect(IPAddress.Loopback, port);
-                client.ReceiveTimeout = 5000;
-                NetworkStream stream = client.GetStream();
-                foreach (string chunk in new[] { "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ", "ampName=\"A\"/></DALROTORemoteRequest>" })
-                {
-                    byte[] part = Encoding.ASCII.GetBytes(chunk);
-                    stream.Write(part, 0, part.Length);
-                    Thread.Sleep(50);
-                }
-                MemoryStream reply = new MemoryStream();
-                stream.CopyTo(reply);
-                Assert.Equal("<R>DALROTORemoteRequest</R>", Encoding.ASCII.GetString(reply.ToArray()));
-            }
+            Assert.Equal("<R>DALROTORemoteRequest</R>", AskInChunks(port, 0, "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ", "ampName=\"A\"/></DALROTORemoteRequest>"));
         }
         finally
         {
@@ -211,59 +219,9 @@ public class RemoteControlServerTests
     [Fact]
     public void SerialRequestArrivingInTwoChunksIsAnswered()
     {
-        string preload = Environment.GetEnvironmentVariable("LD_PRELOAD") ?? "";
-        if (!File.Exists("/usr/bin/socat") || !preload.Contains("pty"))
-        {
-            Console.WriteLine("No serial port on this machine (socat and the pty shim are needed): serial test not run");
-            return;
-        }
-        string dir = Path.Combine(Path.GetTempPath(), "extcomm-" + Guid.NewGuid().ToString("N"));
-        Directory.CreateDirectory(dir);
-        string serverEnd = Path.Combine(dir, "server"), clientEnd = Path.Combine(dir, "client");
-        Process socat = Process.Start(new ProcessStartInfo("socat",
-            "pty,raw,echo=0,link=" + serverEnd + " pty,raw,echo=0,link=" + clientEnd) { UseShellExecute = false });
-        ExternalCommController controller = new ExternalCommController();
-        try
-        {
-            for (int i = 0; i < 50 && !(File.Exists(serverEnd) && File.Exists(clientEnd)); i++)
-                Thread.Sleep(100);
-            controller.processXMLRequest = Handler;
-            controller.InitSerialPortServer(serverEnd, 115200, Parity.None, 8, StopBits.One);
-            controller.SerialPortServerOn = true;
-            controller.StartComm();
-
-            using (FileStream client = new FileStream(clientEnd, FileMode.Open, FileAccess.ReadWrite))
-            {
-                foreach (string chunk in new[] { "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ", "ampName=\"A\"/></DALROTORemoteRequest>" })
-                {
-                    byte[] part = Encoding.ASCII.GetBytes(chunk);
-                    client.Write(part, 0, part.Length);
-                    client.Flush();
-                    Thread.Sleep(50);
-                }
-                string expected = "<R>DALROTORemoteRequest</R>";
-                byte[] buffer = new byte[expected.Length];
-                int got = 0;
-                Thread reader = new Thread(() =>
-                {
-                    while (got < buffer.Length)
-                    {
-                        int n = client.Read(buffer, got, buffer.Length - got);
-                        if (n <= 0) break;
-                        got += n;
-                    }
-                });
-                reader.IsBackground = true;
-                reader.Start();
-                reader.Join(5000);
-                Assert.Equal(expected, Encoding.ASCII.GetString(buffer, 0, got));
-            }
-        }
-        finally
-        {
-            controller.StopComm();
-            socat.Kill();
-            Directory.Delete(dir, true);
-        }
+        string expected = "<R>DALROTORemoteRequest</R>";
+        string reply = AskSerial(expected.Length, "<DALROTORemoteRequest><AmpDataRequest ampMAC=\"\" ", "ampName=\"A\"/></DALROTORemoteRequest>");
+        if (reply != null)
+            Assert.Equal(expected, reply);
     }
 }
